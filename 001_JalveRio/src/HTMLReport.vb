@@ -1,0 +1,4 @@
+Public Class HTMLReport
+
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class MDIAccounting
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents NewReceiptToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReceiptListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReportDesignerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecurrenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AppointmentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenLockerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VehicleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewVehicleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VehicleListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GeneralLedgerToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewQuotationToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationStatusToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationHeaderToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreditNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CashSalesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DebitNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewCashSalesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CashSalesListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewCreditNoteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreditNoteListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AccountCodeFromSQLAccountToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportFromSQLAccountToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewPetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PetListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cashbooksetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewPaymentVoucherWoInvoiceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents flowOpenedWindows As FlowLayoutPanel
+    Friend WithEvents NewAccountCodeToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BalanceSheetToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents StatementOfCashFlowToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tsLEDAnnouncement As ToolStripMenuItem
+    Friend WithEvents LEDProgramToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents LEDProgramScheduleToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripSeparator
+    Friend WithEvents AgingReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As ToolStripSeparator
+    Friend WithEvents PriceCheckerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As ToolStripSeparator
+    Friend WithEvents NewEventToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CustomerItemToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents POSReceiptToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProfitAndLossToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents IncomeStatementToolStripMenuItem As ToolStripMenuItem
+End Class

@@ -1,0 +1,610 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmAccAPNewDN
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAccAPNewDN))
+        Me.lePaymentBy = New DevExpress.XtraEditors.GridLookUpEdit()
+        Me.GridLookUpEdit1View = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.txttotal = New System.Windows.Forms.TextBox()
+        Me.Label29 = New System.Windows.Forms.Label()
+        Me.txtInvoiceNettLocal = New System.Windows.Forms.TextBox()
+        Me.Label35 = New System.Windows.Forms.Label()
+        Me.txtInvoiceNett = New System.Windows.Forms.TextBox()
+        Me.Label34 = New System.Windows.Forms.Label()
+        Me.ToolStripContainer1 = New System.Windows.Forms.ToolStripContainer()
+        Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
+        Me.cboCurrency = New System.Windows.Forms.ComboBox()
+        Me.Label14 = New System.Windows.Forms.Label()
+        Me.cboSalesPerson = New System.Windows.Forms.ComboBox()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.txtDescription = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.dtpDueDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.btnUpdate = New System.Windows.Forms.Button()
+        Me.BtnSave = New System.Windows.Forms.Button()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.dtpDate = New System.Windows.Forms.DateTimePicker()
+        Me.Label9 = New System.Windows.Forms.Label()
+        Me.txtDNNo = New System.Windows.Forms.TextBox()
+        Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
+        Me.TabControl1 = New System.Windows.Forms.TabControl()
+        Me.TabPage1 = New System.Windows.Forms.TabPage()
+        Me.btnDelete = New System.Windows.Forms.Button()
+        Me.btnInsert = New System.Windows.Forms.Button()
+        Me.Label21 = New System.Windows.Forms.Label()
+        Me.leAccCode = New DevExpress.XtraEditors.GridLookUpEdit()
+        Me.GridView1 = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.SplitContainer3 = New System.Windows.Forms.SplitContainer()
+        Me.gcDNDtl = New DevExpress.XtraGrid.GridControl()
+        Me.gvDNDtl = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.tsBtnPrint = New System.Windows.Forms.ToolStripMenuItem()
+        Me.PrintPOToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LayoutSharedToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        CType(Me.lePaymentBy.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridLookUpEdit1View, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.ToolStripContainer1.ContentPanel.SuspendLayout()
+        Me.ToolStripContainer1.TopToolStripPanel.SuspendLayout()
+        Me.ToolStripContainer1.SuspendLayout()
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer1.Panel1.SuspendLayout()
+        Me.SplitContainer1.Panel2.SuspendLayout()
+        Me.SplitContainer1.SuspendLayout()
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer2.Panel1.SuspendLayout()
+        Me.SplitContainer2.Panel2.SuspendLayout()
+        Me.SplitContainer2.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        CType(Me.leAccCode.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.GridView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SplitContainer3, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SplitContainer3.Panel1.SuspendLayout()
+        Me.SplitContainer3.Panel2.SuspendLayout()
+        Me.SplitContainer3.SuspendLayout()
+        CType(Me.gcDNDtl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvDNDtl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MenuStrip1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lePaymentBy
+        '
+        Me.lePaymentBy.EditValue = ""
+        Me.lePaymentBy.Location = New System.Drawing.Point(85, 34)
+        Me.lePaymentBy.Name = "lePaymentBy"
+        Me.lePaymentBy.Properties.Appearance.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.lePaymentBy.Properties.Appearance.Options.UseFont = True
+        Me.lePaymentBy.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.lePaymentBy.Properties.NullText = ""
+        Me.lePaymentBy.Properties.View = Me.GridLookUpEdit1View
+        Me.lePaymentBy.Size = New System.Drawing.Size(230, 22)
+        Me.lePaymentBy.TabIndex = 331
+        '
+        'GridLookUpEdit1View
+        '
+        Me.GridLookUpEdit1View.FocusRectStyle = DevExpress.XtraGrid.Views.Grid.DrawFocusRectStyle.RowFocus
+        Me.GridLookUpEdit1View.Name = "GridLookUpEdit1View"
+        Me.GridLookUpEdit1View.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.GridLookUpEdit1View.OptionsView.ShowGroupPanel = False
+        '
+        'txttotal
+        '
+        Me.txttotal.Location = New System.Drawing.Point(776, 10)
+        Me.txttotal.Name = "txttotal"
+        Me.txttotal.Size = New System.Drawing.Size(100, 20)
+        Me.txttotal.TabIndex = 343
+        '
+        'Label29
+        '
+        Me.Label29.AutoSize = True
+        Me.Label29.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label29.Location = New System.Drawing.Point(739, 13)
+        Me.Label29.Name = "Label29"
+        Me.Label29.Size = New System.Drawing.Size(31, 13)
+        Me.Label29.TabIndex = 342
+        Me.Label29.Text = "Total"
+        '
+        'txtInvoiceNettLocal
+        '
+        Me.txtInvoiceNettLocal.Location = New System.Drawing.Point(945, 36)
+        Me.txtInvoiceNettLocal.Name = "txtInvoiceNettLocal"
+        Me.txtInvoiceNettLocal.Size = New System.Drawing.Size(100, 20)
+        Me.txtInvoiceNettLocal.TabIndex = 347
+        '
+        'Label35
+        '
+        Me.Label35.AutoSize = True
+        Me.Label35.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label35.Location = New System.Drawing.Point(883, 39)
+        Me.Label35.Name = "Label35"
+        Me.Label35.Size = New System.Drawing.Size(56, 13)
+        Me.Label35.TabIndex = 346
+        Me.Label35.Text = "Local Nett"
+        '
+        'txtInvoiceNett
+        '
+        Me.txtInvoiceNett.Location = New System.Drawing.Point(945, 10)
+        Me.txtInvoiceNett.Name = "txtInvoiceNett"
+        Me.txtInvoiceNett.Size = New System.Drawing.Size(100, 20)
+        Me.txtInvoiceNett.TabIndex = 345
+        '
+        'Label34
+        '
+        Me.Label34.AutoSize = True
+        Me.Label34.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label34.Location = New System.Drawing.Point(912, 13)
+        Me.Label34.Name = "Label34"
+        Me.Label34.Size = New System.Drawing.Size(27, 13)
+        Me.Label34.TabIndex = 344
+        Me.Label34.Text = "Nett"
+        '
+        'ToolStripContainer1
+        '
+        '
+        'ToolStripContainer1.ContentPanel
+        '
+        Me.ToolStripContainer1.ContentPanel.Controls.Add(Me.SplitContainer1)
+        Me.ToolStripContainer1.ContentPanel.Size = New System.Drawing.Size(1098, 533)
+        Me.ToolStripContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ToolStripContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.ToolStripContainer1.Name = "ToolStripContainer1"
+        Me.ToolStripContainer1.Size = New System.Drawing.Size(1098, 573)
+        Me.ToolStripContainer1.TabIndex = 352
+        Me.ToolStripContainer1.Text = "ToolStripContainer1"
+        '
+        'ToolStripContainer1.TopToolStripPanel
+        '
+        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.MenuStrip1)
+        '
+        'SplitContainer1
+        '
+        Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer1.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer1.IsSplitterFixed = True
+        Me.SplitContainer1.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer1.Name = "SplitContainer1"
+        Me.SplitContainer1.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer1.Panel1
+        '
+        Me.SplitContainer1.Panel1.Controls.Add(Me.cboCurrency)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label14)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.cboSalesPerson)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label12)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.txtDescription)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label4)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.dtpDueDate)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label2)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.lePaymentBy)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.btnUpdate)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.BtnSave)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label1)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label6)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.dtpDate)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.Label9)
+        Me.SplitContainer1.Panel1.Controls.Add(Me.txtDNNo)
+        '
+        'SplitContainer1.Panel2
+        '
+        Me.SplitContainer1.Panel2.Controls.Add(Me.SplitContainer2)
+        Me.SplitContainer1.Size = New System.Drawing.Size(1098, 533)
+        Me.SplitContainer1.SplitterDistance = 132
+        Me.SplitContainer1.TabIndex = 350
+        '
+        'cboCurrency
+        '
+        Me.cboCurrency.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboCurrency.FormattingEnabled = True
+        Me.cboCurrency.Location = New System.Drawing.Point(678, 90)
+        Me.cboCurrency.Name = "cboCurrency"
+        Me.cboCurrency.Size = New System.Drawing.Size(176, 21)
+        Me.cboCurrency.TabIndex = 357
+        '
+        'Label14
+        '
+        Me.Label14.AutoSize = True
+        Me.Label14.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label14.Location = New System.Drawing.Point(607, 93)
+        Me.Label14.Name = "Label14"
+        Me.Label14.Size = New System.Drawing.Size(49, 13)
+        Me.Label14.TabIndex = 356
+        Me.Label14.Text = "Currency"
+        Me.Label14.TextAlign = System.Drawing.ContentAlignment.TopRight
+        '
+        'cboSalesPerson
+        '
+        Me.cboSalesPerson.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSalesPerson.FormattingEnabled = True
+        Me.cboSalesPerson.Location = New System.Drawing.Point(85, 7)
+        Me.cboSalesPerson.Name = "cboSalesPerson"
+        Me.cboSalesPerson.Size = New System.Drawing.Size(176, 21)
+        Me.cboSalesPerson.TabIndex = 355
+        '
+        'Label12
+        '
+        Me.Label12.AutoSize = True
+        Me.Label12.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label12.Location = New System.Drawing.Point(3, 10)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(69, 13)
+        Me.Label12.TabIndex = 354
+        Me.Label12.Text = "Sales Person"
+        '
+        'txtDescription
+        '
+        Me.txtDescription.Location = New System.Drawing.Point(85, 62)
+        Me.txtDescription.Multiline = True
+        Me.txtDescription.Name = "txtDescription"
+        Me.txtDescription.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtDescription.Size = New System.Drawing.Size(258, 54)
+        Me.txtDescription.TabIndex = 353
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label4.Location = New System.Drawing.Point(12, 65)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(60, 13)
+        Me.Label4.TabIndex = 352
+        Me.Label4.Text = "Description"
+        '
+        'dtpDueDate
+        '
+        Me.dtpDueDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dtpDueDate.Location = New System.Drawing.Point(678, 64)
+        Me.dtpDueDate.Name = "dtpDueDate"
+        Me.dtpDueDate.Size = New System.Drawing.Size(230, 20)
+        Me.dtpDueDate.TabIndex = 351
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label2.Location = New System.Drawing.Point(612, 70)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(53, 13)
+        Me.Label2.TabIndex = 350
+        Me.Label2.Text = "Due Date"
+        '
+        'btnUpdate
+        '
+        Me.btnUpdate.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.btnUpdate.Location = New System.Drawing.Point(914, 77)
+        Me.btnUpdate.Name = "btnUpdate"
+        Me.btnUpdate.Size = New System.Drawing.Size(80, 50)
+        Me.btnUpdate.TabIndex = 349
+        Me.btnUpdate.Text = "Update"
+        Me.btnUpdate.UseVisualStyleBackColor = True
+        '
+        'BtnSave
+        '
+        Me.BtnSave.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.BtnSave.Location = New System.Drawing.Point(914, 5)
+        Me.BtnSave.Name = "BtnSave"
+        Me.BtnSave.Size = New System.Drawing.Size(80, 50)
+        Me.BtnSave.TabIndex = 341
+        Me.BtnSave.Text = "Save"
+        Me.BtnSave.UseVisualStyleBackColor = True
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(625, 15)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(40, 13)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "DN No"
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.Label6.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label6.Location = New System.Drawing.Point(31, 39)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(41, 13)
+        Me.Label6.TabIndex = 332
+        Me.Label6.Text = "Vendor"
+        '
+        'dtpDate
+        '
+        Me.dtpDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dtpDate.Location = New System.Drawing.Point(678, 38)
+        Me.dtpDate.Name = "dtpDate"
+        Me.dtpDate.Size = New System.Drawing.Size(230, 20)
+        Me.dtpDate.TabIndex = 307
+        '
+        'Label9
+        '
+        Me.Label9.AutoSize = True
+        Me.Label9.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label9.Location = New System.Drawing.Point(635, 41)
+        Me.Label9.Name = "Label9"
+        Me.Label9.Size = New System.Drawing.Size(30, 13)
+        Me.Label9.TabIndex = 306
+        Me.Label9.Text = "Date"
+        '
+        'txtDNNo
+        '
+        Me.txtDNNo.Location = New System.Drawing.Point(678, 12)
+        Me.txtDNNo.Name = "txtDNNo"
+        Me.txtDNNo.Size = New System.Drawing.Size(230, 20)
+        Me.txtDNNo.TabIndex = 1
+        '
+        'SplitContainer2
+        '
+        Me.SplitContainer2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer2.FixedPanel = System.Windows.Forms.FixedPanel.Panel1
+        Me.SplitContainer2.IsSplitterFixed = True
+        Me.SplitContainer2.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer2.Name = "SplitContainer2"
+        Me.SplitContainer2.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer2.Panel1
+        '
+        Me.SplitContainer2.Panel1.Controls.Add(Me.TabControl1)
+        '
+        'SplitContainer2.Panel2
+        '
+        Me.SplitContainer2.Panel2.Controls.Add(Me.SplitContainer3)
+        Me.SplitContainer2.Size = New System.Drawing.Size(1098, 397)
+        Me.SplitContainer2.SplitterDistance = 81
+        Me.SplitContainer2.TabIndex = 0
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(0, 0)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(1098, 81)
+        Me.TabControl1.TabIndex = 339
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Controls.Add(Me.btnDelete)
+        Me.TabPage1.Controls.Add(Me.btnInsert)
+        Me.TabPage1.Controls.Add(Me.Label21)
+        Me.TabPage1.Controls.Add(Me.leAccCode)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(1090, 55)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "GL List"
+        Me.TabPage1.UseVisualStyleBackColor = True
+        '
+        'btnDelete
+        '
+        Me.btnDelete.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.btnDelete.Location = New System.Drawing.Point(958, 11)
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.Size = New System.Drawing.Size(60, 35)
+        Me.btnDelete.TabIndex = 300
+        Me.btnDelete.Text = "Delete"
+        Me.btnDelete.UseVisualStyleBackColor = True
+        '
+        'btnInsert
+        '
+        Me.btnInsert.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.btnInsert.Location = New System.Drawing.Point(892, 11)
+        Me.btnInsert.Name = "btnInsert"
+        Me.btnInsert.Size = New System.Drawing.Size(60, 35)
+        Me.btnInsert.TabIndex = 298
+        Me.btnInsert.Text = "Insert"
+        Me.btnInsert.UseVisualStyleBackColor = True
+        '
+        'Label21
+        '
+        Me.Label21.AutoSize = True
+        Me.Label21.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.Label21.ImeMode = System.Windows.Forms.ImeMode.NoControl
+        Me.Label21.Location = New System.Drawing.Point(19, 11)
+        Me.Label21.Name = "Label21"
+        Me.Label21.Size = New System.Drawing.Size(75, 13)
+        Me.Label21.TabIndex = 270
+        Me.Label21.Text = "Account Code"
+        '
+        'leAccCode
+        '
+        Me.leAccCode.EditValue = ""
+        Me.leAccCode.Location = New System.Drawing.Point(100, 6)
+        Me.leAccCode.Name = "leAccCode"
+        Me.leAccCode.Properties.Appearance.Font = New System.Drawing.Font("Tahoma", 9.75!)
+        Me.leAccCode.Properties.Appearance.Options.UseFont = True
+        Me.leAccCode.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
+        Me.leAccCode.Properties.NullText = ""
+        Me.leAccCode.Properties.View = Me.GridView1
+        Me.leAccCode.Size = New System.Drawing.Size(230, 22)
+        Me.leAccCode.TabIndex = 269
+        '
+        'GridView1
+        '
+        Me.GridView1.FocusRectStyle = DevExpress.XtraGrid.Views.Grid.DrawFocusRectStyle.RowFocus
+        Me.GridView1.Name = "GridView1"
+        Me.GridView1.OptionsSelection.EnableAppearanceFocusedCell = False
+        Me.GridView1.OptionsView.ShowGroupPanel = False
+        '
+        'SplitContainer3
+        '
+        Me.SplitContainer3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SplitContainer3.Location = New System.Drawing.Point(0, 0)
+        Me.SplitContainer3.Name = "SplitContainer3"
+        Me.SplitContainer3.Orientation = System.Windows.Forms.Orientation.Horizontal
+        '
+        'SplitContainer3.Panel1
+        '
+        Me.SplitContainer3.Panel1.Controls.Add(Me.gcDNDtl)
+        '
+        'SplitContainer3.Panel2
+        '
+        Me.SplitContainer3.Panel2.Controls.Add(Me.txttotal)
+        Me.SplitContainer3.Panel2.Controls.Add(Me.Label29)
+        Me.SplitContainer3.Panel2.Controls.Add(Me.txtInvoiceNettLocal)
+        Me.SplitContainer3.Panel2.Controls.Add(Me.Label35)
+        Me.SplitContainer3.Panel2.Controls.Add(Me.txtInvoiceNett)
+        Me.SplitContainer3.Panel2.Controls.Add(Me.Label34)
+        Me.SplitContainer3.Size = New System.Drawing.Size(1098, 312)
+        Me.SplitContainer3.SplitterDistance = 254
+        Me.SplitContainer3.TabIndex = 341
+        '
+        'gcDNDtl
+        '
+        Me.gcDNDtl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gcDNDtl.Location = New System.Drawing.Point(0, 0)
+        Me.gcDNDtl.MainView = Me.gvDNDtl
+        Me.gcDNDtl.Name = "gcDNDtl"
+        Me.gcDNDtl.Size = New System.Drawing.Size(1098, 254)
+        Me.gcDNDtl.TabIndex = 340
+        Me.gcDNDtl.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvDNDtl})
+        '
+        'gvDNDtl
+        '
+        Me.gvDNDtl.GridControl = Me.gcDNDtl
+        Me.gvDNDtl.IndicatorWidth = 30
+        Me.gvDNDtl.Name = "gvDNDtl"
+        Me.gvDNDtl.OptionsBehavior.AllowDeleteRows = DevExpress.Utils.DefaultBoolean.[False]
+        Me.gvDNDtl.OptionsView.ShowFooter = True
+        Me.gvDNDtl.OptionsView.ShowGroupPanel = False
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.AllowMerge = False
+        Me.MenuStrip1.Dock = System.Windows.Forms.DockStyle.None
+        Me.MenuStrip1.Font = New System.Drawing.Font("Segoe UI", 9.75!)
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsBtnPrint})
+        Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.MenuStrip1.Size = New System.Drawing.Size(1098, 40)
+        Me.MenuStrip1.TabIndex = 1
+        Me.MenuStrip1.Text = "MenuStrip1"
+        '
+        'tsBtnPrint
+        '
+        Me.tsBtnPrint.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PrintPOToolStripMenuItem, Me.LayoutSharedToolStripMenuItem})
+        Me.tsBtnPrint.Image = CType(resources.GetObject("tsBtnPrint.Image"), System.Drawing.Image)
+        Me.tsBtnPrint.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.tsBtnPrint.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tsBtnPrint.Name = "tsBtnPrint"
+        Me.tsBtnPrint.Size = New System.Drawing.Size(101, 36)
+        Me.tsBtnPrint.Text = "Print DN"
+        '
+        'PrintPOToolStripMenuItem
+        '
+        Me.PrintPOToolStripMenuItem.Name = "PrintPOToolStripMenuItem"
+        Me.PrintPOToolStripMenuItem.Size = New System.Drawing.Size(167, 22)
+        Me.PrintPOToolStripMenuItem.Text = "Print DN"
+        '
+        'LayoutSharedToolStripMenuItem
+        '
+        Me.LayoutSharedToolStripMenuItem.Name = "LayoutSharedToolStripMenuItem"
+        Me.LayoutSharedToolStripMenuItem.Size = New System.Drawing.Size(167, 22)
+        Me.LayoutSharedToolStripMenuItem.Text = "Layout (Shared)"
+        '
+        'frmAccAPNewDN
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1098, 573)
+        Me.Controls.Add(Me.ToolStripContainer1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmAccAPNewDN"
+        Me.Text = "Debit Note"
+        CType(Me.lePaymentBy.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridLookUpEdit1View, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ToolStripContainer1.ContentPanel.ResumeLayout(False)
+        Me.ToolStripContainer1.TopToolStripPanel.ResumeLayout(False)
+        Me.ToolStripContainer1.TopToolStripPanel.PerformLayout()
+        Me.ToolStripContainer1.ResumeLayout(False)
+        Me.ToolStripContainer1.PerformLayout()
+        Me.SplitContainer1.Panel1.ResumeLayout(False)
+        Me.SplitContainer1.Panel1.PerformLayout()
+        Me.SplitContainer1.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer1.ResumeLayout(False)
+        Me.SplitContainer2.Panel1.ResumeLayout(False)
+        Me.SplitContainer2.Panel2.ResumeLayout(False)
+        CType(Me.SplitContainer2, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer2.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        CType(Me.leAccCode.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.GridView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer3.Panel1.ResumeLayout(False)
+        Me.SplitContainer3.Panel2.ResumeLayout(False)
+        Me.SplitContainer3.Panel2.PerformLayout()
+        CType(Me.SplitContainer3, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.SplitContainer3.ResumeLayout(False)
+        CType(Me.gcDNDtl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvDNDtl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lePaymentBy As DevExpress.XtraEditors.GridLookUpEdit
+    Friend WithEvents GridLookUpEdit1View As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents txttotal As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtInvoiceNettLocal As System.Windows.Forms.TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents txtInvoiceNett As System.Windows.Forms.TextBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnUpdate As System.Windows.Forms.Button
+    Friend WithEvents BtnSave As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents dtpDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtDNNo As System.Windows.Forms.TextBox
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
+    Friend WithEvents btnInsert As System.Windows.Forms.Button
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents leAccCode As DevExpress.XtraEditors.GridLookUpEdit
+    Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents gcDNDtl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvDNDtl As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents tsBtnPrint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPOToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LayoutSharedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents dtpDueDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtDescription As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboSalesPerson As System.Windows.Forms.ComboBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents cboCurrency As System.Windows.Forms.ComboBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,5 @@
+''' <summary>
+''' Code half of the partial form; controls are built in InitializeComponent.
+''' </summary>
+Public Class frmAgedPayable
+End Class

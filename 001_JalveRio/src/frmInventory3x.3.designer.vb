@@ -1,0 +1,80 @@
+Partial Class frmInventory3x
+    Inherits System.Windows.Forms.Form
+
+#Region "Windows Form Designer generated code "
+
+    Friend WithEvents SortByApproachingmaximumLevelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ItemPriceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabInv As System.Windows.Forms.TabControl
+    Friend WithEvents tConsignment As System.Windows.Forms.TabPage
+    Friend WithEvents cboSchConsign As System.Windows.Forms.ComboBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents tVendor As System.Windows.Forms.TabPage
+    Friend WithEvents txtGLAcc As System.Windows.Forms.TextBox
+    Friend WithEvents txtVendorName As System.Windows.Forms.TextBox
+    Friend WithEvents lblVendorCode As System.Windows.Forms.Label
+    Friend WithEvents lblVendorName As System.Windows.Forms.Label
+    Friend WithEvents tOptions As System.Windows.Forms.TabPage
+    Friend WithEvents chkShowAllItems As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSlowMove As System.Windows.Forms.CheckBox
+    Friend WithEvents nupSlowMoveDay As System.Windows.Forms.NumericUpDown
+    Friend WithEvents CheckBox16 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox19 As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOptionDetail As System.Windows.Forms.CheckBox
+    Friend WithEvents chkStockValue As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOptionOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents tPublisher As System.Windows.Forms.TabPage
+    Friend WithEvents txtSearchBookYear As System.Windows.Forms.TextBox
+    Friend WithEvents txtSearckBookDesc As System.Windows.Forms.TextBox
+    Friend WithEvents txtSearchBookCoAuthor As System.Windows.Forms.TextBox
+    Friend WithEvents txtSearchBookAuthor As System.Windows.Forms.TextBox
+    Friend WithEvents txtSearchBookExcerpt As System.Windows.Forms.TextBox
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents cboSearchBookLang As System.Windows.Forms.ComboBox
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents Label49 As System.Windows.Forms.Label
+    Friend WithEvents cboSearchBookPublisher As System.Windows.Forms.ComboBox
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents dtpCustomExDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents dtpMfgExDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents chkCustomExDate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMfgExDate As System.Windows.Forms.CheckBox
+    Friend WithEvents SelectItemSalesTransactionHistoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GridControl1 As DevExpress.XtraGrid.GridControl
+    Friend WithEvents GridView1 As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents tSearch As System.Windows.Forms.TabPage
+    Friend WithEvents btnPrint As System.Windows.Forms.Button
+    Friend WithEvents chkShowSetOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents cboRecurr As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblPopulatingOnHand As System.Windows.Forms.Label
+    Friend WithEvents chkAllPrice As System.Windows.Forms.CheckBox
+    Friend WithEvents lstList As System.Windows.Forms.ListBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents cboPropertySearch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label45 As System.Windows.Forms.Label
+    Friend WithEvents cboInvLoc As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox27 As System.Windows.Forms.GroupBox
+    Friend WithEvents chkLoadInvAuto As System.Windows.Forms.CheckBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents grpFilter As System.Windows.Forms.GroupBox
+    Friend WithEvents btnFilterMaxLvl As System.Windows.Forms.Button
+    Friend WithEvents btnFilterReorderLvl As System.Windows.Forms.Button
+    Friend WithEvents btnFilterOnhand As System.Windows.Forms.Button
+    Friend WithEvents ReceiveItemReportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tPopulateItem As System.Windows.Forms.Timer
+    Friend WithEvents lblPopulatingItems As System.Windows.Forms.Label
+    Friend WithEvents cboStatus As System.Windows.Forms.ComboBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ReceiveToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+#End Region
+End Class

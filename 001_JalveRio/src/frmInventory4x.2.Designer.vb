@@ -1,0 +1,50 @@
+Partial Class frmInventory4x
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ProfitAndCostOfOnHandItemsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ItemSerialStatusReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OnHandSummaryReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SortByReorderLevelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SortByToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SortByMaximumLevelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SortByApproachingmaximumLevelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SelectItemSalesTransactionHistoryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpeningAndClosingStockBalanceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemTransactionHistoryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SettingToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents SettingToolStripMenuItem1 As ToolStripMenuItem
+    Public WithEvents SyncToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CloseToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents ReportsToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ReportDesignerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DesignToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ListToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ItemListToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemPrinterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemSalesStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemSalesReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SelectedItemSalesReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemSellingPriceHistoryReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReceiveReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReceiveAdjustToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReceiveItemReportToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemReorderLevelToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemBatchExpirationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CostOfGoodsSoldToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PurchaseItemHistoryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SelectedItemTransactionHistoryToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TransactionOnlyToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents WithBalanceAndReceiptRemarkToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents OpenedByWithItemSalesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VendorToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ItemSetupToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BarcodeSetToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents CategoryToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents UnitToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents TaxToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemPropertiesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ItemPriceToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ReceiveToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents QuickReceiveToolStripMenuItem2 As ToolStripMenuItem
+End Class

@@ -1,0 +1,6 @@
+Partial Class frmMenu
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents btnInventory As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents btnEditItem As System.Windows.Forms.ToolStripMenuItem
+End Class

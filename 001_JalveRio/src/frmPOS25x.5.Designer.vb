@@ -1,0 +1,64 @@
+Partial Class frmPOS25x
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LedProgramScheduleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PermissionAuthLogToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents splitItems As System.Windows.Forms.SplitContainer
+    Friend WithEvents glueItemName_suggest As DevExpress.XtraEditors.GridLookUpEdit
+    Friend WithEvents gvItemName_suggest As DevExpress.XtraGrid.Views.Grid.GridView
+    Public WithEvents btnAddItem As System.Windows.Forms.Button
+    Public WithEvents imgList As System.Windows.Forms.ImageList
+    Friend WithEvents cboTemplate As System.Windows.Forms.ComboBox
+    Public WithEvents lblFadeLabel As System.Windows.Forms.Label
+    Friend WithEvents splitContainerOrderKiosk As System.Windows.Forms.SplitContainer
+    Friend WithEvents tableLayoutOrderKioskBtn As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnOrderKioskCheckOrder As System.Windows.Forms.Button
+    Friend WithEvents btnOrderKioskSearchContact As System.Windows.Forms.Button
+    Friend WithEvents SplitPOS As System.Windows.Forms.SplitContainer
+    Public WithEvents p_searchItem As System.Windows.Forms.Panel
+    Public WithEvents p_scanTextBox As System.Windows.Forms.Panel
+    Friend WithEvents flowOps As System.Windows.Forms.FlowLayoutPanel
+    Friend WithEvents XwKey1 As xwKeyBoard.xwKey
+    Public WithEvents btnKeyBoard As System.Windows.Forms.Button
+    Friend WithEvents RecurrenceToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CameraControl1 As DevExpress.XtraEditors.Camera.CameraControl
+    Public WithEvents takeSnapshot As System.Windows.Forms.Timer
+    Friend WithEvents ReportDesignerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DesignToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents btnCheckOrder As System.Windows.Forms.Button
+    Public WithEvents btnItemTotalCalc As System.Windows.Forms.Button
+    Public WithEvents btnTransRemarkTop As System.Windows.Forms.Button
+    Friend WithEvents PetJobSheetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CashSalesListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents spTime As System.Windows.Forms.SplitContainer
+    Friend WithEvents Timer_time As System.Windows.Forms.Timer
+    Friend WithEvents spSide As System.Windows.Forms.SplitContainer
+    Friend WithEvents FlowSide As System.Windows.Forms.FlowLayoutPanel
+    Public WithEvents btnPaymentDetail As System.Windows.Forms.Button
+    Private WithEvents btnSelectAll As System.Windows.Forms.Button
+    Friend WithEvents txtTimer As System.Windows.Forms.TextBox
+    Friend WithEvents PrintSelItemToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents serialWeight As System.IO.Ports.SerialPort
+    Public WithEvents btnPriceChecker As System.Windows.Forms.Button
+    Friend WithEvents QueueNumberToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ListToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CustomerItemToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents p_scanTextBox2 As System.Windows.Forms.Panel
+    Public WithEvents cboScanMethod3 As System.Windows.Forms.ComboBox
+    Public WithEvents txtMfgCode3 As System.Windows.Forms.TextBox
+    Public WithEvents btnMfgEnter3 As System.Windows.Forms.Button
+
+    Friend WithEvents QuotationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewQuotationToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationListToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationStatusToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents QuotationHeaderToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageCollection1 As DevExpress.Utils.ImageCollection
+    Friend WithEvents flowHeader As System.Windows.Forms.FlowLayoutPanel
+    Public WithEvents p_receiptno As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmPaymentSetting
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,5 @@
+Partial Class frmPosSetting
+    Inherits System.Windows.Forms.Form
+
+
+End Class

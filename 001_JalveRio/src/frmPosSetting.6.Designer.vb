@@ -1,0 +1,4 @@
+Partial Class frmPosSetting
+    Inherits System.Windows.Forms.Form
+
+End Class

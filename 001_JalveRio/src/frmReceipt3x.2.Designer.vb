@@ -1,0 +1,53 @@
+Partial Class frmReceipt3x
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bw As System.ComponentModel.BackgroundWorker
+    Friend WithEvents tsReceipt As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents btnReset As System.Windows.Forms.Button
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents SettingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReceiptStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditReceiptToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReportsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VoidReceiptToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MmPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents A4PreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MakePaymentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenReceiptToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PaymentHistoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitPayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnCombineReceipt As System.Windows.Forms.Button
+    Friend WithEvents ReceiptToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tabDtl As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents TabPage6 As System.Windows.Forms.TabPage
+    Friend WithEvents dgwAttach As System.Windows.Forms.DataGridView
+    Friend WithEvents MmPrintToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents A4PrintToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveSelectedToPDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReceiptItemCostsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveSelectedToPDFA4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Welsalix3xDataSet As Global.JalveRio.welsalix3xDataSet
+    Friend WithEvents receiptBindS As System.Windows.Forms.BindingSource
+    Friend WithEvents gcReceipt As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvReceipt As DevExpress.XtraGrid.Views.Grid.GridView
+    Public WithEvents tPopulateReceipt As System.Windows.Forms.Timer
+    Public WithEvents tCalcuTotal As System.Windows.Forms.Timer
+    Friend WithEvents gcReceiptDtl As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvReceiptDtl As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents lblCalculatingTotal As System.Windows.Forms.Label
+    Friend WithEvents txtAttach As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents cboSchConsign As System.Windows.Forms.ComboBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents cboPaymentType2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents lblPopulatingReceipts As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+End Class

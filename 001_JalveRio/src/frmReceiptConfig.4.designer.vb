@@ -1,0 +1,4 @@
+Partial Class frmReceiptConfig
+    Inherits System.Windows.Forms.Form
+
+End Class

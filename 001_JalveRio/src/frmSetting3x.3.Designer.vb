@@ -1,0 +1,4 @@
+Partial Class frmSetting3x
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmWorkshopSetting
+    Inherits System.Windows.Forms.Form
+
+End Class
