@@ -1,0 +1,108 @@
+' Stands in for DevExpress.XtraPrinting's document model: laid-out report pages, drawn with System.Drawing for printing, preview and images.
+Imports System.Drawing.Printing
+
+Namespace DevExpress.XtraPrinting
+
+    ' One thing drawn on a page; all sizes in points (1/72 inch), from the page's top left corner.
+    Friend Class PageItem
+        Public Kind As String = "text"      ' text, line or image
+        Public X As Double
+        Public Y As Double
+        Public W As Double
+        Public H As Double
+        Public Text As String = ""
+        Public FontSize As Double = 9
+        Public Bold As Boolean
+        Public Align As Integer            ' 0 left, 1 centre, 2 right
+        Public ImagePath As String = ""
+    End Class
+
+    Friend Class PrintedPage
+        Public Width As Double
+        Public Height As Double
+        Public Items As New List(Of PageItem)
+
+        Public Sub New(ByVal width As Double, ByVal height As Double)
+            Me.Width = width
+            Me.Height = height
+        End Sub
+    End Class
+
+    ' Draws laid-out pages with System.Drawing (the machine's printer, the preview form, ExportToImage).
+    Friend Class GdiPagePainter
+
+        Public Const FontName As String = "DejaVu Sans"
+
+        Public Shared Sub Paint(ByVal g As Graphics, ByVal page As PrintedPage)
+            Dim state = g.Save()
+            g.PageUnit = GraphicsUnit.Point
+            g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
+            For Each it As PageItem In page.Items
+                Select Case it.Kind
+                    Case "line"
+                        Using pen As New Pen(Color.Black, 0.5F)
+                            g.DrawLine(pen, CSng(it.X), CSng(it.Y), CSng(it.X + it.W), CSng(it.Y + it.H))
+                        End Using
+                    Case "image"
+                        Try
+                            Using img As Image = Image.FromFile(it.ImagePath)
+                                g.DrawImage(img, New RectangleF(CSng(it.X), CSng(it.Y), CSng(it.W), CSng(it.H)))
+                            End Using
+                        Catch ex As Exception
+                            ' A missing or unreadable picture leaves its place empty.
+                        End Try
+                    Case Else
+                        Using f As New Font(FontName, CSng(it.FontSize), If(it.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Point)
+                            Using sf As New StringFormat(StringFormatFlags.NoWrap)
+                                sf.Alignment = If(it.Align = 1, StringAlignment.Center, If(it.Align = 2, StringAlignment.Far, StringAlignment.Near))
+                                sf.Trimming = StringTrimming.None
+                                g.DrawString(it.Text, f, Brushes.Black, New RectangleF(CSng(it.X), CSng(it.Y), CSng(it.W), CSng(it.H + it.FontSize)), sf)
+                            End Using
+                        End Using
+                End Select
+            Next
+            g.Restore(state)
+        End Sub
+
+        ' Renders a page to a white bitmap at the given resolution.
+        Public Shared Function ToBitmap(ByVal page As PrintedPage, ByVal dpi As Single) As Bitmap
+            Dim bmp As New Bitmap(Math.Max(1, CInt(page.Width / 72.0 * dpi)), Math.Max(1, CInt(page.Height / 72.0 * dpi)))
+            bmp.SetResolution(dpi, dpi)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                Paint(g, page)
+            End Using
+            Return bmp
+        End Function
+
+        ' Sends the pages to a printer through System.Drawing.Printing. A printer name that is not
+        ' installed on this machine (or an empty one) goes to the default printer.
+        Public Shared Sub PrintPages(ByVal pages As List(Of PrintedPage), ByVal printerName As String, ByVal documentName As String)
+            If pages.Count = 0 Then Exit Sub
+            Using doc As New PrintDocument()
+                doc.DocumentName = documentName
+                If printerName <> "" Then
+                    For Each installed As String In PrinterSettings.InstalledPrinters
+                        If String.Equals(installed, printerName, StringComparison.OrdinalIgnoreCase) Then
+                            doc.PrinterSettings.PrinterName = installed
+                            Exit For
+                        End If
+                    Next
+                End If
+                Dim first As PrintedPage = pages(0)
+                doc.DefaultPageSettings.PaperSize = New PaperSize("Report", CInt(Math.Ceiling(first.Width / 72.0 * 100)), CInt(Math.Ceiling(first.Height / 72.0 * 100)))
+                doc.DefaultPageSettings.Margins = New Margins(0, 0, 0, 0)
+                doc.OriginAtMargins = False
+                Dim index As Integer = 0
+                AddHandler doc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                              Paint(e.Graphics, pages(index))
+                                              index += 1
+                                              e.HasMorePages = index < pages.Count
+                                          End Sub
+                doc.Print()
+            End Using
+        End Sub
+
+    End Class
+
+End Namespace
