@@ -17,12 +17,12 @@ Public Class bmo_contacts
     ''' Set as a side effect by selectContact and selectContactbyname when a row is found.
     ''' </summary>
     Public current_contact As New struct_contact
-    Dim db_collate, companyid, currentAdminID As String
-    Dim internet As Boolean
-    Dim apikey, branchid As String
-    Dim varCurrency As String
-    Dim varSystemDatabaseType As String
-    Dim sqlceloc, sqlServerloc As String
+    Protected db_collate, companyid, currentAdminID As String
+    Protected internet As Boolean
+    Protected apikey, branchid As String
+    Protected varCurrency As String
+    Protected varSystemDatabaseType As String
+    Protected sqlceloc, sqlServerloc As String
 
     Public Structure struct_contact
         Public customeruuid As String
@@ -60,12 +60,41 @@ Public Class bmo_contacts
         Public gstno As String
         Public sex As String
         Public country As String
+        Public add1, add2, add3, add4 As String
+        Public contact_person As String
+        Public salutation As String
+        Public nationality As String
+        Public race As String
+        Public term As String
+        Public status As String
+        Public branchuuid As String
+        Public glaccuuid As String
+        Public ibo As String
+        Public bank_name, bank_branch, bank_acc_no, bank_acc_holder_name As String
+        Public bank_name2, bank_branch2, bank_acc_no2, bank_acc2_holder_name As String
+        Public credit_balance_reset_frequency As String
+        Public credit_balance_reset_value As Double
+        Public referrer, referreruuid, upline, uplineuuid As String
+        Public recommender, recommenderuuid, sponsor, sponsoruuid As String
+        Public isMember As Boolean
+        Public memberActiveFr As Date
+        Public memberActiveTo As Date
+        Public memberCreditBalance As Double
+        Public memberRedeemBalance As Double
+        Public member_limit_prepaid_limit_day As Double
+        Public outstanding_amt As Double
+        Public next_call_date As Date
+        Public promise_pay_date As Date
+        Public photo As System.Drawing.Image
+        Public photo_bytes As Byte()
+        Public picPath As String
     End Structure
 
     Public Structure struct_membership
 
         Public membership_category As String
         Public membership_category_uuid As String
+        Public membership_expiry_date As String
 
     End Structure
 
@@ -382,7 +411,7 @@ Public Class bmo_contacts
         End If
     End Function
 
-    Public Function NewContact(contact As struct_contact) As String
+    Public Function NewContact(contact As struct_contact, Optional allowDuplicate As Boolean = False) As String
         If contact.name = "" Then
             ' The return type is String, so this returns the text "False" rather than an empty
             ' string. The duplicate check below returns the same value. Callers must test for it.
@@ -391,11 +420,11 @@ Public Class bmo_contacts
         Dim sqlcmd As Object = getCmd()
         sqlcmd.Connection.Open()
         ' Duplicate test is an exact name match across the whole customer table, with no companyid
-        ' filter.
+        ' filter. It is skipped when the caller allows duplicate names.
         sqlcmd.CommandText = "Select COALESCE(comname,'') from customer where comname= @comname"
         addParam(sqlcmd, "@comname", contact.name)
         Dim r As String = sqlcmd.ExecuteScalar
-        If r <> "" Then
+        If r <> "" And Not allowDuplicate Then
             sqlcmd.Connection.Close()
             Return False
         End If
@@ -915,7 +944,7 @@ Public Class bmo_contacts
         sqlcmd.Connection.Close()
     End Sub
 
-    Private Function getMemberStatusID(status As String) As String
+    Protected Function getMemberStatusID(status As String) As String
         Dim sqlcmd As Object = getCmd()
         sqlcmd.Connection.Open()
         getMemberStatusID = ""

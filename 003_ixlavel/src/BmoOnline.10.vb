@@ -14,7 +14,7 @@ Imports System.Net.Mail
 Imports System.Drawing.Imaging
 Imports System.Net
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
 
 

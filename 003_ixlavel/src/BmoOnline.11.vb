@@ -7,7 +7,7 @@ Imports System.Web
 Imports System.Math
 Imports System.Windows.Forms
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Posts each leave-burn schedule row flagged offline 1, 2 or 3 as its own form request,

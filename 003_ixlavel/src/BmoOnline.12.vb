@@ -9,7 +9,7 @@ Imports System.Drawing.Image
 Imports DPFP
 Imports System.Data.SqlServerCe
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
 
     ''' <summary>

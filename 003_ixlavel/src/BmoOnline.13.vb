@@ -5,7 +5,7 @@ Imports System.Web
 
 Imports ixlavel.tsql_mysql
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Posts every locally changed shipping method to the online service, one request per row,

@@ -8,7 +8,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports System.IO.Compression
 Imports System.Security.Cryptography
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Downloads one customer from get_contacts.php and writes its credit balance into local rows.

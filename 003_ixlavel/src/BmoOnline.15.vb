@@ -3,8 +3,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Net
 
-Partial Public Class BmoOnline
-    Public currentAdminID As String
+Partial Public Class WelsalixOnline
     ''' <summary>
     ''' Returns how many contacts the server has beyond the local count, and never a negative
     ''' number. Example: the server reports 120 and 115 local rows qualify, so 5 is returned. If the

@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
 
     ''' <summary>

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
 
     ''' <summary>

@@ -5,7 +5,7 @@ Imports System.Text
 Imports System.Net
 Imports System.IO.Compression
 Imports ixlavel.tsql_mysql
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 #Region "Import: General Ledger"
     ''' <summary>
     ''' Downloads the general-ledger rows for the entries in gluuid_multi and inserts each row into

@@ -1,4 +1,4 @@
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
     ''' <summary>
     ''' Posts every bank_recondetail row whose offline flag is '1', '2' or '3' to the server, one
     ''' POST per row. Afterwards it sets offline to '0' on the whole table. tLabel ends as the text

@@ -18,7 +18,7 @@ Imports System.Net.Mime.MediaTypeNames
 Imports System.Management
 Imports System.Web
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Downloads all credit memo detail lines and replaces the local creditmemodtl table with them.

@@ -4,7 +4,7 @@ Imports System.Net
 Imports System.Text.Encoding
 Imports System.Drawing.Imaging
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Sends every inventorylocation_timeslot row with offline 1, 2 or 3 to the back office in

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Net
 Imports System.IO
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     Sub importpet_doc(ByRef tLabel As String)
         Dim icmd As SqlClient.SqlCommand = getCmd()

@@ -3,7 +3,7 @@ Imports System.Net
 Imports System.Linq
 Imports MySql.Data.MySqlClient
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Downloads the line items of the quotations named in quoteuuid_multi and inserts each one

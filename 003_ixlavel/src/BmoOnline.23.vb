@@ -5,7 +5,7 @@ Imports System.IO.Compression
 Imports System.Web
 Imports MySql.Data.MySqlClient
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
     ''' <summary>
     ''' Replaces the local quotationstatus table with the server's list. The empty and expired
     ''' checks come before the DELETE, so a failed download leaves the existing rows in place.

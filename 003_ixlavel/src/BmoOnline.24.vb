@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 Imports System.Data.SqlServerCe
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Posts the given order ids to the service, decompresses the reply and inserts one

@@ -4,7 +4,7 @@ Imports System.Net
 Imports System.Text
 Imports System.Security.Cryptography
 Imports System.Web
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
 #Region "creditmemo"
     ''' <summary>

@@ -3,9 +3,8 @@ Imports System.Net
 Imports System.IO
 Imports System.Text
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
-    Public currentBranchUUID As String
 
     Function countConfigPara(ByVal confKey As String) As Integer
         Dim cmd As SqlCommand = getCmd()

@@ -5,7 +5,7 @@ Imports System.Security.Cryptography
 Imports System.Windows.Forms
 Imports DevExpress.XtraEditors
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Downloads the item list for locuuid and replaces every row of inventoryitem with it. tLabel

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Net
 Imports System.Text
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Downloads customer records page by page into the local customer table, replacing offline

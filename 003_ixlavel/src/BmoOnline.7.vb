@@ -3,10 +3,9 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Net
 Imports System.Text
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 #Region " BMO ONLINE "
 
-    Public branchid As String
 #Region "inventoryitem_onhand"
     ''' <summary>
     ''' Replaces inventoryitem_onhand with the server's on-hand rows for this location and branch.

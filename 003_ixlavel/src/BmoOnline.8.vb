@@ -2,7 +2,7 @@ Imports ixlavel.val
 Imports System.Data.SqlServerCe
 Imports ixlavel.tsql_mysql
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
     ''' <summary>
     ''' Downloads the stock adjustment reasons and replaces every row of inventory_adjustreason.
     ''' tLabel is updated in place with a running count of the records processed.

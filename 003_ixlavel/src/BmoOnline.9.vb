@@ -5,10 +5,9 @@ Imports System.IO
 Imports System.Net
 Imports System.Security.Cryptography
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
     '<<<Branch Online>>>
-    Public locname As String
     '<<<Branch Online>>>
     Public Sub uploadABarcodeSetting(ByRef tLabel As String)
         Dim cmd As SqlCommand = getCmd()

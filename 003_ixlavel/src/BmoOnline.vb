@@ -4,12 +4,14 @@ Imports System.Text
 Imports System.Data.SqlClient
 
 
-Partial Public Class BmoOnline
+Partial Public Class WelsalixOnline
 
-    Private string_func_cls As String_func
-    Public apikey As String
-    Private varBMOLink As String
-    Public companyid As String
+    ' The other name of varWELSALIXLink: the same service address.
+    Private ReadOnly Property varBMOLink As String
+        Get
+            Return varWELSALIXLink
+        End Get
+    End Property
 
 
 

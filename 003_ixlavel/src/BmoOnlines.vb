@@ -5,8 +5,7 @@ Imports System.IO
 Imports System.IO.Compression
 Imports System.Text
 
-Partial Public Class BmoOnline
-    Public locuuid As String
+Partial Public Class WelsalixOnline
 
     ''' <summary>
     ''' Posts every purchase order whose offline flag is 1, 2 or 3 to the service, one request per

@@ -15,15 +15,6 @@ Imports System.Text
 Imports System.Data.Common
 Partial Public Class WelsalixOnline
     ''' <summary>
-    ''' Base address of the online service. Endpoint paths are appended directly, so it is expected
-    ''' to end with a slash.
-    ''' </summary>
-    Dim varWELSALIXLink As String
-    Dim string_func_cls As String_func
-    Public companyid As String
-    Public apikey As String
-
-    ''' <summary>
     ''' Downloads scheduled payment dates and replaces the schedule_pay_date table. tLabel is ByRef
     ''' so the caller sees the running count.
     ''' </summary>

@@ -15,11 +15,23 @@ Partial Public Class clsAdmin3x
         not_allow = 1
         refund_0 = 2
         prompt = 3
+        Any_method = allow
+        notAllow = not_allow
+        notrRefund = refund_0
+        No_reclaim = refund_0
+        Confirm_reclaim = prompt
     End Enum
 
     Public Enum dtlGroup
         group = 0
         one = 1
+        yes = group
+        GroupSameItem = group
+        Same_Item = group
+        sameitemsamelist = group
+        [SINGLE] = group
+        No = one
+        disabled = one
     End Enum
 
     Public Enum backupDeleteConfirmation
@@ -37,6 +49,13 @@ Partial Public Class clsAdmin3x
         min5 = 4
         everytrans = 5
         everypayment = 6
+        autoLogoutManually = manually
+        autoLogout5min = min5
+        autoLogout15min = min15
+        autoLogout30min = min30
+        autoLogoutReceipt = everytrans
+        autoLogoutEveryPayment = everypayment
+        autoLogout5H = 7
     End Enum
 
 
@@ -59,6 +78,14 @@ Partial Public Class clsAdmin3x
         CRONJOB
         OKIOSK
         PKIOSK
+        BeautyHealth
+        clinic
+        Computer
+        f_n_b
+        Optical
+        PetShop
+        Restaurant
+        Retail
     End Enum
 
     Public varBMOLink As String

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Windows.Forms
 Partial Public Class clsReportPrinter
 
-    Private bmo3x As BmoOnline
+    Private bmo3x As WelsalixOnline
     Private BMOAdmin3x As clsAdmin3x
 
     ''' <summary>

@@ -779,6 +779,47 @@ Partial Public Class clsSQLceUpdate
         vehicle_service_record
         zkteco_attendance_log
         zkteco_device_list
+        ' Appended: names the callers pass that this list lacked. The update list (frmUpdateDatabase)
+        ' checks these; some stand for a table of another name (see tablesWith in clsSQLceUpdate.Schema).
+        attendance_month_summary
+        cust_credit_trans_companyID
+        customer_group_fp
+        contact_member_role
+        crm_call_temp
+        gl_source_type
+        inventoryitem_transaction_doc
+        invreceivedetail
+        itemcategory_generate
+        jobsheet_opto_spec
+        leave_apply_day
+        leave_apply
+        pos_daily_summary
+        pos_kiosk_queue
+        employee_workday_pattern_Time
+        tnttsetup
+        tnttPrintedHistory
+        ' Checked when the settings are saved (clsAdmin3x_local, frmSetting3x).
+        sqlce
+        sqlceAdd
+        sqlceAdd2
+        sqlceAdd3
+        sqlceAdd4
+        Notification
+        Printer
+        SalesPerson
+        SN
+        SNupload
+        SplitPay
+        SplitPayTmp
+        PendingUploadReceipt
+        LogsV3
+        attn
+        attn_sys
+        store_credit
+        PendingUploadContact
+        SurveillanceMedia
+        custom
+        pettycash
     End Enum
 #End Region
 
