@@ -168,7 +168,28 @@ Partial Public Class clsSQLceUpdate
         Next
     End Sub
 
-XX with a member of sqltable. The first six members name a
+    ''' <summary>
+    ''' Runs CREATEINDEX, on the same connection choice, for the tables of tablesWith that are
+    ''' members of sqltable themselves.
+    ''' </summary>
+    Private Sub indexTablesWith(ByVal tname As String, newDB As Boolean, ByVal scDB As SqlClient.SqlCommand, newDBCE As Boolean, ByVal scDBCE As SqlCeCommand, newDBMY As Boolean, ByVal scDBMY As MySqlCommand)
+        If tablesWith.ContainsKey(tname) = False Then
+            Exit Sub
+        End If
+        Dim member As sqltable
+        For Each other As String In tablesWith(tname)
+            If [Enum].TryParse(other, True, member) Then
+                Try
+                    CREATEINDEX(member, newDB, scDB, newDBCE, scDBCE, newDBMY, scDBMY)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Tables built and checked together with a member of sqltable. The first six members name a
     ''' table of another name (the label frmUpdateDatabase shows for them); the others are tables
     ''' the code reads or writes that no caller checks by their own member.
     ''' </summary>
