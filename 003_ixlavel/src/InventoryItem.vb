@@ -77,8 +77,8 @@ Public Class InventoryItem
         Dim price As Decimal = 0
         Dim minprice As Decimal = 0
         If dt.Rows.Count > 0 Then
-            price = Val(dt(0)("price"))
-            minprice = Val(dt(0)("min_price"))
+            price = Val(dt.Rows(0)("price"))
+            minprice = Val(dt.Rows(0)("min_price"))
         End If
         ' A missing row, a min_price of 0, or a min_price not below price all allow a full
         ' discount.
@@ -102,7 +102,7 @@ Public Class InventoryItem
         Dim minprice As Decimal = 0
         If dt.Rows.Count > 0 Then
             ' This is 0 when no row matches or min_price is null.
-            minprice = Val(dt(0)("min_price"))
+            minprice = Val(dt.Rows(0)("min_price"))
         End If
         Return minprice
     End Function
@@ -116,7 +116,7 @@ Public Class InventoryItem
         adp.Fill(dt)
         Dim price As Decimal = 0
         If dt.Rows.Count > 0 Then
-            price = Val(dt(0)("price"))
+            price = Val(dt.Rows(0)("price"))
         End If
         Return price
     End Function

@@ -373,10 +373,10 @@ Public Class PettyCash
         If tb_table.Rows.Count > 0 Then
             ' When there are no newer rows, max(inserton) is NULL and renders as "", so the cache
             ' is left as it is. COALESCE makes the added total 0.
-            If tb_table(0)("inserton").ToString <> "" Then
-                updateTotalPettyCashCache(defaultPettyCashGLuuid, defaultPettyCashOutGLuuid, Val(tb_table(0)("total").ToString) + Val(caches(0)), tb_table(0)("inserton").ToString)
+            If tb_table.Rows(0)("inserton").ToString <> "" Then
+                updateTotalPettyCashCache(defaultPettyCashGLuuid, defaultPettyCashOutGLuuid, Val(tb_table.Rows(0)("total").ToString) + Val(caches(0)), tb_table.Rows(0)("inserton").ToString)
             End If
-            Return Val(tb_table(0)("total").ToString) + Val(caches(0))
+            Return Val(tb_table.Rows(0)("total").ToString) + Val(caches(0))
         Else
             Return Val(caches(0))
         End If
@@ -401,7 +401,7 @@ Public Class PettyCash
         Dim tb_table As DataTable = New DataTable
         sqlDa.Fill(tb_table)
         If tb_table.Rows.Count > 0 Then
-            Return New String() {tb_table(0)("petty_cash_cache_total").ToString, tb_table(0)("petty_cash_cache_date").ToString}
+            Return New String() {tb_table.Rows(0)("petty_cash_cache_total").ToString, tb_table.Rows(0)("petty_cash_cache_date").ToString}
         End If
         Return New String() {"0", "2010-01-01 00:00:00"}
     End Function

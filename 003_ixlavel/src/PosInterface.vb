@@ -1,4 +1,4 @@
-Imports WelsalixOnline
+Imports ixlavel.WelsalixOnline
 ''' <summary>
 ''' Holds the terminal's layout preferences as public fields with their defaults. A field keeps its
 ''' default until ReadFile finds an entry with its exact name, so a settings file that lacks an

@@ -45,7 +45,7 @@ Partial Public Class WelsalixOnline
         Dim counter As Integer = 1
         Dim tLabel1 As String = tLabel
 
-        For Each str In strPermission
+        For Each str As String In strPermission
             If str = "" Then Continue For
             ' An expiry notice arriving as a record stops the loop. Rows inserted before it stay,
             ' and the function still returns True.

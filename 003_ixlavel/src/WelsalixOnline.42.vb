@@ -417,10 +417,10 @@ Partial Public Class WelsalixOnline
                     ' Usercode, password, branch, grouppermissionid and usertype come from the
                     ' database; the other fields are kept from the file. Usercode is also appended
                     ' as the last field.
-                    newContents0 = newContents + dt(0)("usercode") + ";" + dt(0)("password") + ";" + lines0(2) + ";" + lines0(3) + ";" + lines0(4) + ";" + dt(0)("branch") + ";" + lines0(6) + ";" + _
+                    newContents0 = newContents + dt.Rows(0)("usercode") + ";" + dt.Rows(0)("password") + ";" + lines0(2) + ";" + lines0(3) + ";" + lines0(4) + ";" + dt.Rows(0)("branch") + ";" + lines0(6) + ";" + _
                                                   lines0(7) + ";" + lines0(8) + ";" + lines0(9) + ";" + lines0(10) + ";" + lines0(11) + ";" + lines0(12) + ";" + lines0(13) + ";" + _
-                                                  lines0(14) + ";" + lines0(15) + ";" + lines0(16) + ";" + lines0(17) + ";" + lines0(18) + ";" + dt(0)("grouppermissionid").ToString + ";" + lines0(20) + ";" + _
-                                                  dt(0)("usertype") + ";" + recuristr + ";" + dt(0)("usercode")
+                                                  lines0(14) + ";" + lines0(15) + ";" + lines0(16) + ";" + lines0(17) + ";" + lines0(18) + ";" + dt.Rows(0)("grouppermissionid").ToString + ";" + lines0(20) + ";" + _
+                                                  dt.Rows(0)("usertype") + ";" + recuristr + ";" + dt.Rows(0)("usercode")
                 Else 'get from file
                     newContents0 = newContents & line2
                 End If

@@ -72,7 +72,7 @@ Partial Public Class WelsalixOnline
                     ' The matched record takes usercode and password from the database into fields
                     ' 0 and 1 and repeats usercode as the last field. An empty branch in field 5
                     ' is filled from the database branch. The record needs at least 22 fields.
-                    contents_mix = tmp_contents + dt_admin(0)("usercode") + ";" + dt_admin(0)("password") + ";" + parts1(2) + ";" + parts1(3) + ";" + parts1(4) + ";" + If(parts1(5) = "", dt_admin(0)("branch"), parts1(5)) + ";" + parts1(6) + ";" + parts1(7) + ";" + parts1(8) + ";" + parts1(9) + ";" + parts1(10) + ";" + parts1(11) + ";" + parts1(12) + ";" + parts1(13) + ";" + parts1(14) + ";" + parts1(15) + ";" + parts1(16) + ";" + parts1(17) + ";" + parts1(18) + ";" + parts1(19) + ";" + parts1(20) + ";" + parts1(21) + ";" + val_gui + ";" + dt_admin(0)("usercode")
+                    contents_mix = tmp_contents + dt_admin.Rows(0)("usercode") + ";" + dt_admin.Rows(0)("password") + ";" + parts1(2) + ";" + parts1(3) + ";" + parts1(4) + ";" + If(parts1(5) = "", dt_admin.Rows(0)("branch"), parts1(5)) + ";" + parts1(6) + ";" + parts1(7) + ";" + parts1(8) + ";" + parts1(9) + ";" + parts1(10) + ";" + parts1(11) + ";" + parts1(12) + ";" + parts1(13) + ";" + parts1(14) + ";" + parts1(15) + ";" + parts1(16) + ";" + parts1(17) + ";" + parts1(18) + ";" + parts1(19) + ";" + parts1(20) + ";" + parts1(21) + ";" + val_gui + ";" + dt_admin.Rows(0)("usercode")
 
                     ' The copy for the second admin is appended right after the original record.
                     tmp_contents = contents_mix + "~~"
@@ -82,7 +82,7 @@ Partial Public Class WelsalixOnline
                     adp_admin_dup.Fill(dt_admin_dup)
                     ' The copy differs from the original only in usercode, password, the branch
                     ' fallback and field 7, which becomes the second admin's id.
-                    contents_mix = tmp_contents + dt_admin_dup(0)("usercode") + ";" + dt_admin_dup(0)("password") + ";" + parts1(2) + ";" + parts1(3) + ";" + parts1(4) + ";" + If(parts1(5) = "", dt_admin_dup(0)("branch"), parts1(5)) + ";" + parts1(6) + ";" + dupadmuuid + ";" + parts1(8) + ";" + parts1(9) + ";" + parts1(10) + ";" + parts1(11) + ";" + parts1(12) + ";" + parts1(13) + ";" + parts1(14) + ";" + parts1(15) + ";" + parts1(16) + ";" + parts1(17) + ";" + parts1(18) + ";" + parts1(19) + ";" + parts1(20) + ";" + parts1(21) + ";" + val_gui + ";" + dt_admin_dup(0)("usercode")
+                    contents_mix = tmp_contents + dt_admin_dup.Rows(0)("usercode") + ";" + dt_admin_dup.Rows(0)("password") + ";" + parts1(2) + ";" + parts1(3) + ";" + parts1(4) + ";" + If(parts1(5) = "", dt_admin_dup.Rows(0)("branch"), parts1(5)) + ";" + parts1(6) + ";" + dupadmuuid + ";" + parts1(8) + ";" + parts1(9) + ";" + parts1(10) + ";" + parts1(11) + ";" + parts1(12) + ";" + parts1(13) + ";" + parts1(14) + ";" + parts1(15) + ";" + parts1(16) + ";" + parts1(17) + ";" + parts1(18) + ";" + parts1(19) + ";" + parts1(20) + ";" + parts1(21) + ";" + val_gui + ";" + dt_admin_dup.Rows(0)("usercode")
 
                 Else
                     contents_mix = tmp_contents + line

@@ -304,7 +304,7 @@ Partial Public Class WelsalixOnline
         Dim dt As New DataTable
         sqlComm.Fill(dt)
         If dt.Rows.Count > 0 Then
-            Dim row As DataRow = dt(0)
+            Dim row As DataRow = dt.Rows(0)
             Return row.Item(0)
         Else
             Return ""

@@ -124,7 +124,7 @@ Partial Public Class WelsalixOnline
         lsCmd.Prepare()
 
         Dim counter As Integer = 1
-        For Each Str In split_pipe
+        For Each Str As String In split_pipe
             ' Empty segments, such as the one after a trailing separator, are skipped.
             If Str = "" Then
             ElseIf Str = "Your account expired." Then
@@ -463,7 +463,7 @@ Partial Public Class WelsalixOnline
         lsCmd.Prepare()
         Dim counter As Integer = 1
         Dim label_array = tLabel
-        For Each Str In split_pipe
+        For Each Str As String In split_pipe
             If Str = "" Then
             ElseIf Str = "Your account expired." Then
                 MsgBox("Your online account expired, please do not use serial online.")

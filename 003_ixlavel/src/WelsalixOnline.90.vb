@@ -158,7 +158,7 @@ Partial Public Class WelsalixOnline
 
             ' This runs after the row has joined the batch. For a row that does not complete a
             ' batch, that means it runs before the batch holding the row has been sent.
-            updateOfflineValue(varOfflineTemp, varOfflineTempNum, "pet_jobsheet", "pet_jobsheetuuid", rd("pet_jobsheetuuid").ToString())
+            updateOfflineValue(varOfflineTemp, varOfflineTempNum, "pet_jobsheet", "pet_jobsheetuuid", rd("pet_jobsheetuuid").ToString(), False)
 
         End While
         rd.Close()

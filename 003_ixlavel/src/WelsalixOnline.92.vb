@@ -78,4 +78,66 @@ Partial Public Class WelsalixOnline
         If r Is Nothing OrElse IsDBNull(r) Then Return ""
         Return r.ToString
     End Function
+
+    ''' <summary>
+    ''' Records a sync problem in sync_history (the text is cut to 250 characters), flagged for
+    ''' upload.
+    ''' </summary>
+    Public Sub saveSyncHistory(ByVal description As String)
+        If description.Length > 250 Then
+            description = description.Substring(0, 250)
+        End If
+        Dim cmd As SqlCommand = getCmd()
+        cmd.Connection.Open()
+        cmd.CommandText = "insert into sync_history(sync_history_uuid, companyid, sync_history_time, sync_history_desc, offline) values (@uuid, @companyid, @time, @desc, '1');"
+        cmd.Parameters.AddWithValue("@uuid", Guid.NewGuid.ToString)
+        cmd.Parameters.AddWithValue("@companyid", If(companyid, ""))
+        cmd.Parameters.AddWithValue("@time", Now.ToString("yyyy-MM-dd HH:mm:ss"))
+        cmd.Parameters.AddWithValue("@desc", description)
+        cmd.ExecuteNonQuery()
+        cmd.Connection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Downloads the stock adjustments named in adjustuuid_multi (":uuid:" items joined by commas)
+    ''' and inserts them into inventoryitem_adjust as synced rows. Each record holds adjustuuid,
+    ''' itemuuid, description, approval1_date and approval2_date, in that order. An empty list does
+    ''' nothing.
+    ''' </summary>
+    Public Sub importInventoryItemAdjustViaadjustuuid(ByVal adjustuuid_multi As String)
+        If adjustuuid_multi = "" Then Exit Sub
+        Dim request As Net.WebRequest = Net.WebRequest.Create(New Uri(varWELSALIXLink & "APIv2/get_inventoryitem_adjust_multi.php"))
+        request.ContentType = "application/x-www-form-urlencoded"
+        request.Method = "POST"
+        Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes("key=" & apikey & "&adjustuuid_multi=" & adjustuuid_multi)
+        request.ContentLength = bytes.Length
+        Dim os As IO.Stream = request.GetRequestStream()
+        os.Write(bytes, 0, bytes.Length)
+        os.Close()
+        Dim sr As New IO.StreamReader(request.GetResponse().GetResponseStream())
+        Dim get_string As String = string_func_cls.Strip(sr.ReadToEnd().Trim()).Trim
+        If get_string = "" Or get_string = "Your account expired." Then Exit Sub
+        Dim outp As String = gUnZip_php(get_string)
+        If outp = "Authentication failed" Then
+            MsgBox(outp)
+            Exit Sub
+        End If
+
+        Dim cmd As SqlCommand = getCmd()
+        cmd.Connection.Open()
+        cmd.CommandText = "INSERT INTO inventoryitem_adjust (adjustuuid, itemuuid, description, approval1_date, approval2_date, offline) values (@adjustuuid, @itemuuid, @description, @approval1_date, @approval2_date, 0)"
+        For Each rec As String In Split(outp, "(^|^)")
+            If rec = "" Then Continue For
+            Dim f() As String = Split(rec, "~~")
+            If f.Length < 5 Then Continue For
+            cmd.Parameters.Clear()
+            cmd.Parameters.AddWithValue("@adjustuuid", f(0))
+            cmd.Parameters.AddWithValue("@itemuuid", f(1))
+            cmd.Parameters.AddWithValue("@description", f(2))
+            cmd.Parameters.AddWithValue("@approval1_date", parseDatetime2(CDate(f(3))))
+            cmd.Parameters.AddWithValue("@approval2_date", parseDatetime2(CDate(f(4))))
+            cmd.ExecuteNonQuery()
+        Next
+        cmd.Connection.Close()
+    End Sub
 End Class

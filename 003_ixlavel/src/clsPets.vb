@@ -294,77 +294,77 @@ Public Class clsPets
             Dim da As SqlClient.SqlDataAdapter = db.getAdp(qstring)
             da.Fill(ds)
             If ds.Rows.Count > 0 Then
-                rtn_pjs.pet_jobsheetuuid = ds(0)("pet_jobsheetuuid").ToString
-                rtn_pjs.pet_jobsheet_prefix = ds(0)("pet_jobsheet_prefix").ToString
-                rtn_pjs.pet_jobsheet_no = ds(0)("pet_jobsheet_no").ToString
-                rtn_pjs.pet_jobsheet_date = ds(0)("pet_jobsheet_date")
-                rtn_pjs.petuuid = ds(0)("petuuid").ToString
-                rtn_pjs.refuuid = ds(0)("refuuid").ToString
-                rtn_pjs.pet_body_bite_butt_leg = ds(0)("pet_body_bite_butt_leg").ToString
-                rtn_pjs.pet_body_over_weight = ds(0)("pet_body_over_weight").ToString
-                rtn_pjs.pet_body_under_weight = ds(0)("pet_body_under_weight").ToString
-                rtn_pjs.pet_body_normal = ds(0)("pet_body_normal").ToString
-                rtn_pjs.pet_skin_coat_dry_coat = ds(0)("pet_skin_coat_dry_coat").ToString
-                rtn_pjs.pet_skin_coat_dandruff_flaking = ds(0)("pet_skin_coat_dandruff_flaking").ToString
-                rtn_pjs.pet_skin_coat_hot_spot = ds(0)("pet_skin_coat_hot_spot").ToString
-                rtn_pjs.pet_skin_coat_red_spot = ds(0)("pet_skin_coat_red_spot").ToString
-                rtn_pjs.pet_skin_coat_scales_crusts = ds(0)("pet_skin_coat_scales_crusts").ToString
-                rtn_pjs.pet_skin_coat_itching = ds(0)("pet_skin_coat_itching").ToString
-                rtn_pjs.pet_skin_coat_tangle = ds(0)("pet_skin_coat_tangle").ToString
-                rtn_pjs.pet_skin_coat_smelly_skin = ds(0)("pet_skin_coat_smelly_skin").ToString
-                rtn_pjs.pet_skin_coat_shedding = ds(0)("pet_skin_coat_shedding").ToString
-                rtn_pjs.pet_skin_coat_yellow_skin = ds(0)("pet_skin_coat_yellow_skin").ToString
-                rtn_pjs.pet_skin_coat_normal = ds(0)("pet_skin_coat_normal").ToString
-                rtn_pjs.pet_eye_tear_stain = ds(0)("pet_eye_tear_stain").ToString
-                rtn_pjs.pet_eye_gum = ds(0)("pet_eye_gum").ToString
-                rtn_pjs.pet_eye_eye_skin_redness = ds(0)("pet_eye_eye_skin_redness").ToString
-                rtn_pjs.pet_eye_inflammation = ds(0)("pet_eye_inflammation").ToString
-                rtn_pjs.pet_eye_redness = ds(0)("pet_eye_redness").ToString
-                rtn_pjs.pet_eye_normal = ds(0)("pet_eye_normal").ToString
-                rtn_pjs.pet_ear_dirty = ds(0)("pet_ear_dirty").ToString
-                rtn_pjs.pet_ear_ear_mite = ds(0)("pet_ear_ear_mite").ToString
-                rtn_pjs.pet_ear_infect_inflammation = ds(0)("pet_ear_infect_inflammation").ToString
-                rtn_pjs.pet_ear_smelly = ds(0)("pet_ear_smelly").ToString
-                rtn_pjs.pet_ear_skin_redness = ds(0)("pet_ear_skin_redness").ToString
-                rtn_pjs.pet_ear_wrinkle_skin = ds(0)("pet_ear_wrinkle_skin").ToString
-                rtn_pjs.pet_ear_dandruff_flaking = ds(0)("pet_ear_dandruff_flaking").ToString
-                rtn_pjs.pet_ear_normal = ds(0)("pet_ear_normal").ToString
-                rtn_pjs.pet_paw_paw_licking_chewing = ds(0)("pet_paw_paw_licking_chewing").ToString
-                rtn_pjs.pet_paw_paw_pad_redness = ds(0)("pet_paw_paw_pad_redness").ToString
-                rtn_pjs.pet_paw_dandruff_flaking = ds(0)("pet_paw_dandruff_flaking").ToString
-                rtn_pjs.pet_paw_swollen_paw = ds(0)("pet_paw_swollen_paw").ToString
-                rtn_pjs.pet_paw_allergy = ds(0)("pet_paw_allergy").ToString
-                rtn_pjs.pet_paw_normal = ds(0)("pet_paw_normal").ToString
-                rtn_pjs.pet_oral_bad_breath = ds(0)("pet_oral_bad_breath").ToString
-                rtn_pjs.pet_oral_tartar = ds(0)("pet_oral_tartar").ToString
-                rtn_pjs.pet_oral_yellowish = ds(0)("pet_oral_yellowish").ToString
-                rtn_pjs.pet_oral_normal = ds(0)("pet_oral_normal").ToString
-                rtn_pjs.pet_overall_diarrhea = ds(0)("pet_overall_diarrhea").ToString
-                rtn_pjs.pet_overall_abnormal_stool = ds(0)("pet_overall_abnormal_stool").ToString
-                rtn_pjs.pet_overall_flea_tick = ds(0)("pet_overall_flea_tick").ToString
-                rtn_pjs.pet_overall_wound = ds(0)("pet_overall_wound").ToString
-                rtn_pjs.pet_overall_sarcoma = ds(0)("pet_overall_sarcoma").ToString
-                rtn_pjs.pet_overall_joint_problem = ds(0)("pet_overall_joint_problem").ToString
-                rtn_pjs.pet_overall_vomit = ds(0)("pet_overall_vomit").ToString
-                rtn_pjs.pet_overall_normal = ds(0)("pet_overall_normal").ToString
-                rtn_pjs.pet_remark = ds(0)("pet_remark").ToString
-                rtn_pjs.pet_side_view_draw_L = ds(0)("pet_side_view_draw_L").ToString
-                rtn_pjs.pet_side_view_draw_R = ds(0)("pet_side_view_draw_R").ToString
-                rtn_pjs.pet_back_view_draw = ds(0)("pet_back_view_draw").ToString
-                rtn_pjs.pet_front_view_draw = ds(0)("pet_front_view_draw").ToString
-                rtn_pjs.pet_bottom_view = ds(0)("pet_bottom_view").ToString
-                rtn_pjs.pet_photo1 = ds(0)("pet_photo1").ToString
-                rtn_pjs.pet_photo_remark1 = ds(0)("pet_photo_remark1").ToString
-                rtn_pjs.pet_photo2 = ds(0)("pet_photo2").ToString
-                rtn_pjs.pet_photo_remark2 = ds(0)("pet_photo_remark2").ToString
-                rtn_pjs.pet_photo3 = ds(0)("pet_photo3").ToString
-                rtn_pjs.pet_photo_remark3 = ds(0)("pet_photo_remark3").ToString
-                rtn_pjs.pet_photo4 = ds(0)("pet_photo4").ToString
-                rtn_pjs.pet_photo_remark4 = ds(0)("pet_photo_remark4").ToString
-                rtn_pjs.pet_photo5 = ds(0)("pet_photo5").ToString
-                rtn_pjs.pet_photo_remark5 = ds(0)("pet_photo_remark5").ToString
-                rtn_pjs.pet_photo6 = ds(0)("pet_photo6").ToString
-                rtn_pjs.pet_photo_remark6 = ds(0)("pet_photo_remark6").ToString
+                rtn_pjs.pet_jobsheetuuid = ds.Rows(0)("pet_jobsheetuuid").ToString
+                rtn_pjs.pet_jobsheet_prefix = ds.Rows(0)("pet_jobsheet_prefix").ToString
+                rtn_pjs.pet_jobsheet_no = ds.Rows(0)("pet_jobsheet_no").ToString
+                rtn_pjs.pet_jobsheet_date = ds.Rows(0)("pet_jobsheet_date")
+                rtn_pjs.petuuid = ds.Rows(0)("petuuid").ToString
+                rtn_pjs.refuuid = ds.Rows(0)("refuuid").ToString
+                rtn_pjs.pet_body_bite_butt_leg = ds.Rows(0)("pet_body_bite_butt_leg").ToString
+                rtn_pjs.pet_body_over_weight = ds.Rows(0)("pet_body_over_weight").ToString
+                rtn_pjs.pet_body_under_weight = ds.Rows(0)("pet_body_under_weight").ToString
+                rtn_pjs.pet_body_normal = ds.Rows(0)("pet_body_normal").ToString
+                rtn_pjs.pet_skin_coat_dry_coat = ds.Rows(0)("pet_skin_coat_dry_coat").ToString
+                rtn_pjs.pet_skin_coat_dandruff_flaking = ds.Rows(0)("pet_skin_coat_dandruff_flaking").ToString
+                rtn_pjs.pet_skin_coat_hot_spot = ds.Rows(0)("pet_skin_coat_hot_spot").ToString
+                rtn_pjs.pet_skin_coat_red_spot = ds.Rows(0)("pet_skin_coat_red_spot").ToString
+                rtn_pjs.pet_skin_coat_scales_crusts = ds.Rows(0)("pet_skin_coat_scales_crusts").ToString
+                rtn_pjs.pet_skin_coat_itching = ds.Rows(0)("pet_skin_coat_itching").ToString
+                rtn_pjs.pet_skin_coat_tangle = ds.Rows(0)("pet_skin_coat_tangle").ToString
+                rtn_pjs.pet_skin_coat_smelly_skin = ds.Rows(0)("pet_skin_coat_smelly_skin").ToString
+                rtn_pjs.pet_skin_coat_shedding = ds.Rows(0)("pet_skin_coat_shedding").ToString
+                rtn_pjs.pet_skin_coat_yellow_skin = ds.Rows(0)("pet_skin_coat_yellow_skin").ToString
+                rtn_pjs.pet_skin_coat_normal = ds.Rows(0)("pet_skin_coat_normal").ToString
+                rtn_pjs.pet_eye_tear_stain = ds.Rows(0)("pet_eye_tear_stain").ToString
+                rtn_pjs.pet_eye_gum = ds.Rows(0)("pet_eye_gum").ToString
+                rtn_pjs.pet_eye_eye_skin_redness = ds.Rows(0)("pet_eye_eye_skin_redness").ToString
+                rtn_pjs.pet_eye_inflammation = ds.Rows(0)("pet_eye_inflammation").ToString
+                rtn_pjs.pet_eye_redness = ds.Rows(0)("pet_eye_redness").ToString
+                rtn_pjs.pet_eye_normal = ds.Rows(0)("pet_eye_normal").ToString
+                rtn_pjs.pet_ear_dirty = ds.Rows(0)("pet_ear_dirty").ToString
+                rtn_pjs.pet_ear_ear_mite = ds.Rows(0)("pet_ear_ear_mite").ToString
+                rtn_pjs.pet_ear_infect_inflammation = ds.Rows(0)("pet_ear_infect_inflammation").ToString
+                rtn_pjs.pet_ear_smelly = ds.Rows(0)("pet_ear_smelly").ToString
+                rtn_pjs.pet_ear_skin_redness = ds.Rows(0)("pet_ear_skin_redness").ToString
+                rtn_pjs.pet_ear_wrinkle_skin = ds.Rows(0)("pet_ear_wrinkle_skin").ToString
+                rtn_pjs.pet_ear_dandruff_flaking = ds.Rows(0)("pet_ear_dandruff_flaking").ToString
+                rtn_pjs.pet_ear_normal = ds.Rows(0)("pet_ear_normal").ToString
+                rtn_pjs.pet_paw_paw_licking_chewing = ds.Rows(0)("pet_paw_paw_licking_chewing").ToString
+                rtn_pjs.pet_paw_paw_pad_redness = ds.Rows(0)("pet_paw_paw_pad_redness").ToString
+                rtn_pjs.pet_paw_dandruff_flaking = ds.Rows(0)("pet_paw_dandruff_flaking").ToString
+                rtn_pjs.pet_paw_swollen_paw = ds.Rows(0)("pet_paw_swollen_paw").ToString
+                rtn_pjs.pet_paw_allergy = ds.Rows(0)("pet_paw_allergy").ToString
+                rtn_pjs.pet_paw_normal = ds.Rows(0)("pet_paw_normal").ToString
+                rtn_pjs.pet_oral_bad_breath = ds.Rows(0)("pet_oral_bad_breath").ToString
+                rtn_pjs.pet_oral_tartar = ds.Rows(0)("pet_oral_tartar").ToString
+                rtn_pjs.pet_oral_yellowish = ds.Rows(0)("pet_oral_yellowish").ToString
+                rtn_pjs.pet_oral_normal = ds.Rows(0)("pet_oral_normal").ToString
+                rtn_pjs.pet_overall_diarrhea = ds.Rows(0)("pet_overall_diarrhea").ToString
+                rtn_pjs.pet_overall_abnormal_stool = ds.Rows(0)("pet_overall_abnormal_stool").ToString
+                rtn_pjs.pet_overall_flea_tick = ds.Rows(0)("pet_overall_flea_tick").ToString
+                rtn_pjs.pet_overall_wound = ds.Rows(0)("pet_overall_wound").ToString
+                rtn_pjs.pet_overall_sarcoma = ds.Rows(0)("pet_overall_sarcoma").ToString
+                rtn_pjs.pet_overall_joint_problem = ds.Rows(0)("pet_overall_joint_problem").ToString
+                rtn_pjs.pet_overall_vomit = ds.Rows(0)("pet_overall_vomit").ToString
+                rtn_pjs.pet_overall_normal = ds.Rows(0)("pet_overall_normal").ToString
+                rtn_pjs.pet_remark = ds.Rows(0)("pet_remark").ToString
+                rtn_pjs.pet_side_view_draw_L = ds.Rows(0)("pet_side_view_draw_L").ToString
+                rtn_pjs.pet_side_view_draw_R = ds.Rows(0)("pet_side_view_draw_R").ToString
+                rtn_pjs.pet_back_view_draw = ds.Rows(0)("pet_back_view_draw").ToString
+                rtn_pjs.pet_front_view_draw = ds.Rows(0)("pet_front_view_draw").ToString
+                rtn_pjs.pet_bottom_view = ds.Rows(0)("pet_bottom_view").ToString
+                rtn_pjs.pet_photo1 = ds.Rows(0)("pet_photo1").ToString
+                rtn_pjs.pet_photo_remark1 = ds.Rows(0)("pet_photo_remark1").ToString
+                rtn_pjs.pet_photo2 = ds.Rows(0)("pet_photo2").ToString
+                rtn_pjs.pet_photo_remark2 = ds.Rows(0)("pet_photo_remark2").ToString
+                rtn_pjs.pet_photo3 = ds.Rows(0)("pet_photo3").ToString
+                rtn_pjs.pet_photo_remark3 = ds.Rows(0)("pet_photo_remark3").ToString
+                rtn_pjs.pet_photo4 = ds.Rows(0)("pet_photo4").ToString
+                rtn_pjs.pet_photo_remark4 = ds.Rows(0)("pet_photo_remark4").ToString
+                rtn_pjs.pet_photo5 = ds.Rows(0)("pet_photo5").ToString
+                rtn_pjs.pet_photo_remark5 = ds.Rows(0)("pet_photo_remark5").ToString
+                rtn_pjs.pet_photo6 = ds.Rows(0)("pet_photo6").ToString
+                rtn_pjs.pet_photo_remark6 = ds.Rows(0)("pet_photo_remark6").ToString
             End If
         End If
 
@@ -384,7 +384,7 @@ Public Class clsPets
         Dim da As SqlClient.SqlDataAdapter = db.getAdp(qstring)
         da.Fill(ds)
         If ds.Rows.Count > 0 Then
-            rtn_no = ds(0)("pet_jobsheet_no") + 1
+            rtn_no = ds.Rows(0)("pet_jobsheet_no") + 1
         End If
 
         Return rtn_no
@@ -524,7 +524,7 @@ Public Class clsPets
         Dim da As SqlClient.SqlDataAdapter = db.getAdp(qstring)
         da.Fill(ds)
         If ds.Rows.Count > 0 Then
-            rtn_txt = ds(0)("comname").ToString
+            rtn_txt = ds.Rows(0)("comname").ToString
         End If
 
         Return rtn_txt
@@ -543,7 +543,7 @@ Public Class clsPets
         Dim da As SqlClient.SqlDataAdapter = db.getAdp(qstring)
         da.Fill(ds)
         If ds.Rows.Count > 0 Then
-            rtn_txt = ds(0)("petname").ToString
+            rtn_txt = ds.Rows(0)("petname").ToString
         End If
 
         Return rtn_txt
@@ -598,8 +598,8 @@ Public Class clsPets
         da.Fill(ds)
         If ds.Rows.Count > 0 Then
             ReDim rtn_txt(1)
-            rtn_txt(0) = ds(0)("pet_jobsheetuuid").ToString
-            rtn_txt(1) = ds(0)("jobno").ToString
+            rtn_txt(0) = ds.Rows(0)("pet_jobsheetuuid").ToString
+            rtn_txt(1) = ds.Rows(0)("jobno").ToString
         End If
 
         Return rtn_txt

@@ -250,7 +250,7 @@ Public Class clsQuotation
 
         If dt.Rows.Count = 0 Then Return ""
 
-        Return dt(0)("quoteno")
+        Return dt.Rows(0)("quoteno")
     End Function
     ''' <summary>
     ''' If no row matches, the loop never runs and i is returned as set above.

@@ -214,9 +214,9 @@ Partial Public Class clsReportPrinter
         Dim allStrings As String = ""
         ' Expects one matching sale. An empty result makes d(0) throw. comname is coalesced in
         ' SQL, so it is never NULL.
-        Dim trans_no As String = d(0)("transno")
-        Dim clearAmount As Double = Val(d(0)("amount"))
-        Dim comname As String = d(0)("comname")
+        Dim trans_no As String = d.Rows(0)("transno")
+        Dim clearAmount As Double = Val(d.Rows(0)("amount"))
+        Dim comname As String = d.Rows(0)("comname")
 
 
         Dim prepareLine As String = ""

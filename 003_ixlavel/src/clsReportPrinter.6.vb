@@ -52,11 +52,11 @@ Partial Public Class clsReportPrinter
 
                 ZreportStr &= reporHeaderStr + gst_str + vbNewLine
             Else
-                ZreportStr &= headeraddr + gst_str + vbNewLine
+                ZreportStr &= welsalix3x.headeraddr + gst_str + vbNewLine
             End If
             ZreportStr &= "~~column size~~" & vbNewLine & vbNewLine
             ZreportStr &= "~~font style~~bold~~font size~~10" & vbNewLine
-            ZreportStr &= "Z-Report (daily) for " & getBranchName(Val(getBranchID())) & " " & terminalNo & vbNewLine
+            ZreportStr &= "Z-Report (daily) for " & welsalix3x.getBranchName(Val(WELSALIXAdmin3x.getBranchID())) & " " & terminalNo & vbNewLine
             ZreportStr &= "~~font style~~default~~font size~~10" & vbNewLine
             ZreportStr &= "From " & datefromStr & vbNewLine
             ZreportStr &= "To " & datetoStr & vbNewLine
@@ -86,16 +86,16 @@ Partial Public Class clsReportPrinter
         cmd.Connection.Open()
         cmd.CommandTimeout = 600
 
-        Dim prepaid_itemuuid As String = getConfigPara("PREPAID_ITEM")
+        Dim prepaid_itemuuid As String = welsalix3x.getConfigPara("PREPAID_ITEM")
 
-        Dim redemption_itemuuid As String = getConfigPara("REDEMPTION_ITEM")
+        Dim redemption_itemuuid As String = welsalix3x.getConfigPara("REDEMPTION_ITEM")
 
         cmd.Parameters.AddWithValue("@datefrom", datefromStr)
         cmd.Parameters.AddWithValue("@dateto", datetoStr)
-        cmd.Parameters.AddWithValue("@companyid", If(companyid, ""))
+        cmd.Parameters.AddWithValue("@companyid", If(welsalix3x.companyid, ""))
         cmd.Parameters.AddWithValue("@prepaid_item", If(prepaid_itemuuid, ""))
         cmd.Parameters.AddWithValue("@redemption_item", If(redemption_itemuuid, ""))
-        cmd.Parameters.AddWithValue("@currency", If(varCurrency, ""))
+        cmd.Parameters.AddWithValue("@currency", If(welsalix3x.varCurrency, ""))
 
         cmd.CommandText = "SELECT  ic.categoryuuid, coalesce(CASE WHEN max(ext.tax_type) = 'Inclusive Amount' THEN Cast(Sum((posdtl.itemqty * (posdtl.price - posdtl.discount / case when posdtl.itemqty = 0 then 1 else posdtl.itemqty end) - ( posdtl.itemqty * (posdtl.price - posdtl.discount / case when posdtl.itemqty = 0 then 1 else posdtl.itemqty end) / ( CASE WHEN ttlitemsales = 0" & vbTab & "THEN 1" & vbTab & "ELSE ttlitemsales END)  * ppay.discount) " &
                "- (posdtl.itemqty * (posdtl.price - posdtl.discount / case when posdtl.itemqty = 0 then 1 else posdtl.itemqty end) / ( CASE WHEN ttlitemsales = 0 THEN 1 ELSE ttlitemsales END ) * ppay.coupon_value ) " &
@@ -147,20 +147,20 @@ Partial Public Class clsReportPrinter
             distriTax = dr("distri_tax").ToString
 
             If qty >= 0 Then
-                If varFooterServiceCharge = True And category = "Service Charges" Then
+                If WELSALIXAdmin3x.varFooterServiceCharge = True And category = "Service Charges" Then
                     totalServiceChargeSales += Val(sales)
                     totalServiceChargeTax += Val(distriTax)
                 Else
                     If Not itemSalesDic.ContainsKey(category) Then
                         itemQtyDic.Add(category, Val(qty))
-                        itemSalesDic.Add(category, Val(sales) + If(varZReportTaxInSales, Val(distriTax), 0))
+                        itemSalesDic.Add(category, Val(sales) + If(WELSALIXAdmin3x.varZReportTaxInSales, Val(distriTax), 0))
                     Else
                         itemQtyDic(category) += Val(qty)
-                        itemSalesDic(category) += Val(sales) + If(varZReportTaxInSales, Val(distriTax), 0)
+                        itemSalesDic(category) += Val(sales) + If(WELSALIXAdmin3x.varZReportTaxInSales, Val(distriTax), 0)
                     End If
 
                     total_item += qty
-                    totalItemSales = totalItemSales + Val(sales) + If(varZReportTaxInSales, Val(distriTax), 0)
+                    totalItemSales = totalItemSales + Val(sales) + If(WELSALIXAdmin3x.varZReportTaxInSales, Val(distriTax), 0)
                 End If
 
             Else
@@ -264,11 +264,11 @@ Partial Public Class clsReportPrinter
         '2nd Section Payment Summary
         Dim dicPayCategories As New Dictionary(Of String, String)
 
-        If varZReportCollectedInsertDate Then
+        If WELSALIXAdmin3x.varZReportCollectedInsertDate Then
             ZreportStr &= prepareZreportStringCollectedInsertDate(datefromStr, datetoStr, filterTerminal, dicPayCategories)
         End If
 
-        If varZReportCollectedReceiptDate Then
+        If WELSALIXAdmin3x.varZReportCollectedReceiptDate Then
             ZreportStr &= prepareZreportStringCollectedReceiptDate(datefromStr, datetoStr, filterTerminal, dicPayCategories)
         End If
 
@@ -286,7 +286,7 @@ Partial Public Class clsReportPrinter
         dr.Close()
 
         ZreportStr &= "Uncollected" & "||" & FormatNumber(Val(totalNotCollected.ToString("0.00")), , TriState.UseDefault, TriState.UseDefault, TriState.UseDefault).ToString & vbNewLine
-        If Not varZReportVirtualInCollected Then
+        If Not WELSALIXAdmin3x.varZReportVirtualInCollected Then
 
             For Each kvp In dicPayCategories
                 Dim tmp = kvp.Value.Split("|")
@@ -330,7 +330,7 @@ Partial Public Class clsReportPrinter
         'Redemption
         Dim amountRedemption As Double = 0.0
 
-        If Not varZReportVirtualInCollected Then
+        If Not WELSALIXAdmin3x.varZReportVirtualInCollected Then
 
             cmd.CommandText = "select itemcode,Coalesce(Sum(price),0) as redeem_value from pos p " &
                     "LEFT JOIN posdetail pd ON pd.posuuid = p.posuuid " &
@@ -486,7 +486,7 @@ Partial Public Class clsReportPrinter
         ZreportStr &= "~~dottedline~~" & vbNewLine
 
 
-        If varZReportFloat Then 'float
+        If WELSALIXAdmin3x.varZReportFloat Then 'float
             'float = drawer +/- sale balance
             '-> drawer= cash in drawer (float + sales - cash taken out)
             '-> itemssales, subsales : sales or tax are not supposed add in, subsales = sales - tax
@@ -551,7 +551,7 @@ Partial Public Class clsReportPrinter
             ZreportStr &= "~~dottedline~~" & vbNewLine
         End If
 
-        If varZReportVirtualInCollected Then
+        If WELSALIXAdmin3x.varZReportVirtualInCollected Then
             totalReceiptSales = totalItemSales
         End If
 
@@ -580,22 +580,22 @@ Partial Public Class clsReportPrinter
         dr.Close()
 
         Dim grossSales As Double = 0.0
-        If varZReportGrossIncNet Then
+        If WELSALIXAdmin3x.varZReportGrossIncNet Then
             grossSales += Val(totalReceiptSales - (totalOutletTaxed - totalServiceChargeTax))
         End If
 
-        If varZReportGrossIncTax Then
+        If WELSALIXAdmin3x.varZReportGrossIncTax Then
             grossSales += Val(totalOutletTaxed.ToString("0.00"))
             ZreportStr &= "+ Total Tax" & "||" & FormatNumber(Val(totalOutletTaxed.ToString("0.00")), , TriState.UseDefault, TriState.UseDefault, TriState.UseDefault).ToString & vbNewLine
         End If
 
-        If varZReportGrossIncService Then
+        If WELSALIXAdmin3x.varZReportGrossIncService Then
             grossSales += Val(totalOutletService.ToString("0.00"))
             ZreportStr &= "+ Total Service Charge" & "||" & FormatNumber(Val(totalOutletService.ToString("0.00")), , TriState.UseDefault, TriState.UseDefault, TriState.UseDefault).ToString & vbNewLine
         End If
 
 
-        If varZReportGrossIncDiscount Then
+        If WELSALIXAdmin3x.varZReportGrossIncDiscount Then
             grossSales += Val(totalDiscDis)
         End If
 
@@ -647,7 +647,7 @@ Partial Public Class clsReportPrinter
         ZreportStr &= "~~dottedline~~" & vbNewLine
 
 
-        If varCloseShiftPettyCashNote Then
+        If WELSALIXAdmin3x.varCloseShiftPettyCashNote Then
             ZreportStr &= "~~column size~~200|100|340" & vbNewLine
             ZreportStr &= "~~alignDef~~L|L|L" & vbNewLine
 

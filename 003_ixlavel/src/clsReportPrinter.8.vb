@@ -16,8 +16,8 @@ Partial Public Class clsReportPrinter
         Dim str_comp As String = ""
         Dim str As String = ""
         ' The tax registration line is added only when a number is set.
-        If varGSTNo <> "" Then
-            str_comp = varTaxLabel & " :" & varGSTNo
+        If WELSALIXAdmin3x.varGSTNo <> "" Then
+            str_comp = WELSALIXAdmin3x.varTaxLabel & " :" & WELSALIXAdmin3x.varGSTNo
         End If
         ' tmp_filter is appended raw to most WHERE clauses. It must start with "and" and refer to
         ' pos through the alias p.
@@ -25,11 +25,11 @@ Partial Public Class clsReportPrinter
         Dim terminalStr As String = ""
         ' With "Current Terminal Only" and no filter given, the current terminal is added to
         ' tmp_filter. A filter that is given is used as is, and its terminal name is read from it.
-        If varTerminalClientServer = "Current Terminal Only" And filterTerminalStr = "" Then
-            tmp_filter = tmp_filter & " and p.terminal_no = '" & varTerminalNo.ToString & "' "
-            terminalStr = "Terminal: " & getTerminalName(varTerminalNo.ToString)
-        ElseIf varTerminalClientServer = "Current Terminal Only" And filterTerminalStr <> "" Then
-            terminalStr = "Terminal: " & getTerminalName(varTerminalNo.ToString)
+        If WELSALIXAdmin3x.varTerminalClientServer = "Current Terminal Only" And filterTerminalStr = "" Then
+            tmp_filter = tmp_filter & " and p.terminal_no = '" & WELSALIXAdmin3x.varTerminalNo.ToString & "' "
+            terminalStr = "Terminal: " & getTerminalName(WELSALIXAdmin3x.varTerminalNo.ToString)
+        ElseIf WELSALIXAdmin3x.varTerminalClientServer = "Current Terminal Only" And filterTerminalStr <> "" Then
+            terminalStr = "Terminal: " & getTerminalName(WELSALIXAdmin3x.varTerminalNo.ToString)
         ElseIf filterTerminalStr <> "" Then
             ' The name is the text between the first "(" and the first ")" with quotes removed.
             ' Example: " and p.terminal_no in ('3') " gives 3.
@@ -41,35 +41,35 @@ Partial Public Class clsReportPrinter
         If CStr(datefrom.ToString) <> "" And CStr(dateto.ToString) <> "" Then
             str = str & " " & vbNewLine
             str = str & "~~header start~~" & vbNewLine
-            str = str & "~~left margin~~" & varPrinter80mmLeftMargin & vbNewLine
-            str = str & "~~right margin~~" & varPrinter80mmRightMargin & vbNewLine
-            If varReportImageCustom = True Then
+            str = str & "~~left margin~~" & WELSALIXAdmin3x.varPrinter80mmLeftMargin & vbNewLine
+            str = str & "~~right margin~~" & WELSALIXAdmin3x.varPrinter80mmRightMargin & vbNewLine
+            If WELSALIXAdmin3x.varReportImageCustom = True Then
                 str = str & "~~corporate report logo~~" & vbNewLine
             End If
-            If varReportHeaderCustom = True Then
+            If WELSALIXAdmin3x.varReportHeaderCustom = True Then
                 Dim custfield As String = ""
                 ' Empty custom header lines are skipped, so no blank lines are printed.
-                If varReportHeader1 <> "" Then
-                    custfield = custfield & varReportHeader1 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader1 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader1 & vbNewLine
                 End If
-                If varReportHeader2 <> "" Then
-                    custfield = custfield & varReportHeader2 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader2 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader2 & vbNewLine
                 End If
-                If varReportHeader3 <> "" Then
-                    custfield = custfield & varReportHeader3 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader3 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader3 & vbNewLine
                 End If
-                If varReportHeader4 <> "" Then
-                    custfield = custfield & varReportHeader4 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader4 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader4 & vbNewLine
                 End If
-                If varReportHeader5 <> "" Then
-                    custfield = custfield & varReportHeader5 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader5 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader5 & vbNewLine
                 End If
-                If varReportHeader6 <> "" Then
-                    custfield = custfield & varReportHeader6 & vbNewLine
+                If WELSALIXAdmin3x.varReportHeader6 <> "" Then
+                    custfield = custfield & WELSALIXAdmin3x.varReportHeader6 & vbNewLine
                 End If
                 str = str & custfield & str_comp & vbNewLine
             Else
-                str = str & headeraddr & str_comp & vbNewLine
+                str = str & welsalix3x.headeraddr & str_comp & vbNewLine
             End If
 
             str = str & "~~column size~~" & vbNewLine
@@ -95,8 +95,8 @@ Partial Public Class clsReportPrinter
         ' Every query below runs on this command with a 600 second timeout.
         cmd.CommandTimeout = 600
 
-        itemuuid_prepaid_str = getConfigPara("PREPAID_ITEM")
-        itemuuid_redeem_str = getConfigPara("REDEMPTION_ITEM")
+        itemuuid_prepaid_str = welsalix3x.getConfigPara("PREPAID_ITEM")
+        itemuuid_redeem_str = welsalix3x.getConfigPara("REDEMPTION_ITEM")
         cmd.Parameters.Clear()
         ' A Nothing config value becomes an empty string, so the parameter still holds a string.
         cmd.Parameters.AddWithValue("@prepaid_item", If(itemuuid_prepaid_str, ""))
@@ -725,7 +725,7 @@ Partial Public Class clsReportPrinter
         str = str & "~~font style~~default~~font size~~8" & vbNewLine
         str = str & "Serv Charge Tax|" & ttlItemSCharge.ToString("0.00") & vbNewLine
         ' The label shows the average rate as a percentage. Example: 0.03 prints as 3%.
-        str = str & varTaxLabel & If(taxCalculation = "by Total Sales", "(Avr Tax " & (ttlPercent * 100) & "%)", Nothing) & "|" & ttlTaxAmount.ToString("0.00") & vbNewLine
+        str = str & WELSALIXAdmin3x.varTaxLabel & If(taxCalculation = "by Total Sales", "(Avr Tax " & (ttlPercent * 100) & "%)", Nothing) & "|" & ttlTaxAmount.ToString("0.00") & vbNewLine
         str = str & "~~dashline~~" & vbNewLine
         Dim totalTax As Double
         totalTax = ttlItemSCharge + ttlTaxAmount

@@ -37,7 +37,7 @@ Partial Public Class clsSQLceUpdate
             ' The column is altered whenever a nullability clause is passed, even if the type
             ' already matches. The type is compared as a bare name, so "nvarchar(50)" never equals
             ' the stored "nvarchar" and always triggers an alter.
-            If tbl(0).Item("data_type").ToString <> dataType Or isNullable <> "" Then 'if not same then alter else pass
+            If tbl.Rows(0).Item("data_type").ToString <> dataType Or isNullable <> "" Then 'if not same then alter else pass
                 cmd = db.getCmd
                 cmd.Connection.Open()
                 If bmoadmin3x.varSystemDatabaseType = "clientserver" Then

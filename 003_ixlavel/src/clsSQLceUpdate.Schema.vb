@@ -437,7 +437,7 @@ Partial Public Class clsSQLceUpdate
             "companyadd2|companyahphone|companyapmail|companyarmail|companycity|companycode|companycountry|companycsicno|companycsphone|" &
             "companyemail|companyfax|companyid int|companymailadd|companymailadd2|companymailcity|companymailcountry|companymailpostcode|" &
             "companymailstate|companyname|companyordermail|companyphone|companypostcode|companystate|companytype|companyuuid nvarchar(40)|" &
-            "companywebadd|country_id nvarchar(5)|country_name|ctr|custom_label_group|cutoffdate datetime|dashboard|datecreation datetime|" &
+            "companywebadd|country_id nvarchar(5)|country_name|custom_label_group|cutoffdate datetime|dashboard|datecreation datetime|" &
             "datedelete datetime|dateupdate datetime|deduct_qty_cs|deduct_qty_inv|deleteby int|demoaccount|do_based_on|ecomm|emailalertsmtp|" &
             "emp_no|enabled_hrm_key|expirydate datetime|generate_payroll_script|gst_no|hrdf|insertby int|introducer_id int|inv_based_on|" &
             "last_login datetime|last_login_from|last_startup_ip|letterhead|mail_usage_dateupdate datetime|mailbox_address|mailbox_host|" &
@@ -569,8 +569,8 @@ Partial Public Class clsSQLceUpdate
             "option_name|option_price float",
         "doc_event|companyid int|doc_event_id int|doc_event_uuid nvarchar(40)|event_uuid nvarchar(40)|event_uuid_count|offline int|" &
             "refuuid nvarchar(40)",
-        "doc_pim|companyid int|custuuid nvarchar(40)|doc_uuid nvarchar(40)|education|offline int|pimid int|pimuuid nvarchar(40)|race|" &
-            "sex nvarchar(10)|transport nvarchar(50)",
+        "doc_pim|age-group nvarchar(50)|companyid int|custuuid nvarchar(40)|doc_uuid nvarchar(40)|education|offline int|pimid int|" &
+            "pimuuid nvarchar(40)|race|sex nvarchar(10)|transport nvarchar(50)",
         "doc_service_by|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|dsb1|" &
             "offline int|posdtluuid nvarchar(40)|sales",
         "doc_service_by_dummy|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|dsb1|" &
@@ -683,7 +683,7 @@ Partial Public Class clsSQLceUpdate
             "max_commission_type nvarchar(50)|membership_cat_uuid nvarchar(40)|mfg_expiry_ctrl int|mfgcode nvarchar(100)|min_price float|" &
             "must_change_price int|must_change_qty int|must_change_remark int|must_service_by int|nickname|non_profit int|offline int|" &
             "on_demand int|options_limit int|partial_delivery int|physicalcheck int|pos_sequence int|price float|price_type nvarchar(50)|" &
-            "price_type_amount float|priceuuid nvarchar(40)|propertiesid int|pti|purchasediscountgl|purchasegl nvarchar(40)|qty_by_time int|" &
+            "price_type_amount float|priceuuid nvarchar(40)|propertiesid int|purchasediscountgl|purchasegl nvarchar(40)|qty_by_time int|" &
             "qty_limit float|realtimepack|redeemable int|reorderlevel int|salesdiscountgl|salesgl nvarchar(40)|sellable|serial_ctrl int|" &
             "serial_ctrl_online int|service_charge float|service_charge_by|service_charge_enable|shelf_life int|standard_price float|" &
             "status nvarchar(50)|tax_amount nvarchar(50)|tax_code nvarchar(50)|tax_enabled int|tax_gluuid nvarchar(40)|tax_type nvarchar(50)|" &
@@ -725,8 +725,9 @@ Partial Public Class clsSQLceUpdate
             "offline int",
         "inventorylocation_timeslot|companyid int|datedelete datetime|ilts|locname|locuuid nvarchar(40)|offline int|timeslot_desc|" &
             "timeslot_from datetime|timeslot_to datetime|timeslotid int|timeslotuuid nvarchar(40)",
-        "inventoryproperties_book|Author|Co_Author|companyid int|created_by int|created_on datetime|crmuuid nvarchar(40)|ENM|Excerpt|" &
-            "itemuuid nvarchar(40)|Language|NOR|NUM|offline int|property_id int|UID int",
+        "inventoryproperties_book|(ENM)Language|(HOR)Line1|(NOR)Author|(NOR)Co_Author|(NOR)Co_Author2|(NOR)Desc nvarchar(max)|" &
+            "(NOR)Excerpt nvarchar(max)|(NOR)Year|(NUM)Year|(UID)Publisher nvarchar(40)|companyid int|created_by int|created_on datetime|" &
+            "crmuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|property_id int",
         "item_cost|companyid int|cost_price float|costtypeuuid nvarchar(40)|created_by int|datecreation datetime|description|" &
             "item_cost_id bigint|item_cost_uuid nvarchar(40)|itemuuid nvarchar(40)|offline int|ref nvarchar(40)|refuuid1 nvarchar(40)|" &
             "refuuid2 nvarchar(40)",
@@ -771,8 +772,8 @@ Partial Public Class clsSQLceUpdate
         "item_group_item_ref|offline int",
         "item_set|companyid int|item_set_colour nvarchar(50)|item_set_sequence int|itemsetid int|itemsetuuid nvarchar(40)|" &
             "itemuuid nvarchar(40)|offline int|parentuuid nvarchar(40)|priceuuid nvarchar(40)|setname nvarchar(50)|status nvarchar(50)",
-        "item_set_item|companyid int|isetid int|isetuuid nvarchar(40)|isi|itemsetuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|" &
-            "qty float|setitemcount|status nvarchar(50)",
+        "item_set_item|companyid int|isetid int|isetuuid nvarchar(40)|itemsetuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|qty float|" &
+            "setitemcount|status nvarchar(50)",
         "itemcategory|batch nvarchar(40)|branch_prepaid_only int|category nvarchar(100)|category_all_branch int|" &
             "category_image nvarchar(100)|categoryid int|categoryuuid|colour nvarchar(50)|companyid int|content int|cust_prepaid int|" &
             "datecreation datetime|datedelete datetime|dateupdate datetime|description|disable int|discount float|discount_enabled int|" &
@@ -894,7 +895,7 @@ Partial Public Class clsSQLceUpdate
         "module_admin_submenu|admin_menu_id int|module_admin_menu_pk int|pk int",
         "module_admin_subsubmenu|admin_menu_id int|module_admin_menu_pk int|pk int",
         "module_company|company_id int|currency nvarchar(25)|expiry_date datetime|id int|joindate datetime|menu_id int|module_id int|" &
-            "module_pricing_id int|month int|parent|period_type nvarchar(10)|price float|renew_date datetime|seq|signup_date datetime",
+            "module_pricing_id int|month int|parent|period_type nvarchar(10)|price float|renew_date datetime|signup_date datetime",
         "migrationlog|failedsql",
         "offeritem|companyid int|itempriceuuid nvarchar(40)|itemuuid nvarchar(40)|offerdiscount float|offerdiscounttype|offeritemid bigint|" &
             "offeritemuuid nvarchar(40)|offerprice float|offerqty float|offline int|up_net float",
@@ -976,7 +977,7 @@ Partial Public Class clsSQLceUpdate
             "distri_extra_disc_pct float|distri_extra_disc_ttl float|distri_srvc_charge float|distri_srvc_pct float|distri_srvc_ttl float|" &
             "distri_tax float|distri_tax_pct float|distri_tax_ttl float|dtl_status_uuid nvarchar(40)|elementlist nvarchar(max)|insertby int|" &
             "itemcode|itemcost float|itemcount int|itemid int|itemid2 int|itemid_drink int|itemqty float|itemqty_pre float|" &
-            "itemuuid nvarchar(40)|locid int|locuuid nvarchar(40)|parent_dtluuid nvarchar(40)|parent_itemuuid nvarchar(40)|pde|posdetailid int|" &
+            "itemuuid nvarchar(40)|locid int|locuuid nvarchar(40)|parent_dtluuid nvarchar(40)|parent_itemuuid nvarchar(40)|posdetailid int|" &
             "posdetailuuid nvarchar(40)|posid int|posuuid nvarchar(40)|price float|propdetailid int|propheaderid int|remark|sequence int|" &
             "serial_id int|serialno nvarchar(50)|service_charge float|service_charge_by|service_charge_enable|setid int|subtotal float|transno|" &
             "unituuid nvarchar(40)",
@@ -997,7 +998,7 @@ Partial Public Class clsSQLceUpdate
             "distri_extra_disc_pct float|distri_extra_disc_ttl float|distri_srvc_charge float|distri_srvc_pct float|distri_srvc_ttl float|" &
             "distri_tax float|distri_tax_pct float|distri_tax_ttl float|dtl_status_uuid nvarchar(40)|elementlist nvarchar(max)|insertby int|" &
             "itemcode|itemcost float|itemcount int|itemid int|itemid2 int|itemid_drink int|itemqty float|itemqty_pre float|" &
-            "itemuuid nvarchar(40)|locid int|locuuid nvarchar(40)|parent_dtluuid nvarchar(40)|parent_itemuuid nvarchar(40)|pde|posdetailid int|" &
+            "itemuuid nvarchar(40)|locid int|locuuid nvarchar(40)|parent_dtluuid nvarchar(40)|parent_itemuuid nvarchar(40)|posdetailid int|" &
             "posdetailuuid nvarchar(40)|posid int|posuuid nvarchar(40)|price float|propdetailid int|propheaderid int|remark|sequence int|" &
             "serial_id int|serialno nvarchar(50)|service_charge float|service_charge_by|service_charge_enable|setid int|subtotal float|transno|" &
             "unituuid nvarchar(40)",
@@ -1038,7 +1039,7 @@ Partial Public Class clsSQLceUpdate
             "cc_lname nvarchar(100)|cc_no nvarchar(100)|cc_service_amount float|cc_service_percent float|cc_trace_no nvarchar(100)|" &
             "check_no nvarchar(100)|companyid int|discount float|insertby int|insertdate datetime|ipay88_refno|ipay88_transid|offline int|" &
             "otax_amount float|otax_type nvarchar(20)|other_amount float|other_percent float|paidamount float|payment_type int|" &
-            "payment_type_name nvarchar(100)|pos_payment_hist_id int|pos_payment_hist_uuid nvarchar(40)|posid int|posuuid nvarchar(40)|pph|" &
+            "payment_type_name nvarchar(100)|pos_payment_hist_id int|pos_payment_hist_uuid nvarchar(40)|posid int|posuuid nvarchar(40)|" &
             "privilege_card_no nvarchar(100)|remark|room_no nvarchar(100)|s_charge_amount float|s_charge_type nvarchar(15)|tendered float|" &
             "transno|voucher float",
         "pos_payment_hist_dummy|allowance_employee_uuid nvarchar(40)|amount float|bank_name|card_type nvarchar(20)|" &
@@ -1046,7 +1047,7 @@ Partial Public Class clsSQLceUpdate
             "cc_lname nvarchar(100)|cc_no nvarchar(100)|cc_service_amount float|cc_service_percent float|cc_trace_no nvarchar(100)|" &
             "check_no nvarchar(100)|companyid int|discount float|insertby int|insertdate datetime|ipay88_refno|ipay88_transid|offline int|" &
             "otax_amount float|otax_type nvarchar(20)|other_amount float|other_percent float|paidamount float|payment_type int|" &
-            "payment_type_name nvarchar(100)|pos_payment_hist_id int|pos_payment_hist_uuid nvarchar(40)|posid int|posuuid nvarchar(40)|pph|" &
+            "payment_type_name nvarchar(100)|pos_payment_hist_id int|pos_payment_hist_uuid nvarchar(40)|posid int|posuuid nvarchar(40)|" &
             "privilege_card_no nvarchar(100)|remark|room_no nvarchar(100)|s_charge_amount float|s_charge_type nvarchar(15)|tendered float|" &
             "transno|voucher float",
         "pos_payment_room|companyid int|offline int|pos_payment_room nvarchar(50)|pos_payment_room_id int|" &
