@@ -33,20 +33,22 @@ Namespace DevExpress.XtraPrinting
 
         Public Const FontName As String = "DejaVu Sans"
 
-        Public Shared Sub Paint(ByVal g As Graphics, ByVal page As PrintedPage)
-            Dim state = g.Save()
-            g.PageUnit = GraphicsUnit.Point
+        ' Draws a page; scale turns points into the Graphics' units (libgdiplus draws text wrongly
+        ' with PageUnit = Point, so coordinates are scaled here and fonts are sized in points).
+        Public Shared Sub Paint(ByVal g As Graphics, ByVal page As PrintedPage, ByVal scale As Double)
             g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
+            Dim k As Single = CSng(scale)
             For Each it As PageItem In page.Items
+                Dim rect As New RectangleF(CSng(it.X) * k, CSng(it.Y) * k, CSng(it.W) * k, CSng(it.H) * k)
                 Select Case it.Kind
                     Case "line"
-                        Using pen As New Pen(Color.Black, 0.5F)
-                            g.DrawLine(pen, CSng(it.X), CSng(it.Y), CSng(it.X + it.W), CSng(it.Y + it.H))
+                        Using pen As New Pen(Color.Black, Math.Max(1.0F, 0.5F * k))
+                            g.DrawLine(pen, rect.Left, rect.Top, rect.Right, rect.Bottom)
                         End Using
                     Case "image"
                         Try
                             Using img As Image = Image.FromFile(it.ImagePath)
-                                g.DrawImage(img, New RectangleF(CSng(it.X), CSng(it.Y), CSng(it.W), CSng(it.H)))
+                                g.DrawImage(img, rect)
                             End Using
                         Catch ex As Exception
                             ' A missing or unreadable picture leaves its place empty.
@@ -56,12 +58,11 @@ Namespace DevExpress.XtraPrinting
                             Using sf As New StringFormat(StringFormatFlags.NoWrap)
                                 sf.Alignment = If(it.Align = 1, StringAlignment.Center, If(it.Align = 2, StringAlignment.Far, StringAlignment.Near))
                                 sf.Trimming = StringTrimming.None
-                                g.DrawString(it.Text, f, Brushes.Black, New RectangleF(CSng(it.X), CSng(it.Y), CSng(it.W), CSng(it.H + it.FontSize)), sf)
+                                g.DrawString(it.Text, f, Brushes.Black, New RectangleF(rect.X, rect.Y, rect.Width + 2 * k, rect.Height + CSng(it.FontSize) * k), sf)
                             End Using
                         End Using
                 End Select
             Next
-            g.Restore(state)
         End Sub
 
         ' Renders a page to a white bitmap at the given resolution.
@@ -70,7 +71,8 @@ Namespace DevExpress.XtraPrinting
             bmp.SetResolution(dpi, dpi)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.White)
-                Paint(g, page)
+                g.PageUnit = GraphicsUnit.Pixel
+                Paint(g, page, dpi / 72.0)
             End Using
             Return bmp
         End Function
@@ -95,7 +97,8 @@ Namespace DevExpress.XtraPrinting
                 doc.OriginAtMargins = False
                 Dim index As Integer = 0
                 AddHandler doc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
-                                              Paint(e.Graphics, pages(index))
+                                              e.Graphics.PageUnit = GraphicsUnit.Display
+                                              Paint(e.Graphics, pages(index), 100.0 / 72.0)
                                               index += 1
                                               e.HasMorePages = index < pages.Count
                                           End Sub

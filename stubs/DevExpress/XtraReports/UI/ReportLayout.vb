@@ -8,11 +8,13 @@
 '   <Text Align="Left">Received by</Text>
 ' </Report>
 '
+' Table: a table name ("a|b" for the first of several that is bound), or "parent:rel" / "child:rel"
+' for the tables of a DataRelation named rel (the code leaves some tables unnamed).
 ' Paper: A4, Letter, 80mm or 58mm (roll paper, one long page); Landscape="true" turns a sheet.
-' Master: the table whose rows each start a new document; Fields and Rows of other tables then show
+' Master: the table whose rows each start a new document (NewPage="false": under the last one); Fields and Rows of other tables then show
 ' that row's child rows (through the DataSet's relation). Fields prints one row as "Caption: value"
 ' lines (Captions="false": values only); Rows prints a table with a header and, for Total="Sum" or
-' "Count", a total line. Expression is a DataColumn expression over the row's columns. A layout
+' "Count", a total line; <Rest/> prints every bound table no other band names. Expression is a DataColumn expression over the row's columns. A layout
 ' with no bands, or another kind of file, prints every table of the bound data.
 Imports System.IO
 Imports System.Xml.Linq
@@ -49,6 +51,7 @@ Namespace DevExpress.XtraReports.UI
         Public Paper As String = "A4"
         Public Landscape As Boolean
         Public Master As String = ""
+        Public NewPagePerMaster As Boolean = True
         Public Bands As New List(Of LayoutBand)
 
         Private Shared Function Attr(ByVal el As XElement, ByVal name As String) As String
@@ -81,6 +84,7 @@ Namespace DevExpress.XtraReports.UI
             If Attr(root, "Paper") <> "" Then lay.Paper = Attr(root, "Paper")
             lay.Landscape = String.Equals(Attr(root, "Landscape"), "true", StringComparison.OrdinalIgnoreCase)
             lay.Master = Attr(root, "Master")
+            lay.NewPagePerMaster = Not String.Equals(Attr(root, "NewPage"), "false", StringComparison.OrdinalIgnoreCase)
             For Each el As XElement In root.Elements()
                 Dim band As New LayoutBand
                 band.Kind = el.Name.LocalName

@@ -88,9 +88,27 @@ Namespace DevExpress.XtraReports.UI
             t.Rows.Add(r)
         End Sub
 
+        ' A table by name ("a|b": the first that is there), or by a relation the code made:
+        ' "parent:rel" / "child:rel" (for tables the code leaves unnamed).
         Private Function FindTable(ByVal name As String) As DataTable
             If name = "" Then Return Nothing
-            Return tables.FirstOrDefault(Function(t) String.Equals(t.TableName, name, StringComparison.OrdinalIgnoreCase))
+            For Each one As String In name.Split("|"c)
+                Dim n As String = one.Trim()
+                Dim colon As Integer = n.IndexOf(":"c)
+                If colon > 0 Then
+                    Dim side As String = n.Substring(0, colon).ToLowerInvariant()
+                    Dim relName As String = n.Substring(colon + 1)
+                    For Each t As DataTable In tables
+                        For Each rel As DataRelation In t.ParentRelations
+                            If String.Equals(rel.RelationName, relName, StringComparison.OrdinalIgnoreCase) Then Return If(side = "parent", rel.ParentTable, rel.ChildTable)
+                        Next
+                    Next
+                    Continue For
+                End If
+                Dim found As DataTable = tables.FirstOrDefault(Function(t) String.Equals(t.TableName, n, StringComparison.OrdinalIgnoreCase))
+                If found IsNot Nothing Then Return found
+            Next
+            Return Nothing
         End Function
 
         ' With no bands in the layout every table is printed: one-row tables as fields, others as rows.
@@ -98,15 +116,23 @@ Namespace DevExpress.XtraReports.UI
             Dim bands As New List(Of LayoutBand)
             For Each t As DataTable In tables
                 Dim b As New LayoutBand With {.Table = t.TableName, .Kind = If(t.Rows.Count = 1, "Fields", "Rows")}
-                For Each c As DataColumn In t.Columns
-                    If c.DataType Is GetType(Byte()) Then Continue For
-                    If b.Kind = "Rows" AndAlso b.Fields.Count >= 10 Then Exit For
-                    Dim numeric As Boolean = c.DataType Is GetType(Decimal) OrElse c.DataType Is GetType(Double) OrElse c.DataType Is GetType(Single)
-                    b.Fields.Add(New LayoutField With {.Name = c.ColumnName, .Total = If(numeric AndAlso b.Kind = "Rows", "Sum", "")})
-                Next
+                b.Fields = AutoFields(t, If(b.Kind = "Rows", 10, 1000), b.Kind = "Rows")
                 bands.Add(b)
             Next
             Return bands
+        End Function
+
+        ' The fields a band without a field list prints: the table's columns, less pictures and
+        ' internal keys (…uuid), at most max of them; decimal columns are totalled in rows.
+        Private Shared Function AutoFields(ByVal t As DataTable, ByVal max As Integer, ByVal totals As Boolean) As List(Of LayoutField)
+            Dim list As New List(Of LayoutField)
+            For Each c As DataColumn In t.Columns
+                If c.DataType Is GetType(Byte()) OrElse c.ColumnName.ToLowerInvariant().EndsWith("uuid") Then Continue For
+                If list.Count >= max Then Exit For
+                Dim numeric As Boolean = c.DataType Is GetType(Decimal) OrElse c.DataType Is GetType(Double) OrElse c.DataType Is GetType(Single)
+                list.Add(New LayoutField With {.Name = c.ColumnName, .Total = If(numeric AndAlso totals, "Sum", "")})
+            Next
+            Return list
         End Function
 
         Public Function Run() As List(Of PrintedPage)
@@ -118,10 +144,12 @@ Namespace DevExpress.XtraReports.UI
             Else
                 For i As Integer = 0 To master.Rows.Count - 1
                     If i > 0 Then
-                        If roll Then
-                            y += bodySize * 3
-                            AddLine(margin, y - bodySize * 1.5, pageW - 2 * margin, 0)
-                            AddTitle()
+                        If roll OrElse Not layout.NewPagePerMaster Then
+                            EnsureSpace(bodySize * 6)
+                            y += bodySize * 1.5
+                            AddLine(margin, y, pageW - 2 * margin, 0)
+                            y += bodySize * 1.5
+                            If roll Then AddTitle()
                         Else
                             NewPage()
                         End If
@@ -187,6 +215,15 @@ Namespace DevExpress.XtraReports.UI
                         y += bodySize * 0.5
                     Case "rows"
                         RenderRows(b, RowsFor(b, masterRow, master))
+                    Case "rest"
+                        ' Every bound table that no other band of the layout names.
+                        Dim named As New List(Of DataTable)
+                        For Each other As LayoutBand In bands
+                            If other.Table <> "" Then named.Add(FindTable(other.Table))
+                        Next
+                        For Each g As LayoutBand In GenericBands().Where(Function(x) Not named.Contains(FindTable(x.Table)))
+                            If g.Kind = "Rows" Then RenderRows(g, RowsFor(g, Nothing, Nothing)) Else RenderFields(g, FindTable(g.Table).Rows(0))
+                        Next
                     Case Else
                         Dim rows As List(Of DataRow) = RowsFor(b, masterRow, master)
                         If rows.Count > 0 Then RenderFields(b, rows(0))
@@ -263,7 +300,7 @@ Namespace DevExpress.XtraReports.UI
             Dim work As DataTable = WorkTable(New List(Of DataRow) From {row}, b)
             Dim r As DataRow = work.Rows(0)
             Dim fields As List(Of LayoutField) = b.Fields
-            If fields.Count = 0 Then fields = work.Columns.Cast(Of DataColumn)().Where(Function(c) c.DataType IsNot GetType(Byte())).Select(Function(c) New LayoutField With {.Name = c.ColumnName}).ToList()
+            If fields.Count = 0 Then fields = AutoFields(work, 1000, False)
             Dim size As Double = If(b.FontSize > 0, b.FontSize, bodySize)
             Dim width As Double = pageW - 2 * margin
             Dim capW As Double = If(b.Captions, width * If(roll, 0.4, 0.28), 0)
@@ -281,12 +318,14 @@ Namespace DevExpress.XtraReports.UI
                     Continue For
                 End If
                 Dim text As String = FormatValue(v, f.Format)
-                If Not b.Captions AndAlso text.Trim() = "" Then Continue For
+                ' Empty values are left out where nothing would show but a blank (a caption of " "
+                ' continues the line above, e.g. the second address line).
+                If text.Trim() = "" AndAlso (Not b.Captions OrElse (f.Caption <> "" AndAlso f.Caption.Trim() = "")) Then Continue For
                 Dim bold As Boolean = f.Bold OrElse b.Bold
                 Dim lines As List(Of String) = Wrap(text, width - capW, size, bold)
                 If lines.Count = 0 Then lines.Add("")
                 EnsureSpace(size * 1.3 * lines.Count)
-                If b.Captions Then AddText(margin, y, capW, If(f.Caption <> "", f.Caption, f.Name) & ":", size, True, 0)
+                If b.Captions AndAlso (f.Caption = "" OrElse f.Caption.Trim() <> "") Then AddText(margin, y, capW, If(f.Caption <> "", f.Caption, f.Name) & ":", size, True, 0)
                 For Each l As String In lines
                     AddText(margin + capW, y, width - capW, l, size, bold, AlignOf(If(f.Align <> "", f.Align, b.Align), If(b.Captions, 0, 1)))
                     y += size * 1.3
@@ -299,7 +338,7 @@ Namespace DevExpress.XtraReports.UI
         Private Sub RenderRows(ByVal b As LayoutBand, ByVal rows As List(Of DataRow))
             Dim work As DataTable = WorkTable(rows, b)
             Dim fields As List(Of LayoutField) = b.Fields.Where(Function(f) work.Columns.Contains(f.Name)).ToList()
-            If b.Fields.Count = 0 Then fields = work.Columns.Cast(Of DataColumn)().Where(Function(c) c.DataType IsNot GetType(Byte())).Take(10).Select(Function(c) New LayoutField With {.Name = c.ColumnName}).ToList()
+            If b.Fields.Count = 0 Then fields = AutoFields(work, 10, True)
             If fields.Count = 0 Then Exit Sub
             Dim size As Double = If(b.FontSize > 0, b.FontSize, bodySize)
             Dim lineH As Double = size * 1.3
@@ -311,7 +350,7 @@ Namespace DevExpress.XtraReports.UI
             Dim x As Double = margin
             For Each f As LayoutField In fields
                 Dim w As Double = width * Math.Max(0.1, f.Width) / sumW
-                xs.Add(x) : ws.Add(w - 3)
+                xs.Add(x + 2) : ws.Add(w - 8)
                 aligns.Add(AlignOf(f.Align, If(IsNumericType(work.Columns(f.Name).DataType) OrElse f.Total <> "", 2, 0)))
                 x += w
             Next
