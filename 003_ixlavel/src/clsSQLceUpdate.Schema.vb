@@ -266,9 +266,9 @@ Partial Public Class clsSQLceUpdate
             "working_pattern_id int|working_pattern_uuid nvarchar(40)|zip nvarchar(50)",
         "admin_credit|admin_credit_id int|adminid int|companyid int|created_date datetime|currency_code nvarchar(5)|currency_rate float|" &
             "customeruuid nvarchar(40)|offline int|prepaid int|usageqty float",
-        "admin_credit_trans|adminid int|companyid int|cost float|currency_code nvarchar(5)|currency_rate float|customeruuid nvarchar(40)|" &
-            "dt datetime|itemuuid nvarchar(40)|offline int|referenceid nvarchar(50)|refuuid nvarchar(40)|transaction_id int|type nvarchar(40)|" &
-            "usageqty float",
+        "admin_credit_trans|adminid int|companyid int|cost float|created_date datetime|currency_code nvarchar(5)|currency_rate float|" &
+            "customeruuid nvarchar(40)|dt datetime|itemuuid nvarchar(40)|offline int|referenceid nvarchar(50)|refuuid nvarchar(40)|" &
+            "transaction_id int|type nvarchar(40)|usageqty float",
         "admin_group|companyid int|groupid int|groupname|groupuuid nvarchar(40)|offline int",
         "admin_group_matrix|admin_id int|admin_uuid nvarchar(40)|agid int|aguuid nvarchar(40)|companyid int|created_by int|" &
             "created_on datetime|groupuuid nvarchar(40)|offline int",
@@ -283,15 +283,16 @@ Partial Public Class clsSQLceUpdate
             "giver_uuid nvarchar(40)|invoiceuuid nvarchar(40)|itemuuid nvarchar(40)|level int|offline int|oruuid nvarchar(40)|paidamount float|" &
             "price float|pvuuid nvarchar(40)|quantity float|receiver|receiver_uuid nvarchar(40)|refuuid nvarchar(40)|refuuid2 nvarchar(40)|" &
             "remark|status nvarchar(50)|voucheruuid nvarchar(40)",
-        "affiliate_model|commission_type|companyid int|model_name|model_uuid nvarchar(40)|offline int",
+        "affiliate_model|commission_type|companyid int|condition_id int|conditional|created_by int|created_on datetime|description|" &
+            "insert_pool|matching_bonus|matching_bonus_depth|max_comm_by_cat|minWidth|model_name|model_uuid nvarchar(40)|offline int|" &
+            "payable_limit|rebounce|recursive|startpoint|updated_by int|updated_on datetime",
         "affiliate_model_detail|commission float|model_uuid nvarchar(40)",
         "affiliate_upline|affiliate_upline_id bigint|affiliate_upline_uuid nvarchar(40)|agentid bigint|commission_amount float|" &
             "commission_receive float|companyid int|customeruuid nvarchar(40)|date_join datetime|offline int|parentid bigint|" &
             "refereruuid nvarchar(40)|refuuid nvarchar(40)|status nvarchar(50)|upline nvarchar(4000)|uplineuuid nvarchar(40)",
         "ac_notice|adminid int|by_adminuuid nvarchar(40)|companyid int|created_by int|created_on datetime|customeruuid nvarchar(40)|" &
-            "dob datetime|expiry_date datetime|mfg_expiry_date datetime|no_target|notice_id int|notice_read int|notice_read_date datetime|" &
-            "notice_text|notice_type nvarchar(50)|notice_uuid nvarchar(40)|offline int|reftable nvarchar(50)|refuuid nvarchar(40)|" &
-            "road_tax_expiry datetime|status nvarchar(50)|target_adminuuid nvarchar(40)|transdate datetime",
+            "no_target|notice_id int|notice_read int|notice_read_date datetime|notice_text|notice_type nvarchar(50)|notice_uuid nvarchar(40)|" &
+            "offline int|reftable nvarchar(50)|refuuid nvarchar(40)|status nvarchar(50)|target_adminuuid nvarchar(40)",
         "apdebitnote|branchuuid nvarchar(40)|companyid int|currency_id int|currency_rate float|currencyuuid nvarchar(40)|" &
             "datecreation datetime|datedelete datetime|dateupdate datetime|dndate datetime|dnid int|dnno nvarchar(100)|dntype nvarchar(20)|" &
             "dnuuid nvarchar(40)|duedate datetime|insertby int|offline int|paidamount float|remark|salesperson int|termid int|" &
@@ -303,8 +304,8 @@ Partial Public Class clsSQLceUpdate
             "salesperson int|termcon nvarchar(4000)|termid int|totalamount float|updateby int",
         "attendance|adminuuid nvarchar(40)|amount float|attendance_id int|attendanceuuid nvarchar(40)|attn_type_uuid nvarchar(40)|" &
             "branchuuid nvarchar(40)|branchuuid_punch_in|branchuuid_punch_out|companyid int|created_by int|dateinsert datetime|" &
-            "dateupdated datetime|income_type|locuuid nvarchar(40)|offline int|punch_in_out|rate nvarchar(max)|reason|time_type|user_id int|" &
-            "work_pttn_uuid nvarchar(40)",
+            "dateupdated datetime|income_type|locuuid nvarchar(40)|offline int|punch_in|punch_in_out|punch_out|rate nvarchar(max)|reason|" &
+            "time_type|user_id int|work_pttn_uuid nvarchar(40)",
         "attendance_type|attn_color nvarchar(50)|attn_default int|attn_group nvarchar(50)|attn_hide int|attn_id int|attn_order int|" &
             "attn_type nvarchar(100)|attn_type_uuid nvarchar(40)|companyid int|created_on datetime|departmentuuid nvarchar(40)|offline int",
         "attendance_location|attendance_locid int|branchuuid nvarchar(40)|companyid int|createdby bigint|current_location_flag|" &
@@ -360,19 +361,18 @@ Partial Public Class clsSQLceUpdate
             "bill_postcode nvarchar(200)|bill_state nvarchar(200)|bmo_privilege_card_no int|bounce_updateon datetime|bouncecount int|" &
             "branchuuid nvarchar(40)|business_profile nvarchar(50)|business_type nvarchar(50)|business_type_id int|categoryuuid|" &
             "city nvarchar(50)|comname nvarchar(200)|company_networks nvarchar(50)|company_no|company_profile nvarchar(50)|companyid int|" &
-            "confirmed int|contact_person nvarchar(200)|country nvarchar(50)|created_by int|created_date datetime|credit_balance int|" &
-            "credit_balance_company float|credit_balance_decimal float|credit_balance_reset_frequency nvarchar(50)|" &
-            "credit_balance_reset_value float|credit_limit int|currency_code nvarchar(5)|cust_type|custom_member_no nvarchar(20)|" &
-            "customer_source_id int|customer_status_id int|customer_status_id_date datetime|customerbrn nvarchar(50)|customerid int|" &
-            "customeruuid nvarchar(40)|custremark|data nvarchar(max)|datecreation datetime|datedelete datetime|datejoin datetime|" &
-            "dateresign datetime|dateupdate datetime|delivery_time nvarchar(50)|disable_collect_redeem int|disabled int|discount float|" &
-            "dob datetime|email nvarchar(200)|email_bounced|email_confirmed|email_unsubcribe|enable_sms nvarchar(200)|fax_no nvarchar(200)|" &
-            "finance_id int|fname nvarchar(200)|foreignkey int|free_sms int|full_address|glaccuuid nvarchar(40)|groupuuid nvarchar(40)|" &
-            "gst_verified_on datetime|gstno nvarchar(100)|htmlemail int|ibo nvarchar(40)|ic nvarchar(50)|imagefilename|" &
-            "individual_networks nvarchar(50)|insertby int|invoice_page_break nvarchar(200)|job_company|job_field|job_position|" &
-            "jobsheetdate datetime|jobsheetno|jobsheetuuid nvarchar(40)|language|last_login datetime|last_sales_order_date datetime|" &
-            "last_sales_order_uuid nvarchar(40)|last_support_comment|last_support_date datetime|lname nvarchar(200)|main_customer nvarchar(50)|" &
-            "marital_status|master_agent nvarchar(5)|master_agent_commission float|member_date_elected datetime|member_refno|member_status int|" &
+            "confirmed int|contact_person nvarchar(200)|country nvarchar(50)|created_by int|credit_balance int|credit_balance_company float|" &
+            "credit_balance_decimal float|credit_balance_reset_frequency nvarchar(50)|credit_balance_reset_value float|credit_limit int|" &
+            "currency_code nvarchar(5)|cust_type|custom_member_no nvarchar(20)|customer_source_id int|customer_status_id int|" &
+            "customer_status_id_date datetime|customerbrn nvarchar(50)|customerid int|customeruuid nvarchar(40)|custremark|" &
+            "datecreation datetime|datedelete datetime|datejoin datetime|dateresign datetime|dateupdate datetime|delivery_time nvarchar(50)|" &
+            "disable_collect_redeem int|disabled int|discount float|dob datetime|email nvarchar(200)|email_bounced|email_confirmed|" &
+            "email_unsubcribe|enable_sms nvarchar(200)|fax_no nvarchar(200)|finance_id int|fname nvarchar(200)|foreignkey int|free_sms int|" &
+            "full_address|glaccuuid nvarchar(40)|groupuuid nvarchar(40)|gst_verified_on datetime|gstno nvarchar(100)|htmlemail int|" &
+            "ibo nvarchar(40)|ic nvarchar(50)|individual_networks nvarchar(50)|insertby int|invoice_page_break nvarchar(200)|job_company|" &
+            "job_field|job_position|language|last_login datetime|last_sales_order_date datetime|last_sales_order_uuid nvarchar(40)|" &
+            "last_support_comment|last_support_date datetime|lname nvarchar(200)|main_customer nvarchar(50)|marital_status|" &
+            "master_agent nvarchar(5)|master_agent_commission float|member_date_elected datetime|member_refno|member_status int|" &
             "membership_anchor_leg1 int|membership_anchor_leg2 int|membership_category_id int|membership_category_uuid|membership_end|" &
             "membership_leg_no|membership_start|minimum_order nvarchar(50)|mname nvarchar(100)|mrg int|nationality nvarchar(50)|" &
             "next_call_date datetime|office_no nvarchar(200)|office_no2 nvarchar(200)|office_no3 nvarchar(200)|offline int|old_agent_id int|" &
@@ -380,21 +380,22 @@ Partial Public Class clsSQLceUpdate
             "password nvarchar(200)|password_hint nvarchar(200)|payment_term_id int|payment_terms nvarchar(50)|photo|photo1|photo_remark1|" &
             "photo_remark2|picname nvarchar(200)|placeofbirth nvarchar(50)|postcode nvarchar(50)|potential int|print_status_id int|" &
             "product_export nvarchar(50)|product_import nvarchar(50)|promise_pay_date datetime|race|raceid int|ranking|rate_percent float|" &
-            "recommenderuuid nvarchar(40)|recur_custuuid nvarchar(40)|referral_code|referral_icno|referral_id int|referral_name|" &
-            "refuuid nvarchar(40)|remark|rssfrequency int|sales_agent_comm|sales_agent_comm_type|sales_id int|salutation nvarchar(200)|" &
-            "sex nvarchar(10)|shipping_fees nvarchar(50)|sms_credit_limit int|sms_rate_id int|sourceuuid nvarchar(40)|sponsoruuid nvarchar(40)|" &
+            "recommenderuuid nvarchar(40)|recur_custuuid nvarchar(40)|referral_code|referral_icno|referral_id int|referral_name|remark|" &
+            "rssfrequency int|sales_agent_comm|sales_agent_comm_type|sales_id int|salutation nvarchar(200)|sex nvarchar(10)|" &
+            "shipping_fees nvarchar(50)|sms_credit_limit int|sms_rate_id int|sourceuuid nvarchar(40)|sponsoruuid nvarchar(40)|" &
             "state nvarchar(50)|status nvarchar(50)|subscribepage int|supply_ability nvarchar(20)|surcharge float|tax float|term nvarchar(50)|" &
-            "total_employees nvarchar(20)|turnover|updateby int|username nvarchar(200)|vehicleuuid nvarchar(40)|webadd nvarchar(200)|" &
-            "WELSALIX_privilege_card_no|year_established nvarchar(20)",
+            "total_employees nvarchar(20)|turnover|updateby int|username nvarchar(200)|webadd nvarchar(200)|WELSALIX_privilege_card_no|" &
+            "year_established nvarchar(20)",
         "customer_address|address1|address2|address3|address_type|addressname nvarchar(30)|companyid int|custaddid bigint|" &
             "custaddruuid nvarchar(40)|customeruuid nvarchar(40)|email nvarchar(200)|fax nvarchar(50)|offline int|phone",
         "customer_credit|admin_credit_id int|adminid int|adminuuid nvarchar(40)|companyid int|created_date datetime|credit_limit int|" &
             "currency_code nvarchar(5)|currency_rate float|customeruuid nvarchar(40)|offline int|prepaid_credit float",
-        "customer_custom|customeruuid nvarchar(40)|string1|string2|string3|string4|string5",
-        "customer_detail|companyid int|customeruuid nvarchar(40)|edu_date_attend int|edu_date_left int|edu_degree_plan nvarchar(80)|" &
-            "edu_eng_training nvarchar(80)|edu_eng_year int|edu_graduated_date datetime|edu_hs_graduate|edu_hs_major nvarchar(80)|" &
-            "edu_hs_result nvarchar(80)|edu_intend_major1 nvarchar(80)|edu_intend_major2 nvarchar(80)|edu_plan nvarchar(80)|" &
-            "edu_school_name nvarchar(80)|offline int",
+        "customer_custom|companyid int|cus_custom_uuid nvarchar(40)|customeruuid nvarchar(40)|offline int|string1|string2|string3|string4|" &
+            "string5",
+        "customer_detail|agent_commission float|agent_commission_target int|allow_max_extra_disc float|companyid int|" &
+            "customeruuid nvarchar(40)|edu_date_attend int|edu_date_left int|edu_degree_plan nvarchar(80)|edu_eng_training nvarchar(80)|" &
+            "edu_eng_year int|edu_graduated_date datetime|edu_hs_graduate|edu_hs_major nvarchar(80)|edu_hs_result nvarchar(80)|" &
+            "edu_intend_major1 nvarchar(80)|edu_intend_major2 nvarchar(80)|edu_plan nvarchar(80)|edu_school_name nvarchar(80)|offline int",
         "customer_education|certification|companyid int|customeruuid nvarchar(40)|education_id bigint|education_uuid nvarchar(40)|" &
             "grade nvarchar(10)|institute_name|offline int|updated_on datetime|year_end datetime|year_start datetime",
         "customer_fp|companyid int|create_date datetime|cust_fp varbinary(max)|cust_fp_id int|customeruuid nvarchar(40)|offline int",
@@ -406,10 +407,9 @@ Partial Public Class clsSQLceUpdate
         "customer_group_matrix_payment|billuuid nvarchar(40)|cgid int|cgpaymentuuid nvarchar(40)|cguuid nvarchar(40)|companyid int|" &
             "created_by int|created_on datetime|customeruuid nvarchar(40)|groupuuid nvarchar(40)|offline int|payment_amount float|" &
             "payment_date datetime|payment_name nvarchar(40)|schedule_amount float|schedule_date datetime",
-        "customer_locker|adminuuid nvarchar(40)|amount float|comname nvarchar(200)|companyid int|customeruuid nvarchar(40)|" &
-            "date_created datetime|date_end datetime|date_expiry datetime|date_start datetime|imgpath|insert_by int|itemuuid nvarchar(40)|" &
-            "locker_no|lockerid int|lockeruuid nvarchar(40)|offline int|qty float|refuuid nvarchar(40)|remark|serialno nvarchar(50)|" &
-            "serialuuid nvarchar(40)",
+        "customer_locker|adminuuid nvarchar(40)|amount float|companyid int|customeruuid nvarchar(40)|date_created datetime|" &
+            "date_end datetime|date_expiry datetime|date_start datetime|imgpath|insert_by int|itemuuid nvarchar(40)|locker_no|lockerid int|" &
+            "lockeruuid nvarchar(40)|offline int|qty float|refuuid nvarchar(40)|remark|serialno nvarchar(50)|serialuuid nvarchar(40)",
         "customer_locker_trans|adminuuid nvarchar(40)|amount float|companyid int|date_created datetime|locker_trans_id int|" &
             "lockertransuuid nvarchar(40)|lockeruuid nvarchar(40)|offline int|qty float|remark",
         "customerterms|companyid int|custtermuuid nvarchar(40)|datecreation datetime|datedelete datetime|dateupdate datetime|disday int|" &
@@ -437,15 +437,14 @@ Partial Public Class clsSQLceUpdate
             "companyadd2|companyahphone|companyapmail|companyarmail|companycity|companycode|companycountry|companycsicno|companycsphone|" &
             "companyemail|companyfax|companyid int|companymailadd|companymailadd2|companymailcity|companymailcountry|companymailpostcode|" &
             "companymailstate|companyname|companyordermail|companyphone|companypostcode|companystate|companytype|companyuuid nvarchar(40)|" &
-            "companywebadd|country_id nvarchar(5)|country_name|custom_label_group|cutoffdate datetime|dashboard|datecreation datetime|" &
-            "datedelete datetime|dateupdate datetime|deduct_qty_cs|deduct_qty_inv|deleteby int|demoaccount|do_based_on|ecomm|emailalertsmtp|" &
-            "emp_no|enabled_hrm_key|expirydate datetime|generate_payroll_script|gst_no|hrdf|insertby int|introducer_id int|inv_based_on|" &
-            "last_login datetime|last_login_from|last_startup_ip|letterhead|mail_usage_dateupdate datetime|mailbox_address|mailbox_host|" &
-            "mailbox_password|mailbox_service|mailbox_service_port|mailbox_smtp_limit|mailbox_username|max_email_per_day|mobilescan|" &
-            "module_id int|next_child_company_code|offline int|parent_company_id int|payment_page|payment_status|pos_tcp|pos_terminal|round_up|" &
-            "sales_person_with_membership|secondary_top_menu|show_diagram|smtppassword|smtpserver|smtpusername|status nvarchar(50)|stock_alert|" &
-            "system_start_date datetime|tax_no_ref|tax_type nvarchar(50)|total_daily_mail_usage float|updateby int|upload_folder_name|" &
-            "upload_storage|url_header|vat_no",
+            "companywebadd|custom_label_group|cutoffdate datetime|dashboard|datecreation datetime|datedelete datetime|dateupdate datetime|" &
+            "deduct_qty_cs|deduct_qty_inv|deleteby int|demoaccount|do_based_on|ecomm|emailalertsmtp|emp_no|enabled_hrm_key|expirydate datetime|" &
+            "generate_payroll_script|gst_no|hrdf|insertby int|introducer_id int|inv_based_on|last_login datetime|last_login_from|" &
+            "last_startup_ip|letterhead|mail_usage_dateupdate datetime|mailbox_address|mailbox_host|mailbox_password|mailbox_service|" &
+            "mailbox_service_port|mailbox_smtp_limit|mailbox_username|max_email_per_day|mobilescan|module_id int|next_child_company_code|" &
+            "offline int|parent_company_id int|payment_page|payment_status|pos_tcp|pos_terminal|round_up|sales_person_with_membership|" &
+            "secondary_top_menu|show_diagram|smtppassword|smtpserver|smtpusername|status nvarchar(50)|stock_alert|system_start_date datetime|" &
+            "tax_no_ref|tax_type nvarchar(50)|total_daily_mail_usage float|updateby int|upload_folder_name|upload_storage|url_header|vat_no",
         "company_branch|adminid int|branch_name|branch_reg_no nvarchar(40)|branchid int|branchuuid nvarchar(40)|company_addr1|" &
             "company_addr2|company_addr_city|company_addr_country|company_addr_datecreated datetime|company_addr_fax|" &
             "company_addr_header nvarchar(1)|company_addr_phone|company_addr_postcode|company_addr_state|companyid int|credit float|" &
@@ -454,7 +453,7 @@ Partial Public Class clsSQLceUpdate
         "company_prop|comp_prop_id int|companyid int|typeid int",
         "configuration|branchuuid nvarchar(40)|companyid int|configuration_key|configuration_value|date_added datetime|defaultptcashacc|" &
             "last_modified|offline int",
-        "configuration_branch|branchuuid nvarchar(40)|companyid int|configuration_key|configuration_value|offline int",
+        "configuration_branch|branchuuid nvarchar(40)|companyid int|configuration_key|configuration_value|defaultPTCashAcc|offline int",
         "contacthistory|account_no nvarchar(100)|aging nvarchar(100)|appointment nvarchar(10)|calendar_display nvarchar(40)|" &
             "card_no nvarchar(100)|cheque_amount float|cheque_currency bigint|cheque_currency_rate bigint|cheque_currency_uuid nvarchar(40)|" &
             "cheque_detail|cheque_other nvarchar(max)|client_ref nvarchar(100)|clientuuid nvarchar(40)|collectoruuid nvarchar(40)|" &
@@ -512,8 +511,8 @@ Partial Public Class clsSQLceUpdate
             "datecreation datetime|insertby int|invoiceuuid nvarchar(40)|offline int|remark",
         "creditmemoinv_ap|amount float|cninv_apuuid nvarchar(40)|cnno nvarchar(100)|cnuuid nvarchar(40)|companyid int|creditmemoinvid int|" &
             "datecreation datetime|insertby int|invoiceuuid nvarchar(40)|offline int|remark",
-        "creditmemoinvitem_ap|ap_cnitemuuid nvarchar(40)|ap_cnuuid nvarchar(40)|companyid int|datecreation datetime|insertby int|" &
-            "itemqty float|itemuuid nvarchar(40)|locuuid nvarchar(40)|offline int|refdtluuid nvarchar(40)|unituuid nvarchar(40)",
+        "creditmemoinvitem_ap|ap_cnitemid int|ap_cnitemuuid nvarchar(40)|ap_cnuuid nvarchar(40)|companyid int|datecreation datetime|" &
+            "insertby int|itemqty float|itemuuid nvarchar(40)|locuuid nvarchar(40)|offline int|refdtluuid nvarchar(40)|unituuid nvarchar(40)",
         "crm_case|agent_ref nvarchar(100)|alert_customer int|appointment_date datetime|assign_to int|branch_id nvarchar(40)|calendar int|" &
             "case_date datetime|case_location nvarchar(max)|case_no|case_type|case_type_id int|client_ref nvarchar(100)|company_id int|" &
             "completion_date datetime|contact_custuuid nvarchar(40)|country_id nvarchar(5)|cpid int|created_by int|created_on datetime|" &
@@ -527,7 +526,8 @@ Partial Public Class clsSQLceUpdate
             "description|histuuid nvarchar(40)|offline int",
         "crm_case_member|adminid int|adminuuid nvarchar(40)|case_memid int|case_memuuid nvarchar(40)|companyid int|crm_caseid int|" &
             "crm_caseuuid nvarchar(40)|offline int",
-        "crm_case_pic|companyid int|crm_case_caseuuid nvarchar(40)|crm_case_picid int|crm_case_picuuid nvarchar(40)|offline int",
+        "crm_case_pic|case_hist_date datetime|companyid int|created_on datetime|crm_case_caseuuid nvarchar(40)|crm_case_picid int|" &
+            "crm_case_picuuid nvarchar(40)|offline int",
         "crm_call_hist|admin_id int|adminuuid nvarchar(40)|avoip_account nvarchar(50)|call_date datetime|call_duration float|" &
             "call_end datetime|call_start datetime|call_status nvarchar(50)|call_type nvarchar(50)|call_uuid nvarchar(40)|companyid int|" &
             "created_on datetime|custom_remark nvarchar(max)|customeruuid nvarchar(40)|dest_no nvarchar(50)|dialled_no nvarchar(50)|" &
@@ -571,12 +571,17 @@ Partial Public Class clsSQLceUpdate
             "refuuid nvarchar(40)",
         "doc_pim|age-group nvarchar(50)|companyid int|custuuid nvarchar(40)|doc_uuid nvarchar(40)|education|offline int|pimid int|" &
             "pimuuid nvarchar(40)|race|sex nvarchar(10)|transport nvarchar(50)",
-        "doc_service_by|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|dsb1|" &
-            "offline int|posdtluuid nvarchar(40)|sales",
-        "doc_service_by_dummy|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|dsb1|" &
-            "offline int|posdtluuid nvarchar(40)|sales",
+        "doc_service_by|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|offline int|" &
+            "posdtluuid nvarchar(40)",
+        "doc_service_by_dummy|adminuuid nvarchar(40)|commission float|companyid int|doc_service_by_id int|docsrvcbyuuid nvarchar(40)|" &
+            "offline int|posdtluuid nvarchar(40)",
         "employee_bank_info|adminuuid nvarchar(40)|bank_account_name nvarchar(50)|bank_account_no nvarchar(50)|" &
-            "bank_account_type nvarchar(100)|bank_name|bankinfouuid nvarchar(40)|company_id int|created_by int|offline int",
+            "bank_account_type nvarchar(100)|bank_name|bankinfouuid nvarchar(40)|company_id int|created_by int|dob_child1 datetime|" &
+            "dob_child2 datetime|dob_child3 datetime|emer_address1|emer_name1 nvarchar(50)|emer_phone1 nvarchar(50)|" &
+            "emer_relation1 nvarchar(50)|name_child1 nvarchar(50)|name_child2 nvarchar(50)|name_child3 nvarchar(50)|offline int|" &
+            "sex_child1 nvarchar(50)|sex_child2 nvarchar(50)|sex_child3 nvarchar(50)|sp_employer nvarchar(50)|sp_employer_add nvarchar(50)|" &
+            "sp_employer_city nvarchar(50)|sp_employer_phone nvarchar(50)|sp_employer_postcode nvarchar(50)|sp_employer_state nvarchar(50)|" &
+            "sp_icno nvarchar(50)|sp_incometaxno nvarchar(50)|sp_name nvarchar(50)|sp_occupation nvarchar(50)",
         "employee_type|claim_dt_limit float|claim_dt_limit_dependant float|claim_dt_lv float|claim_dt_lv_dependant float|" &
             "claim_mc_limit float|claim_mc_limit_dependant float|claim_mc_lv float|claim_mc_lv_dependant float|claim_mvs_limit float|" &
             "claim_mvs_limit_dependant float|claim_mvs_lv float|claim_mvs_lv_dependant float|claim_npmc_limit float|" &
@@ -671,23 +676,22 @@ Partial Public Class clsSQLceUpdate
         "ingredtl|companyid int|ingredtluuid nvarchar(40)|ingreuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|remark|" &
             "unitname nvarchar(50)|unituuid nvarchar(40)|usage float",
         "inventoryProperties|typeid int|typename nvarchar(20)",
-        "inventoryitem|activate_member int|add_to_locker int|add_to_locker_days int|affiliate_model nvarchar(40)|allbranch|api|asset int|" &
+        "inventoryitem|activate_member int|add_to_locker int|add_to_locker_days int|affiliate_model nvarchar(40)|api|asset int|" &
             "auto_add_serv_by int|auto_get_weight int|auto_hide int|auto_pettycash_out int|batch nvarchar(40)|block_prepaid int|" &
             "category nvarchar(100)|categoryuuid|cogsgl nvarchar(40)|companyid int|consignment int|custom_expiry_ctrl int|customer_check int|" &
             "daily_qty float|datecreation datetime|datedelete datetime|dateupdate datetime|disc_qty_limit float|display nvarchar(max)|" &
             "force_remark int|force_serial_cs int|force_serial_inv int|height_m float|input_tax_amount nvarchar(50)|" &
             "input_tax_code nvarchar(50)|input_tax_enabled int|input_tax_gluuid nvarchar(50)|input_tax_type nvarchar(50)|insertby int|" &
             "inv_imagepath|inv_imagepath2|inv_imagepath3|inv_imagepath4|inventory nvarchar(40)|inventoryitem_list_pos_ordered|" &
-            "inventoryitem_list_sorted|item_btn_colour nvarchar(50)|itemcode|itemdesc|itemid int|itempriceuuid nvarchar(40)|" &
-            "itemuuid nvarchar(40)|length_m float|life_time_qty float|locuuid nvarchar(40)|max_commission float|" &
-            "max_commission_type nvarchar(50)|membership_cat_uuid nvarchar(40)|mfg_expiry_ctrl int|mfgcode nvarchar(100)|min_price float|" &
-            "must_change_price int|must_change_qty int|must_change_remark int|must_service_by int|nickname|non_profit int|offline int|" &
-            "on_demand int|options_limit int|partial_delivery int|physicalcheck int|pos_sequence int|price float|price_type nvarchar(50)|" &
-            "price_type_amount float|priceuuid nvarchar(40)|propertiesid int|purchasediscountgl|purchasegl nvarchar(40)|qty_by_time int|" &
-            "qty_limit float|realtimepack|redeemable int|reorderlevel int|salesdiscountgl|salesgl nvarchar(40)|sellable|serial_ctrl int|" &
-            "serial_ctrl_online int|service_charge float|service_charge_by|service_charge_enable|shelf_life int|standard_price float|" &
-            "status nvarchar(50)|tax_amount nvarchar(50)|tax_code nvarchar(50)|tax_enabled int|tax_gluuid nvarchar(40)|tax_type nvarchar(50)|" &
-            "template_uuid nvarchar(40)|tourism_tax_amount float|tourism_tax_enabled int|tourism_tax_gluuid nvarchar(40)|" &
+            "inventoryitem_list_sorted|item_btn_colour nvarchar(50)|itemcode|itemdesc|itemid int|itemuuid nvarchar(40)|length_m float|" &
+            "life_time_qty float|max_commission float|max_commission_type nvarchar(50)|membership_cat_uuid nvarchar(40)|mfg_expiry_ctrl int|" &
+            "mfgcode nvarchar(100)|min_price float|must_change_price int|must_change_qty int|must_change_remark int|must_service_by int|" &
+            "nickname|non_profit int|offline int|on_demand int|options_limit int|partial_delivery int|physicalcheck int|pos_sequence int|" &
+            "price float|price_type nvarchar(50)|price_type_amount float|propertiesid int|purchasediscountgl|purchasegl nvarchar(40)|" &
+            "qty_by_time int|qty_limit float|realtimepack|redeemable int|reorderlevel int|salesdiscountgl|salesgl nvarchar(40)|sellable|" &
+            "serial_ctrl int|serial_ctrl_online int|service_charge float|service_charge_by|service_charge_enable|shelf_life int|" &
+            "standard_price float|status nvarchar(50)|tax_amount nvarchar(50)|tax_code nvarchar(50)|tax_enabled int|tax_gluuid nvarchar(40)|" &
+            "tax_type nvarchar(50)|tourism_tax_amount float|tourism_tax_enabled int|tourism_tax_gluuid nvarchar(40)|" &
             "tourism_tax_type nvarchar(50)|typenote|unpack|usage5unituuid nvarchar(100)|usageqty float|usageqty3|usageqty4|usageqty5|" &
             "usageunituuid nvarchar(40)|uselater int|video_duration int|video_link|website|weight_kg float|width_m float|workmanship float",
         "inventory_barcode|active nvarchar(50)|activedate datetime|balanceuuid nvarchar(40)|companyid int|customeruuid nvarchar(40)|" &
@@ -717,14 +721,14 @@ Partial Public Class clsSQLceUpdate
         "inventoryitem_transaction_temp|transactionid bigint|transactionuuid nvarchar(40)",
         "inventory_adjustreason|atedelete datetime|companyid int|datecreation datetime|description|reason|reasonid int|" &
             "reasonuuid nvarchar(40)",
-        "inventorylocation|allbranch|branchid int|branchuuid nvarchar(40)|ccgluuid nvarchar(40)|city nvarchar(50)|companyid int|" &
-            "country nvarchar(50)|csgluuid nvarchar(40)|datecreation datetime|datedelete datetime|dateupdate datetime|insertby int|locadd|" &
-            "locadd2|locid int|locname|locuuid nvarchar(40)|offline int|orgluuid nvarchar(40)|pettycashgluuid nvarchar(40)|" &
-            "postcode nvarchar(50)|state nvarchar(50)|updateby int|webadd nvarchar(200)",
+        "inventorylocation|branchid int|branchuuid nvarchar(40)|ccgluuid nvarchar(40)|city nvarchar(50)|companyid int|country nvarchar(50)|" &
+            "csgluuid nvarchar(40)|datecreation datetime|datedelete datetime|dateupdate datetime|insertby int|locadd|locadd2|locid int|locname|" &
+            "locuuid nvarchar(40)|offline int|orgluuid nvarchar(40)|pettycashgluuid nvarchar(40)|postcode nvarchar(50)|state nvarchar(50)|" &
+            "updateby int|webadd nvarchar(200)",
         "inventorylocation_groupperm|companyid int|date_created datetime|direction|grppermuuid nvarchar(40)|locuuid nvarchar(40)|" &
             "offline int",
-        "inventorylocation_timeslot|companyid int|datedelete datetime|ilts|locname|locuuid nvarchar(40)|offline int|timeslot_desc|" &
-            "timeslot_from datetime|timeslot_to datetime|timeslotid int|timeslotuuid nvarchar(40)",
+        "inventorylocation_timeslot|companyid int|locuuid nvarchar(40)|offline int|timeslot_desc|timeslot_from datetime|" &
+            "timeslot_to datetime|timeslotid int|timeslotuuid nvarchar(40)",
         "inventoryproperties_book|(ENM)Language|(HOR)Line1|(NOR)Author|(NOR)Co_Author|(NOR)Co_Author2|(NOR)Desc nvarchar(max)|" &
             "(NOR)Excerpt nvarchar(max)|(NOR)Year|(NUM)Year|(UID)Publisher nvarchar(40)|companyid int|created_by int|created_on datetime|" &
             "crmuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|property_id int",
@@ -740,15 +744,17 @@ Partial Public Class clsSQLceUpdate
             "parent_priceuuid nvarchar(40)|pay_alert|payment_type_id int|price float|price_agent|price_title nvarchar(50)|pricechangeable|" &
             "pricecode|priceid int|priceuuid nvarchar(40)|promo_time_type|qty float|qty_change|qtyto|reorder_level|sales_agent_comm_entitle|" &
             "selling_unit|time_from|time_to|unit_price float|up_net float|updateby int|vendoruuid nvarchar(40)",
-        "invoice|attn|attn_id int|branchuuid nvarchar(40)|caseuuid nvarchar(40)|companyid int|currency_id int|currency_rate float|" &
-            "currencyuuid nvarchar(40)|custaddruuid nvarchar(40)|customerbillcode|customeruuid nvarchar(40)|datecreation datetime|" &
-            "dateupdate datetime|discount float|dono|douuid nvarchar(40)|duedate datetime|extra_disc float|headeruuid nvarchar(40)|" &
-            "hidden_remark nvarchar(4000)|insertby int|invoicedate datetime|invoiceno nvarchar(50)|invoiceuuid nvarchar(40)|items|offline int|" &
-            "order_by|paidamount float|passenger_contact|passenger_name|purchaseorder nvarchar(100)|quoteno|quoteuuid nvarchar(40)|RecInv1|" &
-            "remark|rounding_enable nvarchar(10)|rounding_value float|s_charge_amount float|s_charge_type nvarchar(15)|salesperson int|" &
-            "salespersonuuid nvarchar(40)|servpersonuuid nvarchar(40)|shippingmethod|shippingmethoduuid nvarchar(40)|sono|souuid nvarchar(40)|" &
-            "status nvarchar(50)|surcharge float|surchargetype|tax float|termcon nvarchar(4000)|termid int|termuuid nvarchar(40)|these|" &
-            "totalamount float|updateby int|void_reason",
+        "invoice|activity_id int|assign_to int|attn|attn_id int|billdate datetime|branchuuid nvarchar(40)|caseuuid nvarchar(40)|" &
+            "companyid int|currency_id int|currency_rate float|currencyuuid nvarchar(40)|custaddruuid nvarchar(40)|customerbillcode|" &
+            "customerid int|customeruuid nvarchar(40)|datecreation datetime|datedelete datetime|dateupdate datetime|discount float|" &
+            "discount_by nvarchar(100)|dono|douuid nvarchar(40)|duedate datetime|extra_disc float|headeruuid nvarchar(40)|" &
+            "hidden_remark nvarchar(4000)|insertby int|invoice_lock|invoicedate datetime|invoiceid int|invoiceno nvarchar(50)|" &
+            "invoiceuuid nvarchar(40)|items|mileage int|offline int|order_by|paidamount float|passenger_contact|passenger_name|" &
+            "purchaseorder nvarchar(100)|quoteno|quoteuuid nvarchar(40)|remark|rounding_enable nvarchar(10)|rounding_value float|" &
+            "s_charge_amount float|s_charge_type nvarchar(15)|salesperson int|salespersonuuid nvarchar(40)|serial_insert|" &
+            "servpersonuuid nvarchar(40)|shippingmethod|shippingmethoduuid nvarchar(40)|sono|souuid nvarchar(40)|status nvarchar(50)|" &
+            "surcharge float|surchargetype|tax float|termcon nvarchar(4000)|termid int|termuuid nvarchar(40)|these|totalamount float|uom_show|" &
+            "updateby int|vhcuuid nvarchar(40)|void_reason",
         "invoicedetail|balanceuuid nvarchar(40)|companyid int|cost float|datecreation datetime|discount float|discount1 float|" &
             "discount2 float|discounttype nvarchar(100)|dono|douuid nvarchar(40)|glacc nvarchar(40)|headerid int|insertby int|" &
             "invdtluuid nvarchar(40)|invoice_title|invoicedate datetime|invoicedetail_parentid nvarchar(40)|" &
@@ -769,11 +775,11 @@ Partial Public Class clsSQLceUpdate
             "item_group_category_name|item_group_category_seq int|item_group_category_uuid nvarchar(40)|offline int",
         "item_group_item|companyid int|default int|igroupid int|igroupuuid nvarchar(40)|item_groupuuid nvarchar(50)|itemuuid nvarchar(40)|" &
             "offline int|optional nvarchar(50)",
-        "item_group_item_ref|offline int",
+        "item_group_item_ref|companyid int|group_price float|igrouprefid int|igrouprefuuid nvarchar(40)|igroupuuid nvarchar(40)|" &
+            "offline int|refdtluuid nvarchar(40)|refuuid nvarchar(40)",
         "item_set|companyid int|item_set_colour nvarchar(50)|item_set_sequence int|itemsetid int|itemsetuuid nvarchar(40)|" &
             "itemuuid nvarchar(40)|offline int|parentuuid nvarchar(40)|priceuuid nvarchar(40)|setname nvarchar(50)|status nvarchar(50)",
-        "item_set_item|companyid int|isetid int|isetuuid nvarchar(40)|itemsetuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|qty float|" &
-            "setitemcount|status nvarchar(50)",
+        "item_set_item|companyid int|isetid int|isetuuid nvarchar(40)|itemsetuuid nvarchar(40)|itemuuid nvarchar(40)|offline int|qty float",
         "itemcategory|batch nvarchar(40)|branch_prepaid_only int|category nvarchar(100)|category_all_branch int|" &
             "category_image nvarchar(100)|categoryid int|categoryuuid|colour nvarchar(50)|companyid int|content int|cust_prepaid int|" &
             "datecreation datetime|datedelete datetime|dateupdate datetime|description|disable int|discount float|discount_enabled int|" &
@@ -783,8 +789,8 @@ Partial Public Class clsSQLceUpdate
             "print_ticket int|purchase_limit float|sequence int|service_day int|service_enable int|service_time datetime|tax_enable int|" &
             "tax_type nvarchar(50)|tax_value float|terminal_no_cat nvarchar(50)|ticket int|updateby int|utility_bill int|voucher float|" &
             "voucher_minimum_usage float|warranty_day int|warranty_enable int|warranty_time datetime",
-        "itemcategory_branch|branchcount|branchuuid nvarchar(40)|category_all_branch int|category_branchid int|" &
-            "category_branchuuid nvarchar(40)|categoryuuid|companyid int|itemcount int|offline int|parent_count|terminal_no_cat nvarchar(50)",
+        "itemcategory_branch|branchuuid nvarchar(40)|category_branchid int|category_branchuuid nvarchar(40)|categoryuuid|companyid int|" &
+            "offline int",
         "itemcategory_reload|branch_prepaid_only int|category nvarchar(100)|categoryid int|categoryuuid|companyid int|description|" &
             "instruction nvarchar(max)|locuuid nvarchar(40)|online_only bit|pin int|pos_display int",
         "itemcategory_voucher|branch_prepaid_only int|category nvarchar(100)|categoryid int|categoryuuid|companyid int|description|" &
@@ -792,7 +798,7 @@ Partial Public Class clsSQLceUpdate
         "itemtype|companyid int|datecreation datetime|datedelete datetime|description|item_type_colour nvarchar(50)|offline int|typeid int|" &
             "typename nvarchar(20)|typeuuid nvarchar(40)",
         "invreceive|companyid int|datereceive datetime|itemcost float|itemqty float|itemuuid nvarchar(40)|locuuid nvarchar(40)|offline int|" &
-            "receiveuuid nvarchar(40)|recnotes nvarchar(4000)",
+            "pouuid nvarchar(40)|receiveuuid nvarchar(40)|recnotes nvarchar(4000)|track",
         "invreceive2|apbillid float|cancel int|canceldate datetime|canceluserid float|cndate datetime|cnno nvarchar(100)|" &
             "cnuuid nvarchar(40)|companyid int|conversion float|datereceive datetime|dateupdate datetime|dodate datetime|dono|" &
             "douuid nvarchar(40)|entrydate datetime|entryuserid float|gencompanyid float|id int|initials|insertby int|invoicedate datetime|" &
@@ -823,18 +829,18 @@ Partial Public Class clsSQLceUpdate
         "led_schedule|companyid int|created_by int|created_date datetime|led_schedule_date_from datetime|led_schedule_date_to datetime|" &
             "led_schedule_enabled|led_schedule_time_from|led_schedule_time_to|led_schedule_title nvarchar(32)|led_scheduleuuid nvarchar(40)|" &
             "offline int|updated_by int|updated_date datetime",
-        "led_schedule_matrix|companyid int|created_by int|created_date datetime|led_id int|led_schedule_matrixuuid nvarchar(40)|" &
+        "led_schedule_matrix|companyid int|created_by int|created_date datetime|led_schedule_matrixuuid nvarchar(40)|" &
             "led_scheduleuuid nvarchar(40)|leduuid nvarchar(40)|offline int|updated_by int|updated_date datetime",
         "leave_apply_history|adminuuid nvarchar(40)|approvaluuid nvarchar(40)|branch_id nvarchar(40)|branchuuid nvarchar(40)|" &
             "company_id int|created_by int|created_date datetime|date_apply datetime|department_id int|departmentuuid nvarchar(40)|" &
             "emergency_contact nvarchar(50)|employee_type_id int|employee_type_uuid nvarchar(40)|event_type_id int|events_id int|" &
-            "eventuuid nvarchar(40)|from_date datetime|from_year int|group_event int|histuuid nvarchar(40)|is_burn_leave nvarchar(10)|" &
+            "eventuuid nvarchar(40)|from_date datetime|group_event int|histuuid nvarchar(40)|is_burn_leave nvarchar(10)|" &
             "is_leave_adjustment nvarchar(10)|is_leave_replacement nvarchar(10)|leave_approval_type_id int|" &
             "leave_approval_type_uuid nvarchar(40)|leave_attachment|leave_body nvarchar(max)|leave_date datetime|leave_day_period nvarchar(10)|" &
             "leave_heading|leave_no_of_day float|leave_resume_date datetime|leave_status int|leave_taken|leave_time datetime|" &
             "leave_time_to datetime|leave_type_id int|leave_type_uuid nvarchar(40)|leavetypeuuid nvarchar(40)|numeric_date int|offline int|" &
             "reason_adjustment|reason_reject|refuuid nvarchar(40)|refuuid2 nvarchar(40)|relief_person nvarchar(50)|section_id int|" &
-            "sectionuuid nvarchar(40)|to_date datetime|to_year int|updated_by int|updated_date datetime|user_id int",
+            "sectionuuid nvarchar(40)|to_date datetime|updated_by int|updated_date datetime|user_id int",
         "leave_approval_history|adminuuid nvarchar(40)|approval_status nvarchar(50)|approval_user_id int|companyid int|eclaim_id int|" &
             "eventuuid nvarchar(40)|group_event_id int|group_id int|insert_date datetime|leave_approv_uuid nvarchar(40)|" &
             "leave_approval_type_id int|leave_approval_type_uuid nvarchar(40)|leave_trx_id int|level_id int|offline int|reason|status_id int|" &
@@ -872,15 +878,15 @@ Partial Public Class clsSQLceUpdate
             "thyroid nvarchar(50)|tuberculosis_c nvarchar(50)|tuberculosis_f nvarchar(50)|updated_by int|updated_on datetime|" &
             "vision_l nvarchar(50)|vision_r nvarchar(50)|weight nvarchar(max)",
         "membership_category|auto_level_up int|cat_commission float|category_desc|category_details|comm_sales_range nvarchar(20)|" &
-            "comm_sales_range_days int|companyid int|delta_commission float|enable_member_discount int|entitle_comm int|include_owner int|" &
-            "level_up_min_direct_member int|level_up_sales_range nvarchar(15)|level_up_sales_range_days int|limit_prepaid_each_trans float|" &
-            "limit_prepaid_each_trans_type nvarchar(50)|limit_prepaid_limit_day float|max_commission float|max_commission_range nvarchar(20)|" &
-            "max_commission_range_days int|max_withdrawable float|member_discount_amount float|member_discount_type nvarchar(40)|" &
-            "member_minimun_purchase float|member_sales_sum_range nvarchar(50)|member_today_sales_sum int|membership_category_id int|" &
-            "membership_category_uuid|min_comm_avail float|min_group_members int|min_group_sales float|min_personal_sales float|" &
-            "min_personal_sales_level float|min_personal_sales_range nvarchar(20)|min_personal_sales_range_days int|offline int|" &
-            "overriding_commission float|status nvarchar(50)|upper_cat_uuid nvarchar(40)|withdraw_max_personal_sales float|" &
-            "withdraw_min_personal_sales float",
+            "comm_sales_range_days int|companyid int|created_by int|created_on datetime|delta_commission float|enable_member_discount int|" &
+            "entitle_comm int|include_owner int|level_up_min_direct_member int|level_up_sales_range nvarchar(15)|level_up_sales_range_days int|" &
+            "limit_prepaid_each_trans float|limit_prepaid_each_trans_type nvarchar(50)|limit_prepaid_limit_day float|max_commission float|" &
+            "max_commission_range nvarchar(20)|max_commission_range_days int|max_withdrawable float|member_discount_amount float|" &
+            "member_discount_type nvarchar(40)|member_minimun_purchase float|member_sales_sum_range nvarchar(50)|member_today_sales_sum int|" &
+            "membership_category_id int|membership_category_uuid|min_comm_avail float|min_group_members int|min_group_sales float|" &
+            "min_personal_sales float|min_personal_sales_level float|min_personal_sales_range nvarchar(20)|min_personal_sales_range_days int|" &
+            "offline int|overriding_commission float|status nvarchar(50)|updated_by int|updated_on datetime|upper_cat_uuid nvarchar(40)|" &
+            "withdraw_max_personal_sales float|withdraw_min_personal_sales float",
         "member_consignment|branchuuid nvarchar(40)|companyid int|customeruuid nvarchar(40)|datecreation datetime|datedelete datetime|" &
             "dateupdate datetime|hidden_remark nvarchar(4000)|insertby int|invoiceuuid nvarchar(40)|member_consignmentdate datetime|" &
             "member_consignmentno|member_consignmentuuid nvarchar(40)|offline int|remark|rounding_value float|salespersonuuid nvarchar(40)|" &
@@ -894,8 +900,8 @@ Partial Public Class clsSQLceUpdate
         "module_admin_menu|admin_menu_id int|module_id int|pk int",
         "module_admin_submenu|admin_menu_id int|module_admin_menu_pk int|pk int",
         "module_admin_subsubmenu|admin_menu_id int|module_admin_menu_pk int|pk int",
-        "module_company|company_id int|currency nvarchar(25)|expiry_date datetime|id int|joindate datetime|menu_id int|module_id int|" &
-            "module_pricing_id int|month int|parent|period_type nvarchar(10)|price float|renew_date datetime|signup_date datetime",
+        "module_company|company_id int|currency nvarchar(25)|expiry_date datetime|id int|joindate datetime|module_id int|" &
+            "module_pricing_id int|month int|period_type nvarchar(10)|price float|renew_date datetime|signup_date datetime",
         "migrationlog|failedsql",
         "offeritem|companyid int|itempriceuuid nvarchar(40)|itemuuid nvarchar(40)|offerdiscount float|offerdiscounttype|offeritemid bigint|" &
             "offeritemuuid nvarchar(40)|offerprice float|offerqty float|offline int|up_net float",
@@ -904,8 +910,8 @@ Partial Public Class clsSQLceUpdate
             "customeruuid nvarchar(40)|datecreation datetime|datedelete datetime|dateupdate datetime|description|discountamount float|" &
             "discountdate datetime|glaccuuid nvarchar(40)|glchargeuuid nvarchar(40)|insertby int|insertbyuuid nvarchar(40)|offline int|" &
             "ordate datetime|orid int|orno|oruuid nvarchar(40)|payment_type int|paymenttype nvarchar(20)|pos_payment_hist_uuid nvarchar(40)|" &
-            "posuuid nvarchar(40)|rchqdate datetime|receiveperson int|refdate datetime|refund float|status nvarchar(50)|" &
-            "tax_jvuuid nvarchar(40)|totalamount float|unappliedamount float|updateby int|updatebyuuid nvarchar(40)",
+            "posuuid nvarchar(40)|rchqdate datetime|receiveperson int|refund float|status nvarchar(50)|tax_jvuuid nvarchar(40)|" &
+            "totalamount float|unappliedamount float|updateby int|updatebyuuid nvarchar(40)",
         "officialreceiptdetail|amount float|companyid int|customerglaccuuid nvarchar(40)|datecreation datetime|insertby int|" &
             "insertbyuuid nvarchar(40)|invoiceno nvarchar(50)|invoiceuuid nvarchar(40)|offline int|ordtlid int|ordtluuid nvarchar(40)|" &
             "oruuid nvarchar(40)|pos_payment_hist_uuid nvarchar(40)|rchq_update nvarchar(1)|remark",
@@ -919,9 +925,9 @@ Partial Public Class clsSQLceUpdate
             "pc_custom_type_uuid nvarchar(40)|type nvarchar(40)",
         "petty_cash_notes|company_id int|gluuid nvarchar(40)|offline int|petty_cash_notes_count float|petty_cash_notes_id bigint|" &
             "petty_cash_notes_preset_uuid nvarchar(40)|petty_cash_notes_uuid nvarchar(40)",
-        "petty_cash_notes_preset|company_id int|currencies_code nvarchar(50)|offline int|petty_cash_notes_preset_active int|" &
-            "petty_cash_notes_preset_id bigint|petty_cash_notes_preset_name nvarchar(100)|petty_cash_notes_preset_uuid nvarchar(40)|" &
-            "petty_cash_notes_preset_value float",
+        "petty_cash_notes_preset|company_id int|currencies_code nvarchar(50)|currencies_uuid nvarchar(40)|offline int|" &
+            "petty_cash_notes_preset_active int|petty_cash_notes_preset_id bigint|petty_cash_notes_preset_name nvarchar(100)|" &
+            "petty_cash_notes_preset_uuid nvarchar(40)|petty_cash_notes_preset_value float",
         "pet|breed nvarchar(40)|color nvarchar(80)|companyid int|create_date datetime|customeruuid nvarchar(40)|dob datetime|" &
             "gender nvarchar(1)|microchip_no|name nvarchar(50)|offline int|petid int|petuuid nvarchar(40)|photo1|photo10|photo2|photo3|photo4|" &
             "photo5|photo6|photo7|photo8|photo9|remark|status nvarchar(50)|type nvarchar(40)|vaccination|weight nvarchar(max)",
@@ -956,10 +962,10 @@ Partial Public Class clsSQLceUpdate
         "pos|adminuuid nvarchar(40)|alert1|alert2|alert3|branchuuid nvarchar(40)|claim_amount float|claim_date datetime|companyid int|" &
             "currency nvarchar(25)|currencyrate float|custcontact|custname|customerid int|customeruuid nvarchar(40)|datecreation datetime|" &
             "dbver|do_no|do_uuid nvarchar(40)|duedate datetime|insertby int|installment|installment_next_reminder|installment_remind_fre|" &
-            "itemuuid nvarchar(40)|offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|" &
-            "pos_headeruuid nvarchar(40)|posid int|post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|rounding_adjustment float|" &
-            "service_donedate datetime|servicedate datetime|status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|" &
-            "updatedate datetime|void|void_reason|voiddate datetime|warranty_donedate datetime|warrantydate datetime",
+            "offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|pos_headeruuid nvarchar(40)|posid int|" &
+            "post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|service_donedate datetime|servicedate datetime|" &
+            "status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void|void_reason|voiddate datetime|" &
+            "warranty_donedate datetime|warrantydate datetime",
         "pos_day_batch|companyid int|offline int|pos_day_batch_date datetime|pos_day_batch_id int|pos_day_batch_internal|" &
             "pos_day_batch_uploaded|pos_day_batch_uuid nvarchar(40)",
         "pos_item_delete_record|adminuuid nvarchar(40)|posuuid nvarchar(40)",
@@ -969,10 +975,10 @@ Partial Public Class clsSQLceUpdate
         "pos_dummy|adminuuid nvarchar(40)|alert1|alert2|alert3|branchuuid nvarchar(40)|claim_amount float|claim_date datetime|" &
             "companyid int|currency nvarchar(25)|currencyrate float|custcontact|custname|customerid int|customeruuid nvarchar(40)|" &
             "datecreation datetime|dbver|do_no|do_uuid nvarchar(40)|duedate datetime|insertby int|installment|installment_next_reminder|" &
-            "installment_remind_fre|itemuuid nvarchar(40)|offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|" &
-            "pos_headeruuid nvarchar(40)|posid int|post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|rounding_adjustment float|" &
-            "service_donedate datetime|servicedate datetime|status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|" &
-            "updatedate datetime|void|void_reason|voiddate datetime|warranty_donedate datetime|warrantydate datetime",
+            "installment_remind_fre|offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|" &
+            "pos_headeruuid nvarchar(40)|posid int|post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|service_donedate datetime|" &
+            "servicedate datetime|status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void|void_reason|" &
+            "voiddate datetime|warranty_donedate datetime|warrantydate datetime",
         "posdetail_dummy|balanceuuid nvarchar(40)|chk int|companyid int|datecreation datetime|discount float|distri_extra_disc float|" &
             "distri_extra_disc_pct float|distri_extra_disc_ttl float|distri_srvc_charge float|distri_srvc_pct float|distri_srvc_ttl float|" &
             "distri_tax float|distri_tax_pct float|distri_tax_ttl float|dtl_status_uuid nvarchar(40)|elementlist nvarchar(max)|insertby int|" &
@@ -983,11 +989,11 @@ Partial Public Class clsSQLceUpdate
             "unituuid nvarchar(40)",
         "pos_payment_dummy|amount float|bank_name|card_type nvarchar(20)|cc_authorization nvarchar(100)|cc_code nvarchar(100)|" &
             "cc_expiration datetime|cc_fname nvarchar(100)|cc_lname nvarchar(100)|cc_no nvarchar(100)|check_no nvarchar(100)|companyid int|" &
-            "coupon_value float|custom_voucher_no nvarchar(50)|custom_voucher_value float|datecreation datetime|discount float|insertby int|" &
-            "insertdate datetime|otax_amount float|otax_type nvarchar(20)|otax_value float|paidamount float|payment_type int|" &
-            "pos_payment_id int|posid int|posuuid nvarchar(40)|prepaid_value float|redeem_value float|rounding_adjustment float|" &
-            "s_charge_amount float|s_charge_type nvarchar(15)|s_charge_value float|third_voucher_value float|tourism_tax_amount float|" &
-            "tourism_tax_enabled int|tourism_tax_type nvarchar(50)|tourism_tax_value float|transno|voucher float",
+            "coupon_value float|custom_voucher_no nvarchar(50)|custom_voucher_value float|discount float|insertby int|insertdate datetime|" &
+            "otax_amount float|otax_type nvarchar(20)|otax_value float|paidamount float|payment_type int|pos_payment_id int|posid int|" &
+            "posuuid nvarchar(40)|prepaid_value float|redeem_value float|rounding_adjustment float|s_charge_amount float|" &
+            "s_charge_type nvarchar(15)|s_charge_value float|third_voucher_value float|tourism_tax_amount float|tourism_tax_enabled int|" &
+            "tourism_tax_type nvarchar(50)|tourism_tax_value float|transno|voucher float",
         "pos_attach|attach_dtl|attach_type|attachid int|attachuuid nvarchar(40)|companyid int|offline int|posuuid nvarchar(40)",
         "pos_attach_dummy|attach_dtl|attach_type|attachid int|attachuuid nvarchar(40)|companyid int|offline int|posuuid nvarchar(40)",
         "pos_ext|adminuuid nvarchar(40)|companyid int|installment|installment_next_reminder|installment_remind_fre|inv_time_from|" &
@@ -1021,11 +1027,11 @@ Partial Public Class clsSQLceUpdate
         "pos_layout_log|created_on datetime|offline int|pos_layout_id int|posuuid nvarchar(40)|txt",
         "pos_payment|amount float|bank_name|card_type nvarchar(20)|cc_authorization nvarchar(100)|cc_code nvarchar(100)|" &
             "cc_expiration datetime|cc_fname nvarchar(100)|cc_lname nvarchar(100)|cc_no nvarchar(100)|check_no nvarchar(100)|companyid int|" &
-            "coupon_value float|custom_voucher_no nvarchar(50)|custom_voucher_value float|datecreation datetime|discount float|insertby int|" &
-            "insertdate datetime|otax_amount float|otax_type nvarchar(20)|otax_value float|paidamount float|payment_type int|" &
-            "pos_payment_id int|posid int|posuuid nvarchar(40)|prepaid_value float|redeem_value float|rounding_adjustment float|" &
-            "s_charge_amount float|s_charge_type nvarchar(15)|s_charge_value float|third_voucher_value float|tourism_tax_amount float|" &
-            "tourism_tax_enabled int|tourism_tax_type nvarchar(50)|tourism_tax_value float|transno|voucher float",
+            "coupon_value float|custom_voucher_no nvarchar(50)|custom_voucher_value float|discount float|insertby int|insertdate datetime|" &
+            "otax_amount float|otax_type nvarchar(20)|otax_value float|paidamount float|payment_type int|pos_payment_id int|posid int|" &
+            "posuuid nvarchar(40)|prepaid_value float|redeem_value float|rounding_adjustment float|s_charge_amount float|" &
+            "s_charge_type nvarchar(15)|s_charge_value float|third_voucher_value float|tourism_tax_amount float|tourism_tax_enabled int|" &
+            "tourism_tax_type nvarchar(50)|tourism_tax_value float|transno|voucher float",
         "pos_payment_cc_bank|companyid int|offline int|pos_payment_cc_bank nvarchar(50)|pos_payment_cc_bank_id int|" &
             "pos_payment_cc_bank_uuid nvarchar(40)",
         "pos_payment_cc_type|companyid int|offline int|pos_payment_cc_type nvarchar(50)|pos_payment_cc_type_id int|" &
@@ -1069,7 +1075,7 @@ Partial Public Class clsSQLceUpdate
             "zposuuid nvarchar(40)|zremark",
         "postatus|companyid int|datecreation datetime|datedelete datetime|id int|insertby int|offline int|statusname nvarchar(100)|" &
             "statusuuid nvarchar(40)",
-        "pos_uuid|dsb1|offline int|pos_uuid nvarchar(40)|post_date datetime|posuuid nvarchar(40)|sales|sync_done int|to_sync int",
+        "pos_uuid|pos_uuid nvarchar(40)|post_date datetime|sync_done int|to_sync int",
         "prefixed_address|address_id int|created_date datetime|offline int|prefixed_emails|prefixed_name|prefixed_phones",
         "customer_uuid|customeruuid nvarchar(40)|datecreate datetime|datedelete datetime|dateupdate datetime",
         "publisher|companyid int|offline int|pubid int|pubname|pubuuid nvarchar(40)",
@@ -1090,8 +1096,8 @@ Partial Public Class clsSQLceUpdate
             "headerid int|height nvarchar(max)|insertby int|itemdesc|itemid int|itemprice float|itemqty float|itemuuid nvarchar(40)|" &
             "length float|locid int|locuuid nvarchar(40)|offline int|orderno int|parent_quotedtluuid nvarchar(40)|price_title nvarchar(50)|" &
             "priceid int|priceuuid nvarchar(40)|quotationuuid nvarchar(40)|quotedetailid int|quotedetailuuid nvarchar(40)|quoteid int|quoteno|" &
-            "quoteuuid nvarchar(40)|remark|tax_amount nvarchar(50)|tax_code nvarchar(50)|tax_type nvarchar(50)|tax_value float|" &
-            "unituuid nvarchar(40)|up_net float|weight nvarchar(max)|width float",
+            "quoteuuid nvarchar(40)|remark|requestdtluuid nvarchar(40)|tax_amount nvarchar(50)|tax_code nvarchar(50)|tax_type nvarchar(50)|" &
+            "tax_value float|unituuid nvarchar(40)|up_net float|weight nvarchar(max)|width float",
         "quotationheader|companyid int|datecreation datetime|datedelete datetime|dateupdate datetime|headerid int|headername|" &
             "headeruuid nvarchar(40)|insertby int|offline int|updateby int",
         "quotationstatus|backcolor|companyid int|datecreation datetime|datedelete datetime|dateupdate datetime|insertby int|offline int|" &
@@ -1109,8 +1115,8 @@ Partial Public Class clsSQLceUpdate
             "remark_template_name nvarchar(100)|remark_template_uuid nvarchar(40)",
         "report_config|companyid int|offline int|report_config_columns|report_config_custom|report_config_name|report_config_settings|" &
             "report_config_twidth|report_config_uuid nvarchar(40)|report_config_width float",
-        "section|companyid int|department_id int|departmentuuid nvarchar(40)|offline int|section_desc nvarchar(40)|section_id int|" &
-            "sectionuuid nvarchar(40)|status nvarchar(50)",
+        "section|companyid int|companyuuid nvarchar(40)|department_id int|departmentuuid nvarchar(40)|offline int|" &
+            "section_desc nvarchar(40)|section_id int|sectionuuid nvarchar(40)|status nvarchar(50)",
         "schedule_pay_date|a_uuid nvarchar(40)|added_by int|alert_date|b_uuid nvarchar(40)|companyid int|dateadded datetime|day int|" &
             "expired_actuuid nvarchar(40)|flag1 int|flag2 int|flag3 int|initiate_actuuid nvarchar(40)|itemuuid nvarchar(40)|" &
             "membercat_uuid nvarchar(40)|month int|offline int|pay_alert_type_id int|payment_time int|payment_type_id int|" &
@@ -1216,8 +1222,11 @@ Partial Public Class clsSQLceUpdate
             "vendor_uuid nvarchar(40)|web_address nvarchar(50)",
         "vendorterms|companyid int|datecreation datetime|datedelete datetime|dateupdate datetime|disday int|disdaymonth int|" &
             "dispercent float|insertby int|netdueday int|offline int|termid int|termuuid nvarchar(40)|updateby int|verbal nvarchar(200)",
-        "vendor_creditmemo|offline int|vendoruuid nvarchar(40)",
-        "vendor_creditmemodtl|offline int",
+        "vendor_creditmemo|cndate datetime|cnno nvarchar(100)|cnuuid nvarchar(40)|companyid int|creditmemoid int|datecreation datetime|" &
+            "datedelete datetime|dateupdate datetime|invoiceno nvarchar(50)|invoiceuuid nvarchar(40)|offline int|vendoruuid nvarchar(40)",
+        "vendor_creditmemodtl|balanceuuid nvarchar(40)|cnno nvarchar(100)|cnuuid nvarchar(40)|companyid int|creditmemodetailid int|" &
+            "creditmemodetailuuid nvarchar(40)|creditmemouuid nvarchar(40)|datecreation datetime|glaccuuid nvarchar(40)|insertby int|itemdesc|" &
+            "itemqty float|itemuuid nvarchar(40)|locuuid nvarchar(40)|offline int|remark|tax float",
         "vehicle|buyingprice float|chassis_no|color nvarchar(80)|companyid int|create_date datetime|created_byuuid nvarchar(40)|" &
             "customeruuid nvarchar(40)|engine_no|maker nvarchar(100)|mileage int|model|offline int|photo1|photo10|photo2|photo3|photo4|photo5|" &
             "photo6|photo7|photo8|photo9|regno nvarchar(50)|remark|road_tax_expiry datetime|sellingprice float|vhcid int|vhcuuid nvarchar(40)|" &
