@@ -9,7 +9,7 @@ Public Module Catalogs
     Public DataDir As String
     Private ReadOnly sOffline As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
     Private ReadOnly sSystem As String() = {"master", "tempdb", "model", "msdb"}
-    Private Const UserTables As String = "type = 'table' AND name NOT LIKE 'sqlite!_%' ESCAPE '!' AND name NOT LIKE '!_!_%' ESCAPE '!'"
+    Private Const UserTables As String = "type = 'table' AND {0}name NOT LIKE 'sqlite!_%' ESCAPE '!' AND {0}name NOT LIKE '!_!_%' ESCAPE '!'"
 
     <Extension>
     Public Sub Execute(ByVal c As SQLiteConnection, ByVal sql As String)
@@ -55,14 +55,14 @@ Public Module Catalogs
         If db = "master" Then c.Execute("CREATE TABLE IF NOT EXISTS __logins (name TEXT COLLATE NOCASE PRIMARY KEY, password TEXT, default_db TEXT)")
         If session Is Nothing Then Return c
         Tsql.Bind(c, session)
-        Dim cols = "FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m." & UserTables
+        Dim cols = "FROM main.sqlite_master m JOIN pragma_table_info(m.name) p WHERE m." & String.Format(UserTables, "m.")
         Dim q = "'" & db.Replace("'", "''") & "'"
         For Each v In {
-            "information_schema_tables AS SELECT " & q & " AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, 'BASE TABLE' AS TABLE_TYPE FROM main.sqlite_master WHERE " & UserTables,
+            "information_schema_tables AS SELECT " & q & " AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, 'BASE TABLE' AS TABLE_TYPE FROM main.sqlite_master WHERE " & String.Format(UserTables, ""),
             "information_schema_columns AS SELECT " & q & " AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, m.name AS TABLE_NAME, p.name AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, tsql_coldefault(p.dflt_value) AS COLUMN_DEFAULT, CASE WHEN p.""notnull"" OR p.pk > 0 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, tsql_typename(p.type) AS DATA_TYPE, tsql_typelen(p.type) AS CHARACTER_MAXIMUM_LENGTH " & cols,
             "information_schema_indexes AS SELECT tbl_name AS TABLE_NAME, name AS INDEX_NAME FROM main.sqlite_master WHERE type = 'index' AND sql IS NOT NULL",
             "sys_indexes AS SELECT i.name AS name, t.rowid AS object_id, i.rowid AS index_id, CASE WHEN i.sql LIKE 'CREATE UNIQUE%' THEN 1 ELSE 0 END AS is_unique, 0 AS is_primary_key FROM main.sqlite_master i JOIN main.sqlite_master t ON t.type = 'table' AND t.name = i.tbl_name WHERE i.type = 'index' AND i.sql IS NOT NULL",
-            "sys_tables AS SELECT name, rowid AS object_id, 'U' AS type, 'USER_TABLE' AS type_desc FROM main.sqlite_master WHERE " & UserTables,
+            "sys_tables AS SELECT name, rowid AS object_id, 'U' AS type, 'USER_TABLE' AS type_desc FROM main.sqlite_master WHERE " & String.Format(UserTables, ""),
             "sys_objects AS SELECT name, object_id, type, type_desc FROM sys_tables",
             "sys_columns AS SELECT m.rowid AS object_id, p.name AS name, p.cid + 1 AS column_id " & cols,
             "sys_default_constraints AS SELECT 'DF_' || m.name || '_' || p.name AS name, m.rowid AS parent_object_id, p.cid + 1 AS parent_column_id, tsql_coldefault(p.dflt_value) AS definition " & cols & " AND p.dflt_value IS NOT NULL",
@@ -192,7 +192,7 @@ Public Module Catalogs
     Public Function ToTsql(ByVal ex As Exception, ByVal db As String) As TsqlException
         If TypeOf ex Is TsqlException Then Return DirectCast(ex, TsqlException)
         If TsqlFunction.LastError IsNot Nothing Then Return TsqlFunction.LastError
-        Dim msg = ex.Message
+        Dim msg = ex.Message.Replace("__rebuild_", "")
         Dim m As Match
         m = Regex.Match(msg, "no such table: (?:\w+\.)?(\S+)")
         If m.Success Then Return New TsqlException(208, "Invalid object name '" & m.Groups(1).Value & "'.")

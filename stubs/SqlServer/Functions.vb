@@ -119,8 +119,10 @@ Public Module Tsql
         Return Date.TryParse(s, Inv, DateTimeStyles.AllowWhiteSpaces, d)
     End Function
 
-    ''' <summary>The one text form dates are stored in: yyyy-MM-dd HH:mm:ss, with .fff when there are milliseconds.</summary>
+    ''' <summary>The one text form dates are stored in: yyyy-MM-dd HH:mm:ss, with .fff when there are milliseconds (rounded as datetime does).</summary>
     Public Function DateText(ByVal d As Date) As String
+        Dim t300 = Math.Round(d.TimeOfDay.TotalMilliseconds * 0.3, MidpointRounding.AwayFromZero)   ' datetime keeps 1/300 s
+        d = d.Date.AddMilliseconds(Math.Round(t300 / 0.3))
         Return d.ToString(If(d.Millisecond = 0, "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd HH:mm:ss.fff"), Inv)
     End Function
 

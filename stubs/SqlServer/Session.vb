@@ -221,7 +221,8 @@ Public Class Session
                 Dim count As Long = Execute(tr, stmts(i), params)
                 Dim status As Integer = If(last, 0, 1)
                 If count >= 0 AndAlso Not mNoCount Then status = status Or &H10
-                mOut.Done(doneToken, CUShort(status), Math.Max(0, count))
+                Dim cmdKind As UShort = If(TypeOf stmts(i) Is InsertStatement, &HC3US, If(TypeOf stmts(i) Is DeleteStatement, &HC4US, If(TypeOf stmts(i) Is UpdateStatement, &HC5US, &HC1US)))
+                mOut.Done(doneToken, CUShort(status), Math.Max(0, count), cmdKind)
             Catch ex As Exception
                 Fail(ex, doneToken, last OrElse doneToken = &HFD)
                 Return False
@@ -301,8 +302,8 @@ Public Class Session
             End If
             Using rd = cmd.ExecuteReader()
                 If rd.FieldCount = 0 Then
-                    Dim n = rd.RecordsAffected
                     rd.Close()
+                    Dim n As Long = If(TypeOf s Is InsertStatement OrElse TypeOf s Is UpdateStatement OrElse TypeOf s Is DeleteStatement, c.Changes, -1)
                     If TypeOf s Is InsertStatement Then LastIdentity = Schema.LastIdentity(c, DirectCast(s, InsertStatement), LastIdentity)
                     Return n
                 End If

@@ -137,8 +137,9 @@ Public Class TdsWriter
                                               End Sub)
     End Sub
 
-    Public Sub Done(ByVal token As Byte, ByVal status As UShort, ByVal count As Long)
-        W.Write(token) : W.Write(status) : W.Write(CUShort(&HC1)) : W.Write(count)
+    ''' <summary>DONE / DONEPROC / DONEINPROC; curCmd tells SqlClient whether the count is of rows changed (not 0xC1, SELECT).</summary>
+    Public Sub Done(ByVal token As Byte, ByVal status As UShort, ByVal count As Long, Optional ByVal curCmd As UShort = &HC1)
+        W.Write(token) : W.Write(status) : W.Write(curCmd) : W.Write(count)
     End Sub
 
     Public Sub ReturnStatus(ByVal value As Integer)

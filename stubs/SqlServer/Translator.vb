@@ -266,7 +266,7 @@ Public Class Translator
         For Each cd In def.ColumnDefinitions
             Dim c As New ColumnSpec With {.Name = cd.ColumnIdentifier.Value, .Identity = cd.IdentityOptions IsNot Nothing}
             c.Type = If(cd.DataType Is Nothing, "nvarchar(255)", TypeText(cd.DataType))
-            If cd.DefaultConstraint IsNot Nothing Then c.DefaultSql = Emit(cd.DefaultConstraint.Expression)
+            If cd.DefaultConstraint IsNot Nothing Then c.DefaultSql = DefaultText(cd.DefaultConstraint.Expression)
             For Each k In cd.Constraints
                 If TypeOf k Is NullableConstraintDefinition Then c.NotNull = Not DirectCast(k, NullableConstraintDefinition).Nullable
                 If TypeOf k Is UniqueConstraintDefinition Then
@@ -281,9 +281,14 @@ Public Class Translator
         Return cols
     End Function
 
+    ''' <summary>A DEFAULT in SQLite's built-in functions only, so the file stays readable by any SQLite.</summary>
+    Private Function DefaultText(ByVal e As ScalarExpression) As String
+        Return Emit(e).Replace("tsql_getdate()", "strftime('%Y-%m-%d %H:%M:%S','now','localtime')")
+    End Function
+
     ''' <summary>The default constraints of ALTER TABLE ... ADD [CONSTRAINT x] DEFAULT v FOR col.</summary>
     Public Function Defaults(ByVal def As TableDefinition) As Dictionary(Of String, String)
-        Return def.TableConstraints.OfType(Of DefaultConstraintDefinition)().ToDictionary(Function(d) d.Column.Value, Function(d) Emit(d.Expression), StringComparer.OrdinalIgnoreCase)
+        Return def.TableConstraints.OfType(Of DefaultConstraintDefinition)().ToDictionary(Function(d) d.Column.Value, Function(d) DefaultText(d.Expression), StringComparer.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>A value expression as plain text (a literal, or a parameter looked up by the caller).</summary>
