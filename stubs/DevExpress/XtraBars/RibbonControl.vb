@@ -38,7 +38,7 @@ Namespace DevExpress.XtraBars.Ribbon
 
         Public Sub New()
             Dock = DockStyle.Top
-            Height = 120
+            Height = 132
         End Sub
 
         Public ReadOnly Property Pages As RibbonPageCollection
@@ -112,7 +112,7 @@ Namespace DevExpress.XtraBars.Ribbon
 
         Friend Function Build() As Control
             Dim box As New GroupBox() With {.Text = If(String.IsNullOrEmpty(Text), Name, Text), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink}
-            Dim flow As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .MaximumSize = New Size(0, 80)}
+            Dim flow As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .MaximumSize = New Size(0, 74)}
             For Each item As BarItem In ItemLinks
                 flow.Controls.Add(item.AttachView())
             Next

@@ -250,6 +250,7 @@ Namespace DevExpress.XtraVerticalGrid
             line.Cells(0).Value = New String(" "c, level * 3 + 2) & If(caption <> "", caption, p.FieldName)
             Dim cell As DataGridViewCell = MakeCell(p)
             If cell IsNot Nothing Then line.Cells(1) = cell
+            If TypeOf line.Cells(1) Is DataGridViewImageCell Then line.Cells(1).Style.NullValue = Nothing
             line.Cells(1).ReadOnly = p.ReadOnly OrElse Not CanWrite(p) OrElse (p.RowEdit IsNot Nothing AndAlso (p.RowEdit.ReadOnly OrElse Not p.RowEdit.Enabled))
             Dim fmt As String = p.Format.ToCellFormat()
             If fmt <> "" Then line.Cells(1).Style.Format = fmt
@@ -263,7 +264,9 @@ Namespace DevExpress.XtraVerticalGrid
         Private Function MakeCell(p As RowProperties) As DataGridViewCell
             If p.RowEdit IsNot Nothing Then
                 Dim col As DataGridViewColumn = p.RowEdit.CreateColumn()
-                Return CType(col.CellTemplate.Clone(), DataGridViewCell)
+                Dim cell As DataGridViewCell = CType(col.CellTemplate.Clone(), DataGridViewCell)
+                cell.Style.ApplyStyle(col.DefaultCellStyle)
+                Return cell
             End If
             Dim t As Type = ValueType(p)
             If t Is GetType(Boolean) Then Return New DataGridViewCheckBoxCell()
