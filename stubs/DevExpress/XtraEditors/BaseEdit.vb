@@ -132,6 +132,11 @@ Namespace DevExpress.XtraEditors
             Return True
         End Function
 
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            ApplyProperties()
+        End Sub
+
         Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
             MyBase.OnEnabledChanged(e)
             ApplyProperties()
@@ -357,16 +362,9 @@ Namespace DevExpress.XtraEditors
             m_panel.Controls.Clear()
             For Each eb As EditorButton In GetShownButtons(ri)
                 If Not eb.Visible Then Continue For
-                Dim b As New Button()
-                b.FlatStyle = FlatStyle.Flat
-                b.Margin = Padding.Empty
-                b.TabStop = False
-                b.Text = If(eb.ImageOptions.Image Is Nothing, eb.GetFaceText(), "")
-                b.Image = eb.ImageOptions.Image
+                Dim b As New EditorButtonControl(eb)
                 b.Width = If(eb.Width > 0, eb.Width, 20)
                 b.Height = Math.Max(18, Height - 2)
-                b.Enabled = eb.Enabled
-                b.Tag = eb
                 AddHandler b.Click, AddressOf OnButtonControlClick
                 m_panel.Controls.Add(b)
             Next
@@ -378,7 +376,7 @@ Namespace DevExpress.XtraEditors
         End Function
 
         Private Sub OnButtonControlClick(ByVal sender As Object, ByVal e As EventArgs)
-            Dim eb As EditorButton = TryCast(DirectCast(sender, Control).Tag, EditorButton)
+            Dim eb As EditorButton = DirectCast(sender, EditorButtonControl).EditorButton
             If eb Is Nothing Then Return
             PerformButtonClick(eb)
         End Sub
@@ -387,6 +385,67 @@ Namespace DevExpress.XtraEditors
         Public Overridable Sub PerformButtonClick(ByVal eb As EditorButton)
             Dim ri As RepositoryItemButtonEdit = TryCast(MyBase.Properties, RepositoryItemButtonEdit)
             If ri IsNot Nothing Then ri.RaiseButtonClick(Me, eb)
+        End Sub
+    End Class
+
+    ''' <summary>The face of an editor button: its image, caption, or a drawn glyph for its kind.</summary>
+    Friend Class EditorButtonControl
+        Inherits Button
+
+        Public ReadOnly Property EditorButton As EditorButton
+
+        Public Sub New(ByVal eb As EditorButton)
+            EditorButton = eb
+            FlatStyle = FlatStyle.Flat
+            FlatAppearance.BorderColor = SystemColors.ControlDark
+            Margin = Padding.Empty
+            TabStop = False
+            Enabled = eb.Enabled
+            Image = eb.ImageOptions.Image
+            If Image Is Nothing AndAlso eb.Caption <> "" Then Text = eb.Caption
+            Tag = eb
+            If eb.ToolTip <> "" Then
+                Dim tt As New ToolTip()
+                tt.SetToolTip(Me, eb.ToolTip)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If Image IsNot Nothing OrElse Text <> "" Then Return
+            Dim g As Graphics = e.Graphics
+            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            Dim cx As Single = Width / 2.0F, cy As Single = Height / 2.0F, r As Single = Math.Min(Width, Height) / 5.0F
+            Dim col As Color = If(Enabled, SystemColors.ControlText, SystemColors.GrayText)
+            Using br As New SolidBrush(col), pen As New Pen(col, 2.0F)
+                Select Case EditorButton.Kind
+                    Case ButtonPredefines.Combo, ButtonPredefines.DropDown, ButtonPredefines.Down, ButtonPredefines.SpinDown
+                        g.FillPolygon(br, New PointF() {New PointF(cx - r, cy - r / 2), New PointF(cx + r, cy - r / 2), New PointF(cx, cy + r / 2)})
+                    Case ButtonPredefines.Up, ButtonPredefines.SpinUp
+                        g.FillPolygon(br, New PointF() {New PointF(cx - r, cy + r / 2), New PointF(cx + r, cy + r / 2), New PointF(cx, cy - r / 2)})
+                    Case ButtonPredefines.Left, ButtonPredefines.SpinLeft, ButtonPredefines.Undo
+                        g.FillPolygon(br, New PointF() {New PointF(cx + r / 2, cy - r), New PointF(cx + r / 2, cy + r), New PointF(cx - r / 2, cy)})
+                    Case ButtonPredefines.Right, ButtonPredefines.SpinRight, ButtonPredefines.Redo
+                        g.FillPolygon(br, New PointF() {New PointF(cx - r / 2, cy - r), New PointF(cx - r / 2, cy + r), New PointF(cx + r / 2, cy)})
+                    Case ButtonPredefines.Ellipsis
+                        For i As Integer = -1 To 1
+                            g.FillEllipse(br, cx + i * r * 1.2F - 1.5F, cy - 1.5F, 3, 3)
+                        Next
+                    Case ButtonPredefines.Delete, ButtonPredefines.Close, ButtonPredefines.Clear
+                        g.DrawLine(pen, cx - r, cy - r, cx + r, cy + r)
+                        g.DrawLine(pen, cx - r, cy + r, cx + r, cy - r)
+                    Case ButtonPredefines.Plus
+                        g.DrawLine(pen, cx - r, cy, cx + r, cy)
+                        g.DrawLine(pen, cx, cy - r, cx, cy + r)
+                    Case ButtonPredefines.Minus
+                        g.DrawLine(pen, cx - r, cy, cx + r, cy)
+                    Case ButtonPredefines.OK
+                        g.DrawLines(pen, New PointF() {New PointF(cx - r, cy), New PointF(cx - r / 3, cy + r * 0.7F), New PointF(cx + r, cy - r * 0.7F)})
+                    Case ButtonPredefines.Search
+                        g.DrawEllipse(pen, cx - r, cy - r, r * 1.4F, r * 1.4F)
+                        g.DrawLine(pen, cx + r * 0.3F, cy + r * 0.3F, cx + r, cy + r)
+                End Select
+            End Using
         End Sub
     End Class
 
@@ -648,9 +707,8 @@ Namespace DevExpress.XtraEditors
             If ri.ContextButtons.Count = 0 Then Return
             If m_buttons Is Nothing Then
                 m_buttons = New FlowLayoutPanel()
-                m_buttons.AutoSize = True
-                m_buttons.AutoSizeMode = AutoSizeMode.GrowAndShrink
-                m_buttons.BackColor = Color.Transparent
+                m_buttons.WrapContents = False
+                m_buttons.Margin = Padding.Empty
                 m_pic.Controls.Add(m_buttons)
             End If
             m_buttons.Controls.Clear()
@@ -659,9 +717,10 @@ Namespace DevExpress.XtraEditors
                 Dim b As New Button()
                 b.FlatStyle = FlatStyle.Flat
                 b.Size = New Size(If(ci.Width > 0, ci.Width, 24), If(ci.Height > 0, ci.Height, 24))
-                b.Image = ci.ImageOptions.Image
-                If b.Image IsNot Nothing Then b.BackgroundImageLayout = ImageLayout.Zoom
-                b.Text = If(b.Image Is Nothing, ci.Name, "")
+                b.Margin = Padding.Empty
+                b.BackgroundImage = ci.ImageOptions.Image
+                b.BackgroundImageLayout = ImageLayout.Zoom
+                b.Text = If(b.BackgroundImage Is Nothing, ci.Name, "")
                 b.Tag = ci
                 If ci.ToolTip <> "" Then
                     Dim tt As New ToolTip()
@@ -670,8 +729,23 @@ Namespace DevExpress.XtraEditors
                 AddHandler b.Click, AddressOf OnContextButton
                 m_buttons.Controls.Add(b)
             Next
-            m_buttons.Location = New Point(Math.Max(0, m_pic.Width - m_buttons.PreferredSize.Width), 0)
-            m_buttons.Anchor = AnchorStyles.Top Or AnchorStyles.Right
+            PlaceContextButtons()
+        End Sub
+
+        ''' <summary>Context buttons sit in the top-right corner (FarTop) or the top-left one.</summary>
+        Private Sub PlaceContextButtons()
+            If m_buttons Is Nothing Then Return
+            Dim far As Boolean = True
+            For Each ci As ContextItem In Properties.ContextButtons
+                If ci.Alignment = ContextItemAlignment.TopNear OrElse ci.Alignment = ContextItemAlignment.NearTop OrElse ci.Alignment = ContextItemAlignment.Near Then far = False
+            Next
+            Dim sz As Size = m_buttons.PreferredSize
+            m_buttons.Size = sz
+            m_buttons.Location = New Point(If(far, Math.Max(0, m_pic.ClientSize.Width - sz.Width), 0), 0)
+        End Sub
+
+        Private Sub m_pic_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles m_pic.Resize
+            PlaceContextButtons()
         End Sub
 
         Private Sub OnContextButton(ByVal sender As Object, ByVal e As EventArgs)
@@ -683,7 +757,13 @@ Namespace DevExpress.XtraEditors
 
         Protected Overrides Sub UpdateDisplay()
             If m_pic Is Nothing Then Return
-            m_pic.Image = ToImage(EditValue)
+            Dim img As Image = ToImage(EditValue)
+            m_pic.Image = img
+            ' Squeeze shrinks a large image to fit but shows a small one at its own size.
+            If Properties.SizeMode = PictureSizeMode.Squeeze AndAlso img IsNot Nothing Then
+                Dim fits As Boolean = img.Width <= m_pic.ClientSize.Width AndAlso img.Height <= m_pic.ClientSize.Height
+                m_pic.SizeMode = If(fits, PictureBoxSizeMode.CenterImage, PictureBoxSizeMode.Zoom)
+            End If
         End Sub
 
         Private Sub m_pic_Click(ByVal sender As Object, ByVal e As EventArgs) Handles m_pic.Click

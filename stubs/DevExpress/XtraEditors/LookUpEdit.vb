@@ -30,6 +30,7 @@ Namespace DevExpress.XtraEditors
         Private m_rows As New List(Of Object)
         Private m_cols As New List(Of PopupColumn)
         Private m_filter As String = ""
+        Private m_selIndex As Integer = -1
 
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemLookUpEditBase()
@@ -110,11 +111,18 @@ Namespace DevExpress.XtraEditors
                 m_grid.Rows.Add(cells)
                 If selIndex < 0 AndAlso ListSource.SameValue(ListSource.GetFieldValue(row, LookUp.ValueMember), EditValue) Then selIndex = m_rows.Count - 1
             Next
-            If m_rows.Count > 0 Then
-                If selIndex < 0 Then selIndex = 0
-                m_grid.CurrentCell = m_grid.Rows(selIndex).Cells(0)
-                m_grid.Rows(selIndex).Selected = True
-            End If
+            m_selIndex = If(m_rows.Count > 0, Math.Max(0, selIndex), -1)
+            MarkCurrentRow()
+        End Sub
+
+        Private Sub MarkCurrentRow()
+            If m_grid Is Nothing OrElse m_selIndex < 0 OrElse m_selIndex >= m_grid.Rows.Count OrElse m_grid.Columns.Count = 0 Then Return
+            m_grid.CurrentCell = m_grid.Rows(m_selIndex).Cells(0)
+            m_grid.Rows(m_selIndex).Selected = True
+        End Sub
+
+        Protected Overrides Sub OnPopupShown()
+            MarkCurrentRow()
         End Sub
 
         ''' <summary>The data-source rows, ordered by a look-up column's SortOrder when one is set.</summary>
@@ -225,6 +233,25 @@ Namespace DevExpress.XtraEditors
             UpdateDisplay()
             Return False
         End Function
+
+        ''' <summary>Setting the text chooses the row it names (or keeps the text as the value where that is allowed).</summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(ByVal value As String)
+                If String.IsNullOrEmpty(value) Then
+                    EditValue = Nothing
+                    Return
+                End If
+                Dim key As Object = LookUp.GetKeyValueByDisplayText(value)
+                If key IsNot Nothing Then
+                    EditValue = key
+                ElseIf LookUp.AcceptsText Then
+                    EditValue = value
+                End If
+            End Set
+        End Property
 
         Protected Overrides Sub UpdateDisplay()
             If m_text IsNot Nothing AndAlso m_text.Focused AndAlso m_filter <> "" Then Return

@@ -44,6 +44,9 @@ Namespace DevExpress.XtraEditors
                 m_drop.AutoClose = True
                 m_drop.Padding = Padding.Empty
                 AddHandler m_drop.Closed, AddressOf OnDropClosed
+                ' Mono's finalizer of a drop-down host disposes the hosted control off the UI thread and fails;
+                ' the editor disposes both itself (Dispose below).
+                GC.SuppressFinalize(m_drop)
             End If
             If m_host Is Nothing OrElse m_host.Control IsNot c Then
                 m_drop.Items.Clear()
@@ -51,6 +54,7 @@ Namespace DevExpress.XtraEditors
                 m_host.Margin = Padding.Empty
                 m_host.Padding = Padding.Empty
                 m_host.AutoSize = False
+                GC.SuppressFinalize(m_host)
                 m_drop.Items.Add(m_host)
             End If
             Dim ri As RepositoryItemPopupBase = TryCast(MyBase.Properties, RepositoryItemPopupBase)
@@ -65,7 +69,21 @@ Namespace DevExpress.XtraEditors
             c.Size = sz
             m_host.Size = sz
             m_drop.Show(Me, New Point(0, Height))
+            OnPopupShown()
             RaiseEvent Popup(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>The drop-down is on screen (a list can now mark the current row).</summary>
+        Protected Overridable Sub OnPopupShown()
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing AndAlso m_drop IsNot Nothing Then
+                m_drop.Dispose()
+                m_drop = Nothing
+                m_host = Nothing
+            End If
+            MyBase.Dispose(disposing)
         End Sub
 
         Public Sub ClosePopup()

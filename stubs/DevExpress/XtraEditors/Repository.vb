@@ -16,10 +16,37 @@ Namespace DevExpress.XtraEditors.Repository
         Implements ISupportInitialize
 
         Public Property Name As String = ""
-        Public Property NullText As String = ""
+        Private m_nulltext As String = ""
+        Public Property NullText As String
+            Get
+                Return m_nulltext
+            End Get
+            Set(ByVal value As String)
+                m_nulltext = value
+                OnPropertiesChanged()
+            End Set
+        End Property
         Public Property AutoHeight As Boolean = True
-        Public Property Enabled As Boolean = True
+        Private m_enabled As Boolean = True
+        Public Property Enabled As Boolean
+            Get
+                Return m_enabled
+            End Get
+            Set(ByVal value As Boolean)
+                m_enabled = value
+                OnPropertiesChanged()
+            End Set
+        End Property
+        Private m_readonly As Boolean
         Public Property [ReadOnly] As Boolean
+            Get
+                Return m_readonly
+            End Get
+            Set(ByVal value As Boolean)
+                m_readonly = value
+                OnPropertiesChanged()
+            End Set
+        End Property
         Public Property Tag As Object
         Public Property BorderStyle As BorderStyles = BorderStyles.Default
         Public ReadOnly Property Appearance As New AppearanceObject()
@@ -174,7 +201,16 @@ Namespace DevExpress.XtraEditors.Repository
         Inherits RepositoryItemTextEdit
 
         Public ReadOnly Property Buttons As New EditorButtonCollection()
-        Public Property TextEditStyle As TextEditStyles = TextEditStyles.Standard
+        Private m_texteditstyle As TextEditStyles = TextEditStyles.Standard
+        Public Property TextEditStyle As TextEditStyles
+            Get
+                Return m_texteditstyle
+            End Get
+            Set(ByVal value As TextEditStyles)
+                m_texteditstyle = value
+                OnPropertiesChanged()
+            End Set
+        End Property
 
         Public Event ButtonClick As ButtonPressedEventHandler
         Public Event ButtonPressed As ButtonPressedEventHandler
@@ -344,7 +380,16 @@ Namespace DevExpress.XtraEditors.Repository
     Public Class RepositoryItemCheckEdit
         Inherits RepositoryItem
 
-        Public Property Caption As String = ""
+        Private m_caption As String = ""
+        Public Property Caption As String
+            Get
+                Return m_caption
+            End Get
+            Set(ByVal value As String)
+                m_caption = value
+                OnPropertiesChanged()
+            End Set
+        End Property
         Public Property GlyphAlignment As HorzAlignment = HorzAlignment.Default
         Public Property CheckStyle As CheckStyles = CheckStyles.Standard
         Public Property ValueChecked As Object = True
