@@ -155,6 +155,9 @@ Partial Public Class clsSQLceUpdate
             Exit Sub
         End If
         For Each other As String In tablesWith(tname)
+            If getTableColumns().ContainsKey(other) = False Then
+                Continue For
+            End If
             db_counter += 1
             cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @table_name"
             cmd.Parameters.AddWithValue("@table_name", other)
