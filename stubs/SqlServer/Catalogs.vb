@@ -60,8 +60,8 @@ Public Module Catalogs
         For Each v In {
             "information_schema_tables AS SELECT " & q & " AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, name AS TABLE_NAME, 'BASE TABLE' AS TABLE_TYPE FROM main.sqlite_master WHERE " & String.Format(UserTables, ""),
             "information_schema_columns AS SELECT " & q & " AS TABLE_CATALOG, 'dbo' AS TABLE_SCHEMA, m.name AS TABLE_NAME, p.name AS COLUMN_NAME, p.cid + 1 AS ORDINAL_POSITION, tsql_coldefault(p.dflt_value) AS COLUMN_DEFAULT, CASE WHEN p.""notnull"" OR p.pk > 0 THEN 'NO' ELSE 'YES' END AS IS_NULLABLE, tsql_typename(p.type) AS DATA_TYPE, tsql_typelen(p.type) AS CHARACTER_MAXIMUM_LENGTH " & cols,
-            "information_schema_indexes AS SELECT tbl_name AS TABLE_NAME, name AS INDEX_NAME FROM main.sqlite_master WHERE type = 'index' AND sql IS NOT NULL",
-            "sys_indexes AS SELECT i.name AS name, t.rowid AS object_id, i.rowid AS index_id, CASE WHEN i.sql LIKE 'CREATE UNIQUE%' THEN 1 ELSE 0 END AS is_unique, 0 AS is_primary_key FROM main.sqlite_master i JOIN main.sqlite_master t ON t.type = 'table' AND t.name = i.tbl_name WHERE i.type = 'index' AND i.sql IS NOT NULL",
+            "information_schema_indexes AS SELECT tbl_name AS TABLE_NAME, substr(name, length(tbl_name) + 2) AS INDEX_NAME FROM main.sqlite_master WHERE type = 'index' AND sql IS NOT NULL",
+            "sys_indexes AS SELECT substr(i.name, length(i.tbl_name) + 2) AS name, t.rowid AS object_id, i.rowid AS index_id, CASE WHEN i.sql LIKE 'CREATE UNIQUE%' THEN 1 ELSE 0 END AS is_unique, 0 AS is_primary_key FROM main.sqlite_master i JOIN main.sqlite_master t ON t.type = 'table' AND t.name = i.tbl_name WHERE i.type = 'index' AND i.sql IS NOT NULL",
             "sys_tables AS SELECT name, rowid AS object_id, 'U' AS type, 'USER_TABLE' AS type_desc FROM main.sqlite_master WHERE " & String.Format(UserTables, ""),
             "sys_objects AS SELECT name, object_id, type, type_desc FROM sys_tables",
             "sys_columns AS SELECT m.rowid AS object_id, p.name AS name, p.cid + 1 AS column_id " & cols,
@@ -204,8 +204,10 @@ Public Module Catalogs
         If m.Success Then Return New TsqlException(515, "Cannot insert the value NULL into column '" & m.Groups(2).Value & "', table '" & db & ".dbo." & m.Groups(1).Value & "'; column does not allow nulls. INSERT fails.")
         m = Regex.Match(msg, "table ""?(\w+)""? already exists")
         If m.Success Then Return New TsqlException(2714, "There is already an object named '" & m.Groups(1).Value & "' in the database.")
-        m = Regex.Match(msg, "index ""?(\w+)""? already exists")
-        If m.Success Then Return New TsqlException(1913, "The operation failed because an index or statistics with name '" & m.Groups(1).Value & "' already exists.")
+        m = Regex.Match(msg, "index ""?(\w+)\.(\w+)""? already exists")
+        If m.Success Then Return New TsqlException(1913, "The operation failed because an index or statistics with name '" & m.Groups(2).Value & "' already exists on table '" & m.Groups(1).Value & "'.")
+        m = Regex.Match(msg, "table (\w+) has no column named (\S+)")
+        If m.Success Then Return New TsqlException(207, "Invalid column name '" & m.Groups(2).Value & "'.")
         m = Regex.Match(msg, "duplicate column name: (\w+)")
         If m.Success Then Return New TsqlException(2705, "Column names in each table must be unique. Column name '" & m.Groups(1).Value & "' specified more than once.")
         m = Regex.Match(msg, "no such index: (\S+)")

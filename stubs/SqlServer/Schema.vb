@@ -1,4 +1,5 @@
 ' Stands in for Microsoft SQL Server: CREATE/ALTER/DROP TABLE and indexes as SQLite tables that keep SQL Server's type names.
+' Index names are per table in SQL Server, so the SQLite index is named "table.index".
 ' SQLite cannot change a column or a default in place, so such an ALTER TABLE copies the table into a new one.
 Imports System.Data.SQLite
 Imports Microsoft.SqlServer.TransactSql.ScriptDom
@@ -93,13 +94,18 @@ Public Module Schema
         If TypeOf s Is CreateIndexStatement Then
             Dim ci = DirectCast(s, CreateIndexStatement)
             Dim cols = ci.Columns.Select(Function(x) Q(x.Column.MultiPartIdentifier.Identifiers.Last().Value) & If(x.SortOrder = SortOrder.Descending, " DESC", ""))
-            c.Execute("CREATE " & If(ci.Unique, "UNIQUE ", "") & "INDEX " & Q(ci.Name.Value) & " ON " & Q(BaseName(ci.OnName)) & " (" & String.Join(", ", cols) & ")")
+            c.Execute("CREATE " & If(ci.Unique, "UNIQUE ", "") & "INDEX " & Q(BaseName(ci.OnName) & "." & ci.Name.Value) & " ON " & Q(BaseName(ci.OnName)) & " (" & String.Join(", ", cols) & ")")
             Return True
         End If
         If TypeOf s Is DropIndexStatement Then
             For Each clause In DirectCast(s, DropIndexStatement).DropIndexClauses
-                If TypeOf clause Is DropIndexClause Then c.Execute("DROP INDEX " & Q(DirectCast(clause, DropIndexClause).Index.Value))
-                If TypeOf clause Is BackwardsCompatibleDropIndexClause Then c.Execute("DROP INDEX " & Q(DirectCast(clause, BackwardsCompatibleDropIndexClause).Index.BaseIdentifier.Value))
+                If TypeOf clause Is DropIndexClause Then
+                    Dim d = DirectCast(clause, DropIndexClause)
+                    c.Execute("DROP INDEX " & Q(BaseName(d.Object) & "." & d.Index.Value))
+                ElseIf TypeOf clause Is BackwardsCompatibleDropIndexClause Then
+                    Dim d = DirectCast(clause, BackwardsCompatibleDropIndexClause).Index
+                    c.Execute("DROP INDEX " & Q(d.BaseIdentifier.Value & "." & d.ChildIdentifier.Value))
+                End If
             Next
             Return True
         End If
@@ -122,7 +128,7 @@ Public Module Schema
 
     Private Function Col(ByVal t As TableInfo, ByVal name As String, ByVal table As String) As ColumnSpec
         Dim c = t.Cols.FirstOrDefault(Function(x) String.Equals(x.Name, name, StringComparison.OrdinalIgnoreCase))
-        If c Is Nothing Then Throw New TsqlException(4924, "ALTER TABLE ALTER COLUMN failed because column '" & name & "' does not exist in table '" & table & "'.")
+        If c Is Nothing Then Throw New TsqlException(4924, "ALTER TABLE failed because column '" & name & "' does not exist in table '" & table & "'.")
         Return c
     End Function
 
