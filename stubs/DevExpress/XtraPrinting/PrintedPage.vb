@@ -33,8 +33,8 @@ Namespace DevExpress.XtraPrinting
 
         Public Const FontName As String = "DejaVu Sans"
 
-        ' Draws a page; scale turns points into the Graphics' units (libgdiplus draws text wrongly
-        ' with PageUnit = Point, so coordinates are scaled here and fonts are sized in points).
+        ' Draws a page; scale turns points into the Graphics' units (on a bitmap libgdiplus draws text
+        ' wrongly with PageUnit = Point, so there coordinates are scaled and fonts sized in points).
         Public Shared Sub Paint(ByVal g As Graphics, ByVal page As PrintedPage, ByVal scale As Double)
             g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
             Dim k As Single = CSng(scale)
@@ -97,8 +97,9 @@ Namespace DevExpress.XtraPrinting
                 doc.OriginAtMargins = False
                 Dim index As Integer = 0
                 AddHandler doc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
-                                              e.Graphics.PageUnit = GraphicsUnit.Display
-                                              Paint(e.Graphics, pages(index), 100.0 / 72.0)
+                                              ' On a printer (libgdiplus over CUPS) text is placed right only in points.
+                                              e.Graphics.PageUnit = GraphicsUnit.Point
+                                              Paint(e.Graphics, pages(index), 1.0)
                                               index += 1
                                               e.HasMorePages = index < pages.Count
                                           End Sub

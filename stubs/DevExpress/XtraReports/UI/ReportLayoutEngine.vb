@@ -214,7 +214,8 @@ Namespace DevExpress.XtraReports.UI
                         Next
                         y += bodySize * 0.5
                     Case "rows"
-                        RenderRows(b, RowsFor(b, masterRow, master))
+                        ' A table the bound data does not have prints nothing.
+                        If b.Table = "" OrElse FindTable(b.Table) IsNot Nothing Then RenderRows(b, RowsFor(b, masterRow, master))
                     Case "rest"
                         ' Every bound table that no other band of the layout names.
                         Dim named As New List(Of DataTable)

@@ -83,6 +83,27 @@ Namespace DevExpress.XtraReports.UI
             PdfPageWriter.Write(CreatePages(), path, DocumentName)
         End Sub
 
+        ' Writes the pages as one HTML document, each text at its place on its page. The stream stays open.
+        Public Sub ExportToHtml(ByVal stream As Stream)
+            Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+            Using w As New StreamWriter(stream, New System.Text.UTF8Encoding(False), 4096, True)
+                w.WriteLine("<!DOCTYPE html><html><head><meta charset=""utf-8""><title>" & System.Net.WebUtility.HtmlEncode(DocumentName) & "</title></head><body style=""font-family:'DejaVu Sans',sans-serif"">")
+                For Each p As PrintedPage In CreatePages()
+                    w.WriteLine(String.Format(inv, "<div style=""position:relative;width:{0:0.#}pt;height:{1:0.#}pt;border:1px solid #ccc;margin-bottom:8pt"">", p.Width, p.Height))
+                    For Each it As PageItem In p.Items
+                        If it.Kind = "line" Then
+                            w.WriteLine(String.Format(inv, "<div style=""position:absolute;left:{0:0.#}pt;top:{1:0.#}pt;width:{2:0.#}pt;border-top:0.5pt solid black""></div>", it.X, it.Y, it.W))
+                        ElseIf it.Kind = "text" Then
+                            w.WriteLine(String.Format(inv, "<div style=""position:absolute;left:{0:0.#}pt;top:{1:0.#}pt;width:{2:0.#}pt;font-size:{3:0.#}pt;font-weight:{4};text-align:{5};white-space:nowrap"">{6}</div>",
+                                                      it.X, it.Y, it.W, it.FontSize, If(it.Bold, "bold", "normal"), If(it.Align = 1, "center", If(it.Align = 2, "right", "left")), System.Net.WebUtility.HtmlEncode(it.Text)))
+                        End If
+                    Next
+                    w.WriteLine("</div>")
+                Next
+                w.WriteLine("</body></html>")
+            End Using
+        End Sub
+
         ' Writes every page, one under the other, as one picture in the options' format.
         Public Sub ExportToImage(ByVal path As String, ByVal options As ImageExportOptions)
             Dim pages As List(Of PrintedPage) = CreatePages()
