@@ -78,6 +78,17 @@ Partial Public Class clsAdmin3x
         generalSettingFileloc = generalSettingFile
         generalLastSyncFile = lastSyncFile
         varDatabaseVersion = databaseVersion
+        ' Text settings start empty and the untyped switches start off, so that every setting can
+        ' be written by saveSetting_Adhoc before it was ever set.
+        For Each fi As FieldInfo In Me.GetType.GetFields(BindingFlags.Instance Or BindingFlags.Public)
+            If fi.GetValue(Me) Is Nothing Then
+                If fi.FieldType Is GetType(String) Then
+                    fi.SetValue(Me, "")
+                ElseIf fi.FieldType Is GetType(Object) Then
+                    fi.SetValue(Me, False)
+                End If
+            End If
+        Next
         If IO.File.Exists(generalSettingFileloc) Then
             Dim oTripleDes As New WelsalixTripleDes
             loaddicWELSALIXSetting(oTripleDes.ReadFile(generalSettingFileloc, ""))
