@@ -48,14 +48,28 @@ Namespace DevExpress.XtraEditors
         ''' <summary>Makes the editor use a (shared) settings object, e.g. a grid column's repository item.</summary>
         Public Sub SetProperties(ByVal ri As RepositoryItem)
             If ri Is Nothing OrElse ri Is m_props Then Return
-            If m_props IsNot Nothing Then RemoveHandler m_props.PropertiesChanged, AddressOf OnPropertiesChanged
+            If m_props IsNot Nothing Then
+                RemoveHandler m_props.PropertiesChanged, AddressOf OnPropertiesChanged
+                RemoveHandler m_props.TextReset, AddressOf OnTextReset
+            End If
             m_props = ri
             AddHandler m_props.PropertiesChanged, AddressOf OnPropertiesChanged
+            AddHandler m_props.TextReset, AddressOf OnTextReset
             ApplyProperties()
         End Sub
 
         Private Sub OnPropertiesChanged(ByVal sender As Object, ByVal e As EventArgs)
             ApplyProperties()
+        End Sub
+
+        ''' <summary>Stops following changes of the settings (an editor made only to carry one cell edit's events).</summary>
+        Friend Sub StopFollowingProperties()
+            RemoveHandler m_props.PropertiesChanged, AddressOf OnPropertiesChanged
+            RemoveHandler m_props.TextReset, AddressOf OnTextReset
+        End Sub
+
+        Private Sub OnTextReset(ByVal sender As Object, ByVal e As EventArgs)
+            EditValue = Nothing
         End Sub
 
         ''' <summary>Brings the hosted controls in line with Properties.</summary>

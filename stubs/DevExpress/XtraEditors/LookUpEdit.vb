@@ -100,11 +100,13 @@ Namespace DevExpress.XtraEditors
             Dim selIndex As Integer = -1
             For Each row As Object In SortedRows()
                 Dim cells(m_cols.Count - 1) As Object
+                ' Typed text is searched in the display field (shown or not), else in the shown columns.
                 Dim match As Boolean = (m_filter = "")
+                If Not match AndAlso LookUp.DisplayField <> "" Then match = ListSource.TextMatches(ListSource.GetFieldValue(row, LookUp.DisplayField), m_filter, startsWith)
                 For c As Integer = 0 To m_cols.Count - 1
                     Dim v As Object = ListSource.GetFieldValue(row, m_cols(c).FieldName)
                     cells(c) = If(v Is Nothing OrElse IsDBNull(v), "", v.ToString())
-                    If Not match AndAlso ListSource.TextMatches(v, m_filter, startsWith) Then match = True
+                    If Not match AndAlso LookUp.DisplayField = "" AndAlso ListSource.TextMatches(v, m_filter, startsWith) Then match = True
                 Next
                 If Not match Then Continue For
                 m_rows.Add(row)

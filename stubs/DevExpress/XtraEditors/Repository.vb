@@ -57,6 +57,8 @@ Namespace DevExpress.XtraEditors.Repository
         Public Event EditValueChanged As EventHandler
         Public Event EditValueChanging As ChangingEventHandler
         Public Event PropertiesChanged As EventHandler
+        ''' <summary>Raised by ResetText: the editors (and containers) showing these settings clear their value.</summary>
+        Public Event TextReset As EventHandler
 
         Protected m_loading As Boolean
 
@@ -72,6 +74,11 @@ Namespace DevExpress.XtraEditors.Repository
         ''' <summary>Tells the editors that use these settings to refresh.</summary>
         Public Sub OnPropertiesChanged()
             If Not m_loading Then RaiseEvent PropertiesChanged(Me, EventArgs.Empty)
+        End Sub
+
+        ''' <summary>Clears the value of the editors that use these settings.</summary>
+        Public Sub ResetText()
+            RaiseEvent TextReset(Me, EventArgs.Empty)
         End Sub
 
         ''' <summary>The text shown for a value.</summary>
@@ -106,6 +113,7 @@ Namespace DevExpress.XtraEditors.Repository
         ''' that holds the value (EditValue, Checked …) and returns that editor.</summary>
         Public Overridable Function NotifyEdited(ByVal oldValue As Object, ByVal newValue As Object) As BaseEdit
             Dim ed As BaseEdit = CreateEditor()
+            ed.StopFollowingProperties()
             ed.SetValueSilently(oldValue)
             ed.EditValue = newValue
             Return ed
