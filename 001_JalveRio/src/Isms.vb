@@ -26,7 +26,7 @@ Public Class Isms
 
 
     Dim db As dbComm
-    Dim bmo3x As BmoOnline
+    Dim WELSALIX3x As BmoOnline
 
     ''' <summary>
     ''' Returns received_date of the newest stored reply. It returns DateTime.MinValue when the
@@ -228,9 +228,9 @@ Public Class Isms
         varSMSheader = SMSHeader
 
         db = New dbComm(sqlceloc_str, sqlServerloc_str)
-        bmo3x = bmo3x_
+        WELSALIX3x = bmo3x_
 
-        contacts_cls = New ixlavel.Contacts(bmo3x, companyid_str, varAPIKey, branchid, varCurrency, sqlceloc_str, sqlServerloc_str)
+        contacts_cls = New ixlavel.Contacts(WELSALIX3x, companyid_str, varAPIKey, branchid, varCurrency, sqlceloc_str, sqlServerloc_str)
 
     End Sub
 
@@ -787,7 +787,7 @@ Public Class Isms
         End If
 
 
-        smsDefaultCode = Trim(BMOAdmin3x.varSMSDefaultCountryCode)
+        smsDefaultCode = Trim(WELSALIXAdmin3x.varSMSDefaultCountryCode)
 
         ' A blank country code setting falls back to "60".
         If smsDefaultCode = "" Then smsDefaultCode = "60"
@@ -1277,8 +1277,8 @@ Public Class Isms
                         Dim msgval As String
                         Dim sms_break_secondsval As Integer
 
-                        usernameval = HttpUtility.UrlEncode(bmo3x.currentUsername)
-                        passwordval = HttpUtility.UrlEncode(bmo3x.currentpassword)
+                        usernameval = HttpUtility.UrlEncode(WELSALIX3x.currentUsername)
+                        passwordval = HttpUtility.UrlEncode(WELSALIX3x.currentpassword)
                         dstnoval = HttpUtility.UrlEncode(val_bulk_phoneno)
                         msgval = HttpUtility.UrlEncode(val_bulk_msg)
                         ' Val returns a Double, and assigning it to an Integer rounds to even. 1.5
@@ -1295,12 +1295,12 @@ Public Class Isms
 
                         val_sms_info = ""
 
-                        If BMOAdmin3x.varXpressWaiterGatewayIP <> "" Then
+                        If WELSALIXAdmin3x.varXpressWaiterGatewayIP <> "" Then
                             Dim tcp_client As clsTCPClient
                             Dim ret_sms_reply As String
 
 
-                            tcp_client = New clsTCPClient(BMOAdmin3x.varXpressWaiterGatewayIP, BMOAdmin3x.varXpressWaiterGatewayPort)
+                            tcp_client = New clsTCPClient(WELSALIXAdmin3x.varXpressWaiterGatewayIP, WELSALIXAdmin3x.varXpressWaiterGatewayPort)
                             val_sms_info = tcp_client.sendMsg(xw_url)
 
 
@@ -1547,8 +1547,8 @@ Public Class Isms
         Dim valmsg As String
         Dim valSMSInfo As String
 
-        valusername = HttpUtility.UrlEncode(bmo3x.currentUsername)
-        valpassword = HttpUtility.UrlEncode(bmo3x.currentpassword)
+        valusername = HttpUtility.UrlEncode(WELSALIX3x.currentUsername)
+        valpassword = HttpUtility.UrlEncode(WELSALIX3x.currentpassword)
         valphoneno = HttpUtility.UrlEncode(limited_phone_csv)
         valmsg = HttpUtility.UrlEncode(msg)
 
@@ -1558,7 +1558,7 @@ Public Class Isms
 
         valSMSInfo = "xw_sms_send_bulk(^|^)" & "un=" & valusername & "~~pwd=" & valpassword & "~~dstno=" & valphoneno & "~~msg=" & valmsg & "~~type=" & characterType & "~~sendid=" & "~~agreedterm=YES" & "~~campaignuuid=" & campaign_uuid & "<EOF>"
 
-        If BMOAdmin3x.varXpressWaiterGatewayIP <> "" Then
+        If WELSALIXAdmin3x.varXpressWaiterGatewayIP <> "" Then
             Dim tcp_client As clsTCPClient
             Dim msg_reply As String
             Dim val_sms_id As String
@@ -1571,7 +1571,7 @@ Public Class Isms
             Dim val_xw_camp_dtl_iud As String
             Dim cmd As SqlClient.SqlCommand
 
-            tcp_client = New clsTCPClient(BMOAdmin3x.varXpressWaiterGatewayIP, BMOAdmin3x.varXpressWaiterGatewayPort)
+            tcp_client = New clsTCPClient(WELSALIXAdmin3x.varXpressWaiterGatewayIP, WELSALIXAdmin3x.varXpressWaiterGatewayPort)
             msg_reply = tcp_client.sendMsg(valSMSInfo)
 
             ' limited_cust_uuid_csv is paired by position with the numbers and stored as

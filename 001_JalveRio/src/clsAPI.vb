@@ -41,7 +41,7 @@ Public Class clsAPI
 
             ' A missing username or pwd key throws and also ends in "". A caller cannot tell a
             ' malformed message from a rejected login.
-            If BMO3x.validateUser(dict("username").ToString, dict("pwd").ToString, BMO3x.locname) = False Then
+            If WELSALIX3x.validateUser(dict("username").ToString, dict("pwd").ToString, WELSALIX3x.locname) = False Then
                 Return ""
             End If
 
@@ -270,7 +270,7 @@ Public Class clsAPI
                             .Parameters.AddWithValue("@qno_format", qno)
                             .Parameters.AddWithValue("@prefix", prefix)
                             ' companyid falls back to an empty string when it is Nothing.
-                            .Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                            .Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                             .Parameters.AddWithValue("@qno_hist_uuid", qnoHistUUID)
                             .Parameters.AddWithValue("@qnouuid", qnouuid)
                             .Parameters.AddWithValue("@phone", sPhone)

@@ -811,7 +811,7 @@ Partial Public Class clsAdmin3x_local
         ' The file that was just written is decrypted and loaded again. The in-memory settings
         ' then match what is actually on disk, not only what the fields held before the save. The
         ' client-server block and the re-login below depend on this reload having run first.
-        loaddicWELSALIXSetting(des.ReadFile(generalSettingFileloc, ""))
+        loaddicBMOSetting(des.ReadFile(generalSettingFileloc, ""))
 
         If varSystemDatabaseType = "clientserver" Then
             If WELSALIXAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") Then

@@ -627,36 +627,36 @@ Partial Public Class clsAdmin3x_local
                     varDollarBtn50 = Val(ary(1).ToString.Trim)
 
                 Case "varBMOModule"
-                    ' Only the names of these fourteen bmoModule members are recognised. Any other
+                    ' Only the names of these fourteen welsalixModule members are recognised. Any other
                     ' text, including empty text, leaves varBMOModule unchanged.
-                    If ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.POS) Then
-                        varBMOModule = bmoModule.POS
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.HRM) Then
-                        varBMOModule = bmoModule.HRM
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.INV) Then
-                        varBMOModule = bmoModule.INV
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.ISK) Then
-                        varBMOModule = bmoModule.ISK
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.CLK) Then
-                        varBMOModule = bmoModule.CLK
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.QUE_MNG) Then
-                        varBMOModule = bmoModule.QUE_MNG
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.QUE_DIS) Then
-                        varBMOModule = bmoModule.QUE_DIS
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.CTI) Then
-                        varBMOModule = bmoModule.CTI
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.ACC) Then
-                        varBMOModule = bmoModule.ACC
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.BAR) Then
-                        varBMOModule = bmoModule.BAR
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.KIT) Then
-                        varBMOModule = bmoModule.KIT
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.WORKSHOP) Then
-                        varBMOModule = bmoModule.WORKSHOP
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.CRM) Then
-                        varBMOModule = bmoModule.CRM
-                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(bmoModule), bmoModule.CRONJOB) Then
-                        varBMOModule = bmoModule.CRONJOB
+                    If ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.POS) Then
+                        varBMOModule = welsalixModule.POS
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.HRM) Then
+                        varBMOModule = welsalixModule.HRM
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.INV) Then
+                        varBMOModule = welsalixModule.INV
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.ISK) Then
+                        varBMOModule = welsalixModule.ISK
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CLK) Then
+                        varBMOModule = welsalixModule.CLK
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.QUE_MNG) Then
+                        varBMOModule = welsalixModule.QUE_MNG
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.QUE_DIS) Then
+                        varBMOModule = welsalixModule.QUE_DIS
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CTI) Then
+                        varBMOModule = welsalixModule.CTI
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.ACC) Then
+                        varBMOModule = welsalixModule.ACC
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.BAR) Then
+                        varBMOModule = welsalixModule.BAR
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.KIT) Then
+                        varBMOModule = welsalixModule.KIT
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.WORKSHOP) Then
+                        varBMOModule = welsalixModule.WORKSHOP
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CRM) Then
+                        varBMOModule = welsalixModule.CRM
+                    ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CRONJOB) Then
+                        varBMOModule = welsalixModule.CRONJOB
                     End If
 
                 Case "varReceipt80mm"

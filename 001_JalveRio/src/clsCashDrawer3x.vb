@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Opens the cash drawer in one of two ways: it sends a kick byte sequence to a printer, or it
-''' writes to a serial port. All settings are read from BMOAdmin3x.
+''' writes to a serial port. All settings are read from WELSALIXAdmin3x.
 ''' </summary>
 Public Class clsCashDrawer3x
 
@@ -8,14 +8,14 @@ Public Class clsCashDrawer3x
     Public Sub New()
         ' The port is configured only when the drawer is enabled and both port and baud are set.
         ' open_cash_drawer checks the same port and baud condition before it uses the serial path.
-        If BMOAdmin3x.varCashDrawer AndAlso (BMOAdmin3x.varCashDrawerPort <> "" And BMOAdmin3x.varCashDrawerBaud <> "") Then
+        If WELSALIXAdmin3x.varCashDrawer AndAlso (WELSALIXAdmin3x.varCashDrawerPort <> "" And WELSALIXAdmin3x.varCashDrawerBaud <> "") Then
             Try
                 With spCash
                     .ParityReplace = 59
-                    .PortName = BMOAdmin3x.varCashDrawerPort
+                    .PortName = WELSALIXAdmin3x.varCashDrawerPort
                     ' CInt throws on a non-numeric baud value. The Catch shows the error and
                     ' leaves the port unconfigured.
-                    .BaudRate = CInt(BMOAdmin3x.varCashDrawerBaud)
+                    .BaudRate = CInt(WELSALIXAdmin3x.varCashDrawerBaud)
                     .Parity = IO.Ports.Parity.None
                     .DataBits = 8
                     .StopBits = IO.Ports.StopBits.One
@@ -30,19 +30,19 @@ Public Class clsCashDrawer3x
         End If
     End Sub
     Public Sub open_cash_drawer()
-        If BMOAdmin3x.varCashDrawer = True Then
+        If WELSALIXAdmin3x.varCashDrawer = True Then
             Dim cmdArr() As String
             Dim cmdStr As String
-            If BMOAdmin3x.varEnableCashDrawerKickCommand = True Then
+            If WELSALIXAdmin3x.varEnableCashDrawerKickCommand = True Then
                 ' The kick command is a comma-separated list of decimal codes, e.g. "1,2,3"
                 ' becomes Chr(1) & Chr(2) & Chr(3). Val turns any non-numeric item into Chr(0).
-                cmdArr = BMOAdmin3x.varCashDrawerKickCommand.Split(",")
+                cmdArr = WELSALIXAdmin3x.varCashDrawerKickCommand.Split(",")
                 cmdStr = ""
                 For Each b In cmdArr
                     cmdStr = cmdStr & Chr(Val(b))
                 Next
-                SendStringToPrinter(BMOAdmin3x.varCashDrawerKickCommandPrinter, cmdStr)
-            ElseIf BMOAdmin3x.varCashDrawerPort <> "" And BMOAdmin3x.varCashDrawerBaud <> "" Then
+                SendStringToPrinter(WELSALIXAdmin3x.varCashDrawerKickCommandPrinter, cmdStr)
+            ElseIf WELSALIXAdmin3x.varCashDrawerPort <> "" And WELSALIXAdmin3x.varCashDrawerBaud <> "" Then
                 Try
                     spCash.Open()
                     spCash.Write(" ")

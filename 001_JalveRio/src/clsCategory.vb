@@ -64,7 +64,7 @@ Public Class clsCategory
         sql = "Select c.categoryuuid, c.category, c.pickupdt_enable, c.pickupdt_day, c.warranty_enable, c.warranty_day, c.service_enable, c.service_day, c.description, c.instruction, c.pos_display, p.category As p_category, p.categoryuuid as p_catuuid, coalesce(c.disable, 0) as disable, c.voucher, coalesce(c.voucher_minimum_usage, 0) as voucher_minimum_usage, c.cust_prepaid, coalesce(c.discount, 0) as discount, c.discount_type, coalesce(c.discount_enabled, 0) as discount_enabled, c.tax_value, c.tax_type, c.tax_enable, c.batch, coalesce(c.sequence, 0) as sequence, c.colour, coalesce(c.category_all_branch, 1) as category_all_branch, coalesce(c.category_image, '') as category_image,c.level,coalesce(c.purchase_limit, 0) as purchase_limit, c.offline,coalesce(c.datecreation, '1900-01-01 00:00:00') as datecreation, coalesce(c.discount_time_type_cat, '') as discount_time_type_cat, coalesce(c.discount_time_from_cat, '1900-01-01 00:00:00') as discount_time_from_cat, coalesce(c.discount_time_to_cat, '1900-01-01 00:00:00') as discount_time_to_cat, coalesce(c.terminal_no_cat, '') as terminal_no_cat From itemcategory c Left Join itemcategory p On c.parent_catuuid = p.categoryuuid where c.companyid=@companyid and (c.offline != '3' or c.offline is null) " & criteria & " order by c.level, sequence, c.category desc;"
 
         cmd = getCmd()
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         cmd.Connection.Open()
         cmd.CommandText = sql
         dtr = cmd.ExecuteReader

@@ -7,7 +7,7 @@ Public Class clsCompany
     Sub setDeductItemInvoiceDO(ByVal deductAtInvoice As Boolean, Optional ByVal deductAtDO As Boolean = False)
         Dim cmd As SqlClient.SqlCommand
         cmd = getCmd()
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         cmd.Connection.Open()
 
         If deductAtInvoice = True Then
@@ -25,7 +25,7 @@ Public Class clsCompany
     Function getDeductItemInvoice() As Boolean
         Dim cmd As SqlClient.SqlCommand
         cmd = getCmd()
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         cmd.Connection.Open()
 
         Dim dedInv As Integer
@@ -50,7 +50,7 @@ Public Class clsCompany
     Function getDeductItemCS() As Boolean
         Dim cmd As SqlClient.SqlCommand
         cmd = getCmd()
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         cmd.Connection.Open()
 
         Dim dedCS As Integer
@@ -74,7 +74,7 @@ Public Class clsCompany
     Sub setDeductItemCSDO(ByVal deductAtCS As Boolean, Optional ByVal deductAtDO As Boolean = False)
         Dim cmd As SqlClient.SqlCommand
         cmd = getCmd()
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         cmd.Connection.Open()
 
         If deductAtCS = True Then
@@ -103,7 +103,7 @@ Public Class clsCompany
         value = value.Replace("\", "\\")
         cmd.Parameters.AddWithValue("@conf_key", conf_key)
         cmd.Parameters.AddWithValue("@value", value)
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid.ToString)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid.ToString)
 
         sqlCmd = "select configuration_value from configuration where configuration_key=@conf_key"
 
@@ -142,7 +142,7 @@ Public Class clsCompany
 
         sqlCmd = "select configuration_value from configuration where configuration_key=@conf_key and companyid=@companyid"
         cmd.Parameters.AddWithValue("@conf_key", conf_key)
-        cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
 
         cmd.CommandText = sqlCmd
         Dim dtr As SqlClient.SqlDataReader

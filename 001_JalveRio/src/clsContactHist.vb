@@ -278,7 +278,7 @@ Public Class clsContactHist
         Dim doc_uuid As String = Guid.NewGuid().ToString()
         sqlcmd.CommandText = "insert into contacthistory_doc (contacthist_docuuid, histuuid, companyid, filepath, filename, refuuid, type, create_date) values (@doc_uuid, @histuuid, @companyid, @filepath, @filename, @refuuid, @type, @create_date)"
         sqlcmd.Parameters.AddWithValue("@doc_uuid", doc_uuid)
-        sqlcmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        sqlcmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         sqlcmd.Parameters.AddWithValue("@filepath", If(filepath, ""))
         sqlcmd.Parameters.AddWithValue("@refuuid", If(refuuid, ""))
         sqlcmd.Parameters.AddWithValue("@create_date", Now.ToString("yyyy-MM-dd HH:mm:ss"))
@@ -297,7 +297,7 @@ Public Class clsContactHist
 
         sqlcmd.CommandText = "update contacthistory_doc set histuuid = @histuuid, companyid = @companyid, filename = @filename, filepath = @filepath, refuuid = @refuuid, type = @type, update_date = @update_date where contacthist_docuuid = @docuuid"
         sqlcmd.Parameters.AddWithValue("@histuuid", If(histuuid, ""))
-        sqlcmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        sqlcmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         sqlcmd.Parameters.AddWithValue("@filename", If(filename, ""))
         sqlcmd.Parameters.AddWithValue("@filepath", If(filepath, ""))
         sqlcmd.Parameters.AddWithValue("@refuuid", If(refuuid, ""))
@@ -399,7 +399,7 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@histuuid", histuuid)
         cmd1.Parameters.AddWithValue("@taskuuid", If(c.taskuuid, ""))
         cmd1.Parameters.AddWithValue("@customeruuid", If(c.customeruuid, ""))
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@description", If(c.description, ""))
         ' Dates are sent as "yyyy-MM-dd HH:mm:ss" text. A DateTime field left unset in c goes out
         ' as "0001-01-01 00:00:00", so callers set every date field, including the collection
@@ -410,7 +410,7 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@calendar_display", calendar_display)
         cmd1.Parameters.AddWithValue("@createdate", Now.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@history_date", c.history_date.ToString("yyyy-MM-dd HH:mm:ss"))
-        cmd1.Parameters.AddWithValue("@created_by", If(BMO3x.currentAdminID, ""))
+        cmd1.Parameters.AddWithValue("@created_by", If(WELSALIX3x.currentAdminID, ""))
         cmd1.Parameters.AddWithValue("@remind_cust", remind_cust)
         cmd1.Parameters.AddWithValue("@remind_admin", remind_admin)
         cmd1.Parameters.AddWithValue("@statusuuid", If(c.statusuuid, ""))
@@ -426,7 +426,7 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@cheque_other", If(c.cheque_other, ""))
         cmd1.Parameters.AddWithValue("@transit", transit)
         cmd1.Parameters.AddWithValue("@location", If(c.location, ""))
-        cmd1.Parameters.AddWithValue("@created_byuuid", If(BMO3x.currentAdminUUID, ""))
+        cmd1.Parameters.AddWithValue("@created_byuuid", If(WELSALIX3x.currentAdminUUID, ""))
         cmd1.Parameters.AddWithValue("@promise_pay_date", c.promise_pay_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@next_call_date", c.next_call_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@clientuuid", If(c.clientuuid, ""))
@@ -496,7 +496,7 @@ Public Class clsContactHist
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@taskuuid", If(c.taskuuid, ""))
         cmd1.Parameters.AddWithValue("@customeruuid", If(c.customeruuid, ""))
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@description", If(c.description, ""))
         cmd1.Parameters.AddWithValue("@reminder_date", c.reminder_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@remind_by_email", remind_by_email)
@@ -518,8 +518,8 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@location", If(c.location, ""))
         cmd1.Parameters.AddWithValue("@service_by", c.service_by.ToString)
         cmd1.Parameters.AddWithValue("@updated_on", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
-        cmd1.Parameters.AddWithValue("@updated_by", If(BMO3x.currentAdminID, ""))
-        cmd1.Parameters.AddWithValue("@updated_byuuid", If(BMO3x.currentAdminUUID, ""))
+        cmd1.Parameters.AddWithValue("@updated_by", If(WELSALIX3x.currentAdminID, ""))
+        cmd1.Parameters.AddWithValue("@updated_byuuid", If(WELSALIX3x.currentAdminUUID, ""))
         cmd1.Parameters.AddWithValue("@promise_pay_date", c.promise_pay_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@next_call_date", c.next_call_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@clientuuid", If(c.clientuuid, ""))
@@ -769,7 +769,7 @@ Public Class clsContactHist
     ''' </summary>
     Public Sub populateServiceStatusCbo(ByRef ctrl As ComboBox)
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select statusuuid, status_name from contacthistory_status where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         ctrl.DataSource = dt
         ctrl.DisplayMember = "status_name"
@@ -796,12 +796,12 @@ Public Class clsContactHist
         sql = "insert into contacthistory_serviceby(serviceuuid, companyid, histuuid, servicebyuuid, createdby, createdon, offline, createdbyuuid) values(@serviceuuid, @companyid, @histuuid, @servicebyuuid, @createdby, @createdon, '1', @createdbyuuid);"
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@serviceuuid", servicebyuuid)
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@histuuid", If(historyuuid, ""))
         cmd1.Parameters.AddWithValue("@servicebyuuid", adminuuid)
-        cmd1.Parameters.AddWithValue("@createdby", If(BMO3x.currentAdminID, ""))
+        cmd1.Parameters.AddWithValue("@createdby", If(WELSALIX3x.currentAdminID, ""))
         cmd1.Parameters.AddWithValue("@createdon", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
-        cmd1.Parameters.AddWithValue("@createdbyuuid", If(BMO3x.currentAdminUUID, ""))
+        cmd1.Parameters.AddWithValue("@createdbyuuid", If(WELSALIX3x.currentAdminUUID, ""))
         cmd1.ExecuteNonQuery()
 
         cmd1.Connection.Close()
@@ -811,12 +811,12 @@ Public Class clsContactHist
         Dim target_admin, current_admin As String
 
         target_admin = contact_dll.getAdminUserName(adminuuid)
-        current_admin = contact_dll.getAdminUserName(BMO3x.currentAdminUUID)
+        current_admin = contact_dll.getAdminUserName(WELSALIX3x.currentAdminUUID)
 
         ' The alert refers to the new serviceuuid, not to the history record. Its text reads
         ' "(S.R) <description>  for <company name> assigned to <target user> by <current user>",
         ' with two spaces before "for".
-        alert_dll.insertAlert(customeruuid, servicebyuuid, "contacthistory_serviceby", "(S.R) " & hist_desc & "  for " & cust_name & " assigned to " & target_admin & " by " & current_admin, ixlavel.clsAlert3x.alertType.contact_history_service_request, BMO3x.currentAdminUUID, adminuuid, 0, False)
+        alert_dll.insertAlert(customeruuid, servicebyuuid, "contacthistory_serviceby", "(S.R) " & hist_desc & "  for " & cust_name & " assigned to " & target_admin & " by " & current_admin, ixlavel.clsAlert3x.alertType.contact_history_service_request, WELSALIX3x.currentAdminUUID, adminuuid, 0, False)
     End Sub
 
     ''' <summary>
@@ -866,7 +866,7 @@ Public Class clsContactHist
     ''' </summary>
     Public Function getServiceStatus() As String
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select statusuuid, status_name from contacthistory_status where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         Dim ret_str = ""
         If dt.Rows.Count > 0 Then
@@ -889,7 +889,7 @@ Public Class clsContactHist
     ''' </summary>
     Public Function getAdmin() As String
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select adminuuid, usercode from admin where company_id = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         Dim ret_str = ""
         If dt.Rows.Count > 0 Then
@@ -943,7 +943,7 @@ Public Class clsContactHist
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@task_uuid", task_uuid)
         cmd1.Parameters.AddWithValue("@task_no", If(c.task_no, ""))
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@task_date", c.task_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@start_date", c.start_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@end_date", c.end_date.ToString("yyyy-MM-dd HH:mm:ss"))
@@ -956,8 +956,8 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@task_transport", If(c.task_transport, ""))
         cmd1.Parameters.AddWithValue("@status", If(c.status, ""))
         cmd1.Parameters.AddWithValue("@priority", If(c.priority, ""))
-        cmd1.Parameters.AddWithValue("@created_by", If(BMO3x.currentAdminID, ""))
-        cmd1.Parameters.AddWithValue("@created_byuuid", If(BMO3x.currentAdminUUID, ""))
+        cmd1.Parameters.AddWithValue("@created_by", If(WELSALIX3x.currentAdminID, ""))
+        cmd1.Parameters.AddWithValue("@created_byuuid", If(WELSALIX3x.currentAdminUUID, ""))
         cmd1.Parameters.AddWithValue("@created_on", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@subject", If(c.subject, ""))
         cmd1.Parameters.AddWithValue("@reminder_date", c.reminder_date.ToString("yyyy-MM-dd HH:mm:ss"))
@@ -1036,8 +1036,8 @@ Public Class clsContactHist
         cmd1.Parameters.AddWithValue("@task_transport", If(c.task_transport, ""))
         cmd1.Parameters.AddWithValue("@status", If(c.status, ""))
         cmd1.Parameters.AddWithValue("@priority", If(c.priority, ""))
-        cmd1.Parameters.AddWithValue("@update_by", If(BMO3x.currentAdminID, ""))
-        cmd1.Parameters.AddWithValue("@update_byuuid", If(BMO3x.currentAdminUUID, ""))
+        cmd1.Parameters.AddWithValue("@update_by", If(WELSALIX3x.currentAdminID, ""))
+        cmd1.Parameters.AddWithValue("@update_byuuid", If(WELSALIX3x.currentAdminUUID, ""))
         cmd1.Parameters.AddWithValue("@update_on", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@reminder_date", c.reminder_date.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd1.Parameters.AddWithValue("@reminder_chk", reminder1.ToString)
@@ -1153,7 +1153,7 @@ Public Class clsContactHist
         ' The display text looks like "[T-12] - Boiler check". In SQL Server a NULL task_no or
         ' subject makes the whole text NULL under the default CONCAT_NULL_YIELDS_NULL setting.
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select task_uuid, ( '[' + task_no + '] - ' + subject ) as subject  from contacthistory_task where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         ctrl.DataSource = dt
         ctrl.DisplayMember = "subject"
@@ -1257,7 +1257,7 @@ Public Class clsContactHist
     ''' </summary>
     Public Function getCurrencyList() As String
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select currencies_uuid, code, default_currency from currencies where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         Dim ret_str = ""
         If dt.Rows.Count > 0 Then
@@ -1284,7 +1284,7 @@ Public Class clsContactHist
 
         sql = "select count(histuuid) from contacthistory where companyid = @companyid and histuuid = @histuuid and (offline <> '3' or offline is null);"
         cmd1.CommandText = sql
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@histuuid", If(histuuid, ""))
         isContactHistoryExists = cmd1.ExecuteScalar
 
@@ -1303,7 +1303,7 @@ Public Class clsContactHist
 
         sql = "select count(task_uuid) from contacthistory_task where companyid = @companyid and task_uuid = @task_uuid and (offline <> '3' or offline is null);"
         cmd1.CommandText = sql
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@task_uuid", If(task_uuid, ""))
         isContactHistoryTaskExists = cmd1.ExecuteScalar
 
@@ -1314,7 +1314,7 @@ Public Class clsContactHist
         ' Rows with companyid 0 are listed for every company alongside the company's own. offline
         ' is compared as a number here.
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select task_type_uuid, task_type_name from task_type where (companyid=0 or companyid=@companyid) and (offline <> 3 or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         ctrl.DataSource = dt
         ctrl.DisplayMember = "task_type_name"
@@ -1337,11 +1337,11 @@ Public Class clsContactHist
         sql = "insert into contacthistory_task_member(memuuid, companyid, adminuuid, taskuuid, adminid, offline) values (@memuuid, @companyid, @adminuuid, @taskuuid, @adminid, '1');"
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@memuuid", memuuid)
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@adminuuid", adminuuid)
         cmd1.Parameters.AddWithValue("@taskuuid", If(taskuuid, ""))
         ' The numeric admin id is looked up from the uuid for each member row.
-        cmd1.Parameters.AddWithValue("@adminid", CStr(BMO3x.getAdminIDviaUUID(adminuuid)))
+        cmd1.Parameters.AddWithValue("@adminid", CStr(WELSALIX3x.getAdminIDviaUUID(adminuuid)))
         cmd1.ExecuteNonQuery()
 
         cmd1.Connection.Close()
@@ -1351,11 +1351,11 @@ Public Class clsContactHist
         Dim target_admin, current_admin As String
 
         target_admin = contact_dll.getAdminUserName(adminuuid)
-        current_admin = contact_dll.getAdminUserName(BMO3x.currentAdminUUID)
+        current_admin = contact_dll.getAdminUserName(WELSALIX3x.currentAdminUUID)
 
         ' The alert refers to taskuuid. Its text starts "(S.R.GRP) " followed by the task
         ' description, with two spaces before "for".
-        alert_dll.insertAlert(customeruuid, taskuuid, "contacthistory_task_member", "(S.R.GRP) " & hist_desc & "  for " & cust_name & " assigned to " & target_admin & " by " & current_admin, ixlavel.clsAlert3x.alertType.contact_history_service_request_group, BMO3x.currentAdminUUID, adminuuid, 0, False)
+        alert_dll.insertAlert(customeruuid, taskuuid, "contacthistory_task_member", "(S.R.GRP) " & hist_desc & "  for " & cust_name & " assigned to " & target_admin & " by " & current_admin, ixlavel.clsAlert3x.alertType.contact_history_service_request_group, WELSALIX3x.currentAdminUUID, adminuuid, 0, False)
     End Sub
 
     Public Function get_contactHistory_task_member_count(ByVal taskuuid As String, ByVal adminuuid As String) As Integer
@@ -1437,7 +1437,7 @@ Public Class clsContactHist
 
     Public Sub populateServiceTaskClientCbo(ByRef ctrl As ComboBox)
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select contacthistory_clientuuid, contacthistory_client_name from contacthistory_client where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         ctrl.DataSource = dt
         ctrl.DisplayMember = "contacthistory_client_name"
@@ -1448,7 +1448,7 @@ Public Class clsContactHist
 
     Public Sub populateServiceTaskCollectorCbo(ByRef ctrl As ComboBox)
         Dim dt As New DataTable, adp As SqlDataAdapter = modGlobals.getAdp("Select contacthistory_collectoruuid, contacthistory_collector_name from contacthistory_collector where companyid = @companyid and (offline <> '3' or offline is null);")
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.Fill(dt)
         ctrl.DataSource = dt
         ctrl.DisplayMember = "contacthistory_collector_name"
@@ -1497,7 +1497,7 @@ Public Class clsContactHist
         sql = "insert into contacthistory_status(statusuuid, companyid, status_name, offline) values(@statusuuid, @companyid, @status_name, '1');"
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@statusuuid", newStatusUUID)
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@status_name", If(serviceStatusName, ""))
         Try
             cmd1.ExecuteNonQuery()
@@ -1549,7 +1549,7 @@ Public Class clsContactHist
         sql = "insert into contacthistory_collector(contacthistory_collectoruuid, companyid, contacthistory_collector_name, offline) values(@collectoruuid, @companyid, @collector_name, '1');"
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@collectoruuid", newCollectorUUID)
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@collector_name", If(contactHistoryCollector, ""))
         Try
             cmd1.ExecuteNonQuery()
@@ -1600,7 +1600,7 @@ Public Class clsContactHist
         sql = "insert into contacthistory_client(contacthistory_clientuuid, companyid, contacthistory_client_name, offline) values(@clientuuid, @companyid, @client_name, '1');"
         cmd1.CommandText = sql
         cmd1.Parameters.AddWithValue("@clientuuid", newClientUUID)
-        cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd1.Parameters.AddWithValue("@client_name", If(contactHistoryClient, ""))
         Try
             cmd1.ExecuteNonQuery()

@@ -100,13 +100,13 @@ Public Class clsDO
         Public tax_gluuid As String = ""
     End Class
     ''' <summary>
-    ''' True only when companyinfo.branch_config for BMO3x.companyid is 1. In that case getnewDONo
+    ''' True only when companyinfo.branch_config for WELSALIX3x.companyid is 1. In that case getnewDONo
     ''' reads and writes the branch-level DO_PRE/DO_SUF instead of the company-level ones.
     ''' </summary>
     Public Function getBranchConfig() As Boolean
         Dim cmd As SqlClient.SqlCommand = getCmd()
         cmd.Connection.Open()
-        cmd.CommandText = "Select branch_config from companyinfo where companyid=" & BMO3x.companyid
+        cmd.CommandText = "Select branch_config from companyinfo where companyid=" & WELSALIX3x.companyid
         ' A NULL column comes back as DBNull, whose ToString is "", so Val gives 0 and the result
         ' is False. A missing row returns Nothing instead, and ToString on that throws.
         Dim branch_config As Integer = Val(cmd.ExecuteScalar.ToString)
@@ -127,11 +127,11 @@ Public Class clsDO
         Dim do_pre As String = ""
         Dim do_suf As String = ""
         If branch_config = True Then
-            do_pre = BMO3x.getConfigPara_branch("DO_PRE")
-            do_suf = BMO3x.getConfigPara_branch("DO_SUF")
+            do_pre = WELSALIX3x.getConfigPara_branch("DO_PRE")
+            do_suf = WELSALIX3x.getConfigPara_branch("DO_SUF")
         Else
-            do_pre = BMO3x.getConfigPara("DO_PRE")
-            do_suf = BMO3x.getConfigPara("DO_SUF")
+            do_pre = WELSALIX3x.getConfigPara("DO_PRE")
+            do_suf = WELSALIX3x.getConfigPara("DO_SUF")
         End If
         ' The stored suffix sets both the number and its zero-padded width. For example, "0042"
         ' gives num 42 and the format "0000", so the result is prefix & "0042".
@@ -146,9 +146,9 @@ Public Class clsDO
         If save = True Then
             Dim newsuf As String = (num + 1).ToString(numpad)
             If branch_config = True Then
-                BMO3x.setConfigPara_branch("DO_SUF", newsuf)
+                WELSALIX3x.setConfigPara_branch("DO_SUF", newsuf)
             Else
-                BMO3x.setConfigPara("DO_SUF", newsuf)
+                WELSALIX3x.setConfigPara("DO_SUF", newsuf)
             End If
         End If
         Return do_pre & num.ToString(numpad)
@@ -395,7 +395,7 @@ Public Class clsDO
     ''' <summary>
     ''' Returns reserved stock for refuuid to the inventoryitem_balance rows it was taken from. Each
     ''' release adds to the balance, logs a positive transaction with the description prefixed
-    ''' "Release " and updates the on-hand cache for BMO3x.locuuid.
+    ''' "Release " and updates the on-hand cache for WELSALIX3x.locuuid.
     ''' </summary>
     Private Sub releaseItemSingleToBalance(ByVal refuuid As String, ByVal qty_to_release As Integer)
         Dim cmd As SqlClient.SqlCommand = getCmd()
@@ -437,12 +437,12 @@ Public Class clsDO
                 cmd1.CommandText = "Insert into inventoryitem_transaction (transactionuuid, customeruuid, locuuid, balanceuuid, itemuuid, priceuuid, itemqty, currentqty, transactiondate, companyid, itemprice, description, currency, refuuid, refuuid1, refuuid2, refuuid3, offline) values (@transactionuuid,@customeruuid,@locuuid,@balanceuuid,@itemuuid,@priceuuid," & qty_to_release2.ToString & ",@currentqty,@transactiondate,@companyid,@itemprice,@description,'',@refuuid,'','','',1)"
                 cmd1.Parameters.AddWithValue("@transactionuuid", transactionuuid1)
                 cmd1.Parameters.AddWithValue("@customeruuid", customeruuid)
-                cmd1.Parameters.AddWithValue("@locuuid", If(BMO3x.locuuid, ""))
+                cmd1.Parameters.AddWithValue("@locuuid", If(WELSALIX3x.locuuid, ""))
                 cmd1.Parameters.AddWithValue("@itemuuid", itemuuid)
                 cmd1.Parameters.AddWithValue("@priceuuid", priceuuid)
                 cmd1.Parameters.AddWithValue("@currentqty", CStr(qty_to_release_INV))
                 cmd1.Parameters.AddWithValue("@transactiondate", nowstr)
-                cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                 cmd1.Parameters.AddWithValue("@itemprice", CStr(itemprice))
                 cmd1.Parameters.AddWithValue("@description", "Release " & description)
                 cmd1.Parameters.AddWithValue("@refuuid", If(refuuid, ""))
@@ -454,7 +454,7 @@ Public Class clsDO
                 Dim onhandCache(1) As ixlavel.onHandCacheList
                 onhandCache(0).itemuuid = itemuuid
                 onhandCache(0).qty = qty_to_release2
-                onhandCache(0).location = BMO3x.locuuid
+                onhandCache(0).location = WELSALIX3x.locuuid
                 invItem_dll.updateOnHandCache(onhandCache)
                 Exit While
             ElseIf itemqty < qty_to_release Then
@@ -469,12 +469,12 @@ Public Class clsDO
                 cmd1.CommandText = "Insert into inventoryitem_transaction (transactionuuid, customeruuid, locuuid, balanceuuid, itemuuid, priceuuid, itemqty, currentqty, transactiondate, companyid, itemprice, description, currency, refuuid, refuuid1, refuuid2, refuuid3, offline) values (@transactionuuid,@customeruuid,@locuuid,@balanceuuid,@itemuuid,@priceuuid," & qty_to_release2.ToString & ",@currentqty,@transactiondate,@companyid,@itemprice,@description,'',@refuuid,'','','',1)"
                 cmd1.Parameters.AddWithValue("@transactionuuid", transactionuuid1)
                 cmd1.Parameters.AddWithValue("@customeruuid", customeruuid)
-                cmd1.Parameters.AddWithValue("@locuuid", If(BMO3x.locuuid, ""))
+                cmd1.Parameters.AddWithValue("@locuuid", If(WELSALIX3x.locuuid, ""))
                 cmd1.Parameters.AddWithValue("@itemuuid", itemuuid)
                 cmd1.Parameters.AddWithValue("@priceuuid", priceuuid)
                 cmd1.Parameters.AddWithValue("@currentqty", CStr(qty_to_release_INV))
                 cmd1.Parameters.AddWithValue("@transactiondate", nowstr)
-                cmd1.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                cmd1.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                 cmd1.Parameters.AddWithValue("@itemprice", CStr(itemprice))
                 cmd1.Parameters.AddWithValue("@description", "Release " & description)
                 cmd1.Parameters.AddWithValue("@refuuid", If(refuuid, ""))
@@ -483,7 +483,7 @@ Public Class clsDO
                 Dim onhandCache(1) As ixlavel.onHandCacheList
                 onhandCache(0).itemuuid = itemuuid
                 onhandCache(0).qty = qty_to_release2
-                onhandCache(0).location = BMO3x.locuuid
+                onhandCache(0).location = WELSALIX3x.locuuid
                 invItem_dll.updateOnHandCache(onhandCache)
                 qty_to_release = itemqty - qty_to_release
                 releaseItemSingleToBalance(refuuid, qty_to_release)

@@ -29,7 +29,7 @@ Public Class clsItemPrinter3x
     Public Function printReceipt(ByVal pouuid As String,
                                  Optional ByRef prtPreview As System.Windows.Forms.PrintPreviewControl = Nothing) As Boolean
         Dim cReceipt As New clsReceipt3x(modGlobals.DBloc, "")
-        Dim cReceipt_content As clsReceipt3x.receiptContent
+        Dim cReceipt_content As clsReportPrinter3x.receiptContent
         ' These flags pick the transaction and item sections of the receipt.
         cReceipt_content.TransInfo = True
         cReceipt_content.ItemDetails = True

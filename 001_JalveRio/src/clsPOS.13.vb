@@ -522,7 +522,7 @@ jumphere:
         ' A price that must be changed hands over to the on-the-fly form and returns 1 without
         ' adding a row here.
         If mustchangeprice = 1 And cancelForcePriceChangeFly = False And WELSALIX3x.getPermission(WELSALIX3x.perm_disable_edit_item_on_the_fly) = False And updateColumn = False Then
-            Dim item As ixlavel.clsInventory3x.item
+            Dim item As clsInventory3x.item
             item = inventory3x_cls.getItemViaUUID(itemuuid, priceuuid, False)
             If WELSALIXAdmin3x.varItemOnTheFlyPrice = True Then
                 frmItemOnTheFlyPrice.selectedItemPriceuuid = priceuuid

@@ -120,7 +120,7 @@ Partial Public Class clsPOS
                     cmd.CommandText = sql
                     cmd.Parameters.Clear()
                     cmd.Parameters.AddWithValue("@attachuuid", uuid)
-                    cmd.Parameters.AddWithValue("@companyid", toSqlParamText(BMO3x.companyid))
+                    cmd.Parameters.AddWithValue("@companyid", toSqlParamText(WELSALIX3x.companyid))
                     cmd.Parameters.AddWithValue("@posuuid", toSqlParamText(posuuid))
                     cmd.Parameters.AddWithValue("@attach_dtl", dgwAttach("attachdtl", u).Value.ToString())
                     cmd.Parameters.AddWithValue("@attach_type", dgwAttach("attach_type", u).Value.ToString())
@@ -193,7 +193,7 @@ Partial Public Class clsPOS
         ' Rows with offline '3' are removed attachments, and a null offline counts as present.
         cmd.CommandText = "select attachuuid, attach_dtl, attach_type from pos_attach where posuuid = @posuuid and companyid= @companyid and (offline is null or offline <> '3');"
         cmd.Parameters.AddWithValue("@posuuid", toSqlParamText(posuuid))
-        cmd.Parameters.AddWithValue("@companyid", toSqlParamText(BMO3x.companyid))
+        cmd.Parameters.AddWithValue("@companyid", toSqlParamText(WELSALIX3x.companyid))
         Dim reader As SqlDataReader = cmd.ExecuteReader()
         While reader.Read
             ' The empty offline value makes saveAttach treat loaded rows as saved and unchanged.
@@ -228,7 +228,7 @@ Partial Public Class clsPOS
         For Each rowReceiver In dtReceiverTotal.Rows
             Dim total_points As Decimal = rowReceiver("total_points")
             If rowReceiver("receiver_uuid") <> "" And total_points > 0 Then
-                Dim itemRedeem As String = BMO3x.getConfigPara("REDEMPTION_ITEM")
+                Dim itemRedeem As String = WELSALIX3x.getConfigPara("REDEMPTION_ITEM")
                 ' Redemptions are rows after the cutoff whose item is the REDEMPTION_ITEM setting.
                 ' The expiry row has an empty itemuuid, so it is never counted here.
                 sql = "Select ach.receiver_uuid, sum(amount_given) as total_points, max(commission_type) as commission_type, CONVERT(NVARCHAR(50), max(date_obtain), 20) as date_obtain, max(c.comname) as comname " & _
@@ -271,14 +271,14 @@ Partial Public Class clsPOS
                     Debug.Print(sql)
                     cmd.CommandText = sql
                     cmd.Parameters.Clear()
-                    cmd.Parameters.AddWithValue("@companyid", toSqlParamText(BMO3x.companyid))
+                    cmd.Parameters.AddWithValue("@companyid", toSqlParamText(WELSALIX3x.companyid))
                     cmd.Parameters.AddWithValue("@receiver_uuid", toSqlParamText(rowReceiver("receiver_uuid")))
                     cmd.Parameters.AddWithValue("@commission_type", toSqlParamText(rowReceiver("commission_type")))
                     cmd.Parameters.AddWithValue("@date_obtain", toSqlParamText(rowReceiver("date_obtain")))
                     cmd.ExecuteNonQuery()
                     ' One alert and one alert refresh are raised for each receiver whose points
                     ' expire.
-                    alert_dll.insertAlert(rowReceiver("receiver_uuid"), "", "", "Customer " & rowReceiver("comname") & " redeem points(" & amount_given.ToString() & ") expired", clsAlert3x.alertType.GeneralAlert, BMO3x.currentAdminUUID, "", 1, False)
+                    alert_dll.insertAlert(rowReceiver("receiver_uuid"), "", "", "Customer " & rowReceiver("comname") & " redeem points(" & amount_given.ToString() & ") expired", clsAlert3x.alertType.GeneralAlert, WELSALIX3x.currentAdminUUID, "", 1, False)
 
                     ''Version 3.3.0.4'
                     refreshPOSAlert()
@@ -299,7 +299,7 @@ Partial Public Class clsPOS
                 "where c.customeruuid = @customeruuid and c.companyid = @companyid;"
         Dim adp As SqlDataAdapter = getAdp(sql)
         adp.SelectCommand.Parameters.AddWithValue("@customeruuid", toSqlParamText(customeruuid))
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", toSqlParamText(BMO3x.companyid))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", toSqlParamText(WELSALIX3x.companyid))
         Dim dt As New DataTable
         adp.Fill(dt)
         Dim data As String() = {}
@@ -401,7 +401,7 @@ Partial Public Class clsPOS
         ' String.Count counts characters, so any search list longer than one character takes this
         ' branch. An empty varDiscCategoryItem then matches every listed category through @cat0,
         ' @cat1 and so on.
-        If categoryUUIDSearchList.Count > 1 And BMOAdmin3x.varDiscCategoryItem = "" Then
+        If categoryUUIDSearchList.Count > 1 And WELSALIXAdmin3x.varDiscCategoryItem = "" Then
             Dim inNames As New List(Of String)
             For Each searchCategory As String In categoryUUIDSearchList.Split(",")
                 inNames.Add("@cat" & categoryParams.Count)
@@ -433,7 +433,7 @@ Partial Public Class clsPOS
                      "left join member_status ms on ms.status_id = c.member_status " & _
                      "where pd.companyid = @companyid and c.customeruuid = @customeruuid " & _
                      categoryuuidSearch & _
-                     " and pd.discount_enabled = '1' and ms.status_name = 'Active' and (pd.offline <> '3' or pd.offline is null) order by discount_priority asc, minimum_purchase desc, min_qty desc, ic.level " & BMOAdmin3x.varDiscCategoryItem & ";"
+                     " and pd.discount_enabled = '1' and ms.status_name = 'Active' and (pd.offline <> '3' or pd.offline is null) order by discount_priority asc, minimum_purchase desc, min_qty desc, ic.level " & WELSALIXAdmin3x.varDiscCategoryItem & ";"
         Else
             ' Non-member rules must have an empty membership category. The constant '0' keeps
             ' enable_member_discount present so the loop reads the same columns for both queries.
@@ -441,11 +441,11 @@ Partial Public Class clsPOS
                     "left join itemcategory ic on ic.categoryuuid = pd.categoryuuid " & _
                     "where pd.companyid = @companyid and membership_category_uuid = '' " & _
                         categoryuuidSearch & _
-                    " and pd.discount_enabled = '1' and (pd.offline <> '3' or pd.offline is null) order by discount_priority asc, minimum_purchase desc, min_qty desc, ic.level " & BMOAdmin3x.varDiscCategoryItem & ";"
+                    " and pd.discount_enabled = '1' and (pd.offline <> '3' or pd.offline is null) order by discount_priority asc, minimum_purchase desc, min_qty desc, ic.level " & WELSALIXAdmin3x.varDiscCategoryItem & ";"
         End If
 
         Dim adp As SqlDataAdapter = getAdp(sql)
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", toSqlParamText(BMO3x.companyid))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", toSqlParamText(WELSALIX3x.companyid))
         If memberuuidDiscount <> "" Then
             adp.SelectCommand.Parameters.AddWithValue("@customeruuid", toSqlParamText(memberuuidDiscount))
         End If

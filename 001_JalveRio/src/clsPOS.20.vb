@@ -32,9 +32,9 @@ Partial Public Class clsPOS
                  & "as price,itemprice.locuuid,itemprice.qty ,i.tax_type,i.tax_enabled,i.tax_amount,itemprice.priceuuid " _
                 & " ,CONVERT(nvarchar(50), itemprice.effective_fr, 20) as fr,CONVERT(nvarchar(50), itemprice.effective_to, 20) as to2, min_qty, itemprice.price as oriprice, COALESCE(itemprice.price_title,'') as price_title " _
                             & " From itemprice left join inventoryitem i On i.itemuuid = itemprice.itemuuid" _
-                 & " Where itemprice.itemuuid = '" & Replace(itemuuid, "'", "''") & "' and i.companyid = " & BMO3x.companyid _
+                 & " Where itemprice.itemuuid = '" & Replace(itemuuid, "'", "''") & "' and i.companyid = " & WELSALIX3x.companyid _
                  & " And i.itemuuid='" & Replace(itemuuid, "'", "''") & "' " _
-                        & "and (itemprice.locuuid = '" & BMO3x.locuuid & "' or itemprice.allbranch=1 ) and ((" _
+                        & "and (itemprice.locuuid = '" & WELSALIX3x.locuuid & "' or itemprice.allbranch=1 ) and ((" _
                         & " CONVERT(nvarchar(50), COALESCE(itemprice.effective_fr,'" & sqldatetime & "'), 20)<= '" & sqldatetime _
                         & "' and CONVERT(nvarchar(50), COALESCE(itemprice.effective_to,'" & sqldatetime & "'), 20) >='" & sqldatetime _
                         & "')or ((itemprice.effective_fr='' or itemprice.effective_fr is null ) and (itemprice.effective_to='' " _
@@ -80,7 +80,7 @@ Partial Public Class clsPOS
 
         ' price stays "-1" when no tier was reached, so nothing below runs and -1 is returned.
         If Val(price) >= 0 Then
-            If BMOAdmin3x.varMinimumQtyCond = True Then '' if var minimumQtyCond = 1 , replace the same item that existed in the list with new price and relevant info.
+            If WELSALIXAdmin3x.varMinimumQtyCond = True Then '' if var minimumQtyCond = 1 , replace the same item that existed in the list with new price and relevant info.
                 For i = 0 To tbl.Rows.Count - 1
                     drP = tbl.Rows(i)
                     If drP("itemuuid") = itemuuid Then
@@ -145,9 +145,9 @@ Partial Public Class clsPOS
                 & "as price,itemprice.locuuid,itemprice.qty ,i.tax_type,i.tax_enabled,i.tax_amount,itemprice.priceuuid " _
                 & " ,CONVERT(nvarchar(50), itemprice.effective_fr, 20) as fr,CONVERT(nvarchar(50), itemprice.effective_to, 20) as to2, min_qty, itemprice.price as oriprice, COALESCE(itemprice.price_title,'') as price_title " _
                             & " From itemprice left join inventoryitem i On i.itemuuid = itemprice.itemuuid" _
-                 & " Where itemprice.itemuuid = '" & Replace(itemuuid, "'", "''") & "' and i.companyid = " & BMO3x.companyid _
+                 & " Where itemprice.itemuuid = '" & Replace(itemuuid, "'", "''") & "' and i.companyid = " & WELSALIX3x.companyid _
                  & " And i.itemuuid='" & Replace(itemuuid, "'", "''") & "' " _
-                        & "and (itemprice.locuuid = '" & BMO3x.locuuid & "' or itemprice.allbranch=1 ) and ((" _
+                        & "and (itemprice.locuuid = '" & WELSALIX3x.locuuid & "' or itemprice.allbranch=1 ) and ((" _
                         & " CONVERT(nvarchar(50), COALESCE(itemprice.effective_fr,'" & sqldatetime & "'), 20)<= '" & sqldatetime _
                         & "' and CONVERT(nvarchar(50), COALESCE(itemprice.effective_to,'" & sqldatetime & "'), 20) >='" & sqldatetime _
                         & "')or ((itemprice.effective_fr='' or itemprice.effective_fr is null ) and (itemprice.effective_to='' " _
@@ -187,7 +187,7 @@ Partial Public Class clsPOS
         End If
 
         If Val(price) >= 0 Then  '' if there is discount price 
-            If BMOAdmin3x.varMinimumQtyCond = True Then '' if var minimumQtyCond = 1 , replace the same item that existed in the list with new price and relevant info.
+            If WELSALIXAdmin3x.varMinimumQtyCond = True Then '' if var minimumQtyCond = 1 , replace the same item that existed in the list with new price and relevant info.
                 For i = 0 To postbl.Rows.Count - 1
                     drP = postbl.Rows(i)
                     If drP("itemuuid") = itemuuid Then

@@ -180,7 +180,7 @@ Partial Public Class clsPOS
 
 
         Dim receipt_header As String = ""
-        If BMOAdmin3x.varUseHeaderCustom Then receipt_header = getPOSfrm.cboReceiptHeader.SelectedValue
+        If WELSALIXAdmin3x.varUseHeaderCustom Then receipt_header = getPOSfrm.cboReceiptHeader.SelectedValue
 
         transRemark = frmPOS25x.posReceipt.transRemark
 
@@ -217,7 +217,7 @@ Partial Public Class clsPOS
                 runningReceipt3x.deductVoidedReceiptPrepaidCredit(posuuid)
                 runningReceipt3x.deductVoidedReceiptRedeemPoint(posuuid, "Recalculate along with an updated receipt")
 
-                runningReceipt3x.updateReceipt(getPOSfrm.txtReceiptNo.Text, frmPOS25x.POSds, posuuid, vitems, an_item_tag, tendered, "", "", frmPOS25x.posReceipt.extraDisc, custUUid, paymentvar, myservicecharge, BMO3x.getAdminIDFromAdminUsercode(getPOSfrm.cboServiceBy.Text), frmPOS25x.rcpPayment.tableNo, frmPOS25x.rcpPayment.taxAmt, pickupdate, warrantyendDt, serviceDt, frmPOS25x.posReceipt.srvcPct, Val(getPOSfrm.txtPax.Text), getPOSfrm.btnPosStatus.Tag.ToString, False, pickupDone, warrantyStartDt, serviceDone, newReceiptDate, alert1, alert2, alert3, receipt_header, transRemark, offlineVouchervalue, cc_bank_charges_value, t3rdPartyVoucher, Nothing, frmPOS25x.rcpPayment.tourismTax, tourism_tax_type, tourism_tax_amount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, Val(frmPOS25x.btnPager.Text), 0)
+                runningReceipt3x.updateReceipt(getPOSfrm.txtReceiptNo.Text, frmPOS25x.POSds, posuuid, vitems, an_item_tag, tendered, "", "", frmPOS25x.posReceipt.extraDisc, custUUid, paymentvar, myservicecharge, WELSALIX3x.getAdminIDFromAdminUsercode(getPOSfrm.cboServiceBy.Text), frmPOS25x.rcpPayment.tableNo, frmPOS25x.rcpPayment.taxAmt, pickupdate, warrantyendDt, serviceDt, frmPOS25x.posReceipt.srvcPct, Val(getPOSfrm.txtPax.Text), getPOSfrm.btnPosStatus.Tag.ToString, False, pickupDone, warrantyStartDt, serviceDone, newReceiptDate, alert1, alert2, alert3, receipt_header, transRemark, offlineVouchervalue, cc_bank_charges_value, t3rdPartyVoucher, Nothing, frmPOS25x.rcpPayment.tourismTax, tourism_tax_type, tourism_tax_amount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, Val(frmPOS25x.btnPager.Text), 0)
 
                 frmPOS25x.lblFadeLabel.Text = "Receipt " & getPOSfrm.txtReceiptNo.Text & " updated"
                 frmPOS25x.lblFadeLabel.Visible = True
@@ -283,7 +283,7 @@ Partial Public Class clsPOS
             myresponse.Timer_autooff.Enabled = False
             myresponse.ShowDialog()
 
-            Dim event3x As New ixlavel.clsEvent3x(db_conn, BMO3x)
+            Dim event3x As New ixlavel.clsEvent3x(db_conn, WELSALIX3x)
             event3x.saveDoc_event(posuuid, getPOSfrm.txtAppt.Tag, myresponse.clicked)
         End If
 
@@ -322,7 +322,7 @@ Partial Public Class clsPOS
 
             'save pet joblist
             If Not frmPOS25x.txtPetJobSheet.Tag = "" Then
-                Dim clspetjobsheet As New ixlavel.clsPets(db_conn, BMO3x)
+                Dim clspetjobsheet As New ixlavel.clsPets(db_conn, WELSALIX3x)
                 clspetjobsheet.savePetJobSheetrefuuid(frmPOS25x.txtPetJobSheet.Tag, posuuid)
             End If
         End If
@@ -331,7 +331,7 @@ Partial Public Class clsPOS
         frmdocPIM3x.savePIM(posuuid)
 
         'print
-        If BMOAdmin3x.varPrintEditedReceipt = True Then
+        If WELSALIXAdmin3x.varPrintEditedReceipt = True Then
             runningReceipt3x.printReceipt(posuuid, Nothing)
         End If
 
@@ -363,7 +363,7 @@ Partial Public Class clsPOS
 
         'Accounting
         If SN3x.getModule("accounting") = 1 Then
-            Dim bk As New BookKeeping(db_conn, BMO3x)
+            Dim bk As New BookKeeping(db_conn, WELSALIX3x)
             bk.bookKeeping_newPOSReceipt(posuuid)
         End If
 

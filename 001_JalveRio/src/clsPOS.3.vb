@@ -275,7 +275,7 @@ Partial Public Class clsPOS
             End If
         Next
         If varPrintItemSeparatelyCashOrOrder = True Then
-            Dim opt As New clsReceipt3x.receiptContent
+            Dim opt As New clsReportPrinter3x.receiptContent
             opt.ItemDetails = True
             opt.TransInfo = True
             frmPOS4.posReceipt.posuuid = posuuid
@@ -418,7 +418,7 @@ Partial Public Class clsPOS
             End If
         Next
         If varPrintItemSeparatelyCashOrOrder = True Then
-            Dim opt As New clsReceipt3x.receiptContent
+            Dim opt As New clsReportPrinter3x.receiptContent
             opt.ItemDetails = True
             opt.TransInfo = True
             ' The receipt posuuid must be set on frmPOS25x before the item print handler runs.

@@ -669,7 +669,7 @@ Partial Public Class clsPOS
         End If
 
         If WELSALIXAdmin3x.varPrintItemSeparatelyOrder = "True" And Not disableAllPrintJob Then
-            Dim recptCnt As clsReceipt3x.receiptContent
+            Dim recptCnt As clsReportPrinter3x.receiptContent
             recptCnt.ItemDetails = True
             recptCnt.TransInfo = True
             ' posuuid is stored on posReceipt before the item print routine runs.

@@ -22,7 +22,7 @@ Partial Public Class clsReceipt3x
                     Optional ByVal otherPaymentCharges As Double = 0,
                     Optional ByVal pagerNo As Integer = 0, Optional ByVal change As Double = 0) As String
         Dim tmpObjA As New tmpObjectA()
-        If BMOAdmin3x.varDuplicateOriToDummy = True Then
+        If WELSALIXAdmin3x.varDuplicateOriToDummy = True Then
             copyReceiptToDummy(posuuid)
         End If
 
@@ -65,7 +65,7 @@ Partial Public Class clsReceipt3x
         End If
 
         If personid = 0 Then
-            personid = BMO3x.currentAdminID
+            personid = WELSALIX3x.currentAdminID
         End If
 
         tempConn.Connection.Open()
@@ -140,13 +140,13 @@ Partial Public Class clsReceipt3x
         pos_cls.savePosLayoutLog(posuuid, tableno.ToString)
 
         tempConn.CommandText = "update pos set " _
-    & "companyid='" & BMO3x.companyid & "', branchuuid='" & BMO3x.currentBranchUUID & "'," _
+    & "companyid='" & WELSALIX3x.companyid & "', branchuuid='" & WELSALIX3x.currentBranchUUID & "'," _
     & "transno=@transno, personid='" & personid.ToString & "'," _
     & "customeruuid=@customeruuid, custname=@custname, custcontact=@custcontact, " _
     & "duedate='" & DueDatestr & "', warrantydate='" & WarrantyDuedatestr & "', servicedate='" & ServiceDuedatestr & "', " _
     & "pickup_donedate='" & pickupdonedatestr & "', service_donedate='" & servicedonedatestr & "', warranty_donedate='" & warrantydonedatestr & "', " _
-    & "alert1='" & add1 & "', alert2='" & add2 & "', alert3='" & add3 & "',insertby='" & BMO3x.currentAdminID & "'" & transdatecom & "," _
-    & "offline=2,tableno='" & tableno.ToString & "',customerid='" & pax.ToString & "', status =@status, pos_headeruuid = @pos_headeruuid, currency = '" & BMOAdmin3x.varCurrency & "', dbver = '" & varDatabaseVersion & "', updatedate = '" & If(updatedate <> "", updatedate, transdatestr) & "', terminal_no = '" & BMOAdmin3x.varTerminalNo & "', posted_mall = '0', pager_no = '" & pagerNo.ToString & "' " _
+    & "alert1='" & add1 & "', alert2='" & add2 & "', alert3='" & add3 & "',insertby='" & WELSALIX3x.currentAdminID & "'" & transdatecom & "," _
+    & "offline=2,tableno='" & tableno.ToString & "',customerid='" & pax.ToString & "', status =@status, pos_headeruuid = @pos_headeruuid, currency = '" & WELSALIXAdmin3x.varCurrency & "', dbver = '" & varDatabaseVersion & "', updatedate = '" & If(updatedate <> "", updatedate, transdatestr) & "', terminal_no = '" & WELSALIXAdmin3x.varTerminalNo & "', posted_mall = '0', pager_no = '" & pagerNo.ToString & "' " _
     & "where transno=@transno " _
     & "and posuuid=@posuuid"
         addTextParam(tempConn, "@transno", receiptno)
@@ -187,7 +187,7 @@ Partial Public Class clsReceipt3x
                 strSQL2 = strSQL2 & ",'" & reader_tmp("posdetailuuid").ToString & "'"
             End If
 
-            tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, reader_tmp("itemuuid").ToString, reader_tmp("itemqty").ToString, BMO3x.locuuid)
+            tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, reader_tmp("itemuuid").ToString, reader_tmp("itemqty").ToString, WELSALIX3x.locuuid)
 
             'if dictionary contains itemuuid as key, increase value by the item qty
             If dicItemQty.ContainsKey(reader_tmp("itemuuid").ToString) Then
@@ -212,12 +212,12 @@ Partial Public Class clsReceipt3x
         If strSQL2 <> "" Then
             tempConn.CommandText = "delete from pos_detail_ext where posdtluuid in (" & strSQL2 & ")"
             tempConn.ExecuteNonQuery()
-            tempConn.CommandText = "update doc_service_by set offline = '3' where companyid=" & BMO3x.companyid & " and posdtluuid in (" & strSQL2 & ");"
+            tempConn.CommandText = "update doc_service_by set offline = '3' where companyid=" & WELSALIX3x.companyid & " and posdtluuid in (" & strSQL2 & ");"
             tempConn.ExecuteNonQuery()
         End If
 
         'Goods Exchange
-        If BMOAdmin3x.varPosDisplayGoodsExchange = True Then
+        If WELSALIXAdmin3x.varPosDisplayGoodsExchange = True Then
             tempConn.CommandText = "select coalesce(itemqty, '0') as itemqty, coalesce(balanceuuid, '') as balanceuuid, coalesce(serialuuid, '') as serialuuid, coalesce(refposdetailuuid, '') as refposdetailuuid from doc_goods_exchange where posuuid = @posuuid and (offline != '3' or offline is null);"
             addTextParam(tempConn, "@posuuid", posuuid)
             reader_tmp = tempConn.ExecuteReader
@@ -227,7 +227,7 @@ Partial Public Class clsReceipt3x
                     tempConn1.CommandText = "update inventoryitem_balance set balance = balance - " & reader_tmp("itemqty").ToString & ", offline = '2' where balanceuuid = '" & reader_tmp("balanceuuid").ToString & "';"
                     tempConn1.ExecuteNonQuery()
                     If reader_tmp("serialuuid").ToString <> "" Then
-                        tempConn1.CommandText = "update inventory_barcode set offline = '2', status='sold', dtluuid='" & reader_tmp("refposdetailuuid").ToString & "' where companyid = '" & BMO3x.companyid & "' and serialuuid = '" & reader_tmp("serialuuid").ToString & "';"
+                        tempConn1.CommandText = "update inventory_barcode set offline = '2', status='sold', dtluuid='" & reader_tmp("refposdetailuuid").ToString & "' where companyid = '" & WELSALIX3x.companyid & "' and serialuuid = '" & reader_tmp("serialuuid").ToString & "';"
                         tempConn1.ExecuteNonQuery()
                     End If
                 End If
@@ -237,7 +237,7 @@ Partial Public Class clsReceipt3x
                     tempConn1.CommandText = "select itemuuid from posdetail where posdetailuuid = '" & reader_tmp("refposdetailuuid").ToString & "';"
                     rd_tmp1 = tempConn1.ExecuteReader
                     While rd_tmp1.Read
-                        tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, rd_tmp1("itemuuid").ToString, (Val(reader_tmp("itemqty").ToString) * -1).ToString, BMO3x.locuuid)
+                        tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, rd_tmp1("itemuuid").ToString, (Val(reader_tmp("itemqty").ToString) * -1).ToString, WELSALIX3x.locuuid)
                     End While
                     rd_tmp1.Close()
                 End If
@@ -246,7 +246,7 @@ Partial Public Class clsReceipt3x
             reader_tmp.Close()
             tempConn.Parameters.Clear()
 
-            tempConn.CommandText = "update doc_goods_exchange set offline = '3' where companyid=" & BMO3x.companyid & " and posuuid = @posuuid;"
+            tempConn.CommandText = "update doc_goods_exchange set offline = '3' where companyid=" & WELSALIX3x.companyid & " and posuuid = @posuuid;"
             addTextParam(tempConn, "@posuuid", posuuid)
             tempConn.ExecuteNonQuery()
             tempConn.Parameters.Clear()
@@ -285,7 +285,7 @@ Partial Public Class clsReceipt3x
                     tempConn1.CommandText = "update inventoryitem_balance set balance = balance + " & (Val(reader_tmp("itemqty").ToString) * -1) & ", offline = '2' where balanceuuid = '" & reader_tmp("balanceuuid").ToString & "';"
                     tempConn1.ExecuteNonQuery()
                     If reader_tmp("serialuuid").ToString <> "" Then
-                        tempConn1.CommandText = "update inventory_barcode set offline = '2', status='active', dtluuid='' where companyid = '" & BMO3x.companyid & "' and serialuuid = '" & reader_tmp("serialuuid").ToString & "';"
+                        tempConn1.CommandText = "update inventory_barcode set offline = '2', status='active', dtluuid='' where companyid = '" & WELSALIX3x.companyid & "' and serialuuid = '" & reader_tmp("serialuuid").ToString & "';"
                         tempConn1.ExecuteNonQuery()
                     End If
                 End If
@@ -293,7 +293,7 @@ Partial Public Class clsReceipt3x
             End While
             reader_tmp.Close()
             tempConn.Parameters.Clear()
-            tempConn.CommandText = "update inventoryitem_transaction set offline = '3' where companyid=" & BMO3x.companyid & " and refuuid = @refuuid;"
+            tempConn.CommandText = "update inventoryitem_transaction set offline = '3' where companyid=" & WELSALIX3x.companyid & " and refuuid = @refuuid;"
             addTextParam(tempConn, "@refuuid", posuuid)
             tempConn.ExecuteNonQuery()
             tempConn.Parameters.Clear()
@@ -500,17 +500,17 @@ Partial Public Class clsReceipt3x
 
                     Dim qty_itemcostuuid As Decimal = qty
 
-                    tempConn1.Parameters("@companyid").Value = CInt(BMO3x.companyid)
+                    tempConn1.Parameters("@companyid").Value = CInt(WELSALIX3x.companyid)
                     Dim locid As Integer = 0
                     tempConn1.Parameters("@locid").Value = locid
-                    tempConn1.Parameters("@locuuid").Value = BMO3x.locuuid
+                    tempConn1.Parameters("@locuuid").Value = WELSALIX3x.locuuid
                     tempConn1.Parameters("@posuuid").Value = posuuid
                     tempConn1.Parameters("@itemuuid").Value = itemuuid
                     tempConn1.Parameters("@elementlist").Value = ""
                     tempConn1.Parameters("@price").Value = Val(price)
                     tempConn1.Parameters("@itemqty").Value = qty_itemcostuuid
                     tempConn1.Parameters("@transno").Value = receiptno
-                    tempConn1.Parameters("@insertby").Value = CInt(BMO3x.currentAdminID)
+                    tempConn1.Parameters("@insertby").Value = CInt(WELSALIX3x.currentAdminID)
                     tempConn1.Parameters("@balanceuuid").Value = ""
                     tempConn1.Parameters("@remark").Value = remark
                     tempConn1.Parameters("@serial_id").Value = 0
@@ -594,7 +594,7 @@ Partial Public Class clsReceipt3x
 
                                 Dim transactionuuid As String = Guid.NewGuid.ToString
 
-                                tempConn.CommandText = "Insert into inventoryitem_transaction (transactionuuid, customeruuid, locuuid, balanceuuid, itemuuid, priceuuid, itemqty, currentqty, transactiondate, companyid, itemprice, description, currency, refuuid, refuuid1, refuuid2, refuuid3, vendoruuid, offline) values ('" & transactionuuid & "',@customeruuid,'" & BMO3x.locuuid & "',@balanceuuid,@itemuuid,@priceuuid,@itemqty,@currentqty,'" & transdatestr & "','" & BMO3x.companyid & "',@itemprice,'POS','',@refuuid,'" & itemcostuuid & "',@refuuid2,'',@vendoruuid,1)"
+                                tempConn.CommandText = "Insert into inventoryitem_transaction (transactionuuid, customeruuid, locuuid, balanceuuid, itemuuid, priceuuid, itemqty, currentqty, transactiondate, companyid, itemprice, description, currency, refuuid, refuuid1, refuuid2, refuuid3, vendoruuid, offline) values ('" & transactionuuid & "',@customeruuid,'" & WELSALIX3x.locuuid & "',@balanceuuid,@itemuuid,@priceuuid,@itemqty,@currentqty,'" & transdatestr & "','" & WELSALIX3x.companyid & "',@itemprice,'POS','',@refuuid,'" & itemcostuuid & "',@refuuid2,'',@vendoruuid,1)"
                                 addTextParam(tempConn, "@customeruuid", custuuid)
                                 addTextParam(tempConn, "@balanceuuid", balanceuuid_r)
                                 addTextParam(tempConn, "@itemuuid", itemuuid)
@@ -613,7 +613,7 @@ Partial Public Class clsReceipt3x
                         End If
                     End If
 
-                    tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, itemuuid, (qty_itemcostuuid * -1).ToString, BMO3x.locuuid)
+                    tmpObjA.onhandParam = invItem_dll.appendOnHandCache(tmpObjA.onhandParam, itemuuid, (qty_itemcostuuid * -1).ToString, WELSALIX3x.locuuid)
 
                     If balanceuuid <> "" Then
                         Dim itemcostbalanceuuid As Double
@@ -627,7 +627,7 @@ Partial Public Class clsReceipt3x
 
                     result = tempConn1.ExecuteNonQuery
 
-                    If BMOAdmin3x.varPrintRecent And dtluuid_primary <> "" Then
+                    If WELSALIXAdmin3x.varPrintRecent And dtluuid_primary <> "" Then
                         tempConn.CommandText = "update pos_progress_status set posdtluuid = '" & itemcostuuid & "' where posdtluuid = @posdtluuid;"
                         addTextParam(tempConn, "@posdtluuid", dtluuid_primary)
                         tempConn.ExecuteNonQuery()
@@ -635,7 +635,7 @@ Partial Public Class clsReceipt3x
                     End If
 
                     Dim taxvalue As String = "0"
-                    Dim taxenabled As Boolean = BMOAdmin3x.varTaxEnabled
+                    Dim taxenabled As Boolean = WELSALIXAdmin3x.varTaxEnabled
                     If taxenabled = True Then
                         If tax_type = "Percentage" Or tax_type = "Inclusive Percentage" Or tax_type = "Inclusive Percent" Then
                             taxvalue = tax_amount & "%"
@@ -651,7 +651,7 @@ Partial Public Class clsReceipt3x
 
                     If service_by <> "" Then
                         Dim strSplit As String() = service_by.Split(",")
-                        tempConn.CommandText = "Insert into pos_detail_ext(companyid,posdtluuid,adminuuid,priceuuid,tax_type,tax_amount,tax_code,complete_date,tourism_tax_type,tourism_tax_amount,tourism_tax_value) values (" & BMO3x.companyid & ",'" & itemcostuuid & "',@adminuuid,@priceuuid,@tax_type,@tax_amount,@tax_code,@complete_date,@tourism_tax_type,'" & itemTag(posdetailRowCount - 1).tourism_tax_amount & "','" & tourismTaxValue1 & "')"
+                        tempConn.CommandText = "Insert into pos_detail_ext(companyid,posdtluuid,adminuuid,priceuuid,tax_type,tax_amount,tax_code,complete_date,tourism_tax_type,tourism_tax_amount,tourism_tax_value) values (" & WELSALIX3x.companyid & ",'" & itemcostuuid & "',@adminuuid,@priceuuid,@tax_type,@tax_amount,@tax_code,@complete_date,@tourism_tax_type,'" & itemTag(posdetailRowCount - 1).tourism_tax_amount & "','" & tourismTaxValue1 & "')"
                         addTextParam(tempConn, "@adminuuid", strSplit(0))
                         addTextParam(tempConn, "@priceuuid", priceuuid)
                         addTextParam(tempConn, "@tax_type", tax_type)
@@ -663,7 +663,7 @@ Partial Public Class clsReceipt3x
                         tempConn.Parameters.Clear()
                         saveDoc_Service_By(itemcostuuid, service_by, itemTag(posdetailRowCount - 1).sales_agent_comm_entitle, itemqty_hash, itemTag(posdetailRowCount - 1).max_commission, False)
                     Else
-                        tempConn.CommandText = "Insert into pos_detail_ext(companyid,posdtluuid,adminuuid,priceuuid,tax_type,tax_amount,tax_code,complete_date,tourism_tax_type,tourism_tax_amount,tourism_tax_value) values (" & BMO3x.companyid & ",'" & itemcostuuid & "','',@priceuuid,@tax_type,@tax_amount,@tax_code,@complete_date,@tourism_tax_type,'" & itemTag(posdetailRowCount - 1).tourism_tax_amount & "','" & tourismTaxValue1 & "')"
+                        tempConn.CommandText = "Insert into pos_detail_ext(companyid,posdtluuid,adminuuid,priceuuid,tax_type,tax_amount,tax_code,complete_date,tourism_tax_type,tourism_tax_amount,tourism_tax_value) values (" & WELSALIX3x.companyid & ",'" & itemcostuuid & "','',@priceuuid,@tax_type,@tax_amount,@tax_code,@complete_date,@tourism_tax_type,'" & itemTag(posdetailRowCount - 1).tourism_tax_amount & "','" & tourismTaxValue1 & "')"
                         addTextParam(tempConn, "@priceuuid", priceuuid)
                         addTextParam(tempConn, "@tax_type", tax_type)
                         addTextParam(tempConn, "@tax_amount", tax_amount)
@@ -676,7 +676,7 @@ Partial Public Class clsReceipt3x
 
                     Dim item_costuuid As String = Guid.NewGuid.ToString
 
-                    tempConn.CommandText = "Insert into item_cost(item_cost_uuid, companyid, refuuid1, refuuid2, ref, itemuuid, cost_price, costtypeuuid, description, datecreation, created_by, offline) values ('" & item_costuuid & "', '" & BMO3x.companyid & "', @refuuid1, '" & itemcostuuid & "', '" & posdetailRowCount.ToString & "', @itemuuid, '" & Val(itemcost_temp) & "', '', '', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & CInt(BMO3x.currentAdminID) & "', '1')"
+                    tempConn.CommandText = "Insert into item_cost(item_cost_uuid, companyid, refuuid1, refuuid2, ref, itemuuid, cost_price, costtypeuuid, description, datecreation, created_by, offline) values ('" & item_costuuid & "', '" & WELSALIX3x.companyid & "', @refuuid1, '" & itemcostuuid & "', '" & posdetailRowCount.ToString & "', @itemuuid, '" & Val(itemcost_temp) & "', '', '', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "','" & CInt(WELSALIX3x.currentAdminID) & "', '1')"
                     addTextParam(tempConn, "@refuuid1", posuuid)
                     addTextParam(tempConn, "@itemuuid", itemuuid)
                     tempConn.ExecuteNonQuery()
@@ -773,7 +773,7 @@ Partial Public Class clsReceipt3x
                             Dim custitemuuid As String = Guid.NewGuid.ToString
 
                             Dim strsql_tmp As String
-                            strsql_tmp = "Insert into customer_item (custitemuuid, customeruuid, itemuuid, qty, refuuid, refno, used, companyid, offline) values ('" & custitemuuid & "',@customeruuid,@itemuuid,'" & new_qty_tmp & "',@refuuid,@refno,'0'," & BMO3x.companyid & ",1)"
+                            strsql_tmp = "Insert into customer_item (custitemuuid, customeruuid, itemuuid, qty, refuuid, refno, used, companyid, offline) values ('" & custitemuuid & "',@customeruuid,@itemuuid,'" & new_qty_tmp & "',@refuuid,@refno,'0'," & WELSALIX3x.companyid & ",1)"
                             tempConn.CommandText = strsql_tmp
                             addTextParam(tempConn, "@customeruuid", custuuid)
                             addTextParam(tempConn, "@itemuuid", itemuuid)
@@ -819,7 +819,7 @@ Partial Public Class clsReceipt3x
         Dim srvcCharge As Decimal = Val(srvc_amt.Replace("%", ""))
         Dim srvcAmount As Decimal = 0
         If srvc_amt.Contains("%") Then
-            If BMOAdmin3x.varSrvcType = "Inclusive Percent" Then
+            If WELSALIXAdmin3x.varSrvcType = "Inclusive Percent" Then
                 srvcTxn = "Incl Percent"
             Else
                 srvcTxn = "Percentage"
@@ -834,8 +834,8 @@ Partial Public Class clsReceipt3x
             srvcTxn = ""
         End If
 
-        varTaxtype = BMOAdmin3x.varTaxType
-        varTaxAmount = BMOAdmin3x.varTaxAmount
+        varTaxtype = WELSALIXAdmin3x.varTaxType
+        varTaxAmount = WELSALIXAdmin3x.varTaxAmount
 
         Dim otaxcharge As String = ""
 
@@ -854,7 +854,7 @@ Partial Public Class clsReceipt3x
         End If
 
         Dim tmpTotalAmount As Double = tax_cls.getTotalValueInclusiveTaxAndSrvc(itemQtyDisc, totalvalue, Val(pos_discount) + tmpCouponAmt, tmpSrvcTotal, tmpservChargeTotal, srvcTxn)
-        Dim tmpotaxtotal As Double = tax_cls.getTotalValueTaxed(itemQtyDisc, totalvalue, Val(pos_discount) + tmpCouponAmt, tmpSrvcTotal, Convert.ToDouble(BMOAdmin3x.varTaxAmount))
+        Dim tmpotaxtotal As Double = tax_cls.getTotalValueTaxed(itemQtyDisc, totalvalue, Val(pos_discount) + tmpCouponAmt, tmpSrvcTotal, Convert.ToDouble(WELSALIXAdmin3x.varTaxAmount))
         Dim tournismTaxTotal As Double = tourismTaxValue
 
         costPrice = roundup(Val(tmpTotalAmount + tmpotaxtotal + tournismTaxTotal), 0.05)
@@ -891,15 +891,15 @@ Partial Public Class clsReceipt3x
             & "amount,paidamount,insertby,cc_no,card_type,bank_name,discount," _
             & "check_no,cc_expiration,voucher,otax_type,otax_amount,s_charge_type,s_charge_amount, otax_value, s_charge_value, " _
             & "coupon_value, third_voucher_value, rounding_adjustment, prepaid_value, redeem_value, tourism_tax_enabled, tourism_tax_type, tourism_tax_amount, tourism_tax_value) " _
-            & "VALUES(@transno,'" & BMO3x.companyid & "',@posuuid,@payment_type," _
-            & "'" & costPrice.ToString("0.00") & "','" & tendered.ToString("0.00") & "','" & BMO3x.currentAdminID & "',@cc_no,@card_type,@bank_name,@discount," _
+            & "VALUES(@transno,'" & WELSALIX3x.companyid & "',@posuuid,@payment_type," _
+            & "'" & costPrice.ToString("0.00") & "','" & tendered.ToString("0.00") & "','" & WELSALIX3x.currentAdminID & "',@cc_no,@card_type,@bank_name,@discount," _
             & "@check_no,@cc_expiration," _
             & "'" & vouchervalue.ToString("0.00") & "','" & varTaxtype & "','" & varTaxAmount.ToString & "','" & srvcTxn & "','" & srvcCharge.ToString & "', '" & tmpotaxtotal.ToString & "', '" & tmpSrvcTotal.ToString & "', '" & tmpvoucher.ToString & "', '" & tmpvoucherTotal.ToString & "', '" & roundingadjust.ToString & "', '" & prepaidCreditUsed.ToString & "', '" & redemptionUsed.ToString & "', '" & If(tourismTaxEnabled, 1, 0).ToString & "', @tourism_tax_type, '" & tourismTaxAmount.ToString & "', '" & tourismTaxValue.ToString & "')"
         Else
             tempConn.CommandText = "update pos_payment set " _
-            & "transno=@transno, companyid='" & BMO3x.companyid & "', posuuid=@posuuid," _
+            & "transno=@transno, companyid='" & WELSALIX3x.companyid & "', posuuid=@posuuid," _
             & "payment_type=@payment_type, amount='" & costPrice.ToString("0.00") & "'," _
-            & "paidamount='" & totalTenderedHistory.ToString("0.00") & "', insertby='" & BMO3x.currentAdminID & "', " _
+            & "paidamount='" & totalTenderedHistory.ToString("0.00") & "', insertby='" & WELSALIX3x.currentAdminID & "', " _
             & "cc_no=@cc_no, card_type=@card_type," _
             & "bank_name=@bank_name, discount=@discount," _
             & "check_no=@check_no," _
@@ -968,8 +968,8 @@ Partial Public Class clsReceipt3x
             & "s_charge_type,s_charge_amount,remark,allowance_employee_uuid,room_no,privilege_card_no,payment_type_name," _
             & "cc_service_percent,cc_service_amount,cc_trace_no,cc_approval_code,other_percent,other_amount,ipay88_refno,ipay88_transid,offline) " _
             & "VALUES('System.Guid.NewGuid.ToString','" & receiptno & "'," _
-            & "'" & BMO3x.companyid & "','" & posuuid & "','receiptpayment.payment_type'," _
-            & "'0.00','0.00','0.00','" & BMO3x.currentAdminID & "','','','','0.00','','1900-01-01 00:00:00'," _
+            & "'" & WELSALIX3x.companyid & "','" & posuuid & "','receiptpayment.payment_type'," _
+            & "'0.00','0.00','0.00','" & WELSALIX3x.currentAdminID & "','','','','0.00','','1900-01-01 00:00:00'," _
             & "'" & vouchervalue.ToString("0.00") & "','" & varTaxtype & "','0.00','" & srvcTxn & "','0.00',N'" & qualifySQL(strRemark) & "','', '','','receiptpayment.payment_type_name', '0','0','','','0','0','','','1')"
 
             If tmpvoucher > 0 And Not paymentTypeHistoryArr.Contains("14") Then
@@ -1001,8 +1001,8 @@ Partial Public Class clsReceipt3x
         & "s_charge_type,s_charge_amount,remark,allowance_employee_uuid,room_no,privilege_card_no,payment_type_name," _
         & "cc_service_percent,cc_service_amount,cc_trace_no,cc_approval_code,other_percent,other_amount,ipay88_refno,ipay88_transid,offline) " _
         & "VALUES('" & paymentHistUUID & "',@transno," _
-        & "'" & BMO3x.companyid & "',@posuuid,@payment_type," _
-        & "'" & costPrice.ToString("0.00") & "','" & tmpChange.ToString("0.00") & "','" & tmpTendered.ToString("0.00") & "','" & BMO3x.currentAdminID & "',@cc_no,@card_type,@bank_name," _
+        & "'" & WELSALIX3x.companyid & "',@posuuid,@payment_type," _
+        & "'" & costPrice.ToString("0.00") & "','" & tmpChange.ToString("0.00") & "','" & tmpTendered.ToString("0.00") & "','" & WELSALIX3x.currentAdminID & "',@cc_no,@card_type,@bank_name," _
         & "@discount,@check_no,@cc_expiration," _
         & "'" & vouchervalue.ToString("0.00") & "','" & varTaxtype & "','" & varTaxAmount.ToString & "','" & srvcTxn & "','" & srvcCharge.ToString & "',@remark,@allowance_employee_uuid, @room_no,@privilege_card_no,@payment_type_name,'" & receiptpayment.cc_service_percent.ToString & "', '" & receiptpayment.cc_service_amount.ToString & "',@cc_trace_no,@cc_approval_code,'" & receiptpayment.other_percent.ToString & "','" & receiptpayment.other_amount.ToString & "',@ipay88_refno,@ipay88_transid,'1')"
         addTextParam(tempConn, "@transno", receiptno)
@@ -1029,7 +1029,7 @@ Partial Public Class clsReceipt3x
 
         If pos_cls.bulkPayment = True Then
             Dim bulk_payuuid As String = Guid.NewGuid.ToString
-            tempConn.CommandText = "insert into bulk_payment(bulk_payuuid, bulk_paygroupuuid, companyid, posuuid, pos_paymentuuid, create_date, offline) values('" & bulk_payuuid & "', '" & pos_cls.bulk_paygroupuuid & "', '" & BMO3x.companyid & "', @posuuid, '" & paymentHistUUID & "', '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '1');"
+            tempConn.CommandText = "insert into bulk_payment(bulk_payuuid, bulk_paygroupuuid, companyid, posuuid, pos_paymentuuid, create_date, offline) values('" & bulk_payuuid & "', '" & pos_cls.bulk_paygroupuuid & "', '" & WELSALIX3x.companyid & "', @posuuid, '" & paymentHistUUID & "', '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '1');"
             addTextParam(tempConn, "@posuuid", posuuid)
             tempConn.ExecuteNonQuery()
             tempConn.Parameters.Clear()

@@ -4,8 +4,8 @@ Imports System.Drawing.Printing
 Imports System.Data.SqlClient
 Imports System.Management
 Imports Zen.Barcode
+Imports receiptContent = JalveRio.clsReportPrinter3x.receiptContent
 Partial Public Class clsReceipt3x
-    Private Property printDoc As System.Drawing.Printing.PrintDocument
 
     Function findAppointmentByTableList(tablenoList As String) As DataTable
         Dim cmd As SqlCommand = getCmd()

@@ -5,7 +5,6 @@ Imports System.Text.RegularExpressions
 Imports System.Web
 
 Partial Public Class clsReceipt3x
-    Private Property printDoc As System.Drawing.Printing.PrintDocument
 
     Public Sub refundVoidedReceiptPrepaidCredit(ByVal posuuid As String)
         Dim itemDt As New DataTable
@@ -17,7 +16,7 @@ Partial Public Class clsReceipt3x
         cmd.Connection.Open()
 
         Dim prepaidItemuuid As String
-        prepaidItemuuid = BMO3x.getConfigPara("PREPAID_ITEM")
+        prepaidItemuuid = WELSALIX3x.getConfigPara("PREPAID_ITEM")
 
         sql = ""
         sql = "select p.customeruuid, pd.itemuuid, i.standard_price, pd.price from pos p left join posdetail pd on pd.posuuid = p.posuuid left join inventoryitem i on i.itemuuid = pd.itemuuid where p.posuuid = @posuuid and pd.itemuuid = @itemuuid;"
@@ -46,7 +45,7 @@ Partial Public Class clsReceipt3x
                 sql = "insert into cust_credit_trans(transactionuuid, companyid, customeruuid, itemuuid, priceuuid, currency_code, currency_rate, price, credit, insertdate, offline) values(@transactionuuid, @companyid, @customeruuid, @itemuuid, '', 'MYR', '1', @price, @credit, '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '1');"
                 cmd.CommandText = sql
                 cmd.Parameters.AddWithValue("@transactionuuid", custCreditUuid)
-                cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                 cmd.Parameters.AddWithValue("@customeruuid", itemRw("customeruuid").ToString)
                 cmd.Parameters.AddWithValue("@itemuuid", itemRw("itemuuid").ToString)
                 cmd.Parameters.AddWithValue("@price", deductedCredit)
@@ -65,8 +64,8 @@ Partial Public Class clsReceipt3x
         ' Upload failures are ignored. The local insert and balance update above stand whether or
         ' not the upload runs.
         Try
-            If BMOAdmin3x.varPrepaidCtrlOnline = True And internet = True Then
-                BMO3x.uploadCustomerCreditTrans(tLabel)
+            If WELSALIXAdmin3x.varPrepaidCtrlOnline = True And internet = True Then
+                WELSALIX3x.uploadCustomerCreditTrans(tLabel)
             End If
         Catch ex As Exception
 
@@ -102,7 +101,7 @@ Partial Public Class clsReceipt3x
                 sql = "insert into cust_credit_trans(transactionuuid, companyid, customeruuid, itemuuid, priceuuid, currency_code, currency_rate, price, credit, insertdate, offline) values(@transactionuuid, @companyid, @customeruuid, @itemuuid, '', 'MYR', '1', @price, @credit, '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '1');"
                 cmd.CommandText = sql
                 cmd.Parameters.AddWithValue("@transactionuuid", custCreditUuid)
-                cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                 cmd.Parameters.AddWithValue("@customeruuid", itemRw("customeruuid").ToString)
                 cmd.Parameters.AddWithValue("@itemuuid", itemRw("itemuuid").ToString)
                 ' The logged price is the negated selling price, while credit is the negated
@@ -151,7 +150,7 @@ Partial Public Class clsReceipt3x
                 sql = "insert into affiliate_commission_history(affcommuuid, companyid, receiver_uuid, itemuuid, commission, commission_type, comm_source, quantity, price, amount_given, date_obtain, level, calc, amt, refuuid, status, paidamount, remark, offline) values(@affcommuuid, @companyid, @receiver_uuid, '', " & "'0', @commission_type, 'buyer', '1', " & "'0', @amount_given, @date_obtain, '1', " & "'0', '0', @refuuid, 'Paid', " & "@paidamount, @remark, '1');"
                 cmd.CommandText = sql
                 cmd.Parameters.AddWithValue("@affcommuuid", affcommUuid)
-                cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+                cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
                 cmd.Parameters.AddWithValue("@receiver_uuid", tranRw("receiver_uuid").ToString)
                 cmd.Parameters.AddWithValue("@commission_type", tranRw("commission_type").ToString)
                 ' amount_given and paidamount are both negated so the reversal row cancels the
@@ -201,7 +200,7 @@ Partial Public Class clsReceipt3x
         sql = "insert into pos_progress_status(pos_prog_uuid, companyid, posuuid, posdtluuid, status, itemuuid, itemcode, itemqty, cancelnotice, create_date, insert_by, offline) values(@pos_prog_uuid, @companyid, @posuuid, @posdtluuid, @status, @itemuuid, @itemcode, @itemqty, @cancelnotice, '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '0', '1');"
         cmd.CommandText = sql
         cmd.Parameters.AddWithValue("@pos_prog_uuid", PosProgUuidStr)
-        cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd.Parameters.AddWithValue("@posuuid", posuuid)
         cmd.Parameters.AddWithValue("@posdtluuid", If(posdetailuuid, ""))
         cmd.Parameters.AddWithValue("@status", If(progress, ""))
@@ -280,7 +279,7 @@ Partial Public Class clsReceipt3x
             cmd.Parameters.AddWithValue("@payment_type_name", paymentTypeOther)
         End If
         cmd.CommandText = "select pph.posuuid, pph.pos_payment_hist_uuid, pph.transno, ppt.payment_type, pph.paidamount, pph.cc_no, pph.card_type, pph.bank_name, pph.insertdate, pph.remark, pph.tendered, ppy.amount, pph.check_no, pph.privilege_card_no, pph.payment_type_name, pph.cc_service_percent, pph.cc_service_amount, pph.cc_trace_no, pph.cc_approval_code, pph.cc_expiration, datepart(year, pph.cc_expiration) as cc_expiration_year, coalesce(pph.other_percent, 0) as other_percent, coalesce(pph.other_amount, 0) as other_amount from pos_payment_hist pph left join pos_payment_type ppt on ppt.payment_type_id = pph.payment_type left join pos_payment ppy on ppy.posuuid = pph.posuuid where pph.companyid = @companyid " & sql & " order by pph.transno;"
-        cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd.CommandText = tsql_mysql.t_my_select(cmd.CommandText)
         Dim rd As SqlDataReader = cmd.ExecuteReader()
 
@@ -330,7 +329,7 @@ Partial Public Class clsReceipt3x
             Return False
         End If
 
-        Dim receiptContent As New clsReceipt3x.receiptContent
+        Dim receiptContent As New clsReportPrinter3x.receiptContent
         With receiptContent
             .Header = True
             .Footer = True
@@ -345,8 +344,8 @@ Partial Public Class clsReceipt3x
         peekableReader = New clsPeakableStream(receipt)
 
         printDoc = New PrintDocument
-        If BMOAdmin3x.varOrderStickerPrinterSetting IsNot Nothing Then
-            printDoc.PrinterSettings = BMOAdmin3x.varOrderStickerPrinterSetting
+        If WELSALIXAdmin3x.varOrderStickerPrinterSetting IsNot Nothing Then
+            printDoc.PrinterSettings = WELSALIXAdmin3x.varOrderStickerPrinterSetting
         End If
 
         ' A preview control means nothing is printed. Otherwise the sticker prints
@@ -356,7 +355,7 @@ Partial Public Class clsReceipt3x
             prtPreview.InvalidatePreview()
         Else
             Dim i As Integer
-            For i = 1 To BMOAdmin3x.varOrderStickerCopy
+            For i = 1 To WELSALIXAdmin3x.varOrderStickerCopy
                 printDoc.Print()
             Next
         End If
@@ -372,7 +371,7 @@ Partial Public Class clsReceipt3x
         sql = "select p.transno, pp.amount from pos p left join pos_payment pp on pp.posuuid = p.posuuid where p.companyid = @companyid and p.posuuid = @posuuid;"
         dt = New DataTable
         Dim adp As SqlDataAdapter = getAdp(sql)
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.SelectCommand.Parameters.AddWithValue("@posuuid", If(posuuid, ""))
         adp.Fill(dt)
 
@@ -392,7 +391,7 @@ Partial Public Class clsReceipt3x
         receipt += transno & strTransno & vbCrLf & vbCrLf
         ' The amount is always two decimals, e.g. a currency setting plus " 12.50". A null amount
         ' prints as 0.00.
-        receipt += BMOAdmin3x.varCurrency & " " & amount.ToString("0.00") & strTransno & vbCrLf
+        receipt += WELSALIXAdmin3x.varCurrency & " " & amount.ToString("0.00") & strTransno & vbCrLf
 
         Return receipt
     End Function
@@ -402,7 +401,7 @@ Partial Public Class clsReceipt3x
         result = ""
 
         Dim morePrinterStr As String
-        morePrinterStr = BMOAdmin3x.varMorePrintersSettingList
+        morePrinterStr = WELSALIXAdmin3x.varMorePrintersSettingList
 
         Dim allPrinterArr As String()
 
@@ -435,7 +434,7 @@ Partial Public Class clsReceipt3x
         result = ""
 
         Dim morePrinterStr As String
-        morePrinterStr = BMOAdmin3x.varMorePrintersSettingList
+        morePrinterStr = WELSALIXAdmin3x.varMorePrintersSettingList
 
         Dim allPrinterArr As String()
 
@@ -449,7 +448,7 @@ Partial Public Class clsReceipt3x
                 ' The first matching entry wins. Later printers set for the same category are
                 ' ignored here.
                 If categoryuuid = onePrArr(1) Then
-                    Return BMOAdmin3x.getMorePrinterSetting(onePrArr(0))
+                    Return WELSALIXAdmin3x.getMorePrinterSetting(onePrArr(0))
                 End If
             End If
         Next
@@ -462,7 +461,7 @@ Partial Public Class clsReceipt3x
         result = ""
 
         Dim morePrinterStr As String
-        morePrinterStr = BMOAdmin3x.varMorePrintersSettingList
+        morePrinterStr = WELSALIXAdmin3x.varMorePrintersSettingList
 
         Dim allPrinterArr As String()
 
@@ -478,7 +477,7 @@ Partial Public Class clsReceipt3x
                 onePrArr = onePr.Split("~")
 
                 If categoryuuid = onePrArr(1) Then
-                    arrayAdd(printerArr, BMOAdmin3x.getMorePrinterSetting(onePrArr(0)))
+                    arrayAdd(printerArr, WELSALIXAdmin3x.getMorePrinterSetting(onePrArr(0)))
                 End If
             End If
         Next

@@ -1,3 +1,4 @@
+Imports receiptContent = JalveRio.clsReportPrinter3x.receiptContent
 Partial Public Class clsReceipt3x
 
     ''' <summary>

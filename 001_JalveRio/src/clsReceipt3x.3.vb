@@ -9,6 +9,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 Imports System.Drawing.Text
 Imports System.Xml.Serialization
+Imports receiptContent = JalveRio.clsReportPrinter3x.receiptContent
 
 Partial Public Class clsReceipt3x
 

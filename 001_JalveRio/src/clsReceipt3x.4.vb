@@ -2,6 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Data.SqlServerCe
 Imports System.Drawing.Printing
 Imports System.Drawing
+Imports receiptContent = JalveRio.clsReportPrinter3x.receiptContent
 
 Partial Public Class clsReceipt3x
     ''' <summary>

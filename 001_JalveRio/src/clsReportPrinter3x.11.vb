@@ -57,13 +57,13 @@ Partial Public Class clsReportPrinter3x
         cmd2.Connection.Open()
         commonsb = ""
 
-        ' Only the invoice id is a parameter. The company id is concatenated from BMO3x.companyid,
+        ' Only the invoice id is a parameter. The company id is concatenated from WELSALIX3x.companyid,
         ' which limits the row to the current company.
         cmd4.CommandText = "Select i.invoiceno, i.invoicedate, i.customeruuid, i.companyid, c.comname, c.salutation, c.add1, c.add2, c.add3, c.add4, c.city, c.state, c.postcode, c.country, i.status, s.description, curr.code, i.duedate, admin.username, c.office_no,c.email, " +
             "ph.pos_headeruuid, ph.pos_line1, ph.pos_line2, ph.pos_line3, ph.pos_line4, ph.pos_line5, c.custom_member_no, ph.imagepath, i.insertby, i.discount," +
             "Coalesce(i.totalamount,0) as totalamount, Coalesce(i.paidamount,0) as paidamount, i.s_charge_type, i.remark, i.s_charge_amount, i.extra_disc, i.surchargetype, i.surcharge,coalesce(i.rounding_value,0) as rounding_value, c.contact_person " +
             "From invoice i Left Join customer c On i.customeruuid = c.customeruuid Left Join shipping_method s On i.shippingmethoduuid = s.shipping_uuid Left Join currencies curr On i.currencyuuid = curr.currencies_uuid Left Join admin On i.salespersonuuid = admin.adminuuid " +
-            "Left Join pos_header ph On i.headeruuid = ph.pos_headeruuid Where i.invoiceuuid = @invoiceuuid and i.companyid=" & BMO3x.companyid
+            "Left Join pos_header ph On i.headeruuid = ph.pos_headeruuid Where i.invoiceuuid = @invoiceuuid and i.companyid=" & WELSALIX3x.companyid
         cmd4.Parameters.AddWithValue("@invoiceuuid", invoiceuuid)
 
         Dim dr As SqlDataReader
@@ -80,7 +80,7 @@ Partial Public Class clsReportPrinter3x
         contactNo = dr("office_no").ToString
         contactEmail = dr("email").ToString
         companyid = Val(dr("companyid"))
-        longCompanyName = BMO3x.getCompanyName(companyid)
+        longCompanyName = WELSALIX3x.getCompanyName(companyid)
         salutation = dr("salutation").ToString
 
         add1 = dr("add1").ToString
@@ -117,20 +117,20 @@ Partial Public Class clsReportPrinter3x
         commonsb += " " & vbCrLf
         ' Everything until "~~header end~~" is the page header block of the layout.
         commonsb += "~~header start~~" & vbCrLf
-        commonsb += "~~left margin~~" & BMOAdmin3x.varPrinterA4InvoiceLeftMargin & vbCrLf
-        commonsb += "~~right margin~~" & BMOAdmin3x.varPrinterA4RightMargin & vbCrLf
+        commonsb += "~~left margin~~" & WELSALIXAdmin3x.varPrinterA4InvoiceLeftMargin & vbCrLf
+        commonsb += "~~right margin~~" & WELSALIXAdmin3x.varPrinterA4RightMargin & vbCrLf
 
-        If BMOAdmin3x.varReceiptImageCustom Then
+        If WELSALIXAdmin3x.varReceiptImageCustom Then
             commonsb += "~~corporate logo~~" & vbCrLf
         End If
 
-        If BMOAdmin3x.varEnableReceiptBarcode = True Then
+        If WELSALIXAdmin3x.varEnableReceiptBarcode = True Then
             commonsb += "~~barcode_start~~" & invoiceNo & "~~barcode_end~~" & vbCrLf
         End If
 
         Dim test123 As String = ""
         openedbyname = ""
-        If BMOAdmin3x.varHeaderOpenedBy = True Then
+        If WELSALIXAdmin3x.varHeaderOpenedBy = True Then
             openedbyname = "Opened By: "
             test123 = createdby
 
@@ -138,12 +138,12 @@ Partial Public Class clsReportPrinter3x
 
         Dim dtlstring As String = ""
 
-        If BMOAdmin3x.varUseLogo Then
-            If BMOAdmin3x.varUseHeaderCustom And dr.Item("imagepath").ToString <> "" Then
+        If WELSALIXAdmin3x.varUseLogo Then
+            If WELSALIXAdmin3x.varUseHeaderCustom And dr.Item("imagepath").ToString <> "" Then
                 If File.Exists(generalImgPath + "\custom_header\" + dr.Item("imagepath").ToString) = True Then
                     dtlstring = generalImgPath + "\custom_header\" + dr.Item("imagepath").ToString
                 End If
-            ElseIf Not BMOAdmin3x.varUseHeaderCustom And File.Exists(My.Settings.fileLoc + "\receiptLogoNew.jpg") Then
+            ElseIf Not WELSALIXAdmin3x.varUseHeaderCustom And File.Exists(My.Settings.fileLoc + "\receiptLogoNew.jpg") Then
                 dtlstring = My.Settings.fileLoc + "\receiptLogoNew.jpg"
             End If
 
@@ -151,8 +151,8 @@ Partial Public Class clsReportPrinter3x
                 ' The two side columns share what is left of 826 after the logo and the fixed 201
                 ' column. Example: with a logo size of 200, Floor((826 - 200 - 201) / 2) =
                 ' Floor(212.5) = 212.
-                Dim def As Integer = Math.Floor((826 - BMOAdmin3x.varA4LogoSize - 201) / 2)
-                commonsb += "~~column size~~" & BMOAdmin3x.varA4LogoSize & "|201|" & def & "|" & def & "|1|1" & vbCrLf
+                Dim def As Integer = Math.Floor((826 - WELSALIXAdmin3x.varA4LogoSize - 201) / 2)
+                commonsb += "~~column size~~" & WELSALIXAdmin3x.varA4LogoSize & "|201|" & def & "|" & def & "|1|1" & vbCrLf
                 commonsb += "~~imgpathstart~~" + dtlstring + "~~imgpathend~~||||" + vbCrLf
                 commonsb += "~~column size~~350|||350|" + vbCrLf
 
@@ -161,13 +161,13 @@ Partial Public Class clsReportPrinter3x
 
 
         Dim invoiceDetail As String = ""
-        If BMOAdmin3x.varTitleForInvoice <> "" Then
+        If WELSALIXAdmin3x.varTitleForInvoice <> "" Then
             invoiceDetail += "~~column size~~200|410|200" + vbCrLf
             invoiceDetail += "~~alignDef~~L|C|R" + vbCrLf
-            invoiceDetail += "~~font size~~" + BMOAdmin3x.varTitleForInvoiceFont.ToString + "~~font style~~default" + vbCrLf
+            invoiceDetail += "~~font size~~" + WELSALIXAdmin3x.varTitleForInvoiceFont.ToString + "~~font style~~default" + vbCrLf
             ' With a logo, the title gets two blank lines first so it prints below the logo row,
             ' not beside it.
-            invoiceDetail += "|" + If(dtlstring <> "", "~~newline~~~~newline~~", "") + BMOAdmin3x.varTitleForInvoice + "|" + vbCrLf
+            invoiceDetail += "|" + If(dtlstring <> "", "~~newline~~~~newline~~", "") + WELSALIXAdmin3x.varTitleForInvoice + "|" + vbCrLf
 
             invoiceDetail += "~~column size~~200|410|200" + vbCrLf
             invoiceDetail += "~~alignDef~~L|C|L" + vbCrLf
@@ -178,7 +178,7 @@ Partial Public Class clsReportPrinter3x
         ' A per-invoice pos_header replaces the global header address. Empty lines are skipped so
         ' the printout has no blank gaps. Each kept line ends with a newline marker inside the
         ' same cell.
-        If BMOAdmin3x.varUseHeaderCustom And dr.Item("pos_headeruuid").ToString <> "" Then
+        If WELSALIXAdmin3x.varUseHeaderCustom And dr.Item("pos_headeruuid").ToString <> "" Then
             Dim prt_cust_headaddr_string As String = ""
             If dr.Item("pos_line1").ToString <> "" Then
                 prt_cust_headaddr_string += dr.Item("pos_line1").ToString + "~~newline~~"
@@ -197,32 +197,32 @@ Partial Public Class clsReportPrinter3x
             End If
             headerAddr += prt_cust_headaddr_string
         Else
-            If BMOAdmin3x.varReceiptHeaderCustom Then
+            If WELSALIXAdmin3x.varReceiptHeaderCustom Then
                 Dim invoiceDetailCustom As String = ""
                 Dim invoiceDetailCustom2 As String = ""
                 ' Only in this branch is invoiceDetail written straight to commonsb. In the other
                 ' branches it is carried inside headerAddr.
                 invoiceDetailCustom2 += "~~imgpathstart~~" + dtlstring + "~~imgpathend~~|"
                 commonsb += invoiceDetail + vbCrLf
-                If BMOAdmin3x.varReceiptHeader1 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader1 + "~~newline~~"
+                If WELSALIXAdmin3x.varReceiptHeader1 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader1 + "~~newline~~"
                 End If
-                If BMOAdmin3x.varReceiptHeader2 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader2 + "~~newline~~"
+                If WELSALIXAdmin3x.varReceiptHeader2 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader2 + "~~newline~~"
                 End If
-                If BMOAdmin3x.varReceiptHeader3 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader3 + "~~newline~~"
+                If WELSALIXAdmin3x.varReceiptHeader3 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader3 + "~~newline~~"
                 End If
-                If BMOAdmin3x.varReceiptHeader4 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader4 + "~~newline~~"
+                If WELSALIXAdmin3x.varReceiptHeader4 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader4 + "~~newline~~"
                 End If
-                If BMOAdmin3x.varReceiptHeader5 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader5 + "~~newline~~"
+                If WELSALIXAdmin3x.varReceiptHeader5 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader5 + "~~newline~~"
                 End If
                 ' The sixth line gets no trailing newline marker because it is the last one in the
                 ' cell.
-                If BMOAdmin3x.varReceiptHeader6 <> "" Then
-                    invoiceDetailCustom += BMOAdmin3x.varReceiptHeader6
+                If WELSALIXAdmin3x.varReceiptHeader6 <> "" Then
+                    invoiceDetailCustom += WELSALIXAdmin3x.varReceiptHeader6
                 End If
                 invoiceDetailCustom2 += "|" + vbCrLf
 
@@ -231,7 +231,7 @@ Partial Public Class clsReportPrinter3x
                 headerAddr += invoiceDetailCustom
             Else
                 headerAddr += invoiceDetail + vbCrLf
-                headerAddr += "|" + BMO3x.headeraddr + "|" + vbCrLf
+                headerAddr += "|" + WELSALIX3x.headeraddr + "|" + vbCrLf
             End If
         End If
 
@@ -249,7 +249,7 @@ Partial Public Class clsReportPrinter3x
             "LEFT JOIN customer_address ca ON ca.custaddruuid = i.custaddruuid LEFT JOIN currencies cu ON cu.currencies_uuid = i.currencyuuid " +
             "LEFT JOIN vehicle_doc vd ON vd.refuuid = i.invoiceuuid LEFT JOIN vehicle v ON v.vhcuuid = vd.vhcuuid " +
             "LEFT JOIN admin servPers ON servPers.adminuuid = i.servpersonuuid LEFT JOIN admin salesPers ON salesPers.adminuuid = i.salespersonuuid " +
-            "WHERE i.invoiceuuid = @invoiceuuid and i.companyid=" & BMO3x.companyid
+            "WHERE i.invoiceuuid = @invoiceuuid and i.companyid=" & WELSALIX3x.companyid
         cmd2.Parameters.AddWithValue("@invoiceuuid", invoiceuuid)
         Dim dr2 As SqlDataReader
         dr2 = cmd2.ExecuteReader
@@ -285,19 +285,19 @@ Partial Public Class clsReportPrinter3x
 
         ' customerDetail, contactAddr and contactNo_Veh are also printed in the Bill To block.
         ' When these flags are off or the values are empty, those Bill To rows print blank.
-        If BMOAdmin3x.varReceiptContactName Then
+        If WELSALIXAdmin3x.varReceiptContactName Then
             If businessName <> "" Then
                 customerName = "Customer"
                 customerDetail = dr.Item("comname").ToString
                 bill_detail_1 += customerName + "~~newline~~"
                 bill_detail_2 += ":~~newline~~"
                 bill_detail_3 += customerDetail + "~~newline~~"
-                If BMOAdmin3x.varHeaderPrepaidCredit Then
+                If WELSALIXAdmin3x.varHeaderPrepaidCredit Then
                     Dim prepaidCredit As String = contact_dll.getMemberCreditBalance(selected_custaddr_uuid)
                     ' Val gives 0 for an empty or non-numeric balance, so the label is set only
                     ' for a positive credit.
                     If Val(prepaidCredit) > 0 Then
-                        prepaidCreditLabel = BMOAdmin3x.varHeaderPrepaidCreditText + ": "
+                        prepaidCreditLabel = WELSALIXAdmin3x.varHeaderPrepaidCreditText + ": "
                         prepaidCreditValue = prepaidCredit
                     End If
                 End If
@@ -306,7 +306,7 @@ Partial Public Class clsReportPrinter3x
             End If
         End If
 
-        If BMOAdmin3x.varReceiptContactPIC Then
+        If WELSALIXAdmin3x.varReceiptContactPIC Then
             If contactPerson <> "" Then
                 bill_detail_1 += "Contact Person" + "~~newline~~"
                 bill_detail_2 += ":~~newline~~"
@@ -316,7 +316,7 @@ Partial Public Class clsReportPrinter3x
 
         Dim contactNo_Veh As String = ""
         Dim contactNoHeader As String = ""
-        If BMOAdmin3x.varReceiptContactPhoneNo Then
+        If WELSALIXAdmin3x.varReceiptContactPhoneNo Then
             If contactNo <> "" Then
                 contactNo_Veh = contactNo
                 contactNoHeader = "Phone"
@@ -328,7 +328,7 @@ Partial Public Class clsReportPrinter3x
 
         Dim contactEmail_Veh As String = ""
         Dim contactEmailHeader As String = ""
-        If BMOAdmin3x.varReceiptContactEmail Then
+        If WELSALIXAdmin3x.varReceiptContactEmail Then
             If contactEmail <> "" Then
                 contactEmail_Veh = contactEmail
                 contactEmailHeader = "Email"
@@ -338,7 +338,7 @@ Partial Public Class clsReportPrinter3x
             End If
         End If
 
-        If BMOAdmin3x.varReceiptContactAddress Then
+        If WELSALIXAdmin3x.varReceiptContactAddress Then
             contactAddr = contact_dll.getAddress(selected_custaddr_uuid)
             ' Address line breaks become newline markers so the whole address stays in one cell.
             contactAddr = contactAddr.Replace(vbCrLf, "~~newline~~")
@@ -599,7 +599,7 @@ Partial Public Class clsReportPrinter3x
             ' never added to arr_item, so tax and footer totals come only from top-level lines.
             If parentUuid <> "" Then
                 fixed_unitprice_dtl = ""
-                If BMOAdmin3x.varDtlHideSetDetails = True Then
+                If WELSALIXAdmin3x.varDtlHideSetDetails = True Then
                     ' Hidden component rows skip the running totals below as well as the printout.
                     Continue While
                 End If
@@ -640,7 +640,7 @@ Partial Public Class clsReportPrinter3x
 
         ' The locker list needs a customer. The customer id is concatenated with single quotes
         ' doubled, because this query takes no parameters.
-        If BMOAdmin3x.varCustomerLocker = True And selected_custaddr_uuid <> "" Then
+        If WELSALIXAdmin3x.varCustomerLocker = True And selected_custaddr_uuid <> "" Then
             Dim dt_cst_i As New DataTable
             Dim sqlstr_cst_i As String
             ' Only locker rows with no end date are listed. A null, empty, pre-1999 or pre-2010
@@ -698,7 +698,7 @@ Partial Public Class clsReportPrinter3x
         total_tax_after_discount = 0
         total_value_inclusive_srvc_tax = 0
         total_value_inclusive_srvc_tax = tax_cls.getTotalValueInclusiveTaxAndSrvc(arr_item, totalItemQty, extradisc, srvc_rate, srvc_db_string, "Percentage")
-        total_tax_after_discount = tax_cls.getTotalValueTaxed(arr_item, totalItemQty, extradisc, srvc_rate, BMOAdmin3x.varTaxAmount)
+        total_tax_after_discount = tax_cls.getTotalValueTaxed(arr_item, totalItemQty, extradisc, srvc_rate, WELSALIXAdmin3x.varTaxAmount)
 
         ' ToString("0.00") never yields an empty string. So srvc_percent_result is always
         ' non-empty at the footer check, and only varFooterSrvc decides whether the row prints.
@@ -712,17 +712,17 @@ Partial Public Class clsReportPrinter3x
         ' Keeps the extra-discount percentage from dividing by zero. Example: extradisc 5 over
         ' totalItemQty 100 prints "5.00%".
         If totalItemQty = 0 Then totalItemQty = 1
-        If BMOAdmin3x.varFooterExtraDisc Then
-            commonsb += "Extra Disc (" + Math.Round(extradisc / totalItemQty * 100, BMOAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") + "%)|" + extradisc.ToString("0.00") + vbCrLf
+        If WELSALIXAdmin3x.varFooterExtraDisc Then
+            commonsb += "Extra Disc (" + Math.Round(extradisc / totalItemQty * 100, WELSALIXAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") + "%)|" + extradisc.ToString("0.00") + vbCrLf
         End If
 
-        If srvc_percent_result <> "" AndAlso BMOAdmin3x.varFooterSrvc Then
-            commonsb += BMOAdmin3x.varSrvcChargeLabel & If(BMOAdmin3x.varFooterSrvcDesc, "(" + srvc_db_string + ")", "") & "|" & srvc_percent_result & vbCrLf
+        If srvc_percent_result <> "" AndAlso WELSALIXAdmin3x.varFooterSrvc Then
+            commonsb += WELSALIXAdmin3x.varSrvcChargeLabel & If(WELSALIXAdmin3x.varFooterSrvcDesc, "(" + srvc_db_string + ")", "") & "|" & srvc_percent_result & vbCrLf
         End If
 
-        If BMOAdmin3x.varFooterTax Then
+        If WELSALIXAdmin3x.varFooterTax Then
             Dim desc As String = ""
-            If BMOAdmin3x.varFooterTaxDesc Then
+            If WELSALIXAdmin3x.varFooterTaxDesc Then
                 desc = tax_cls.getTaxDescString(arr_item)
                 If desc <> "" Then
                     ' The rate shown is the tax over the taxed total, rounded to one decimal and
@@ -731,21 +731,21 @@ Partial Public Class clsReportPrinter3x
                 End If
             End If
 
-            commonsb += BMOAdmin3x.varTaxLabel + desc + "|" + total_tax_after_discount.ToString("0.00") + vbCrLf
+            commonsb += WELSALIXAdmin3x.varTaxLabel + desc + "|" + total_tax_after_discount.ToString("0.00") + vbCrLf
         End If
 
         ' The payable total goes to a 0.05 step. If roundup turns 12.32 into 12.35, the Rounding
         ' row shows 0.03; a zero difference prints no row.
         Dim grandtotal_rounding As Decimal = roundup(total_value_inclusive_srvc_tax + total_tax_after_discount, 0.05)
 
-        If BMOAdmin3x.varFooterRoundUp Then
+        If WELSALIXAdmin3x.varFooterRoundUp Then
             Dim round_up As Double = grandtotal_rounding - total_value_inclusive_srvc_tax - total_tax_after_discount
             If round_up <> 0 Then
                 commonsb += "Rounding" + "|" + round_up.ToString("0.00") + vbCrLf
             End If
         End If
 
-        If BMOAdmin3x.varFooterNett Then
+        If WELSALIXAdmin3x.varFooterNett Then
             Dim numberConverter As Converter
             Dim word As String
 
@@ -758,7 +758,7 @@ Partial Public Class clsReportPrinter3x
                 word &= " only"
             End If
 
-            commonsb += BMOAdmin3x.varTextNett + "|" + grandtotal_rounding.ToString("0.00") + vbCrLf
+            commonsb += WELSALIXAdmin3x.varTextNett + "|" + grandtotal_rounding.ToString("0.00") + vbCrLf
             commonsb += "~~line~~" + vbCrLf
             commonsb += "~~alignDef~~L|R" + vbCrLf
             commonsb += word + "|" + vbCrLf
@@ -778,9 +778,9 @@ Partial Public Class clsReportPrinter3x
 
         commonsb += " " + vbCrLf
 
-        If BMOAdmin3x.varFooterAtPrintInvoice Then
+        If WELSALIXAdmin3x.varFooterAtPrintInvoice Then
             commonsb += signature + vbCrLf
-            commonsb += BMOAdmin3x.varInvoicePrinterFooter.Replace(vbLf, vbCrLf) + vbCrLf
+            commonsb += WELSALIXAdmin3x.varInvoicePrinterFooter.Replace(vbLf, vbCrLf) + vbCrLf
         End If
 
 
@@ -805,7 +805,7 @@ Partial Public Class clsReportPrinter3x
         commonsb += "~~column size~~|" + vbCrLf
         commonsb += "~~alignDef~~C|C" + vbCrLf
         commonsb += " " + vbCrLf
-        commonsb += "RECEIVED BY |" + BMO3x.headeraddr + vbCrLf
+        commonsb += "RECEIVED BY |" + WELSALIX3x.headeraddr + vbCrLf
         commonsb += " " + vbCrLf
 
         commonsb += " " + vbCrLf

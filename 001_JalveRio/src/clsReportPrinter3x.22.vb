@@ -30,7 +30,7 @@ Partial Public Class clsReportPrinter3x
         Dim tbl_upc As DataTable = pos_cls.cache_inventory_barcode(posuuid, Nothing)
 
         Dim tbl_goods_exchange As New DataTable
-        If BMOAdmin3x.varDtlGoodsExchange Then
+        If WELSALIXAdmin3x.varDtlGoodsExchange Then
             tbl_goods_exchange = pos_cls.cache_doc_goods_exchange(posuuid)
         Else
             tbl_goods_exchange = Nothing
@@ -45,7 +45,7 @@ Partial Public Class clsReportPrinter3x
 
         str_receipt = ""
 
-        cmd.CommandText = "Select p.posuuid, p.transno, p.transdate, p.companyid, p.branchuuid, p.personid, p.customeruuid,t.payment_type,c.comname, c.ic,c.office_no, c.custom_member_no, p.tableno,p.insertby,p.duedate,p.warrantydate,p.servicedate, c.add1, c.add2, c.add3, c.add4, c.city, c.state, c.postcode, c.country, c.fax_no, c.member_refno, c.email,c.gstno,c.remark,ct.verbal,p.customerid, p.status, pl.pos_layout_name, ph.pos_headeruuid, ph.pos_line1, ph.pos_line2, ph.pos_line3, ph.pos_line4, ph.pos_line5, ph.pos_line6, ph.imagepath, ph.pos_receipt_label, p.pickup_donedate, p.warranty_donedate, p.service_donedate, c.contact_person From pos" & dummy_str & " p Left Join customer c On p.customeruuid = c.customeruuid Left Join pos_payment" & dummy_str & " r on p.posuuid=r.posuuid Left Join pos_payment_type t on r.payment_type=t.payment_type_id left join pos_layout pl on pl.pos_layout_id = p.tableno left join pos_header ph on ph.pos_headeruuid = p.pos_headeruuid left join customerterms ct on ct.custtermuuid = c.term Where p.posuuid = @posuuid and p.companyid=" & BMO3x.companyid
+        cmd.CommandText = "Select p.posuuid, p.transno, p.transdate, p.companyid, p.branchuuid, p.personid, p.customeruuid,t.payment_type,c.comname, c.ic,c.office_no, c.custom_member_no, p.tableno,p.insertby,p.duedate,p.warrantydate,p.servicedate, c.add1, c.add2, c.add3, c.add4, c.city, c.state, c.postcode, c.country, c.fax_no, c.member_refno, c.email,c.gstno,c.remark,ct.verbal,p.customerid, p.status, pl.pos_layout_name, ph.pos_headeruuid, ph.pos_line1, ph.pos_line2, ph.pos_line3, ph.pos_line4, ph.pos_line5, ph.pos_line6, ph.imagepath, ph.pos_receipt_label, p.pickup_donedate, p.warranty_donedate, p.service_donedate, c.contact_person From pos" & dummy_str & " p Left Join customer c On p.customeruuid = c.customeruuid Left Join pos_payment" & dummy_str & " r on p.posuuid=r.posuuid Left Join pos_payment_type t on r.payment_type=t.payment_type_id left join pos_layout pl on pl.pos_layout_id = p.tableno left join pos_header ph on ph.pos_headeruuid = p.pos_headeruuid left join customerterms ct on ct.custtermuuid = c.term Where p.posuuid = @posuuid and p.companyid=" & WELSALIX3x.companyid
         cmd.Parameters.AddWithValue("@posuuid", posuuid)
         Dim responsed_by As String
         Dim receiptno As String
@@ -69,7 +69,7 @@ Partial Public Class clsReportPrinter3x
         receiptno = reader("transno").ToString
         ' transdate is converted to text and parsed back before being formatted with the header
         ' date format.
-        transdate = Date.Parse(CStr(reader("transdate"))).ToString(BMOAdmin3x.varHeaderDateFormat)
+        transdate = Date.Parse(CStr(reader("transdate"))).ToString(WELSALIXAdmin3x.varHeaderDateFormat)
         payment_type = runningReceipt3x.getPaymenttype(posuuid)
 
         comname = reader("comname").ToString
@@ -91,7 +91,7 @@ Partial Public Class clsReportPrinter3x
         Dim pickup_done_date As String = ""
         Dim pickup_done_label As String = ""
 
-        If BMOAdmin3x.varHeaderPickupDate Then
+        If WELSALIXAdmin3x.varHeaderPickupDate Then
             Try
                 Dim checkDuedate As DateTime
                 DateTime.TryParse(reader("duedate").ToString(), checkDuedate)
@@ -100,13 +100,13 @@ Partial Public Class clsReportPrinter3x
                 If reader("duedate").ToString <> "" And checkDuedate.Year > Val("2010") Then
                     ' The time uses hh and tt, so it prints in 12-hour form with AM/PM after the
                     ' configured date format.
-                    pickup_date = checkDuedate.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                    pickup_date = checkDuedate.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                     pickup_label = "Pickup Date: "
 
                     Dim checkDueDoneDate As DateTime
                     DateTime.TryParse(reader("pickup_donedate").ToString(), checkDueDoneDate)
                     If reader("pickup_donedate").ToString <> "" And checkDueDoneDate.Year > Val("2010") Then
-                        pickup_done_date = checkDueDoneDate.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        pickup_done_date = checkDueDoneDate.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                         pickup_done_label = "Pickup Done Date: "
                     End If
                 End If
@@ -119,18 +119,18 @@ Partial Public Class clsReportPrinter3x
         Dim warranty_done_date As String = ""
         Dim warranty_done_label As String = ""
 
-        If BMOAdmin3x.varHeaderWarrantyDate Then
+        If WELSALIXAdmin3x.varHeaderWarrantyDate Then
             Try
                 Dim checkWarrant As DateTime
                 DateTime.TryParse(reader("warrantydate").ToString(), checkWarrant)
                 If reader("warrantydate").ToString <> "" And checkWarrant.Year > Val("2010") Then
-                    warranty_date = checkWarrant.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                    warranty_date = checkWarrant.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                     warranty_label = "Warranty Date: "
 
                     Dim checkWarrantDone As DateTime
                     DateTime.TryParse(reader("warranty_donedate").ToString(), checkWarrantDone)
                     If reader("warranty_donedate").ToString <> "" And checkWarrantDone.Year > Val("2010") Then
-                        warranty_done_date = checkWarrantDone.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        warranty_done_date = checkWarrantDone.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                         warranty_done_label = "Warranty End: "
                     End If
                 End If
@@ -144,18 +144,18 @@ Partial Public Class clsReportPrinter3x
         Dim service_label As String = ""
         Dim service_done_date As String = ""
         Dim service_done_label As String = ""
-        If BMOAdmin3x.varHeaderServiceDate Then
+        If WELSALIXAdmin3x.varHeaderServiceDate Then
             Try
                 Dim checkService As DateTime
                 DateTime.TryParse(reader("servicedate").ToString(), checkService)
                 If reader("servicedate").ToString <> "" And checkService.Year > Val("2010") Then
-                    service_date = checkService.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                    service_date = checkService.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                     service_label = "Service Date: "
 
                     Dim checkServiceDone As DateTime
                     DateTime.TryParse(reader("service_donedate").ToString(), checkServiceDone)
                     If reader("service_donedate").ToString <> "" And checkServiceDone.Year > Val("2010") Then
-                        service_done_date = checkServiceDone.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        service_done_date = checkServiceDone.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                         service_done_label = "Service Done Date: "
                     End If
                 End If
@@ -168,41 +168,41 @@ Partial Public Class clsReportPrinter3x
         str_receipt &= " " & vbCrLf
         '=======A4 common header==========
         str_receipt &= "~~header start~~" & vbCrLf
-        str_receipt &= "~~left margin~~" & BMOAdmin3x.varPrinterA4LeftMargin & vbCrLf
-        str_receipt &= "~~right margin~~" & BMOAdmin3x.varPrinterA4RightMargin & vbCrLf
-        If BMOAdmin3x.varReceiptImageCustom Or BMOAdmin3x.varUseBothImage Then str_receipt &= "~~corporate logo~~" & vbCrLf
-        If BMOAdmin3x.varEnableReceiptBarcode Then
+        str_receipt &= "~~left margin~~" & WELSALIXAdmin3x.varPrinterA4LeftMargin & vbCrLf
+        str_receipt &= "~~right margin~~" & WELSALIXAdmin3x.varPrinterA4RightMargin & vbCrLf
+        If WELSALIXAdmin3x.varReceiptImageCustom Or WELSALIXAdmin3x.varUseBothImage Then str_receipt &= "~~corporate logo~~" & vbCrLf
+        If WELSALIXAdmin3x.varEnableReceiptBarcode Then
             str_receipt &= "~~barcode_start~~" & receiptno & "~~barcode_end~~" & vbCrLf
         End If
 
         Dim str_title As String = ""
-        If BMOAdmin3x.varTitleForA4 <> "" Then
+        If WELSALIXAdmin3x.varTitleForA4 <> "" Then
             str_title &= "~~column size~~||" & vbCrLf
             str_title &= "~~alignDef~~L|C|R" & vbCrLf
-            str_title &= "~~font size~~" & BMOAdmin3x.varTitleForA4Font.ToString & "~~font style~~bold" & vbCrLf
-            str_title &= "|" & BMOAdmin3x.varTitleForA4 & "|" & vbCrLf
+            str_title &= "~~font size~~" & WELSALIXAdmin3x.varTitleForA4Font.ToString & "~~font style~~bold" & vbCrLf
+            str_title &= "|" & WELSALIXAdmin3x.varTitleForA4 & "|" & vbCrLf
             str_title &= "~~font size~~default" & vbCrLf
         End If
 
         '===============================
         Dim opened_by As String = ""
         Dim opened_by_label As String = ""
-        If BMOAdmin3x.varHeaderOpenedBy = True Then
+        If WELSALIXAdmin3x.varHeaderOpenedBy = True Then
             If Val(reader("personid").ToString) > 0 Then
                 opened_by_label = "Opened By: "
 
                 ' The opener is shown only when personid is numeric and above zero.
-                opened_by = BMO3x.getAdminUserCodeFromAdminID(reader("personid")).ToString
+                opened_by = WELSALIX3x.getAdminUserCodeFromAdminID(reader("personid")).ToString
             End If
         End If
         '============================================
 
         Dim insert_by As String = ""
         Dim insert_by_label As String = ""
-        If BMOAdmin3x.varHeaderInsertBy = True Then
+        If WELSALIXAdmin3x.varHeaderInsertBy = True Then
             ' Insert By shows only when the user code lookup is non-empty.
-            If (BMO3x.getAdminUserCodeFromAdminID(reader("insertby"))) <> "" Then
-                insert_by = CStr(BMO3x.getAdminUserCodeFromAdminID(reader("insertby")))
+            If (WELSALIX3x.getAdminUserCodeFromAdminID(reader("insertby"))) <> "" Then
+                insert_by = CStr(WELSALIX3x.getAdminUserCodeFromAdminID(reader("insertby")))
                 insert_by_label = "Insert By: "
             End If
         End If
@@ -216,7 +216,7 @@ Partial Public Class clsReportPrinter3x
         If payment_type = "Allowance (OC)" Or payment_type = "Allowance (Entertainment)" Then
             Dim cmd3 As SqlCommand = getCmd()
             cmd3.Connection.Open()
-            cmd3.CommandText = "SELECT Max(pph.allowance_employee_uuid), max(c.comname)as comname FROM pos_payment_hist pph LEFT JOIN customer c ON pph.allowance_employee_uuid = c.customeruuid where pph.posuuid = @posuuid and pph.companyid=" & BMO3x.companyid & " group by pph.posuuid; "
+            cmd3.CommandText = "SELECT Max(pph.allowance_employee_uuid), max(c.comname)as comname FROM pos_payment_hist pph LEFT JOIN customer c ON pph.allowance_employee_uuid = c.customeruuid where pph.posuuid = @posuuid and pph.companyid=" & WELSALIX3x.companyid & " group by pph.posuuid; "
             cmd3.Parameters.AddWithValue("@posuuid", posuuid)
             Dim reader3 As SqlDataReader = cmd3.ExecuteReader
             reader3.Read()
@@ -228,7 +228,7 @@ Partial Public Class clsReportPrinter3x
         If payment_type = "Room Service" Then
             Dim cmd4 As SqlCommand = getCmd()
             cmd4.Connection.Open()
-            cmd4.CommandText = "SELECT max(pph.room_no)as roomNo FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid=" & BMO3x.companyid & " group by pph.posuuid; "
+            cmd4.CommandText = "SELECT max(pph.room_no)as roomNo FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid=" & WELSALIX3x.companyid & " group by pph.posuuid; "
             cmd4.Parameters.AddWithValue("@posuuid", posuuid)
             Dim reader4 As SqlDataReader = cmd4.ExecuteReader
             reader4.Read()
@@ -245,7 +245,7 @@ Partial Public Class clsReportPrinter3x
 
             ' GROUP BY card_type yields each card type once, and non-empty ones are joined with
             ' commas, e.g. "A,B", for the payment type line.
-            cmd1.CommandText = "SELECT pph.card_type FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid=" & BMO3x.companyid & " group by pph.card_type;"
+            cmd1.CommandText = "SELECT pph.card_type FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid=" & WELSALIX3x.companyid & " group by pph.card_type;"
             cmd1.Parameters.AddWithValue("@posuuid", posuuid)
             Dim card As String
             Dim reader_1 As SqlDataReader
@@ -268,7 +268,7 @@ Partial Public Class clsReportPrinter3x
         Dim str_term As String = ""
         Dim str_term_label As String = ""
 
-        If BMOAdmin3x.varHeaderTerm = True Then
+        If WELSALIXAdmin3x.varHeaderTerm = True Then
             If verbal <> "" Then
                 str_term = verbal
                 str_term_label = "Term: "
@@ -278,12 +278,12 @@ Partial Public Class clsReportPrinter3x
         ' The text before the "|" is the label column and the text after it is the value column.
         ' Each optional row must be added in both halves, in the same order and under the same
         ' condition, or labels and values stop lining up.
-        str_info = If(BMOAdmin3x.varReceiptNoLabel <> "", BMOAdmin3x.varReceiptNoLabel & ": ~~newline~~", "Receipt No. : ~~newline~~") & _
+        str_info = If(WELSALIXAdmin3x.varReceiptNoLabel <> "", WELSALIXAdmin3x.varReceiptNoLabel & ": ~~newline~~", "Receipt No. : ~~newline~~") & _
                       "Date: ~~newline~~" & _
                       If(opened_by_label & opened_by <> "", opened_by_label & "~~newline~~", "") & _
                       If(insert_by_label & insert_by <> "", insert_by_label & "~~newline~~", "") & _
-                      If((BMOAdmin3x.varHeaderLocation = True) And (BMOAdmin3x.varDefLoc <> ""), "Location: ~~newline~~", "") & _
-                      If((BMOAdmin3x.varHeaderStorage = True) And (BMOAdmin3x.varHeaderStorageText <> ""), "Storage: ~~newline~~", "") & _
+                      If((WELSALIXAdmin3x.varHeaderLocation = True) And (WELSALIXAdmin3x.varDefLoc <> ""), "Location: ~~newline~~", "") & _
+                      If((WELSALIXAdmin3x.varHeaderStorage = True) And (WELSALIXAdmin3x.varHeaderStorageText <> ""), "Storage: ~~newline~~", "") & _
                       "Payment Type: ~~newline~~" & _
                       If(Employee_name <> "", "Employee's Name: ~~newline~~", "") & _
                       If(room_no <> "", "Room No.: ~~newline~~", "") & _
@@ -292,8 +292,8 @@ Partial Public Class clsReportPrinter3x
                       transdate & "~~newline~~" & _
                       If(opened_by_label & opened_by <> "", opened_by & "~~newline~~", "") & _
                       If(insert_by_label & insert_by <> "", insert_by & "~~newline~~", "") & _
-                      If((BMOAdmin3x.varHeaderLocation = True) And (BMOAdmin3x.varDefLoc <> ""), BMOAdmin3x.varDefLoc & "~~newline~~", "") & _
-                      If((BMOAdmin3x.varHeaderStorage = True) And (BMOAdmin3x.varHeaderStorageText <> ""), BMOAdmin3x.varHeaderStorageText & "~~newline~~", "") & _
+                      If((WELSALIXAdmin3x.varHeaderLocation = True) And (WELSALIXAdmin3x.varDefLoc <> ""), WELSALIXAdmin3x.varDefLoc & "~~newline~~", "") & _
+                      If((WELSALIXAdmin3x.varHeaderStorage = True) And (WELSALIXAdmin3x.varHeaderStorageText <> ""), WELSALIXAdmin3x.varHeaderStorageText & "~~newline~~", "") & _
                       payment_type & _
                       If(card_type <> "", "(" & card_type & ")", "") & _
                       "~~newline~~" & _
@@ -302,21 +302,21 @@ Partial Public Class clsReportPrinter3x
                       If(str_term & str_term_label <> "", str_term & "~~newline~~", "")
 
 
-        If BMOAdmin3x.varUseBothImage Then
+        If WELSALIXAdmin3x.varUseBothImage Then
             Dim imagepath As String = ""
-            If BMOAdmin3x.varUseHeaderCustom = True And reader("imagepath").ToString <> "" Then
+            If WELSALIXAdmin3x.varUseHeaderCustom = True And reader("imagepath").ToString <> "" Then
                 If System.IO.File.Exists(generalImgPath & "\custom_header\" & reader("imagepath").ToString) Then
                     imagepath = generalImgPath & "\custom_header\" & reader("imagepath").ToString
                 End If
-            ElseIf BMOAdmin3x.varUseHeaderCustom = False And System.IO.File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") Then
+            ElseIf WELSALIXAdmin3x.varUseHeaderCustom = False And System.IO.File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") Then
                 imagepath = My.Settings.fileLoc & "\receiptLogoNew.jpg"
             End If
             If imagepath <> "" Then
                 ' The logo row uses three width columns: logo size, 201, and the remainder of 624.
                 ' For example, a logo size of 200 leaves 424. The trailing 1|1 columns hold
                 ' nothing.
-                Dim align As Integer = 624 - BMOAdmin3x.varA4LogoSize
-                str_receipt = str_receipt & "~~column size~~" & BMOAdmin3x.varA4LogoSize & "|201|" & align & "|1|1" & vbCrLf
+                Dim align As Integer = 624 - WELSALIXAdmin3x.varA4LogoSize
+                str_receipt = str_receipt & "~~column size~~" & WELSALIXAdmin3x.varA4LogoSize & "|201|" & align & "|1|1" & vbCrLf
                 str_receipt = str_receipt & "~~imgpathstart~~" & imagepath & "~~imgpathend~~||||" & vbCrLf
                 str_receipt = str_receipt & "~~column size~~||||" & vbCrLf
             End If
@@ -326,9 +326,9 @@ Partial Public Class clsReportPrinter3x
         Dim gst_label As String = ""
         ' The tax number line prints when the header option is on and either the long tax label or
         ' the number is set.
-        If BMOAdmin3x.varHeaderGSTNo = True AndAlso BMOAdmin3x.varTaxLabelLong & BMOAdmin3x.varGSTNo <> "" Then
-            gst_label = BMOAdmin3x.varTaxLabelLong
-            gst_no = BMOAdmin3x.varGSTNo
+        If WELSALIXAdmin3x.varHeaderGSTNo = True AndAlso WELSALIXAdmin3x.varTaxLabelLong & WELSALIXAdmin3x.varGSTNo <> "" Then
+            gst_label = WELSALIXAdmin3x.varTaxLabelLong
+            gst_no = WELSALIXAdmin3x.varGSTNo
         End If
 
 
@@ -336,9 +336,9 @@ Partial Public Class clsReportPrinter3x
         str_receipt &= "~~column size~~100||100" & vbCrLf
         str_receipt &= "~~alignDef~~L|C|R" & vbCrLf
         ' Header source order: the transaction's custom pos_header record, then the global receipt
-        ' header text, then the A4 header text, then BMO3x.headeraddr. Each branch prints the tax
+        ' header text, then the A4 header text, then WELSALIX3x.headeraddr. Each branch prints the tax
         ' number and title after its header.
-        If BMOAdmin3x.varUseHeaderCustom = True And reader("pos_headeruuid").ToString <> "" Then
+        If WELSALIXAdmin3x.varUseHeaderCustom = True And reader("pos_headeruuid").ToString <> "" Then
             Dim str_header1 As String
             str_header1 = ""
             If reader("pos_line1").ToString <> "" Then
@@ -369,48 +369,48 @@ Partial Public Class clsReportPrinter3x
             End If
             ' str_title is empty when no A4 title is set, which leaves a blank line.
             str_receipt &= str_title & vbCrLf
-        ElseIf BMOAdmin3x.varReceiptHeaderCustom And (BMOAdmin3x.varGlobalReceiptHeader Or Not BMOAdmin3x.varA4UseHeader) Then
+        ElseIf WELSALIXAdmin3x.varReceiptHeaderCustom And (WELSALIXAdmin3x.varGlobalReceiptHeader Or Not WELSALIXAdmin3x.varA4UseHeader) Then
             Dim str_header1 As String
             str_header1 = ""
-            If BMOAdmin3x.varReceiptHeader1 <> "" Then
-                str_header1 = str_header1 & "~~font size~~" & BMOAdmin3x.varHeaderFirstRowFontSize & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader1 <> "" Then
+                str_header1 = str_header1 & "~~font size~~" & WELSALIXAdmin3x.varHeaderFirstRowFontSize & vbCrLf
                 ' Only the first two header rows replace %receiptno, and only they get their own
                 ' font size.
-                str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
+                str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
                 str_header1 = str_header1 & "~~font size~~default" & vbCrLf
             End If
-            If BMOAdmin3x.varReceiptHeader2 <> "" Then
-                str_header1 = str_header1 & "~~font size~~" & BMOAdmin3x.varHeaderSecondRowFontSize & vbCrLf
-                str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader2 <> "" Then
+                str_header1 = str_header1 & "~~font size~~" & WELSALIXAdmin3x.varHeaderSecondRowFontSize & vbCrLf
+                str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
                 str_header1 = str_header1 & "~~font size~~default" & vbCrLf
             End If
-            If BMOAdmin3x.varReceiptHeader3 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader3 & "|" & vbCrLf
-            If BMOAdmin3x.varReceiptHeader4 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader4 & "|" & vbCrLf
-            If BMOAdmin3x.varReceiptHeader5 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader5 & "|" & vbCrLf
-            If BMOAdmin3x.varReceiptHeader6 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varReceiptHeader6 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader3 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader3 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader4 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader4 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader5 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader5 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varReceiptHeader6 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varReceiptHeader6 & "|" & vbCrLf
 
             str_receipt &= "|" & str_header1 & "|" & vbCrLf
             If gst_label & gst_no <> "" Then
                 str_receipt &= "|" & gst_label & ": " & gst_no & "|" & vbCrLf
             End If
             str_receipt &= str_title & vbCrLf
-        ElseIf BMOAdmin3x.varA4UseHeader = True Then
+        ElseIf WELSALIXAdmin3x.varA4UseHeader = True Then
             Dim str_header1 As String
             str_header1 = ""
-            If BMOAdmin3x.varA4ReceiptHeader1 <> "" Then
-                str_header1 = str_header1 & "~~font size~~" & BMOAdmin3x.varA4HeaderFirstRowFontSize & vbCrLf
-                str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader1 <> "" Then
+                str_header1 = str_header1 & "~~font size~~" & WELSALIXAdmin3x.varA4HeaderFirstRowFontSize & vbCrLf
+                str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
                 str_header1 = str_header1 & "~~font size~~default" & vbCrLf
             End If
-            If BMOAdmin3x.varA4ReceiptHeader2 <> "" Then
-                str_header1 = str_header1 & "~~font size~~" & BMOAdmin3x.varA4HeaderSecondRowFontSize & vbCrLf
-                str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader2 <> "" Then
+                str_header1 = str_header1 & "~~font size~~" & WELSALIXAdmin3x.varA4HeaderSecondRowFontSize & vbCrLf
+                str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
                 str_header1 = str_header1 & "~~font size~~default" & vbCrLf
             End If
-            If BMOAdmin3x.varA4ReceiptHeader3 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader3 & "|" & vbCrLf
-            If BMOAdmin3x.varA4ReceiptHeader4 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader4 & "|" & vbCrLf
-            If BMOAdmin3x.varA4ReceiptHeader5 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader5 & "|" & vbCrLf
-            If BMOAdmin3x.varA4ReceiptHeader6 <> "" Then str_header1 = str_header1 & "|" & BMOAdmin3x.varA4ReceiptHeader6 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader3 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader3 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader4 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader4 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader5 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader5 & "|" & vbCrLf
+            If WELSALIXAdmin3x.varA4ReceiptHeader6 <> "" Then str_header1 = str_header1 & "|" & WELSALIXAdmin3x.varA4ReceiptHeader6 & "|" & vbCrLf
 
             str_receipt &= "|" & str_header1 & "|" & vbCrLf
             If gst_label & gst_no <> "" Then
@@ -418,7 +418,7 @@ Partial Public Class clsReportPrinter3x
             End If
             str_receipt &= str_title & vbCrLf
         Else
-            str_receipt &= "|" & BMO3x.headeraddr.Replace(vbCrLf, "~~newline~~") & "|" & vbCrLf
+            str_receipt &= "|" & WELSALIX3x.headeraddr.Replace(vbCrLf, "~~newline~~") & "|" & vbCrLf
             If gst_label & gst_no <> "" Then
                 str_receipt &= "|" & gst_label & ": " & gst_no & "|" & vbCrLf
             End If
@@ -427,14 +427,14 @@ Partial Public Class clsReportPrinter3x
 
         Dim str_contact_person As String = ""
         Dim str_contact_label As String = ""
-        If BMOAdmin3x.varReceiptContactName = True Then
+        If WELSALIXAdmin3x.varReceiptContactName = True Then
             If comname <> "" Then
-                str_contact_label = If(BMOAdmin3x.varContactLabel = "", "Contact", BMOAdmin3x.varContactLabel) & ": "
+                str_contact_label = If(WELSALIXAdmin3x.varContactLabel = "", "Contact", WELSALIXAdmin3x.varContactLabel) & ": "
                 str_contact_person = reader("comname").ToString
             End If
         End If
 
-        If BMOAdmin3x.varReceiptContactPIC = True Then
+        If WELSALIXAdmin3x.varReceiptContactPIC = True Then
             If contact_person <> "" Then
                 If str_contact_person <> "" Then
                     ' When both name and person in charge are shown, matching line breaks keep the
@@ -449,21 +449,21 @@ Partial Public Class clsReportPrinter3x
 
         Dim redeem_value As String = ""
         Dim redeem_label As String = ""
-        If BMOAdmin3x.varHeaderRedeemPoint Then
+        If WELSALIXAdmin3x.varHeaderRedeemPoint Then
             ' The redeem and prepaid lines print only for balances above zero; redeem is by
             ' customer and prepaid credit by receipt.
             Dim redeem_point As String = contact_dll.getMemberRedeemBalance(custuuid)
             If Val(redeem_point) > 0 Then
-                redeem_label = BMOAdmin3x.varHeaderRedeemPointText & ": "
+                redeem_label = WELSALIXAdmin3x.varHeaderRedeemPointText & ": "
                 redeem_value = redeem_point
             End If
         End If
         Dim credit_label As String = ""
         Dim credit_value As String = ""
-        If BMOAdmin3x.varHeaderPrepaidCredit Then
+        If WELSALIXAdmin3x.varHeaderPrepaidCredit Then
             Dim credit_point As String = contact_dll.getMemberReceiptCreditBalance(posuuid)
             If Val(credit_point) > 0 Then
-                credit_label = BMOAdmin3x.varHeaderPrepaidCreditText & ": "
+                credit_label = WELSALIXAdmin3x.varHeaderPrepaidCreditText & ": "
                 credit_value = credit_point
             End If
         End If
@@ -472,7 +472,7 @@ Partial Public Class clsReportPrinter3x
         Dim str_cust_addr_label As String = ""
         Dim numberOfRow As Integer
 
-        If BMOAdmin3x.varReceiptContactAddress = True Then
+        If WELSALIXAdmin3x.varReceiptContactAddress = True Then
             str_cust_addr = contact_dll.getAddress(custuuid)
             ' numberOfRow counts the address lines split on CR. str_space then adds numberOfRow −
             ' 1 extra breaks to the label column; for example, a 3-line address adds 2. It stays 0
@@ -488,18 +488,18 @@ Partial Public Class clsReportPrinter3x
         End If
         Dim nric As String = ""
         Dim nric_label As String = ""
-        If BMOAdmin3x.varReceiptContactNRIC = True Then
+        If WELSALIXAdmin3x.varReceiptContactNRIC = True Then
             Dim checkNRIC As String = reader("ic").ToString
             If checkNRIC <> "" Then
                 nric = checkNRIC
-                nric_label = BMOAdmin3x.varReceiptContactNRICText
+                nric_label = WELSALIXAdmin3x.varReceiptContactNRICText
             End If
         End If
 
 
         Dim str_office_no As String = ""
         Dim str_office_label As String = ""
-        If BMOAdmin3x.varReceiptContactPhoneNo = True Then
+        If WELSALIXAdmin3x.varReceiptContactPhoneNo = True Then
             If off_no <> "" Then
                 str_office_no = off_no
                 str_office_label = "Phone: "
@@ -508,7 +508,7 @@ Partial Public Class clsReportPrinter3x
 
         Dim Email_addr As String = ""
         Dim Email_label As String = ""
-        If BMOAdmin3x.varReceiptContactEmail = True Then
+        If WELSALIXAdmin3x.varReceiptContactEmail = True Then
             If email <> "" Then
                 Email_addr = email
                 Email_label = "Email: "
@@ -517,17 +517,17 @@ Partial Public Class clsReportPrinter3x
 
         Dim str_gstno As String = ""
         Dim str_gstno_label As String = ""
-        If BMOAdmin3x.varReceiptContactGST = True Then
+        If WELSALIXAdmin3x.varReceiptContactGST = True Then
             If gstno <> "" Then
                 str_gstno = gstno
-                str_gstno_label = BMOAdmin3x.varTaxLabel & ": "
+                str_gstno_label = WELSALIXAdmin3x.varTaxLabel & ": "
             End If
         End If
 
 
         Dim str_Rremark As String = ""
         Dim str_Remark_label As String = ""
-        If BMOAdmin3x.varReceiptContactRemark = True Then
+        If WELSALIXAdmin3x.varReceiptContactRemark = True Then
             If remark <> "" Then
                 str_Rremark = remark
                 str_Remark_label = "Remark: "
@@ -538,7 +538,7 @@ Partial Public Class clsReportPrinter3x
         Dim str_custom_member_no As String = ""
         Dim str_custom_member_no_label As String = ""
         Dim customMemNo As String = reader("custom_member_no").ToString
-        If customMemNo <> "" And BMOAdmin3x.varReceiptContactCustomMemNo = True Then
+        If customMemNo <> "" And WELSALIXAdmin3x.varReceiptContactCustomMemNo = True Then
             str_custom_member_no_label = "Member No: "
             str_custom_member_no = customMemNo
         End If
@@ -546,15 +546,15 @@ Partial Public Class clsReportPrinter3x
         Dim str_table_no As String = ""
         Dim str_table_label As String = ""
         ' A positive tableno prints the joined pos_layout_name, not the number itself.
-        If BMOAdmin3x.varHeaderTableNo = True AndAlso Val(reader("tableno").ToString) > 0 Then
-            str_table_label = BMOAdmin3x.varHeaderTableNoText & ": "
+        If WELSALIXAdmin3x.varHeaderTableNo = True AndAlso Val(reader("tableno").ToString) > 0 Then
+            str_table_label = WELSALIXAdmin3x.varHeaderTableNoText & ": "
             str_table_no = reader("pos_layout_name").ToString
         End If
 
         Dim str_pax As String = ""
         Dim str_pax_label As String = ""
         ' The customerid column is printed as the pax count when it is above zero.
-        If BMOAdmin3x.varHeaderPax = True AndAlso Val(reader("customerid").ToString) > 0 Then
+        If WELSALIXAdmin3x.varHeaderPax = True AndAlso Val(reader("customerid").ToString) > 0 Then
             str_pax_label = "Pax: "
             str_pax = reader("customerid").ToString
         End If
@@ -616,7 +616,7 @@ Partial Public Class clsReportPrinter3x
         str_receipt = str_receipt & str_contact & "||" & str_info & vbCrLf
 
         '-------------- insert the detail ---------------------
-        If BMOAdmin3x.varPrintJobSumm = True Or BMOAdmin3x.varPrintJobDtl = True Then
+        If WELSALIXAdmin3x.varPrintJobSumm = True Or WELSALIXAdmin3x.varPrintJobDtl = True Then
             Dim OpticonSelect As String = "select top(1) jobno, jobdate, optician_admin_uuid, frame, lenses, remark, R_SPH, R_CYL, R_AX, R_ADD, R_VA, L_SPH, L_CYL, L_AX, L_ADD, L_VA, PD, SEG_HT, OC_HT, L_SEG_HT, L_OC_HT, R_PD, L_PD " & _
                             "from jobsheet_opto " & _
                             "where refuuid = @posuuid" & _
@@ -629,11 +629,11 @@ Partial Public Class clsReportPrinter3x
             OCAdp.Fill(dtOC)
             ' Only the newest job sheet (TOP 1 by jobdate, offline not 3) is printed.
             If dtOC.Rows.Count > 0 Then
-                If BMOAdmin3x.varPrintJobSumm Then
+                If WELSALIXAdmin3x.varPrintJobSumm Then
                     str_receipt &= "Job No.:|" & dtOC.Rows(0)("jobno") & "|Job Date:|" & dtOC.Rows(0)("jobdate") & "|" & vbCrLf
                 End If
-                If BMOAdmin3x.varPrintJobDtl Then
-                    str_receipt &= "Staff:|" & BMOAdmin3x_local.getUserCode_Table(CStr(dtOC.Rows(0)("optician_admin_uuid"))) & "|Frame:|" & dtOC.Rows(0)("frame") & "|" & vbCrLf
+                If WELSALIXAdmin3x.varPrintJobDtl Then
+                    str_receipt &= "Staff:|" & WELSALIXAdmin3x_local.getUserCode_Table(CStr(dtOC.Rows(0)("optician_admin_uuid"))) & "|Frame:|" & dtOC.Rows(0)("frame") & "|" & vbCrLf
                     str_receipt &= "Lenses:|" & dtOC.Rows(0)("lenses") & "|Remark:|" & dtOC.Rows(0)("remark") & "|" & vbCrLf
                     '==== special ====
                     str_receipt &= "~~column size~~" & "150|50|50|50|50|50|50|50|270" & vbCrLf
@@ -642,7 +642,7 @@ Partial Public Class clsReportPrinter3x
                     str_receipt &= "~~alignDef~~R|C|C|C|C|C|C|C|C" & vbCrLf
                     str_receipt = str_receipt + " R-|" + dtOC.Rows(0)("R_SPH") + "|" + dtOC.Rows(0)("R_CYL") + "|" + dtOC.Rows(0)("R_AX") + "|" + dtOC.Rows(0)("R_ADD") + "|" + dtOC.Rows(0)("R_VA") + "|" + dtOC.Rows(0)("SEG_HT") + "|" + dtOC.Rows(0)("OC_HT") + "|" + vbCrLf
                     str_receipt = str_receipt + " L-|" + dtOC.Rows(0)("L_SPH") + "|" + dtOC.Rows(0)("L_CYL") + "|" + dtOC.Rows(0)("L_AX") + "|" + dtOC.Rows(0)("L_ADD") + "|" + dtOC.Rows(0)("L_VA") + "|" + dtOC.Rows(0)("L_SEG_HT") + "|" + dtOC.Rows(0)("L_OC_HT") + "|" + vbCrLf
-                    str_receipt = str_receipt & BMOAdmin3x.varJobSheetNPDText & ":|" + dtOC.Rows(0)("PD") + "|" + dtOC.Rows(0)("R_PD") + "/" + dtOC.Rows(0)("L_PD") + "||||||" + vbCrLf
+                    str_receipt = str_receipt & WELSALIXAdmin3x.varJobSheetNPDText & ":|" + dtOC.Rows(0)("PD") + "|" + dtOC.Rows(0)("R_PD") + "/" + dtOC.Rows(0)("L_PD") + "||||||" + vbCrLf
                     '==== special ====
                     '=== back to original ===
                     str_receipt &= "~~column size~~" & "150|260|130|200|30" & vbCrLf
@@ -653,7 +653,7 @@ Partial Public Class clsReportPrinter3x
             End If
         End If
 
-        If BMOAdmin3x.varPrintAppSumm = True Then
+        If WELSALIXAdmin3x.varPrintAppSumm = True Then
             ' Only the latest appointment linked to the transaction is printed.
             Dim eventSelect As String = "select top(1) subject, events_time, events_body " & _
                                         "from doc_event de " & _
@@ -670,7 +670,7 @@ Partial Public Class clsReportPrinter3x
             If dtApp.Rows.Count > 0 Then
 
                 str_receipt &= "Appointment:|" & dtApp.Rows(0)("subject") & "|App Date:|" & dtApp.Rows(0)("events_time") & "|" & vbCrLf
-                If BMOAdmin3x.varPrintAppDtl = True Then
+                If WELSALIXAdmin3x.varPrintAppDtl = True Then
                     str_receipt &= "Desc:|" & dtApp.Rows(0)("events_body") & "|||" & vbCrLf
                 End If
                 str_receipt &= " " & vbCrLf
@@ -679,7 +679,7 @@ Partial Public Class clsReportPrinter3x
 
         ' The vehicle query has no ORDER BY, so the first returned row is used when several are
         ' linked.
-        If BMOAdmin3x.varPrintCarSumm = True Then
+        If WELSALIXAdmin3x.varPrintCarSumm = True Then
             Dim carSelect As String = "select v.regno, v.model, v.maker, v.color, v.remark, vd.mileage " &
                                         "from vehicle_doc vd " &
                                         "left join vehicle v " &
@@ -692,7 +692,7 @@ Partial Public Class clsReportPrinter3x
             carAdp.Fill(dtCar)
             If dtCar.Rows.Count > 0 Then
                 str_receipt &= "Reg. No.:|" & dtCar.Rows(0)("regno") & "|Mileage:|" & dtCar.Rows(0)("mileage") & "|" & vbCrLf
-                If BMOAdmin3x.varPrintCarDtl = True Then
+                If WELSALIXAdmin3x.varPrintCarDtl = True Then
                     str_receipt &= "Model:|" & dtCar.Rows(0)("model") & "|Color:|" & dtCar.Rows(0)("color") & "|" & vbCrLf
                     str_receipt &= "Maker:|" & dtCar.Rows(0)("maker") & "|Remark:|" & dtCar.Rows(0)("remark") & "|" & vbCrLf
                 End If
@@ -724,7 +724,7 @@ Partial Public Class clsReportPrinter3x
         ' In the categorized layout, each category gets its own table header and its own item
         ' query. Items with no category come back under an empty key and are matched with "is
         ' null".
-        If BMOAdmin3x.varCategorizeItem = True Then
+        If WELSALIXAdmin3x.varCategorizeItem = True Then
             cmd.CommandText = "Select c.category, c.categoryuuid From posdetail" & dummy_str & " as posdetail Left Join inventoryitem On posdetail.itemuuid = inventoryitem.itemuuid Left Join itemcategory c On inventoryitem.categoryuuid = c.categoryuuid Where posdetail.posuuid = @posuuid group by c.categoryuuid, c.category"
             reader = cmd.ExecuteReader()
 
@@ -744,11 +744,11 @@ Partial Public Class clsReportPrinter3x
                 str_receipt &= "~~column size~~" & "40|340|60|60|80|80|70|80" & vbCrLf
                 str_receipt &= "~~alignDef~~L|L|R|R|R|R|R|R" & vbCrLf
                 str_receipt &= "~~line~~" & vbCrLf
-                str_receipt &= "NO|ITEM|QTY|" & If(BMOAdmin3x.varDtlUnit, "UNIT", "") & "|PRICE(" & BMOAdmin3x.varCurrency & ")|TOTAL(" & BMOAdmin3x.varCurrency & ")" & "|DISC|" & BMOAdmin3x.varDtlNettTitle & "(" & BMOAdmin3x.varCurrency & ")" & vbCrLf
+                str_receipt &= "NO|ITEM|QTY|" & If(WELSALIXAdmin3x.varDtlUnit, "UNIT", "") & "|PRICE(" & WELSALIXAdmin3x.varCurrency & ")|TOTAL(" & WELSALIXAdmin3x.varCurrency & ")" & "|DISC|" & WELSALIXAdmin3x.varDtlNettTitle & "(" & WELSALIXAdmin3x.varCurrency & ")" & vbCrLf
                 str_receipt &= "~~line~~" & vbCrLf
                 str_receipt &= "~~font style~~default" & vbCrLf
                 str_receipt &= "~~header end~~" & vbCrLf
-                str_receipt &= "~~font size~~" & BMOAdmin3x.varItemFontSizeA4.ToString & vbCrLf
+                str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varItemFontSizeA4.ToString & vbCrLf
 
                 Dim extracond As String = ""
                 If cat.Key <> "" Then
@@ -807,7 +807,7 @@ Partial Public Class clsReportPrinter3x
                     Dim goods_exchange As String = inventory3x_cls.getGoodsExchangeInPOSDtlFromDT(tbl_goods_exchange, reader("posdetailuuid").ToString.Replace("'", ""))
 
                     Dim hashitem As New Hashtable
-                    If BMOAdmin3x.varDtlNameWithNick = True And str_nickname <> "" Then
+                    If WELSALIXAdmin3x.varDtlNameWithNick = True And str_nickname <> "" Then
                         item_code = str_nickname
                     End If
 
@@ -822,7 +822,7 @@ Partial Public Class clsReportPrinter3x
                     ' the footer sums.
                     If setid = "1" Then
                         no_ = ""
-                        If BMOAdmin3x.varDtlHideSetDetails = True Then
+                        If WELSALIXAdmin3x.varDtlHideSetDetails = True Then
                             Continue While
                         End If
                     Else
@@ -897,11 +897,11 @@ Partial Public Class clsReportPrinter3x
             str_receipt &= "~~font style~~bold" & vbCrLf
             str_receipt &= "~~column size~~" & "40|340|60|60|80|80|70|80" & vbCrLf
             str_receipt &= "~~alignDef~~L|L|R|R|R|R|R|R" & vbCrLf
-            str_receipt &= "NO|ITEM|QTY|" & If(BMOAdmin3x.varDtlUnit, "UNIT", "") & "|PRICE(" & BMOAdmin3x.varCurrency & ")|TOTAL(" & BMOAdmin3x.varCurrency & ")|DISC|" & BMOAdmin3x.varDtlNettTitle & "(" & BMOAdmin3x.varCurrency & ")" & vbCrLf
+            str_receipt &= "NO|ITEM|QTY|" & If(WELSALIXAdmin3x.varDtlUnit, "UNIT", "") & "|PRICE(" & WELSALIXAdmin3x.varCurrency & ")|TOTAL(" & WELSALIXAdmin3x.varCurrency & ")|DISC|" & WELSALIXAdmin3x.varDtlNettTitle & "(" & WELSALIXAdmin3x.varCurrency & ")" & vbCrLf
             str_receipt &= "~~font style~~default" & vbCrLf
             str_receipt &= "~~line~~" & vbCrLf
             str_receipt &= "~~header end~~" & vbCrLf
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varItemFontSizeA4.ToString & vbCrLf
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varItemFontSizeA4.ToString & vbCrLf
 
             Dim iNum_1 As Integer = 0
             While reader.Read
@@ -940,7 +940,7 @@ Partial Public Class clsReportPrinter3x
 
 
                 Dim hashitem As New Hashtable
-                If BMOAdmin3x.varDtlNameWithNick = True And str_nickname <> "" Then
+                If WELSALIXAdmin3x.varDtlNameWithNick = True And str_nickname <> "" Then
                     item_code = str_nickname
                 End If
                 returnlist.Add(itemuuid & "~~" & amount & "~~" & quantity & "~~" & discount)
@@ -949,7 +949,7 @@ Partial Public Class clsReportPrinter3x
 
                 If setid = "1" Then
                     no_ = ""
-                    If BMOAdmin3x.varDtlHideSetDetails = True Then
+                    If WELSALIXAdmin3x.varDtlHideSetDetails = True Then
                         Continue While
                     End If
                 Else
@@ -1055,7 +1055,7 @@ Partial Public Class clsReportPrinter3x
 
 
         '--------------- get attachment list -------------
-        If BMOAdmin3x.varPosAttach = True Then
+        If WELSALIXAdmin3x.varPosAttach = True Then
             Dim attdatatable As New DataTable
             Dim sqlSelect As String = "select * from pos_attach where posuuid = @posuuid and (offline is null or offline != '3');"
             Dim sqlAdp As SqlDataAdapter = getAdp(sqlSelect)
@@ -1079,7 +1079,7 @@ Partial Public Class clsReportPrinter3x
 
 
         '--------------- get locker list -------------
-        If BMOAdmin3x.varCustomerLocker And custuuid <> "" Then
+        If WELSALIXAdmin3x.varCustomerLocker And custuuid <> "" Then
             Dim datatable As New DataTable
             ' A locker item counts as held when its end date is empty or before 2010, including
             ' null, blank and pre-1999 values.
@@ -1141,21 +1141,21 @@ Partial Public Class clsReportPrinter3x
 
         ' Each setting value is a default that the payment row's column replaces. The Try keeps
         ' the default if the column read fails.
-        Dim strServCharge As String = BMOAdmin3x.varSrvcAmount
+        Dim strServCharge As String = WELSALIXAdmin3x.varSrvcAmount
         Try
             strServCharge = reader("s_charge_amount").ToString
         Catch ex As Exception
 
         End Try
 
-        Dim strServCharge_type As String = BMOAdmin3x.varSrvcType
+        Dim strServCharge_type As String = WELSALIXAdmin3x.varSrvcType
         Try
             strServCharge_type = reader("s_charge_type").ToString
         Catch ex As Exception
 
         End Try
 
-        Dim strtax As String = BMOAdmin3x.varTaxAmount
+        Dim strtax As String = WELSALIXAdmin3x.varTaxAmount
         Try
             strtax = reader("otax_amount").ToString
         Catch ex As Exception
@@ -1188,14 +1188,14 @@ Partial Public Class clsReportPrinter3x
 
         ' "Display In All Pages" opens the page footer before the price summary. "Display In Last
         ' Page Only" opens it after the voucher lines instead.
-        If BMOAdmin3x.varA4FooterPriceSumm = "Display In All Pages" Then
+        If WELSALIXAdmin3x.varA4FooterPriceSumm = "Display In All Pages" Then
             str_receipt &= "~~pagefooter_start~~" & vbCrLf
         End If
 
         str_receipt &= "~~line~~" & vbCrLf
         ' Nothing concatenates as an empty string, so the quantity cell is blank when the item
         ' count is turned off.
-        str_receipt &= "||" & If(BMOAdmin3x.varFooterItemCount, dtlQty.ToString, Nothing) & "|||" & FormatNumber(Val(str_price_befo_disc.ToString(BMOAdmin3x.setDecimal()))).ToString & "|" & FormatNumber(Val(dtlDiscount.ToString("0.00"))).ToString & "|" & FormatNumber(Val(dtlAmount.ToString(BMOAdmin3x.setDecimal()))).ToString & vbCrLf
+        str_receipt &= "||" & If(WELSALIXAdmin3x.varFooterItemCount, dtlQty.ToString, Nothing) & "|||" & FormatNumber(Val(str_price_befo_disc.ToString(WELSALIXAdmin3x.setDecimal()))).ToString & "|" & FormatNumber(Val(dtlDiscount.ToString("0.00"))).ToString & "|" & FormatNumber(Val(dtlAmount.ToString(WELSALIXAdmin3x.setDecimal()))).ToString & vbCrLf
         str_receipt &= "~~line~~" & vbCrLf
         str_receipt &= "~~alignDef~~R||R" & vbCrLf
         str_receipt &= "~~column size~~690|40|80" & vbCrLf
@@ -1205,11 +1205,11 @@ Partial Public Class clsReportPrinter3x
             total_items = 1
         End If
 
-        If BMOAdmin3x.varFooterExtraDisc Or pay_discount > 0 Then
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varDiscountFontSize.ToString & vbCrLf
+        If WELSALIXAdmin3x.varFooterExtraDisc Or pay_discount > 0 Then
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varDiscountFontSize.ToString & vbCrLf
             ' The percentage is pay_discount / total_items × 100, rounded away from zero to
             ' varExtraDiscPercentDecimal places. For example, 5 of 200 prints "2.50%".
-            str_receipt &= "Extra Disc (" & Math.Round(pay_discount / total_items * 100, BMOAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") & "%)||" & FormatNumber(Val(pay_discount.ToString("0.00"))).ToString & vbCrLf
+            str_receipt &= "Extra Disc (" & Math.Round(pay_discount / total_items * 100, WELSALIXAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") & "%)||" & FormatNumber(Val(pay_discount.ToString("0.00"))).ToString & vbCrLf
             str_receipt &= "~~font size~~default" & vbCrLf
 
         End If
@@ -1221,24 +1221,24 @@ Partial Public Class clsReportPrinter3x
             str_receipt &= "3rd Party Voucher||" & FormatNumber(Val(_3rd_party_voucher.ToString("0.00"))).ToString & vbCrLf
         End If
 
-        If BMOAdmin3x.varFooterSrvc Then
-            str_receipt &= BMOAdmin3x.varSrvcChargeLabel & If(BMOAdmin3x.varFooterSrvcDesc, "(" & str_servDesc & ")", "") & "||" & FormatNumber(Val(strAmount)).ToString & vbCrLf
+        If WELSALIXAdmin3x.varFooterSrvc Then
+            str_receipt &= WELSALIXAdmin3x.varSrvcChargeLabel & If(WELSALIXAdmin3x.varFooterSrvcDesc, "(" & str_servDesc & ")", "") & "||" & FormatNumber(Val(strAmount)).ToString & vbCrLf
         End If
 
-        If BMOAdmin3x.varFooterTax Then
+        If WELSALIXAdmin3x.varFooterTax Then
             Dim txtExtra As String = ""
-            If BMOAdmin3x.varFooterTaxDesc Then
-                txtExtra = "(" & BMOAdmin3x.varTaxAmount.ToString("0.00") & "%)"
+            If WELSALIXAdmin3x.varFooterTaxDesc Then
+                txtExtra = "(" & WELSALIXAdmin3x.varTaxAmount.ToString("0.00") & "%)"
             End If
-            str_receipt &= BMOAdmin3x.varTaxLabel & txtExtra & "||" & FormatNumber(Val(tax_amount_footer.ToString("0.00"))).ToString & vbCrLf
+            str_receipt &= WELSALIXAdmin3x.varTaxLabel & txtExtra & "||" & FormatNumber(Val(tax_amount_footer.ToString("0.00"))).ToString & vbCrLf
         End If
 
         If tourism_tax_enabled <> 0 Then
             Dim txtExtra = ""
-            If BMOAdmin3x.varTourismTaxDesc <> "" Then
-                txtExtra = "(" & BMOAdmin3x.varTourismTaxDesc.Replace("%n", tourism_tax_amount.ToString("0.00")) & ")"
+            If WELSALIXAdmin3x.varTourismTaxDesc <> "" Then
+                txtExtra = "(" & WELSALIXAdmin3x.varTourismTaxDesc.Replace("%n", tourism_tax_amount.ToString("0.00")) & ")"
             End If
-            str_receipt &= BMOAdmin3x.varTourismTaxLabel & txtExtra & "||" & FormatNumber(Val(tourism_tax_value.ToString("0.00"))).ToString & vbCrLf
+            str_receipt &= WELSALIXAdmin3x.varTourismTaxLabel & txtExtra & "||" & FormatNumber(Val(tourism_tax_value.ToString("0.00"))).ToString & vbCrLf
         End If
 
         ' roundup_total is derived from the taxed total with step 0.05. It is the figure used for
@@ -1250,13 +1250,13 @@ Partial Public Class clsReportPrinter3x
         str_receipt &= "Sub Total||" & FormatNumber(Val((total_after_tax_serv - CDbl(strAmount) - (CDbl(roundup_total) - total_after_tax_serv - tax_amount_footer)).ToString("0.00"))).ToString & vbCrLf
 
         Dim str_ttl_before_round As Double = Val((total_after_tax_serv + tax_amount_footer).ToString("0.00"))
-        If BMOAdmin3x.varFooterBeforeRounding Then
+        If WELSALIXAdmin3x.varFooterBeforeRounding Then
             If roundup_total > 0 Then
-                str_receipt &= BMOAdmin3x.varTextBeforeRounding & "||" & FormatNumber(str_ttl_before_round).ToString & vbCrLf
+                str_receipt &= WELSALIXAdmin3x.varTextBeforeRounding & "||" & FormatNumber(str_ttl_before_round).ToString & vbCrLf
             End If
         End If
-        If BMOAdmin3x.varFooterRoundUp Then
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varRoundFontSize.ToString & vbCrLf
+        If WELSALIXAdmin3x.varFooterRoundUp Then
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varRoundFontSize.ToString & vbCrLf
             If roundup_total <= 0 Then
                 str_receipt &= "Rounding Adj.||0.00" & vbCrLf
             Else
@@ -1286,7 +1286,7 @@ Partial Public Class clsReportPrinter3x
 
 
         '------ Nett total -----------
-        If BMOAdmin3x.varFooterNett Then
+        If WELSALIXAdmin3x.varFooterNett Then
             ' The amount in words covers the rounded total plus bank and other charges. A
             ' non-empty result gets " only" appended.
             Dim nett_total = Val((CDbl(roundup_total) + bankchargesvalue + other_payment_extra_charges).ToString("0.00"))
@@ -1298,10 +1298,10 @@ Partial Public Class clsReportPrinter3x
                 nett_string &= " only"
             End If
 
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varNettFontSize.ToString & vbCrLf
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varNettFontSize.ToString & vbCrLf
             ' The first nett line shows the rounded total alone. A second Nett line with charges
             ' added appears only when charges exist.
-            str_receipt &= BMOAdmin3x.varTextNett & "||" & FormatNumber(Val(roundup_total.ToString("0.00"))).ToString & vbCrLf
+            str_receipt &= WELSALIXAdmin3x.varTextNett & "||" & FormatNumber(Val(roundup_total.ToString("0.00"))).ToString & vbCrLf
             If bankchargesvalue > 0 Or other_payment_extra_charges > 0 Then
                 If bankchargesvalue > 0 Then
                     str_receipt &= "Bank Charges(" & bankchargespercent & "%)||" & FormatNumber(Val(bankchargesvalue.ToString("0.00"))).ToString & vbCrLf
@@ -1313,12 +1313,12 @@ Partial Public Class clsReportPrinter3x
             End If
 
             '-----------------------------------------------
-            If BMOAdmin3x.varDtlTransRemark = True Then
+            If WELSALIXAdmin3x.varDtlTransRemark = True Then
                 ' This query gets its own connection because the footer reader is still open on
                 ' cmd's connection until the end of the method.
                 Dim pph_com_cmd As SqlCommand = getCmd()
                 pph_com_cmd.Connection.Open()
-                pph_com_cmd.CommandText = "Select remark from pos_payment_hist Where posuuid = @posuuid and companyid=" & BMO3x.companyid
+                pph_com_cmd.CommandText = "Select remark from pos_payment_hist Where posuuid = @posuuid and companyid=" & WELSALIX3x.companyid
                 pph_com_cmd.Parameters.AddWithValue("@posuuid", posuuid)
                 Dim pph_com_reader As SqlDataReader = pph_com_cmd.ExecuteReader
                 Dim pph_comment As String = ""
@@ -1356,13 +1356,13 @@ Partial Public Class clsReportPrinter3x
         End If
 
         '---------- Payment History ------------
-        If BMOAdmin3x.varPrintPaymentHist = True Then
+        If WELSALIXAdmin3x.varPrintPaymentHist = True Then
 
             Dim pph_cmd As SqlCommand = getCmd()
             pph_cmd.Connection.Open()
             ' The amounts are cast to DEC(12,2) so their text always has two decimals. The "0.00"
             ' test below, which skips zero payments, depends on that format.
-            pph_cmd.CommandText = "Select cast(pph.amount AS DEC(12, 2)) AS amount, cast(pph.paidamount AS DEC(12, 2)) AS paidamount, pph.cc_no, pph.card_type,pph.check_no,pt.payment_type , pph.payment_type_name, pph.insertdate from pos_payment_hist pph Left Join pos_payment_type pt On pph.payment_type = pt.payment_type_id where pph.posuuid=@posuuid and pph.companyid=" & BMO3x.companyid
+            pph_cmd.CommandText = "Select cast(pph.amount AS DEC(12, 2)) AS amount, cast(pph.paidamount AS DEC(12, 2)) AS paidamount, pph.cc_no, pph.card_type,pph.check_no,pt.payment_type , pph.payment_type_name, pph.insertdate from pos_payment_hist pph Left Join pos_payment_type pt On pph.payment_type = pt.payment_type_id where pph.posuuid=@posuuid and pph.companyid=" & WELSALIX3x.companyid
             pph_cmd.Parameters.AddWithValue("@posuuid", posuuid)
             Dim pph_reader As SqlDataReader = pph_cmd.ExecuteReader
             Dim pph_paid_total As Double = 0.0
@@ -1395,7 +1395,7 @@ Partial Public Class clsReportPrinter3x
 
             End While
 
-            If BMOAdmin3x.varHistSumPaid = True Then
+            If WELSALIXAdmin3x.varHistSumPaid = True Then
                 str_receipt &= "Total Paid: " & "||" & FormatNumber(Val(pph_paid_total.ToString("0.00"))).ToString & vbCrLf
             End If
             ' Balance = rounded total + bank charges + other charges − sum of the printed paid
@@ -1415,8 +1415,8 @@ Partial Public Class clsReportPrinter3x
         End If
 
 
-        If BMOAdmin3x.varFooterTendered And tendered <> 0 Then
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varTenderedFontSize.ToString & vbCrLf
+        If WELSALIXAdmin3x.varFooterTendered And tendered <> 0 Then
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varTenderedFontSize.ToString & vbCrLf
             str_receipt &= "Tendered||" & FormatNumber(Val(tendered.ToString("0.00"))).ToString & vbCrLf
             str_receipt &= "~~font size~~default" & vbCrLf
         ElseIf payment_type = "Cash" And tendered = 0 Then
@@ -1426,8 +1426,8 @@ Partial Public Class clsReportPrinter3x
             str_receipt = str_receipt.Replace("~~newline~~Cash", "~~newline~~None")
         End If
 
-        If BMOAdmin3x.varFooterChange Then
-            str_receipt &= "~~font size~~" & BMOAdmin3x.varChangeFontSize.ToString & vbCrLf
+        If WELSALIXAdmin3x.varFooterChange Then
+            str_receipt &= "~~font size~~" & WELSALIXAdmin3x.varChangeFontSize.ToString & vbCrLf
             ' Change prints only for cash-like, Multi or empty payment types with a positive
             ' total. For example, tendered 50 against 43.95 prints 6.05; anything else prints
             ' 0.00.
@@ -1449,7 +1449,7 @@ Partial Public Class clsReportPrinter3x
         cmd_creditCard.Connection.Open()
         ' Grouping by card, cheque and privilege numbers prints each distinct instrument once. The
         ' approval code and expiry take the maximum within a group.
-        cmd_creditCard.CommandText = "SELECT pph.cc_no,pph.card_type,pph.check_no,pt.payment_type,pph.privilege_card_no ,pph.cc_trace_no, max(pph.cc_approval_code) as cc_approval_code, max(pph.cc_expiration) as cc_expiration FROM pos_payment_hist pph LEFT JOIN pos_payment_type pt ON pph.payment_type = pt.payment_type_id where pph.posuuid=@posuuid and pph.companyid=" & BMO3x.companyid & " GROUP BY pt.payment_type,pph.cc_no,pph.card_type,pph.check_no,pph.privilege_card_no,pph.cc_trace_no;"
+        cmd_creditCard.CommandText = "SELECT pph.cc_no,pph.card_type,pph.check_no,pt.payment_type,pph.privilege_card_no ,pph.cc_trace_no, max(pph.cc_approval_code) as cc_approval_code, max(pph.cc_expiration) as cc_expiration FROM pos_payment_hist pph LEFT JOIN pos_payment_type pt ON pph.payment_type = pt.payment_type_id where pph.posuuid=@posuuid and pph.companyid=" & WELSALIX3x.companyid & " GROUP BY pt.payment_type,pph.cc_no,pph.card_type,pph.check_no,pph.privilege_card_no,pph.cc_trace_no;"
         cmd_creditCard.Parameters.AddWithValue("@posuuid", posuuid)
         Dim reader_creditCard As SqlDataReader = cmd_creditCard.ExecuteReader
 
@@ -1464,7 +1464,7 @@ Partial Public Class clsReportPrinter3x
             Dim traceno As String = reader_creditCard("cc_trace_no").ToString
             Dim appcode As String = reader_creditCard("cc_approval_code").ToString
             ' cc_expiration is what prints as the cheque date.
-            Dim expirydate As String = Date.Parse(CStr(reader_creditCard("cc_expiration"))).ToString(BMOAdmin3x.varHeaderDateFormat)
+            Dim expirydate As String = Date.Parse(CStr(reader_creditCard("cc_expiration"))).ToString(WELSALIXAdmin3x.varHeaderDateFormat)
 
             Try
 
@@ -1529,7 +1529,7 @@ Partial Public Class clsReportPrinter3x
         End If
 
 
-        If BMOAdmin3x.varA4FooterPriceSumm = "Display In Last Page Only" Then
+        If WELSALIXAdmin3x.varA4FooterPriceSumm = "Display In Last Page Only" Then
             str_receipt &= "~~pagefooter_start~~" & vbCrLf
             ' The straight line token closes the page footer on the last page only.
             str_receipt &= "~~straightline_end~~1|1|1|1|1|1|1|1|1|1" & vbCrLf
@@ -1537,10 +1537,10 @@ Partial Public Class clsReportPrinter3x
 
 
         Dim str_footer_rm_al As String = ""
-        If BMOAdmin3x.varFooterAlignment = "Left" Then
+        If WELSALIXAdmin3x.varFooterAlignment = "Left" Then
             str_footer_rm_al &= "~~column size~~|1|1" & vbCrLf
             str_footer_rm_al &= "~~alignDef~~L|L|L" & vbCrLf
-        ElseIf BMOAdmin3x.varFooterAlignment = "Right" Then
+        ElseIf WELSALIXAdmin3x.varFooterAlignment = "Right" Then
             str_footer_rm_al &= "~~column size~~1|1|" & vbCrLf
             str_footer_rm_al &= "~~alignDef~~R|R|R" & vbCrLf
         Else
@@ -1556,21 +1556,21 @@ Partial Public Class clsReportPrinter3x
         End If
 
         str_receipt &= " " & vbCrLf
-        If BMOAdmin3x.varFooterCustDltandSign Then
+        If WELSALIXAdmin3x.varFooterCustDltandSign Then
             str_receipt &= prepareFeildForCustDtlandSignStringA4()
         End If
 
         ' A cash sale with less tendered than the rounded total gets the order-receipt footer; all
         ' others get the receipt footer.
         If tendered < CDbl(roundup_total) And reader("payment_type").ToString = "Cash" Then
-            If BMOAdmin3x.varFooterAtOrderReceipt Then
+            If WELSALIXAdmin3x.varFooterAtOrderReceipt Then
                 str_receipt &= str_footer_rm_al
-                str_receipt &= BMOAdmin3x.varReceiptFooter.Replace(vbLf, vbCrLf) & vbCrLf
+                str_receipt &= WELSALIXAdmin3x.varReceiptFooter.Replace(vbLf, vbCrLf) & vbCrLf
             End If
         Else
-            If BMOAdmin3x.varFooterAtReceipt Then
+            If WELSALIXAdmin3x.varFooterAtReceipt Then
                 str_receipt &= str_footer_rm_al
-                str_receipt &= BMOAdmin3x.varReceiptFooter.Replace(vbLf, vbCrLf) & vbCrLf
+                str_receipt &= WELSALIXAdmin3x.varReceiptFooter.Replace(vbLf, vbCrLf) & vbCrLf
             End If
         End If
         str_receipt &= vbCrLf

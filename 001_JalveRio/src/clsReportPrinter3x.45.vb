@@ -48,7 +48,7 @@ Partial Public Class clsReportPrinter3x
                 " left join pos_layout pl on pl.pos_layout_id = p.tableno" &
                 " left join pos_header ph on ph.pos_headeruuid = p.pos_headeruuid" &
                 " Where p.posuuid =@posuuid" &
-                " and p.companyid=" & BMO3x.companyid
+                " and p.companyid=" & WELSALIX3x.companyid
             .Parameters.AddWithValue("@posuuid", posuuid)
 
             Dim rd_header As SqlClient.SqlDataReader
@@ -102,7 +102,7 @@ Partial Public Class clsReportPrinter3x
             End Try
 
             '-------HEADER
-            If BMOAdmin3x.varEnableReceiptBarcode = True Then
+            If WELSALIXAdmin3x.varEnableReceiptBarcode = True Then
                 ' The barcode row comes before the margin settings, so it is emitted ahead of
                 ' everything else on the receipt.
                 strRcpt = strRcpt & "~~barcode_start~~" & transno & "~~barcode_end~~" & vbNewLine
@@ -110,15 +110,15 @@ Partial Public Class clsReportPrinter3x
 
             Dim headeraddr As String = ""
 
-            strRcpt = strRcpt & "~~left margin~~" & BMOAdmin3x.varPrinter80mmLeftMargin & vbNewLine
-            strRcpt = strRcpt & "~~right margin~~" & BMOAdmin3x.varPrinter80mmRightMargin & vbNewLine
+            strRcpt = strRcpt & "~~left margin~~" & WELSALIXAdmin3x.varPrinter80mmLeftMargin & vbNewLine
+            strRcpt = strRcpt & "~~right margin~~" & WELSALIXAdmin3x.varPrinter80mmRightMargin & vbNewLine
             strRcpt = strRcpt & " " & vbNewLine
             ' Three-column layout. A row written as "|text|" puts its text in the middle column,
             ' which the alignment definition then places left, right or centre.
             strRcpt = strRcpt & "~~column size~~3|821|3" & vbNewLine
-            If BMOAdmin3x.varHeaderAlignment = "Left" Then
+            If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                 strRcpt = strRcpt & "~~alignDef~~L|L|L" & vbNewLine
-            ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+            ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                 strRcpt = strRcpt & "~~alignDef~~R|R|R" & vbNewLine
             Else
                 strRcpt = strRcpt & "~~alignDef~~C|C|C" & vbNewLine
@@ -129,23 +129,23 @@ Partial Public Class clsReportPrinter3x
                 ' When custom headers are enabled, only the sale's header image is used. If that
                 ' file is missing, no logo is printed, and receiptLogoNew.jpg is not used as a
                 ' fallback.
-                If BMOAdmin3x.varUseHeaderCustom = True And rd_header("imagepath").ToString <> "" Then
+                If WELSALIXAdmin3x.varUseHeaderCustom = True And rd_header("imagepath").ToString <> "" Then
                     If File.Exists(generalImgPath & "\custom_header\" & rd_header("imagepath").ToString) = True Then
                         logopath = generalImgPath & "\custom_header\" & rd_header("imagepath").ToString
                     End If
-                ElseIf BMOAdmin3x.varUseHeaderCustom = False And File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") = True Then
+                ElseIf WELSALIXAdmin3x.varUseHeaderCustom = False And File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") = True Then
                     logopath = My.Settings.fileLoc & "\receiptLogoNew.jpg"
                 End If
                 If logopath <> "" Then
                     ' Column widths for the logo row, taken from the configured logo size.
                     ' Example: a size of 100 gives a logo column of floor(100 * 2.6) = 260 and
                     ' side columns of floor(107.5 * 2.6) = 279.
-                    Dim iSizeImgRight As Integer = Math.Floor(BMOAdmin3x.var80mmLogoSize * 2.6)
-                    Dim iSizeImgLeft As Integer = Math.Floor(((315 - BMOAdmin3x.var80mmLogoSize) / 2) * 2.6)
-                    If BMOAdmin3x.varHeaderAlignment = "Left" Then
+                    Dim iSizeImgRight As Integer = Math.Floor(WELSALIXAdmin3x.var80mmLogoSize * 2.6)
+                    Dim iSizeImgLeft As Integer = Math.Floor(((315 - WELSALIXAdmin3x.var80mmLogoSize) / 2) * 2.6)
+                    If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                         strRcpt = strRcpt & "~~column size~~" & iSizeImgRight & "|" & iSizeImgLeft & "|" & iSizeImgLeft & vbNewLine
                         strRcpt = strRcpt & "~~imgpathstart~~" & logopath & "~~imgpathend~~||" & vbNewLine
-                    ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+                    ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                         strRcpt = strRcpt & "~~column size~~" & iSizeImgLeft & "|" & iSizeImgLeft & "|" & iSizeImgRight & vbNewLine
                         strRcpt = strRcpt & "||~~imgpathstart~~" & logopath & "~~imgpathend~~" & vbNewLine
                     Else
@@ -161,11 +161,11 @@ Partial Public Class clsReportPrinter3x
                 ' Header source priority: the sale's own pos_header lines first, then the
                 ' configured receipt header lines, then the company address. Only the first
                 ' matching source is printed.
-                If BMOAdmin3x.varUseHeaderCustom = True And rd_header("pos_headeruuid").ToString <> "" Then
+                If WELSALIXAdmin3x.varUseHeaderCustom = True And rd_header("pos_headeruuid").ToString <> "" Then
                     If rd_header("pos_line1").ToString <> "" Then
                         ' Only the first line gets its own font size, and the size is reset to
                         ' default right after it so later lines are unaffected.
-                        strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varHeaderFirstRowFontSize & vbNewLine
+                        strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varHeaderFirstRowFontSize & vbNewLine
                         strRcpt = strRcpt & "|" & rd_header("pos_line1").ToString & "|" & vbNewLine
                         strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                     End If
@@ -184,43 +184,43 @@ Partial Public Class clsReportPrinter3x
                     If rd_header("pos_line6").ToString <> "" Then
                         strRcpt = strRcpt & "|" & rd_header("pos_line6").ToString & "|" & vbNewLine
                     End If
-                ElseIf BMOAdmin3x.varReceiptHeaderCustom = True Then
-                    If BMOAdmin3x.varReceiptHeader1 <> "" Then
-                        strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varHeaderFirstRowFontSize & vbNewLine
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader1 & "|" & vbNewLine
+                ElseIf WELSALIXAdmin3x.varReceiptHeaderCustom = True Then
+                    If WELSALIXAdmin3x.varReceiptHeader1 <> "" Then
+                        strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varHeaderFirstRowFontSize & vbNewLine
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader1 & "|" & vbNewLine
                         strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                     End If
-                    If BMOAdmin3x.varReceiptHeader2 <> "" Then
-                        strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varHeaderSecondRowFontSize & vbNewLine
+                    If WELSALIXAdmin3x.varReceiptHeader2 <> "" Then
+                        strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varHeaderSecondRowFontSize & vbNewLine
                         ' "%receiptno" in the second header line is replaced with this sale's
                         ' transno.
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader2.Replace("%receiptno", transno) & "|" & vbNewLine
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader2.Replace("%receiptno", transno) & "|" & vbNewLine
                         strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                     End If
-                    If BMOAdmin3x.varReceiptHeader3 <> "" Then
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader3 & "|" & vbNewLine
+                    If WELSALIXAdmin3x.varReceiptHeader3 <> "" Then
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader3 & "|" & vbNewLine
                     End If
-                    If BMOAdmin3x.varReceiptHeader4 <> "" Then
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader4 & "|" & vbNewLine
+                    If WELSALIXAdmin3x.varReceiptHeader4 <> "" Then
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader4 & "|" & vbNewLine
                     End If
-                    If BMOAdmin3x.varReceiptHeader5 <> "" Then
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader5 & "|" & vbNewLine
+                    If WELSALIXAdmin3x.varReceiptHeader5 <> "" Then
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader5 & "|" & vbNewLine
                     End If
-                    If BMOAdmin3x.varReceiptHeader6 <> "" Then
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varReceiptHeader6 & "|" & vbNewLine
+                    If WELSALIXAdmin3x.varReceiptHeader6 <> "" Then
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varReceiptHeader6 & "|" & vbNewLine
                     End If
                 Else
-                    If BMO3x.headeraddr <> "" Then '-- Address (header)
+                    If WELSALIX3x.headeraddr <> "" Then '-- Address (header)
                         ' Each vbNewLine ends a markup row, so line breaks inside the address
                         ' become the ~~newline~~ token to keep it in one cell.
-                        strRcpt = strRcpt & "|" & BMO3x.headeraddr.Replace(vbNewLine, "~~newline~~") & "|" & vbNewLine
+                        strRcpt = strRcpt & "|" & WELSALIX3x.headeraddr.Replace(vbNewLine, "~~newline~~") & "|" & vbNewLine
                     End If
                 End If
 
                 ' The tax number is printed only when the flag is on and a number is configured.
                 ' It sits inside the header block, so it is also skipped when type.Header is off.
-                If BMOAdmin3x.varHeaderGSTNo And BMOAdmin3x.varGSTNo <> "" Then
-                    strRcpt = strRcpt & "|" & BMOAdmin3x.varTaxLabel & " No.:" & BMOAdmin3x.varGSTNo & "|" & vbNewLine
+                If WELSALIXAdmin3x.varHeaderGSTNo And WELSALIXAdmin3x.varGSTNo <> "" Then
+                    strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varTaxLabel & " No.:" & WELSALIXAdmin3x.varGSTNo & "|" & vbNewLine
                 End If
             End If
 
@@ -240,35 +240,35 @@ Partial Public Class clsReportPrinter3x
                 End If
 
                 '-- Contact Person (Header)
-                If BMOAdmin3x.varReceiptContactName = True AndAlso comname <> "" Then
-                    strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varContactFontSize & vbNewLine
+                If WELSALIXAdmin3x.varReceiptContactName = True AndAlso comname <> "" Then
+                    strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varContactFontSize & vbNewLine
                     ' The label falls back to "Contact" when no 80 mm label is configured.
-                    strRcpt = strRcpt & "|" & If(BMOAdmin3x.varContactLabel80 = "", "Contact", BMOAdmin3x.varContactLabel80) & ": " & rd_header("comname").ToString & "|" & vbNewLine
+                    strRcpt = strRcpt & "|" & If(WELSALIXAdmin3x.varContactLabel80 = "", "Contact", WELSALIXAdmin3x.varContactLabel80) & ": " & rd_header("comname").ToString & "|" & vbNewLine
                     strRcpt = strRcpt & "~~font size~~default" & vbNewLine
-                    If BMOAdmin3x.varHeaderRedeemPoint = True Then
+                    If WELSALIXAdmin3x.varHeaderRedeemPoint = True Then
                         ' The redeem balance is looked up by customer, while the prepaid credit
                         ' below is looked up by this sale's posuuid. Zero or non-numeric results
                         ' are not printed.
                         Dim pointamount As String = contact_dll.getMemberRedeemBalance(custuuid)
                         If Val(pointamount) > 0 Then
-                            strRcpt = strRcpt & "|" & BMOAdmin3x.varHeaderRedeemPointText & ": " & pointamount & "|" & vbNewLine
+                            strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varHeaderRedeemPointText & ": " & pointamount & "|" & vbNewLine
                         End If
                     End If
-                    If BMOAdmin3x.varHeaderPrepaidCredit = True Then
+                    If WELSALIXAdmin3x.varHeaderPrepaidCredit = True Then
                         Dim prepaidamount As String = contact_dll.getMemberReceiptCreditBalance(posuuid)
                         If Val(prepaidamount) > 0 Then
-                            strRcpt = strRcpt & "|" & BMOAdmin3x.varHeaderPrepaidCreditText & ": " & prepaidamount & "|" & vbNewLine
+                            strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varHeaderPrepaidCreditText & ": " & prepaidamount & "|" & vbNewLine
                         End If
                     End If
                 End If
 
-                If BMOAdmin3x.varReceiptContactPIC = True AndAlso contactPerson <> "" Then
+                If WELSALIXAdmin3x.varReceiptContactPIC = True AndAlso contactPerson <> "" Then
                     strRcpt = strRcpt & "|Contact Person: " & contactPerson & "|" & vbNewLine
                 End If
-                If BMOAdmin3x.varReceiptContactPhoneNo = True AndAlso contactPhone <> "" Then
+                If WELSALIXAdmin3x.varReceiptContactPhoneNo = True AndAlso contactPhone <> "" Then
                     strRcpt = strRcpt & "|Phone: " & contactPhone & "|" & vbNewLine
                 End If
-                If BMOAdmin3x.varReceiptContactEmail = True AndAlso contactEmail <> "" Then
+                If WELSALIXAdmin3x.varReceiptContactEmail = True AndAlso contactEmail <> "" Then
                     strRcpt = strRcpt & "|Email: " & contactEmail & "|" & vbNewLine
                 End If
                 Dim memberno As String = rd_header("custom_member_no").ToString
@@ -278,27 +278,27 @@ Partial Public Class clsReportPrinter3x
 
                 'print receipt info
                 strRcpt = strRcpt & " " & vbNewLine
-                strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varReceiptNoSize & vbNewLine
+                strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varReceiptNoSize & vbNewLine
                 strRcpt = strRcpt & "|Receipt no: " & transno & "|" & vbNewLine
                 strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                 strRcpt = strRcpt & "|Date: " & transdate & "|" & vbNewLine
 
                 'If table no > 0, get the location name 
-                If BMOAdmin3x.varHeaderTableNo = True Then
+                If WELSALIXAdmin3x.varHeaderTableNo = True Then
                     ' The location name comes from the pos_layout join on tableno. It is skipped
                     ' when tableno is empty, zero or non-numeric.
                     If Val(rd_header("tableno").ToString) > 0 Then
-                        strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varTablePaxFontSize.ToString & vbNewLine
-                        strRcpt = strRcpt & "|" & BMOAdmin3x.varHeaderTableNoText & ": " & rd_header("pos_layout_name").ToString & "|" & vbNewLine
+                        strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varTablePaxFontSize.ToString & vbNewLine
+                        strRcpt = strRcpt & "|" & WELSALIXAdmin3x.varHeaderTableNoText & ": " & rd_header("pos_layout_name").ToString & "|" & vbNewLine
                         strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                     End If
                 End If
 
-                If BMOAdmin3x.varHeaderPax = True Then
+                If WELSALIXAdmin3x.varHeaderPax = True Then
                     ' The customerid column is printed as the pax count, and only when Val gives a
                     ' number above zero.
                     If Val(rd_header("customerid").ToString) > 0 Then
-                        strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varTablePaxFontSize.ToString & vbNewLine
+                        strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varTablePaxFontSize.ToString & vbNewLine
                         strRcpt = strRcpt & "|Pax: " & rd_header("customerid").ToString & "|" & vbNewLine
                         strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                     End If
@@ -306,9 +306,9 @@ Partial Public Class clsReportPrinter3x
 
                 ' personid and insertby must hold integer values, because CInt cannot convert a
                 ' DBNull.
-                strRcpt = strRcpt & "|Opened By: " & BMO3x.getAdminUserCodeFromAdminID(CInt(rd_header("personid"))).ToString & "|" & vbNewLine
-                If BMOAdmin3x.varHeaderInsertBy = True Then
-                    strRcpt = strRcpt & "|Insert By: " & BMO3x.getAdminUserCodeFromAdminID(CInt(rd_header("insertby"))).ToString & "|" & vbNewLine
+                strRcpt = strRcpt & "|Opened By: " & WELSALIX3x.getAdminUserCodeFromAdminID(CInt(rd_header("personid"))).ToString & "|" & vbNewLine
+                If WELSALIXAdmin3x.varHeaderInsertBy = True Then
+                    strRcpt = strRcpt & "|Insert By: " & WELSALIX3x.getAdminUserCodeFromAdminID(CInt(rd_header("insertby"))).ToString & "|" & vbNewLine
                 End If
 
                 'insert payment type
@@ -316,7 +316,7 @@ Partial Public Class clsReportPrinter3x
 
                 'print receipt status if != "none" and != empty
                 If status <> "" And status <> "None" Then
-                    strRcpt = strRcpt & "~~font size~~" & BMOAdmin3x.varStatFontSize.ToString & vbNewLine
+                    strRcpt = strRcpt & "~~font size~~" & WELSALIXAdmin3x.varStatFontSize.ToString & vbNewLine
                     strRcpt = strRcpt & "|Status: " & status & "|" & vbNewLine
                     strRcpt = strRcpt & "~~font size~~default" & vbNewLine
                 End If
@@ -328,7 +328,7 @@ Partial Public Class clsReportPrinter3x
             ' into locals before this point. Nothing below reads from this reader.
             rd_header.Close()
 
-            If BMOAdmin3x.varPrintJobSumm = True Or BMOAdmin3x.varPrintJobDtl = True Then
+            If WELSALIXAdmin3x.varPrintJobSumm = True Or WELSALIXAdmin3x.varPrintJobDtl = True Then
                 ' Only the latest job sheet by jobdate is printed. The "offline is null" check is
                 ' needed because a NULL offline value never satisfies "!= '3'" in SQL.
                 Dim sqlJobSheet As String = "select top(1) jobno, jobdate, optician_admin_uuid, frame, lenses, remark, " &
@@ -340,12 +340,12 @@ Partial Public Class clsReportPrinter3x
                 daJobSheet.SelectCommand.Parameters.AddWithValue("@refuuid", posuuid)
                 daJobSheet.Fill(dtJobSheet)
                 If dtJobSheet.Rows.Count > 0 Then
-                    If BMOAdmin3x.varPrintJobSumm = True Then
+                    If WELSALIXAdmin3x.varPrintJobSumm = True Then
                         strRcpt = strRcpt + "|" + "Job No.: " + dtJobSheet.Rows(0).Item("jobno") + "|" + vbNewLine
                         strRcpt = strRcpt + "|" + "Job Date: " + dtJobSheet.Rows(0).Item("jobdate") + "|" + vbNewLine
                     End If
-                    If BMOAdmin3x.varPrintJobDtl = True Then
-                        strRcpt = strRcpt & "|Staff: " & BMOAdmin3x_local.getUserCode_Table(dtJobSheet.Rows(0).Item("optician_admin_uuid")) & "|" & vbNewLine
+                    If WELSALIXAdmin3x.varPrintJobDtl = True Then
+                        strRcpt = strRcpt & "|Staff: " & WELSALIXAdmin3x_local.getUserCode_Table(dtJobSheet.Rows(0).Item("optician_admin_uuid")) & "|" & vbNewLine
                         strRcpt = strRcpt + "|" + "Frame: " + dtJobSheet.Rows(0).Item("frame") + "|" + vbNewLine
                         strRcpt = strRcpt + "|" + "Lenses: " + dtJobSheet.Rows(0).Item("lenses") + "|" + vbNewLine
                         strRcpt = strRcpt + "|" + "Remark: " + dtJobSheet.Rows(0).Item("remark") + "|" + vbNewLine
@@ -354,7 +354,7 @@ Partial Public Class clsReportPrinter3x
                 End If
             End If
 
-            If BMOAdmin3x.varPrintAppSumm = True Then
+            If WELSALIXAdmin3x.varPrintAppSumm = True Then
                 ' Only the newest linked event by events_time is printed. Rows where the event's
                 ' offline value is '3' are excluded, and NULL is kept for the same reason as
                 ' above.
@@ -369,14 +369,14 @@ Partial Public Class clsReportPrinter3x
                 If dtAppointment.Rows.Count > 0 Then
                     strRcpt = strRcpt + "|" + "Appointment: " + dtAppointment.Rows(0).Item("subject") + "|" + vbNewLine
                     strRcpt = strRcpt + "|" + "App Date: " + dtAppointment.Rows(0).Item("events_time") + "|" + vbNewLine
-                    If BMOAdmin3x.varPrintAppDtl = True Then
+                    If WELSALIXAdmin3x.varPrintAppDtl = True Then
                         strRcpt = strRcpt + "|" + "Desc: " + dtAppointment.Rows(0).Item("events_body") + "|" + vbNewLine
                     End If
                     strRcpt = strRcpt & " " & vbNewLine
                 End If
             End If
 
-            If BMOAdmin3x.varPrintCarSumm = True Then
+            If WELSALIXAdmin3x.varPrintCarSumm = True Then
                 ' The query has no ORDER BY, so when several vehicles are linked to the sale,
                 ' which row comes first is not fixed. Only that first row is printed.
                 Dim sqlCarWash As String = "select v.regno, v.model, v.maker, v.color, v.remark, vd.mileage from vehicle_doc vd left join vehicle v on v.vhcuuid = vd.vhcuuid" &
@@ -388,7 +388,7 @@ Partial Public Class clsReportPrinter3x
                 If dtCarWash.Rows.Count > 0 Then
                     strRcpt = strRcpt + "|" + "Reg. No.: " + dtCarWash.Rows(0).Item("regno") + "|" + vbNewLine
                     strRcpt = strRcpt & "|Mileage: " & dtCarWash.Rows(0).Item("mileage").ToString & "|" & vbNewLine
-                    If BMOAdmin3x.varPrintCarDtl = True Then
+                    If WELSALIXAdmin3x.varPrintCarDtl = True Then
                         strRcpt = strRcpt + "|" + "Model: " + dtCarWash.Rows(0).Item("model") + "|" + vbNewLine
 
                         strRcpt = strRcpt + "|" + "Maker: " + dtCarWash.Rows(0).Item("maker") + "|" + vbNewLine
@@ -417,7 +417,7 @@ Partial Public Class clsReportPrinter3x
 
             ' The locker list needs both the feature flag and a customer on the sale; a walk-in
             ' sale with no customer always yields "".
-            If BMOAdmin3x.varCustomerLocker = True And custuuid <> "" Then
+            If WELSALIXAdmin3x.varCustomerLocker = True And custuuid <> "" Then
                 Dim dtLocker As New DataTable
                 ' Only locker entries whose date_end is null, empty, before 1999-01-01 00:00:01,
                 ' or in a year before 2010 are listed. For a null date_end, COALESCE substitutes

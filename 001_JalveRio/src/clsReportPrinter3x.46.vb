@@ -23,33 +23,33 @@ Partial Public Class clsReportPrinter3x
 		' A custom layout is used only when its file exists. The value returned is then the
 		' setting text itself, not receipt text. If the file is missing, no branch matches and an
 		' empty string comes back.
-		If modGlobals.BMOAdmin3x.varReceiptLayout80 = "Custom Layout" And IO.File.Exists(modGlobals.BMOAdmin3x.varReceiptCustomLayout80) Then
-			dataToPrint = modGlobals.BMOAdmin3x.varReceiptLayout80
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 1" Then
+		If modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Custom Layout" And IO.File.Exists(modGlobals.WELSALIXAdmin3x.varReceiptCustomLayout80) Then
+			dataToPrint = modGlobals.WELSALIXAdmin3x.varReceiptLayout80
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 1" Then
 			dataToPrint = prepareReceipt80Layout1(rptType_selection.receipt80Layout1, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 2" Then
 			dataToPrint = prepareReceipt80Layout2(rptType_selection.receipt80Layout2, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 3" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 3" Then
 			dataToPrint = prepareReceipt80Layout3(rptType_selection.receipt80Layout3, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 4" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 4" Then
 			dataToPrint = prepareReceipt80Layout4(rptType_selection.receipt80Layout4, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 5" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 5" Then
 			' Layout 5 reuses the Layout 1 builder, and only the report type passed differs.
 			dataToPrint = prepareReceipt80Layout1(rptType_selection.receipt80Layout5, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 6" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 6" Then
 			dataToPrint = prepareReceipt80Layout6(rptType_selection.receipt80Layout6, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 7" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 7" Then
 			dataToPrint = prepareReceipt80Layout7(rptType_selection.receipt80Layout7, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 8" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 8" Then
 			dataToPrint = prepareReceipt80Layout8(rptType_selection.receipt80Layout8, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 9" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 9" Then
 			dataToPrint = prepareReceipt80Layout9(rptType_selection.receipt80Layout9, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 10" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 10" Then
 			dataToPrint = prepareReceipt80Layout10(rptType_selection.receipt80Layout10, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Layout 11" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Layout 11" Then
 			' Layout 11 likewise reuses the Layout 8 builder with its own report type.
 			dataToPrint = prepareReceipt80Layout8(rptType_selection.receipt80Layout11, posuuid, type, dummy, reprint)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayout80 = "Malay Version" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayout80 = "Malay Version" Then
 			dataToPrint = prepareReceipt80Malay(rptType_selection.receipt80Malay, posuuid, type, dummy, reprint)
 
 		End If
@@ -61,23 +61,23 @@ Partial Public Class clsReportPrinter3x
 	Function prepareInvoiceA4layout(ByVal posuuid As String, ByVal dummy As Boolean) As String
 		Dim dataToPrint = ""
 
-		If modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 1" Then
+		If modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 1" Then
 			dataToPrint = prepareInvoiceA4layout1(rptType_selection.invoiceA4Layout1, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 2" Then
 			dataToPrint = prepareInvoiceA4layout2(rptType_selection.invoiceA4Layout2, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 3" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 3" Then
 			dataToPrint = prepareInvoiceA4layout3(rptType_selection.invoiceA4Layout3, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 4" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 4" Then
 			dataToPrint = prepareInvoiceA4CustomLayoutForCYVELIN(rptType_selection.invoiceCustomLayoutForCYVELIN, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 5" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 5" Then
 			dataToPrint = prepareInvoiceA4layout5(rptType_selection.invoiceA4Layout5, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Custom Layout 1" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Custom Layout 1" Then
 			dataToPrint = prepareInvoiceCustomlayout1(rptType_selection.invoiceCustomLayout1, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Custom Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Custom Layout 2" Then
 			dataToPrint = prepareInvoiceCustomlayout2(rptType_selection.invoiceCustomLayout2, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Layout 6" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Layout 6" Then
 			dataToPrint = prepareInvoiceA4layout6(rptType_selection.invoiceA4Layout6, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varInvoiceLayoutA4 = "Customized Like DO" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varInvoiceLayoutA4 = "Customized Like DO" Then
 			dataToPrint = prepareDeliveryOrderFromInvoice(rptType_selection.delivery_order_from_invoice, posuuid)
 		End If
 
@@ -87,37 +87,37 @@ Partial Public Class clsReportPrinter3x
 	Function prepareReceiptA4layout(ByVal posuuid As String, ByVal dummy As Boolean) As String
 		Dim dataToPrint As String = ""
 
-		If modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Custom Layout" And IO.File.Exists(modGlobals.BMOAdmin3x.varReceiptCustomLayoutA4) Then
-			dataToPrint = modGlobals.BMOAdmin3x.varReceiptLayoutA4
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 1" Then
+		If modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Custom Layout" And IO.File.Exists(modGlobals.WELSALIXAdmin3x.varReceiptCustomLayoutA4) Then
+			dataToPrint = modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 1" Then
 			dataToPrint = prepareReceiptA4layout1(rptType_selection.receiptA4Layout1, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 2" Then
 			dataToPrint = prepareReceiptA4layout2(rptType_selection.receiptA4Layout2, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 3" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 3" Then
 			dataToPrint = prepareReceiptA4layout3(rptType_selection.receiptA4Layout3, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 4" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 4" Then
 			dataToPrint = prepareReceiptA4layout4(rptType_selection.receiptA4Layout4, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 5" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 5" Then
 			dataToPrint = prepareReceiptA4layout5(rptType_selection.receiptA4Layout5, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 6" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 6" Then
 			dataToPrint = prepareReceiptA4layout6(rptType_selection.receiptA4Layout6, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 7" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 7" Then
 			dataToPrint = prepareReceiptA4layout7(rptType_selection.receiptA4Layout7, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 8" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 8" Then
 			dataToPrint = prepareReceiptA4layout8(rptType_selection.receiptA4Layout8, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 9" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 9" Then
 			dataToPrint = prepareReceiptA4layout9(rptType_selection.receiptA4Layout9, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 10" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 10" Then
 			dataToPrint = prepareReceiptA4layout10(rptType_selection.receiptA4Layout10, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 11" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 11" Then
 			dataToPrint = prepareReceiptA4layout11(rptType_selection.receiptA4Layout11, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 12" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 12" Then
 			dataToPrint = prepareReceiptA4layout12(rptType_selection.receiptA4Layout12, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout 13" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout 13" Then
 			dataToPrint = prepareReceiptA4layout13(rptType_selection.receiptA4Layout13, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Malay Version" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Malay Version" Then
 			dataToPrint = prepareReceiptA4Malay(rptType_selection.receiptA4Malay, posuuid, dummy)
-		ElseIf modGlobals.BMOAdmin3x.varReceiptLayoutA4 = "Layout No Price" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varReceiptLayoutA4 = "Layout No Price" Then
 			dataToPrint = prepareReceiptA4layoutDO(rptType_selection.receiptA4Malay, posuuid, dummy)
 		End If
 
@@ -127,13 +127,13 @@ Partial Public Class clsReportPrinter3x
 	Function prepareORA4layout(ByVal oruuid As String, ByVal dummy As Boolean) As String
 		Dim dataToPrint As String = ""
 
-		If modGlobals.BMOAdmin3x.varORA4Layout = "Layout 1" Then
+		If modGlobals.WELSALIXAdmin3x.varORA4Layout = "Layout 1" Then
 			dataToPrint = prepareORA4layout1(oruuid, False)
-		ElseIf modGlobals.BMOAdmin3x.varORA4Layout = "Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varORA4Layout = "Layout 2" Then
 			dataToPrint = prepareORA4layout2(oruuid, False)
-		ElseIf modGlobals.BMOAdmin3x.varORA4Layout = "Layout 3" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varORA4Layout = "Layout 3" Then
 			dataToPrint = prepareORA4layout3(oruuid, False)
-		ElseIf modGlobals.BMOAdmin3x.varORA4Layout = "Layout 4" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varORA4Layout = "Layout 4" Then
 			dataToPrint = prepareORA4layout4(oruuid, False)
 		End If
 
@@ -147,40 +147,40 @@ Partial Public Class clsReportPrinter3x
 	''' </summary>
 	Sub prepareFullKitchenItemString(ByVal printerSetting As Printing.PrinterSettings, ByVal posuuid As String, Optional ByVal previousTable As Integer = 0, Optional ByVal newTable As Integer = 0)
 		Dim rptItem As New clsReportPrinter3x(printerSetting)
-		rptItem.fontsize = modGlobals.BMOAdmin3x.varItemFontSize
+		rptItem.fontsize = modGlobals.WELSALIXAdmin3x.varItemFontSize
 
 		Dim i As Integer
-		Dim tempSeparateSetting As Boolean = modGlobals.BMOAdmin3x.varSeparateEachItem
-		Dim tempPrintRecent As Boolean = modGlobals.BMOAdmin3x.varPrintRecent
+		Dim tempSeparateSetting As Boolean = modGlobals.WELSALIXAdmin3x.varSeparateEachItem
+		Dim tempPrintRecent As Boolean = modGlobals.WELSALIXAdmin3x.varPrintRecent
 
-		modGlobals.BMOAdmin3x.varPrintRecent = False
-		modGlobals.BMOAdmin3x.varSeparateEachItem = False
+		modGlobals.WELSALIXAdmin3x.varPrintRecent = False
+		modGlobals.WELSALIXAdmin3x.varSeparateEachItem = False
 
 		Dim dataToPrint As String = ""
 		Dim sourceData As Object
 		' Custom Layout also goes through the Layout 1 builder. The sourceData passed here becomes
 		' the custom report's DataSource below.
-		If modGlobals.BMOAdmin3x.varItemPrinterLayout = "Layout 1" Or modGlobals.BMOAdmin3x.varItemPrinterLayout = "Custom Layout" Then
+		If modGlobals.WELSALIXAdmin3x.varItemPrinterLayout = "Layout 1" Or modGlobals.WELSALIXAdmin3x.varItemPrinterLayout = "Custom Layout" Then
 			dataToPrint = rptItem.prepareKitchenItemString(posuuid, "", "", "", False, sourceData, previousTable, newTable)
-		ElseIf modGlobals.BMOAdmin3x.varItemPrinterLayout = "Layout 2" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varItemPrinterLayout = "Layout 2" Then
 			dataToPrint = rptItem.prepareKitchenItemStringLayout2(posuuid, "", "", "", previousTable, newTable)
-		ElseIf modGlobals.BMOAdmin3x.varItemPrinterLayout = "Layout 3" Then
+		ElseIf modGlobals.WELSALIXAdmin3x.varItemPrinterLayout = "Layout 3" Then
 			dataToPrint = rptItem.prepareKitchenItemStringLayout3(posuuid, "", "", "", previousTable, newTable)
 		End If
 
 		rptItem.g_dataToPrint = dataToPrint
-		If modGlobals.BMOAdmin3x.varItemPrinterLayout = "Custom Layout" Then
+		If modGlobals.WELSALIXAdmin3x.varItemPrinterLayout = "Custom Layout" Then
 
 			Dim clsDB As New clsReportDB()
-			Dim popup As XtraReport = XtraReport.FromFile(modGlobals.BMOAdmin3x.varKitchenCustomLayoutCustomer, True)
+			Dim popup As XtraReport = XtraReport.FromFile(modGlobals.WELSALIXAdmin3x.varKitchenCustomLayoutCustomer, True)
 			popup.DataSource = sourceData
 
 			Dim rpt As New ReportPrintTool(popup)
 			' A copy count of zero or less still prints once.
-			If modGlobals.BMOAdmin3x.varItemCopy > 0 Then
+			If modGlobals.WELSALIXAdmin3x.varItemCopy > 0 Then
 				Dim a As Integer
 
-				For a = 1 To modGlobals.BMOAdmin3x.varItemCopy
+				For a = 1 To modGlobals.WELSALIXAdmin3x.varItemCopy
 					rpt.Print(printerSetting.PrinterName)
 				Next
 
@@ -189,10 +189,10 @@ Partial Public Class clsReportPrinter3x
 			End If
 		Else
 			' Same rule as the custom layout: at least one copy is printed.
-			If modGlobals.BMOAdmin3x.varItemCopy > 0 Then
+			If modGlobals.WELSALIXAdmin3x.varItemCopy > 0 Then
 				Dim a As Integer
 
-				For a = 1 To modGlobals.BMOAdmin3x.varItemCopy
+				For a = 1 To modGlobals.WELSALIXAdmin3x.varItemCopy
 					rptItem.print()
 				Next
 			Else
@@ -201,8 +201,8 @@ Partial Public Class clsReportPrinter3x
 		End If
 
 		' Restores the admin's settings in the reverse of the order they were saved.
-		modGlobals.BMOAdmin3x.varPrintRecent = tempPrintRecent
-		modGlobals.BMOAdmin3x.varSeparateEachItem = tempSeparateSetting
+		modGlobals.WELSALIXAdmin3x.varPrintRecent = tempPrintRecent
+		modGlobals.WELSALIXAdmin3x.varSeparateEachItem = tempSeparateSetting
 
 	End Sub
 
@@ -212,24 +212,24 @@ Partial Public Class clsReportPrinter3x
 	''' </summary>
 	Sub prepareFullCategoryKitchenItemString(ByVal printerSetting As Printing.PrinterSettings, ByVal posuuid As String, Optional ByVal previousTable As Integer = 0, Optional ByVal newTable As Integer = 0, Optional ByVal splitPay As Boolean = False)
 		Dim rptItem As New clsReportPrinter3x(printerSetting)
-		rptItem.fontsize = modGlobals.BMOAdmin3x.varItemFontSize
+		rptItem.fontsize = modGlobals.WELSALIXAdmin3x.varItemFontSize
 
-		Dim tempSeparateSetting As Boolean = modGlobals.BMOAdmin3x.varSeparateEachItem
-		Dim tempCutItemCategoryNoMerge As Boolean = modGlobals.BMOAdmin3x.varCutItemCategoryNoMerge
+		Dim tempSeparateSetting As Boolean = modGlobals.WELSALIXAdmin3x.varSeparateEachItem
+		Dim tempCutItemCategoryNoMerge As Boolean = modGlobals.WELSALIXAdmin3x.varCutItemCategoryNoMerge
 
-		modGlobals.BMOAdmin3x.varSeparateEachItem = False
-		modGlobals.BMOAdmin3x.varCutItemCategoryNoMerge = False
+		modGlobals.WELSALIXAdmin3x.varSeparateEachItem = False
+		modGlobals.WELSALIXAdmin3x.varCutItemCategoryNoMerge = False
 		modGlobals.pos_cls.printItem(My.Forms.frmPOS25x.posReceipt.posuuid, modGlobals.getPOSfrm.txtReceiptNo, previousTable, newTable, splitPay)
 
-		modGlobals.BMOAdmin3x.varSeparateEachItem = tempSeparateSetting
-		modGlobals.BMOAdmin3x.varCutItemCategoryNoMerge = tempCutItemCategoryNoMerge
+		modGlobals.WELSALIXAdmin3x.varSeparateEachItem = tempSeparateSetting
+		modGlobals.WELSALIXAdmin3x.varCutItemCategoryNoMerge = tempCutItemCategoryNoMerge
 
 	End Sub
 
 	Sub ftpUploadJalraVanReport(Optional ByVal manualTriggerDate As Date = Nothing)
 		Dim rptCount As Integer
 
-		Dim clsRpt As New clsReportPrinter3x(modGlobals.BMOAdmin3x.varReceiptPrinterSetting)
+		Dim clsRpt As New clsReportPrinter3x(modGlobals.WELSALIXAdmin3x.varReceiptPrinterSetting)
 		Dim printedDate As Date
 		Dim fileName, dataString As String
 		Dim sw As System.IO.StreamWriter
@@ -242,7 +242,7 @@ Partial Public Class clsReportPrinter3x
 			printedDate = manualTriggerDate
 		Else
 			printedDate = Date.Now
-			If modGlobals.BMOAdmin3x.varFTPReportDay = "Yesterday's" Then
+			If modGlobals.WELSALIXAdmin3x.varFTPReportDay = "Yesterday's" Then
 				' "Yesterday's" moves the report back exactly one day from the current time,
 				' keeping the time of day.
 				Dim oneDay As New TimeSpan(1, 0, 0, 0)
@@ -266,7 +266,7 @@ Partial Public Class clsReportPrinter3x
 
 		sw = Nothing
 
-		Dim reportFn As String = modGlobals.BMOAdmin3x.varMachineID + "_" + fileName + ".txt"
+		Dim reportFn As String = modGlobals.WELSALIXAdmin3x.varMachineID + "_" + fileName + ".txt"
 		' StreamWriter(path) replaces an existing file. Two runs with the same printedDate to the
 		' second write to the same file.
 		sw = New System.IO.StreamWriter(modGlobals.SettingLoc & "rpt\" & reportFn)
@@ -279,7 +279,7 @@ Partial Public Class clsReportPrinter3x
 
 	Sub ftpUploadFarEastReport(Optional ByVal manualTriggerDate As Date = Nothing)
 
-		Dim clsRpt As New clsReportPrinter3x(modGlobals.BMOAdmin3x.varReceiptPrinterSetting)
+		Dim clsRpt As New clsReportPrinter3x(modGlobals.WELSALIXAdmin3x.varReceiptPrinterSetting)
 		Dim printedDate As Date
 		Dim dataString As String
 		Dim sw As System.IO.StreamWriter
@@ -290,7 +290,7 @@ Partial Public Class clsReportPrinter3x
 			printedDate = manualTriggerDate
 		Else
 			printedDate = Date.Now
-			If modGlobals.BMOAdmin3x.varFTPReportDay = "Yesterday's" Then
+			If modGlobals.WELSALIXAdmin3x.varFTPReportDay = "Yesterday's" Then
 				Dim oneDay As New TimeSpan(1, 0, 0, 0)
 				printedDate = printedDate.Subtract(oneDay)
 			End If
@@ -311,7 +311,7 @@ Partial Public Class clsReportPrinter3x
 			Dim newDataString As String = clsRpt.exportCSV(dataString, ",")
 
 			sw = Nothing
-			Dim fileName = modGlobals.BMOAdmin3x.varReportPrefix & modGlobals.BMOAdmin3x.varMachineID & "_" & modGlobals.BMOAdmin3x.varPOSID & "_" & rptCount & "_" & printedDate.ToString("yyMMddHHmm") & ".txt"
+			Dim fileName = modGlobals.WELSALIXAdmin3x.varReportPrefix & modGlobals.WELSALIXAdmin3x.varMachineID & "_" & modGlobals.WELSALIXAdmin3x.varPOSID & "_" & rptCount & "_" & printedDate.ToString("yyMMddHHmm") & ".txt"
 
 			sw = New System.IO.StreamWriter(modGlobals.SettingLoc & "rpt\" & fileName)
 			sw.Write(newDataString)
@@ -325,7 +325,7 @@ Partial Public Class clsReportPrinter3x
     Sub ftpUploadQuillCityReport(Optional ByVal manualTriggerDate As Date = Nothing)
         Dim rptCount As Integer
 
-        Dim clsRpt As New clsReportPrinter3x(modGlobals.BMOAdmin3x.varReceiptPrinterSetting)
+        Dim clsRpt As New clsReportPrinter3x(modGlobals.WELSALIXAdmin3x.varReceiptPrinterSetting)
         Dim printedDate As Date
         Dim fileName, dataString As String
         Dim sw As System.IO.StreamWriter
@@ -336,7 +336,7 @@ Partial Public Class clsReportPrinter3x
             printedDate = manualTriggerDate
         Else
             printedDate = Date.Now
-            If modGlobals.BMOAdmin3x.varFTPReportDay = "Yesterday's" Then
+            If modGlobals.WELSALIXAdmin3x.varFTPReportDay = "Yesterday's" Then
                 Dim oneDay As New TimeSpan(1, 0, 0, 0)
                 printedDate = printedDate.Subtract(oneDay)
             End If
@@ -352,14 +352,14 @@ Partial Public Class clsReportPrinter3x
 
         ' The csv and the zip share the MachineID-ddMMyyyy base name, so a second run for the same
         ' day replaces both.
-        fileName = modGlobals.BMOAdmin3x.varMachineID & "-" & printedDate.ToString("ddMMyyyy") & ".csv"
+        fileName = modGlobals.WELSALIXAdmin3x.varMachineID & "-" & printedDate.ToString("ddMMyyyy") & ".csv"
         sw = New System.IO.StreamWriter(modGlobals.SettingLoc & "rpt\" & fileName)
         sw.Write(newDataString)
         sw.Close()
 
         Dim zip As New ZipFile()
 
-        Dim zipFileName = modGlobals.BMOAdmin3x.varMachineID & "-" & printedDate.ToString("ddMMyyyy") & ".zip"
+        Dim zipFileName = modGlobals.WELSALIXAdmin3x.varMachineID & "-" & printedDate.ToString("ddMMyyyy") & ".zip"
         Using zip
             ' The "\" directory puts the csv at the root of the archive, not under its full local
             ' path.
@@ -375,7 +375,7 @@ Partial Public Class clsReportPrinter3x
 	Sub ftpUploadParadigmMallReport(Optional ByVal manualTriggerDate As Date = Nothing)
 		Dim rptCount, i As Integer
 
-		Dim clsRpt As New clsReportPrinter3x(modGlobals.BMOAdmin3x.varReceiptPrinterSetting)
+		Dim clsRpt As New clsReportPrinter3x(modGlobals.WELSALIXAdmin3x.varReceiptPrinterSetting)
 		Dim printedDate As Date
 		Dim fileName, dataString As String
 		Dim sw As System.IO.StreamWriter
@@ -386,7 +386,7 @@ Partial Public Class clsReportPrinter3x
             printedDate = manualTriggerDate
         Else
             printedDate = Date.Now
-            If modGlobals.BMOAdmin3x.varFTPReportDay = "Yesterday's" Then
+            If modGlobals.WELSALIXAdmin3x.varFTPReportDay = "Yesterday's" Then
                 Dim oneDay As New TimeSpan(1, 0, 0, 0)
                 printedDate = printedDate.Subtract(oneDay)
             End If
@@ -401,17 +401,17 @@ Partial Public Class clsReportPrinter3x
         ' 65 is the character code of "A", so files are suffixed _A to _Z. If _A and _B already
         ' exist, the new file is _C.
         i = 65
-        fileName = modGlobals.BMOAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
+        fileName = modGlobals.WELSALIXAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
 
         While IO.File.Exists(modGlobals.SettingLoc & "rpt\" & fileName)
             i = i + 1   '66
             ' 91 is one past "Z". An alert is raised and the loop stops with fileName still on the
             ' _Z name. The StreamWriter below then overwrites that file.
             If i = 91 Then
-                modGlobals.alert_dll.insertAlert("", "", "", modGlobals.BMOAdmin3x.varFTPReportDay + " report failed on " + Date.Now + ", file limit exceeded", ixlavel.clsAlert3x.alertType.FTPReport, BMO3x.currentAdminUUID, "", 1, False)
+                modGlobals.alert_dll.insertAlert("", "", "", modGlobals.WELSALIXAdmin3x.varFTPReportDay + " report failed on " + Date.Now + ", file limit exceeded", ixlavel.clsAlert3x.alertType.FTPReport, WELSALIX3x.currentAdminUUID, "", 1, False)
                 Exit While
             End If
-            fileName = modGlobals.BMOAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
+            fileName = modGlobals.WELSALIXAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
         End While
         sw = New System.IO.StreamWriter(modGlobals.SettingLoc & "rpt\" & fileName)
         sw.Write(newDataString)
@@ -429,13 +429,13 @@ Partial Public Class clsReportPrinter3x
 	''' </summary>
 	Sub ftpReUploadParadigmMallReport()
 
-		Dim clsRpt As New clsReportPrinter3x(modGlobals.BMOAdmin3x.varReceiptPrinterSetting)
+		Dim clsRpt As New clsReportPrinter3x(modGlobals.WELSALIXAdmin3x.varReceiptPrinterSetting)
 		Dim printedDate As Date
 		Dim sw As System.IO.StreamWriter
         Dim payList As paid_selection = paid_selection.all
 
         printedDate = Date.Now
-        If modGlobals.BMOAdmin3x.varFTPReportDay = "Yesterday's" Then
+        If modGlobals.WELSALIXAdmin3x.varFTPReportDay = "Yesterday's" Then
             Dim oneDay As New TimeSpan(1, 0, 0, 0)
             printedDate = printedDate.Subtract(oneDay)
         End If
@@ -452,7 +452,7 @@ Partial Public Class clsReportPrinter3x
 
 		cmd.CommandText = sqlStr
 		' A null company id is sent as an empty string, so the parameter always carries a value.
-		cmd.Parameters.AddWithValue("@companyid", If(modGlobals.BMO3x.companyid, ""))
+		cmd.Parameters.AddWithValue("@companyid", If(modGlobals.WELSALIX3x.companyid, ""))
 		' The day bounds are passed as text covering 00:00:00 to 23:59:59 of printedDate.
 		cmd.Parameters.AddWithValue("@dayStart", printedDate.ToString("yyyy-MM-dd 00:00:00"))
 		cmd.Parameters.AddWithValue("@dayEnd", printedDate.ToString("yyyy-MM-dd 23:59:59"))
@@ -480,15 +480,15 @@ Partial Public Class clsReportPrinter3x
 			Dim newDataString As String = clsRpt.exportCSV(dataString, ",")
 			sw = Nothing
 			i = 65
-			fileName = modGlobals.BMOAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
+			fileName = modGlobals.WELSALIXAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
 
 			While IO.File.Exists(modGlobals.SettingLoc & "rpt\" & fileName)
 				i = i + 1   '66
 				If i = 91 Then
-					modGlobals.alert_dll.insertAlert("", "", "", modGlobals.BMOAdmin3x.varFTPReportDay + " report failed on " + Date.Now + ", file limit exceeded", ixlavel.clsAlert3x.alertType.FTPReport, BMO3x.currentAdminUUID, "", 1, False)
+					modGlobals.alert_dll.insertAlert("", "", "", modGlobals.WELSALIXAdmin3x.varFTPReportDay + " report failed on " + Date.Now + ", file limit exceeded", ixlavel.clsAlert3x.alertType.FTPReport, WELSALIX3x.currentAdminUUID, "", 1, False)
 					Exit While
 				End If
-				fileName = modGlobals.BMOAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
+				fileName = modGlobals.WELSALIXAdmin3x.varMachineID + "_" + printedDate.ToString("yyyyMMdd") + "_" + Convert.ToChar(i) + ".txt"
 			End While
 			sw = New System.IO.StreamWriter(modGlobals.SettingLoc & "rpt\" & fileName)
 			sw.Write(newDataString)

@@ -2166,10 +2166,10 @@ Partial Public Class clsReportPrinter3x
         ' lines. Inside it come the margins, the column size line, the titles, then a "~~line~~"
         ' marker.
         strImport = strImport & "~~header start~~" & vbNewLine
-        ' Both margins are read from BMOAdmin3x when this runs. A later change to those settings
+        ' Both margins are read from WELSALIXAdmin3x when this runs. A later change to those settings
         ' does not alter text that was already returned.
-        strImport = strImport & "~~left margin~~" & BMOAdmin3x.varPrinterA4LeftMargin & vbNewLine
-        strImport = strImport & "~~right margin~~" & BMOAdmin3x.varPrinterA4RightMargin & vbNewLine
+        strImport = strImport & "~~left margin~~" & WELSALIXAdmin3x.varPrinterA4LeftMargin & vbNewLine
+        strImport = strImport & "~~right margin~~" & WELSALIXAdmin3x.varPrinterA4RightMargin & vbNewLine
         strImport = strImport & "~~column size~~" & lst & vbNewLine
         ' The titles line is br as built above: one "|"-joined line with no trailing separator.
         strImport = strImport & br & vbNewLine
@@ -2187,7 +2187,7 @@ Partial Public Class clsReportPrinter3x
 
         ' The accounting object is created once, before the loop, so every GL lookup in this call
         ' goes through the same instance. It is created even when neither tax GL column is on.
-        Dim accountObj As New clsAccounting(SettingLoc, BMOAdmin3x.varServerIP, BMOAdmin3x.varServerPort, BMOAdmin3x.varServerUser, BMOAdmin3x.varServerPwd, BMOAdmin3x.varServerDBName)
+        Dim accountObj As New clsAccounting(SettingLoc, WELSALIXAdmin3x.varServerIP, WELSALIXAdmin3x.varServerPort, WELSALIXAdmin3x.varServerUser, WELSALIXAdmin3x.varServerPwd, WELSALIXAdmin3x.varServerDBName)
 
         ' A new dictionary each call means cached GL text never carries over from one report to
         ' the next.
@@ -2249,11 +2249,11 @@ Partial Public Class clsReportPrinter3x
                     ' "0.00" formatting.
                     cost_value = dgwInventory.GetDataRow(dgwInventory.GetSelectedRows(i))("cost").ToString
                 ElseIf getvalueinper = "Average Cost" Then
-                    ' Average Cost is fetched per row for the item's uuid at BMO3x.locuuid; it is
+                    ' Average Cost is fetched per row for the item's uuid at WELSALIX3x.locuuid; it is
                     ' not cached. Val reads the leading number from the returned text and gives 0
                     ' when there is none. Then "0.00" forces two decimals. Example: "12.5" prints
                     ' as "12.50", "7" as "7.00", and text with no leading digits as "0.00".
-                    cost_value = Val(inventory3x_cls.getAverageCost(dgwInventory.GetDataRow(dgwInventory.GetSelectedRows(i))("itemuuid").ToString, BMO3x.locuuid)).ToString("0.00")
+                    cost_value = Val(inventory3x_cls.getAverageCost(dgwInventory.GetDataRow(dgwInventory.GetSelectedRows(i))("itemuuid").ToString, WELSALIX3x.locuuid)).ToString("0.00")
                 ElseIf getvalueinper = "Percent Cost" Then
                     ' Percent Cost also prints the raw "cost" field, the same as Fix Cost. No
                     ' percentage is applied here.

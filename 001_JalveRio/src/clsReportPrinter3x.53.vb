@@ -29,7 +29,7 @@ Partial Public Class clsReportPrinter3x
 
         ' goodsExchangeDt is Nothing when goods exchange details are off, and it is still passed
         ' to the per-line lookup.
-        If BMOAdmin3x.varDtlGoodsExchange Then
+        If WELSALIXAdmin3x.varDtlGoodsExchange Then
             goodsExchangeDt = pos_cls.cache_doc_goods_exchange(posuuid)
         Else
             goodsExchangeDt = Nothing
@@ -80,7 +80,7 @@ Partial Public Class clsReportPrinter3x
         Dim serviceDateDone As String = ""
         With cmd
             .Parameters.AddWithValue("@posuuid", posuuid)
-            .Parameters.AddWithValue("@companyid", BMO3x.companyid)
+            .Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
             .CommandText = "Select p.posuuid, p.transno, p.transdate, p.companyid, p.branchuuid, p.personid, p.customeruuid,t.payment_type,c.comname,c.ic, c.office_no, c.custom_member_no, p.tableno,p.insertby,p.duedate,p.warrantydate,p.servicedate, c.email,c.gstno,c.remark,ct.verbal,p.customerid, p.status, pl.pos_layout_name, ph.pos_headeruuid, ph.pos_line1, ph.pos_line2, ph.pos_line3, ph.pos_line4, ph.pos_line5, ph.pos_line6, ph.imagepath, ph.pos_receipt_label, p.pickup_donedate, p.warranty_donedate, p.service_donedate, c.contact_person " &
                             "From pos" & t_suffix & " p " &
                             "Left Join customer c On p.customeruuid = c.customeruuid " &
@@ -100,11 +100,11 @@ Partial Public Class clsReportPrinter3x
             receiptno = dr("transno").ToString
             ' The transaction date is printed in the configured header date format plus a 12-hour
             ' clock.
-            transdate = DateTime.Parse(dr("transdate")).ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+            transdate = DateTime.Parse(dr("transdate")).ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
             ' adminCode comes from the user who inserted the sale, and userCode from personid.
             ' userCode is printed as "Delivered By" or "Opened By".
-            adminCode = BMO3x.getAdminUserCodeFromAdminID(dr("insertby")).ToString
-            userCode = BMO3x.getAdminUserCodeFromAdminID(dr("personid")).ToString
+            adminCode = WELSALIX3x.getAdminUserCodeFromAdminID(dr("insertby")).ToString
+            userCode = WELSALIX3x.getAdminUserCodeFromAdminID(dr("personid")).ToString
             paymentType = runningReceipt3x.getPaymenttype(posuuid)
 
             companyName = dr("comname").ToString
@@ -117,7 +117,7 @@ Partial Public Class clsReportPrinter3x
             customeruuid = dr("customeruuid").ToString
             remark = dr("remark").ToString
 
-            If BMOAdmin3x.varHeaderPickupDate Then
+            If WELSALIXAdmin3x.varHeaderPickupDate Then
                 Try
 
                     Dim d1 As DateTime
@@ -127,62 +127,62 @@ Partial Public Class clsReportPrinter3x
                     ' DateTime.MinValue (year 1), and it also rejects any stored date in 2010 or
                     ' earlier.
                     If (dr("duedate").ToString = "" = False) And (d1.Year > Val("2010")) Then
-                        pickupDate = "Pickup Date: " & d1.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        pickupDate = "Pickup Date: " & d1.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
 
                         Dim d2 As DateTime
                         DateTime.TryParse(dr("pickup_donedate").ToString(), d2)
                         ' The done date is only considered when the matching due date was
                         ' accepted. The same rule applies to the warranty and service dates below.
-                        If (dr("pickup_donedate").ToString = "" = False) And (d2.Year > Val("2010")) Then pickupDateDone = "Pickup Done: " & d2.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        If (dr("pickup_donedate").ToString = "" = False) And (d2.Year > Val("2010")) Then pickupDateDone = "Pickup Done: " & d2.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                     End If
                 Catch ex As Exception
 
                 End Try
             End If
 
-            If BMOAdmin3x.varHeaderWarrantyDate Then
+            If WELSALIXAdmin3x.varHeaderWarrantyDate Then
                 Try
 
 
                     Dim d1 As DateTime
                     DateTime.TryParse(dr("warrantydate").ToString(), d1)
                     If (dr("warrantydate").ToString = "" = False) And (d1.Year > Val("2010")) Then
-                        warrantyDate = "Warranty Date: " & d1.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        warrantyDate = "Warranty Date: " & d1.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
 
                         Dim d2 As DateTime
                         DateTime.TryParse(dr("warranty_donedate").ToString(), d2)
-                        If (dr("warranty_donedate").ToString = "" = False) And (d2.Year > Val("2010")) Then warrantyDateDone = "Warranty End: " & d2.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        If (dr("warranty_donedate").ToString = "" = False) And (d2.Year > Val("2010")) Then warrantyDateDone = "Warranty End: " & d2.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                     End If
                 Catch ex As Exception
 
                 End Try
             End If
 
-            If BMOAdmin3x.varHeaderServiceDate Then
+            If WELSALIXAdmin3x.varHeaderServiceDate Then
                 Try
                     Dim d1 As DateTime
                     DateTime.TryParse(dr("servicedate").ToString(), d1)
                     If (dr("servicedate").ToString = "" = False) And (d1.Year > Val("2010")) Then
-                        serviceDate = "Service Date: " & d1.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                        serviceDate = "Service Date: " & d1.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
 
                         Dim d2 As DateTime
                         DateTime.TryParse(dr("service_donedate").ToString(), d2)
                         If (dr("service_donedate").ToString = "" = False) And (d2.Year > Val("2010")) Then
-                            serviceDateDone = "Service Done: " & d2.ToString(BMOAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
+                            serviceDateDone = "Service Done: " & d2.ToString(WELSALIXAdmin3x.varHeaderDateFormat & " hh:mm:ss tt")
                         End If
                     End If
                 Catch ex As Exception
                 End Try
             End If
 
-            If BMOAdmin3x.varEnableReceiptBarcode Then
+            If WELSALIXAdmin3x.varEnableReceiptBarcode Then
                 Receipt_Print += "~~barcode_start~~" & receiptno & "~~barcode_end~~" & vbCrLf
             End If
 
             Dim headerImagePath As String = ""
 
-            Receipt_Print += "~~left margin~~" & BMOAdmin3x.varPrinter80mmLeftMargin & vbCrLf
-            Receipt_Print += "~~right margin~~" & BMOAdmin3x.varPrinter80mmRightMargin & vbCrLf
+            Receipt_Print += "~~left margin~~" & WELSALIXAdmin3x.varPrinter80mmLeftMargin & vbCrLf
+            Receipt_Print += "~~right margin~~" & WELSALIXAdmin3x.varPrinter80mmRightMargin & vbCrLf
 
 
             Receipt_Print += " " & vbCrLf
@@ -191,9 +191,9 @@ Partial Public Class clsReportPrinter3x
             Receipt_Print += "~~column size~~3|844|3" & vbCrLf
 
 
-            If BMOAdmin3x.varHeaderAlignment = "Left" Then
+            If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                 Receipt_Print += "~~alignDef~~L|L|L" & vbCrLf
-            ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+            ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                 Receipt_Print += "~~alignDef~~R|R|R" & vbCrLf
             Else
                 Receipt_Print += "~~alignDef~~C|C|C" & vbCrLf
@@ -202,10 +202,10 @@ Partial Public Class clsReportPrinter3x
             Dim col_logo As String = ""
             If type.Logo Then
                 Dim imgPath As String = ""
-                If BMOAdmin3x.varUseHeaderCustom And dr("imagepath").ToString <> "" Then
+                If WELSALIXAdmin3x.varUseHeaderCustom And dr("imagepath").ToString <> "" Then
                     If File.Exists(generalImgPath & "\custom_header\" & dr("imagepath").ToString) Then imgPath = generalImgPath & "\custom_header\" & dr("imagepath").ToString
 
-                ElseIf BMOAdmin3x.varUseHeaderCustom = False And File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") Then
+                ElseIf WELSALIXAdmin3x.varUseHeaderCustom = False And File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") Then
                     imgPath = My.Settings.fileLoc & "\receiptLogoNew.jpg"
                 End If
 
@@ -213,15 +213,15 @@ Partial Public Class clsReportPrinter3x
                     ' Logo size is scaled by 2.6 into column units, and the rest of a 315-wide
                     ' line is split between the two other columns. Example: size 100 gives an
                     ' image width of 260 and side columns of floor(107.5 * 2.6) = 279.
-                    Dim imgWidth As Integer = Math.Floor(BMOAdmin3x.var80mmLogoSize * 2.6)
-                    Dim col2 As Integer = Math.Floor((315 - BMOAdmin3x.var80mmLogoSize) / 2 * 2.6)
+                    Dim imgWidth As Integer = Math.Floor(WELSALIXAdmin3x.var80mmLogoSize * 2.6)
+                    Dim col2 As Integer = Math.Floor((315 - WELSALIXAdmin3x.var80mmLogoSize) / 2 * 2.6)
 
-                    If BMOAdmin3x.varHeaderAlignment = "Left" Then
+                    If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                         col_logo += "~~column size~~" & imgWidth & "|" & col2 & "|" & col2 & vbCrLf
                         ' The image marker goes in whichever cell has the image width, and the
                         ' other cells stay empty.
                         col_logo += "~~imgpathstart~~" & imgPath & "~~imgpathend~~||" & vbCrLf
-                    ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+                    ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                         col_logo += "~~column size~~" & col2 & "|" & col2 & "|" & imgWidth & vbCrLf
                         col_logo += "||~~imgpathstart~~" & imgPath & "~~imgpathend~~" & vbCrLf
                     Else
@@ -237,7 +237,7 @@ Partial Public Class clsReportPrinter3x
             ' The logo is placed at the top only when neither footer-logo option is on. Otherwise
             ' col_logo is appended with the footer. The three-column text layout is restored
             ' afterwards because the logo rows change the column sizes.
-            If type.Logo And BMOAdmin3x.varUseLogoCashFooter = False And BMOAdmin3x.varUseLogoOrderFooter = False Then
+            If type.Logo And WELSALIXAdmin3x.varUseLogoCashFooter = False And WELSALIXAdmin3x.varUseLogoOrderFooter = False Then
                 Receipt_Print += col_logo
                 Receipt_Print += "~~column size~~3|844|3" & vbCrLf
             End If
@@ -247,10 +247,10 @@ Partial Public Class clsReportPrinter3x
                 ' Header source precedence: the document's own pos_header row first, then the
                 ' global custom header, then the 80 mm header, then headeraddr. Only the
                 ' pos_header row can set receipt_label, which later replaces the title.
-                If BMOAdmin3x.varUseHeaderCustom And dr("pos_headeruuid").ToString <> "" Then
+                If WELSALIXAdmin3x.varUseHeaderCustom And dr("pos_headeruuid").ToString <> "" Then
                     If dr("pos_line1").ToString <> "" Then
                         Receipt_Print += "~~font style~~bold" & vbCrLf
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varHeaderFirstRowFontSize & vbCrLf
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varHeaderFirstRowFontSize & vbCrLf
                         Receipt_Print += "|" & dr("pos_line1").ToString & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
 
@@ -274,118 +274,118 @@ Partial Public Class clsReportPrinter3x
                         receipt_label = dr("pos_receipt_label").ToString
                     End If
 
-                ElseIf BMOAdmin3x.varReceiptHeaderCustom And (BMOAdmin3x.varGlobalReceiptHeader Or BMOAdmin3x.var80UseHeader = False) Then
-                    If BMOAdmin3x.varReceiptHeader1 <> "" Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varHeaderFirstRowFontSize & vbCrLf
+                ElseIf WELSALIXAdmin3x.varReceiptHeaderCustom And (WELSALIXAdmin3x.varGlobalReceiptHeader Or WELSALIXAdmin3x.var80UseHeader = False) Then
+                    If WELSALIXAdmin3x.varReceiptHeader1 <> "" Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varHeaderFirstRowFontSize & vbCrLf
                         ' The %receiptno placeholder is only filled in the first two header lines
                         ' of each header set.
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varReceiptHeader2 <> "" Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varHeaderSecondRowFontSize & vbCrLf
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varReceiptHeader2 <> "" Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varHeaderSecondRowFontSize & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varReceiptHeader3 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader3 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varReceiptHeader3 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader3 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.varReceiptHeader4 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader4 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varReceiptHeader4 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader4 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.varReceiptHeader5 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader5 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varReceiptHeader5 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader5 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.varReceiptHeader6 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptHeader6 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varReceiptHeader6 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptHeader6 & "|" & vbCrLf
                     End If
 
-                ElseIf BMOAdmin3x.var80UseHeader Then
-                    If BMOAdmin3x.var80ReceiptHeader1 <> "" Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.var80HeaderFirstRowFontSize & vbCrLf
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
+                ElseIf WELSALIXAdmin3x.var80UseHeader Then
+                    If WELSALIXAdmin3x.var80ReceiptHeader1 <> "" Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.var80HeaderFirstRowFontSize & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader1.Replace("%receiptno", receiptno) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.var80ReceiptHeader2 <> "" Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.var80HeaderSecondRowFontSize & vbCrLf
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
+                    If WELSALIXAdmin3x.var80ReceiptHeader2 <> "" Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.var80HeaderSecondRowFontSize & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader2.Replace("%receiptno", receiptno) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.var80ReceiptHeader3 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader3 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.var80ReceiptHeader3 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader3 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.var80ReceiptHeader4 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader4 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.var80ReceiptHeader4 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader4 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.var80ReceiptHeader5 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader5 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.var80ReceiptHeader5 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader5 & "|" & vbCrLf
                     End If
-                    If BMOAdmin3x.var80ReceiptHeader6 <> "" Then
-                        Receipt_Print += "|" & BMOAdmin3x.var80ReceiptHeader6 & "|" & vbCrLf
+                    If WELSALIXAdmin3x.var80ReceiptHeader6 <> "" Then
+                        Receipt_Print += "|" & WELSALIXAdmin3x.var80ReceiptHeader6 & "|" & vbCrLf
                     End If
 
-                ElseIf BMO3x.headeraddr <> "" Then
+                ElseIf WELSALIX3x.headeraddr <> "" Then
                     ' Line breaks become ~~newline~~ markers because a vbCrLf ends a layout row.
-                    Receipt_Print += "|" & BMO3x.headeraddr.Replace(vbCrLf, "~~newline~~") & "|" & vbCrLf
+                    Receipt_Print += "|" & WELSALIX3x.headeraddr.Replace(vbCrLf, "~~newline~~") & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varHeaderGSTNo And BMOAdmin3x.varGSTNo <> "" Then Receipt_Print += "|" & BMOAdmin3x.varTaxLabelLong & " :" & BMOAdmin3x.varGSTNo & "|" & vbCrLf
+                If WELSALIXAdmin3x.varHeaderGSTNo And WELSALIXAdmin3x.varGSTNo <> "" Then Receipt_Print += "|" & WELSALIXAdmin3x.varTaxLabelLong & " :" & WELSALIXAdmin3x.varGSTNo & "|" & vbCrLf
             End If
 
             If type.TransInfo Then
-                If BMOAdmin3x.varHeaderPickupDate Then
+                If WELSALIXAdmin3x.varHeaderPickupDate Then
                     If pickupDate <> "" Then Receipt_Print += "|" & pickupDate & "|" & vbCrLf
                     If pickupDateDone <> "" Then Receipt_Print += "|" & pickupDateDone & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varHeaderWarrantyDate Then
+                If WELSALIXAdmin3x.varHeaderWarrantyDate Then
                     If warrantyDate <> "" Then Receipt_Print += "|" & warrantyDate & "|" & vbCrLf
                     If warrantyDateDone <> "" Then Receipt_Print += "|" & warrantyDateDone & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varHeaderServiceDate Then
+                If WELSALIXAdmin3x.varHeaderServiceDate Then
                     If serviceDate <> "" Then Receipt_Print += "|" & serviceDate & "|" & vbCrLf
                     If serviceDateDone <> "" Then Receipt_Print += "|" & serviceDateDone & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varReceiptContactName Then
+                If WELSALIXAdmin3x.varReceiptContactName Then
                     If companyName <> "" Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varContactFontSize & vbCrLf
-                        Receipt_Print += "|" & If(BMOAdmin3x.varContactLabel80 = "", "Contact", BMOAdmin3x.varContactLabel80) & ": " & dr("comname").ToString & "|" & vbCrLf
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varContactFontSize & vbCrLf
+                        Receipt_Print += "|" & If(WELSALIXAdmin3x.varContactLabel80 = "", "Contact", WELSALIXAdmin3x.varContactLabel80) & ": " & dr("comname").ToString & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
 
 
-                        If BMOAdmin3x.varHeaderRedeemPoint Then
+                        If WELSALIXAdmin3x.varHeaderRedeemPoint Then
                             Dim redeem_Balance As String = contact_dll.getMemberRedeemBalance(customeruuid)
 
                             ' The redeem balance is only printed when it reads as a positive
                             ' number.
                             If Val(redeem_Balance) > 0 Then
-                                Receipt_Print += "|" & BMOAdmin3x.varHeaderRedeemPointText & ": " & redeem_Balance & "|" & vbCrLf
+                                Receipt_Print += "|" & WELSALIXAdmin3x.varHeaderRedeemPointText & ": " & redeem_Balance & "|" & vbCrLf
                             End If
                         End If
 
-                        If BMOAdmin3x.varHeaderPrepaidCredit Then
+                        If WELSALIXAdmin3x.varHeaderPrepaidCredit Then
                             ' The prepaid credit balance is looked up by this sale's id, not by
                             ' the customer.
                             Dim creditBalance As String = contact_dll.getMemberReceiptCreditBalance(posuuid)
                             If Val(creditBalance) > 0 Then
-                                Receipt_Print += "|" & BMOAdmin3x.varHeaderPrepaidCreditText & ": " & creditBalance & "|" & vbCrLf
+                                Receipt_Print += "|" & WELSALIXAdmin3x.varHeaderPrepaidCreditText & ": " & creditBalance & "|" & vbCrLf
                             End If
                         End If
 
                     End If
                 End If
-                If BMOAdmin3x.varReceiptContactPIC Then
+                If WELSALIXAdmin3x.varReceiptContactPIC Then
                     If contact_person <> "" Then Receipt_Print += "|Contact Person: " & contact_person & "|" & vbCrLf
                 End If
 
                 Dim address As String = ""
-                If BMOAdmin3x.varReceiptContactAddress Then
+                If WELSALIXAdmin3x.varReceiptContactAddress Then
                     address = contact_dll.getAddress(customeruuid)
                     address = address.Replace(vbCrLf, "~~newline~~")
                     Dim tempPrint As String = address
@@ -393,36 +393,36 @@ Partial Public Class clsReportPrinter3x
                 End If
 
 
-                If BMOAdmin3x.varReceiptContactNRIC Then
+                If WELSALIXAdmin3x.varReceiptContactNRIC Then
                     Dim nric As String = dr("ic").ToString
-                    If nric <> "" Then Receipt_Print += "|" & BMOAdmin3x.varReceiptContactNRICText & ": " & nric & "|" & vbCrLf
+                    If nric <> "" Then Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptContactNRICText & ": " & nric & "|" & vbCrLf
                 End If
 
 
-                If BMOAdmin3x.varHeaderTerm Then
+                If WELSALIXAdmin3x.varHeaderTerm Then
                     If verbal <> "" Then Receipt_Print += "|Term: " & verbal & "|" & vbCrLf
                 End If
 
 
-                If BMOAdmin3x.varReceiptContactPhoneNo Then
+                If WELSALIXAdmin3x.varReceiptContactPhoneNo Then
                     If phoneno <> "" Then Receipt_Print += "|Phone: " & phoneno & "|" & vbCrLf
                 End If
-                If BMOAdmin3x.varReceiptContactEmail Then
+                If WELSALIXAdmin3x.varReceiptContactEmail Then
                     If email <> "" Then Receipt_Print += "|Email: " & email & "|" & vbCrLf
                 End If
-                If BMOAdmin3x.varReceiptContactGST Then
-                    If GstNo <> "" Then Receipt_Print += "|" & BMOAdmin3x.varTaxLabel & ": " & GstNo & "|" & vbCrLf
+                If WELSALIXAdmin3x.varReceiptContactGST Then
+                    If GstNo <> "" Then Receipt_Print += "|" & WELSALIXAdmin3x.varTaxLabel & ": " & GstNo & "|" & vbCrLf
                 End If
-                If BMOAdmin3x.varReceiptContactRemark Then
+                If WELSALIXAdmin3x.varReceiptContactRemark Then
                     If remark <> "" Then Receipt_Print += "|Remark: " & remark & "|" & vbCrLf
                 End If
-                If BMOAdmin3x.varReceiptContactCustomMemNo Then
+                If WELSALIXAdmin3x.varReceiptContactCustomMemNo Then
                     Dim memNo As String = dr("custom_member_no").ToString
                     If memNo <> "" Then Receipt_Print += "|Member No: " & dr("custom_member_no").ToString & "|" & vbCrLf
                 End If
 
                 tableNo = dr("tableno").ToString
-                tableDesc = BMOAdmin3x.varHeaderTableNoText & ": " & dr("pos_layout_name").ToString
+                tableDesc = WELSALIXAdmin3x.varHeaderTableNoText & ": " & dr("pos_layout_name").ToString
 
                 Dim guest As String = ""
                 guest = "Pax: " & dr("customerid").ToString
@@ -430,22 +430,22 @@ Partial Public Class clsReportPrinter3x
                 ' The table/pax row prints when pax or top table number is enabled and either the
                 ' table or the pax count is above zero. A space always separates the two parts,
                 ' even when one is empty.
-                If (BMOAdmin3x.varHeaderPax Or (BMOAdmin3x.varHeaderTableNo And BMOAdmin3x.varTblNoPositionTop)) And (Val(tableNo) > 0 Or Val(dr("customerid").ToString) > 0) Then
-                    Receipt_Print += "~~font size~~" & BMOAdmin3x.varTablePaxFontSize.ToString & vbCrLf
-                    Receipt_Print += "|" & If(BMOAdmin3x.varHeaderTableNo = True, tableDesc, "") & " " & If(BMOAdmin3x.varHeaderPax = True, guest, "") & "|" & vbCrLf
+                If (WELSALIXAdmin3x.varHeaderPax Or (WELSALIXAdmin3x.varHeaderTableNo And WELSALIXAdmin3x.varTblNoPositionTop)) And (Val(tableNo) > 0 Or Val(dr("customerid").ToString) > 0) Then
+                    Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varTablePaxFontSize.ToString & vbCrLf
+                    Receipt_Print += "|" & If(WELSALIXAdmin3x.varHeaderTableNo = True, tableDesc, "") & " " & If(WELSALIXAdmin3x.varHeaderPax = True, guest, "") & "|" & vbCrLf
                     Receipt_Print += "~~font size~~default" & vbCrLf
                 End If
 
 
-                If BMOAdmin3x.varHeaderLocation And BMOAdmin3x.varDefLoc <> "" Then
-                    Receipt_Print += "|Location: " & BMOAdmin3x.varDefLoc & "|" & vbCrLf
+                If WELSALIXAdmin3x.varHeaderLocation And WELSALIXAdmin3x.varDefLoc <> "" Then
+                    Receipt_Print += "|Location: " & WELSALIXAdmin3x.varDefLoc & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varHeaderStorage And BMOAdmin3x.varHeaderStorageText <> "" Then
-                    Receipt_Print += "|Storage: " & BMOAdmin3x.varHeaderStorageText & "|" & vbCrLf
+                If WELSALIXAdmin3x.varHeaderStorage And WELSALIXAdmin3x.varHeaderStorageText <> "" Then
+                    Receipt_Print += "|Storage: " & WELSALIXAdmin3x.varHeaderStorageText & "|" & vbCrLf
                 End If
 
-                If BMOAdmin3x.varHeaderInsertBy And dr("insertby").ToString <> "" Then
+                If WELSALIXAdmin3x.varHeaderInsertBy And dr("insertby").ToString <> "" Then
                     Receipt_Print += "|Insert by: " & adminCode & "|" & vbCrLf
                 End If
 
@@ -463,7 +463,7 @@ Partial Public Class clsReportPrinter3x
                     cmd1.Connection.Open()
                     cmd1.CommandText = "SELECT pph.card_type FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid = @companyid group by pph.card_type;"
                     cmd1.Parameters.AddWithValue("@posuuid", posuuid)
-                    cmd1.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                    cmd1.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                     dr1 = cmd1.ExecuteReader
                     Dim cardTypes As String = ""
                     While dr1.Read
@@ -497,7 +497,7 @@ Partial Public Class clsReportPrinter3x
                         "FROM pos_payment_hist pph LEFT JOIN customer c ON pph.allowance_employee_uuid = c.customeruuid " &
                         "where pph.posuuid = @posuuid and pph.companyid = @companyid group by pph.posuuid; "
                     cmd1.Parameters.AddWithValue("@posuuid", posuuid)
-                    cmd1.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                    cmd1.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                     dr1 = cmd1.ExecuteReader
                     ' Read is not checked here. With no payment history row for this sale, the
                     ' name read below throws.
@@ -519,7 +519,7 @@ Partial Public Class clsReportPrinter3x
                     cmd2.Connection.Open()
                     cmd2.CommandText = "SELECT max(pph.room_no)as roomNo FROM pos_payment_hist pph where pph.posuuid = @posuuid and pph.companyid = @companyid group by pph.posuuid; "
                     cmd2.Parameters.AddWithValue("@posuuid", posuuid)
-                    cmd2.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                    cmd2.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                     dr2 = cmd2.ExecuteReader
 
                     dr2.Read()
@@ -534,21 +534,21 @@ Partial Public Class clsReportPrinter3x
                 End If
 
 
-                If reprint = True And BMOAdmin3x.varLimitReceiptReprintTxtLoc = "Header" Then
+                If reprint = True And WELSALIXAdmin3x.varLimitReceiptReprintTxtLoc = "Header" Then
                     Dim printCount As Integer = reportprinter_dll.getReceiptPrintedCopy(posuuid)
-                    Receipt_Print += "~~font size~~" & BMOAdmin3x.varLimitReceiptReprintFontSize.ToString & vbCrLf
+                    Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varLimitReceiptReprintFontSize.ToString & vbCrLf
                     ' %n becomes the stored copy count plus one. Example: 2 copies already printed
                     ' shows 3.
-                    Receipt_Print += "|" & BMOAdmin3x.varLimitReceiptReprintText.Replace("%n", (printCount + 1).ToString) & "|" & vbCrLf
+                    Receipt_Print += "|" & WELSALIXAdmin3x.varLimitReceiptReprintText.Replace("%n", (printCount + 1).ToString) & "|" & vbCrLf
                     Receipt_Print += "~~font size~~default" & vbCrLf
                 End If
 
 
                 ' Status "None" or an empty status prints nothing.
                 If status <> "" And status <> "None" Then
-                    Receipt_Print += "~~font size~~" & BMOAdmin3x.varStatFontSize.ToString & vbCrLf
+                    Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varStatFontSize.ToString & vbCrLf
                     Receipt_Print += "|Status: " & posStatusReceipt(status) & "|" & vbCrLf
-                    If BMOAdmin3x.varHeaderOpenedBy And status = "Delivery" And userCode <> "" Then
+                    If WELSALIXAdmin3x.varHeaderOpenedBy And status = "Delivery" And userCode <> "" Then
                         Receipt_Print += "|Delivered By: " & userCode & "|" & vbCrLf
                     End If
                     Receipt_Print += "~~font size~~default" & vbCrLf
@@ -563,7 +563,7 @@ Partial Public Class clsReportPrinter3x
             dr.Close()
 
 
-            If BMOAdmin3x.varPrintJobSumm = True Or BMOAdmin3x.varPrintJobDtl = True Then
+            If WELSALIXAdmin3x.varPrintJobSumm = True Or WELSALIXAdmin3x.varPrintJobDtl = True Then
                 ' Only the newest job sheet for this sale is used, and rows with offline = '3' are
                 ' excluded.
                 Dim my_sql As String = "select top(1) jobno, jobdate, optician_admin_uuid, frame, lenses, remark, " &
@@ -579,14 +579,14 @@ Partial Public Class clsReportPrinter3x
                 thisAdp.Fill(dt)
 
                 If dt.Rows.Count > 0 Then
-                    If BMOAdmin3x.varPrintJobSumm Then
+                    If WELSALIXAdmin3x.varPrintJobSumm Then
                         Receipt_Print = Receipt_Print + "|" + "Job No.: " + dt.Rows(0).Item("jobno") + "|" + vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Job Date: " + dt.Rows(0).Item("jobdate") + "|" + vbCrLf
                     End If
 
-                    If BMOAdmin3x.varPrintJobDtl Then
+                    If WELSALIXAdmin3x.varPrintJobDtl Then
 
-                        Receipt_Print += "|" & "Staff: " & BMOAdmin3x_local.getUserCode_Table(dt.Rows(0).Item("optician_admin_uuid")) & "|" & vbCrLf
+                        Receipt_Print += "|" & "Staff: " & WELSALIXAdmin3x_local.getUserCode_Table(dt.Rows(0).Item("optician_admin_uuid")) & "|" & vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Frame: " + dt.Rows(0).Item("frame") + "|" + vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Lenses: " + dt.Rows(0).Item("lenses") + "|" + vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Remark: " + dt.Rows(0).Item("remark") + "|" + vbCrLf
@@ -595,9 +595,9 @@ Partial Public Class clsReportPrinter3x
                         ' "||" leaves the margin and label columns of the heading empty.
                         Receipt_Print += "~~column size~~3|50|100|100|100|100|100|120|120|3" & vbCrLf
 
-                        If BMOAdmin3x.varHeaderAlignment = "Left" Then
+                        If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                             Receipt_Print += "~~alignDef~~L|L|L|L|L|L|L|L|L|L" & vbCrLf
-                        ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+                        ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                             Receipt_Print += "~~alignDef~~R|R|R|R|R|R|R|R|R|R" & vbCrLf
                         Else
                             Receipt_Print += "~~alignDef~~C|C|C|C|C|C|C|C|C|C" & vbCrLf
@@ -609,15 +609,15 @@ Partial Public Class clsReportPrinter3x
 
                         ' The three-column text layout is restored after the eye table.
                         Receipt_Print += "~~column size~~3|844|3" & vbCrLf
-                        If BMOAdmin3x.varHeaderAlignment = "Left" Then
+                        If WELSALIXAdmin3x.varHeaderAlignment = "Left" Then
                             Receipt_Print += "~~alignDef~~L|L|L" & vbCrLf
-                        ElseIf BMOAdmin3x.varHeaderAlignment = "Right" Then
+                        ElseIf WELSALIXAdmin3x.varHeaderAlignment = "Right" Then
                             Receipt_Print += "~~alignDef~~R|R|R" & vbCrLf
                         Else
                             Receipt_Print += "~~alignDef~~C|C|C" & vbCrLf
                         End If
 
-                        Receipt_Print = Receipt_Print & "|" & BMOAdmin3x.varJobSheetNPDText & ": " + dt.Rows(0).Item("PD") + " " + dt.Rows(0).Item("R_PD") + " / " + dt.Rows(0).Item("L_PD") + "|" + vbCrLf
+                        Receipt_Print = Receipt_Print & "|" & WELSALIXAdmin3x.varJobSheetNPDText & ": " + dt.Rows(0).Item("PD") + " " + dt.Rows(0).Item("R_PD") + " / " + dt.Rows(0).Item("L_PD") + "|" + vbCrLf
 
                     End If
 
@@ -625,7 +625,7 @@ Partial Public Class clsReportPrinter3x
             End If
 
 
-            If BMOAdmin3x.varPrintAppSumm = True Then
+            If WELSALIXAdmin3x.varPrintAppSumm = True Then
                 ' Only the newest linked appointment is printed, and rows whose event has offline
                 ' = '3' are excluded.
                 Dim my_sql As String = "select top(1) subject, events_time, events_body from doc_event de left join events e on e.events_uuid = de.event_uuid where de.refuuid = @posuuid and (e.offline != '3' or e.offline is null) " &
@@ -640,14 +640,14 @@ Partial Public Class clsReportPrinter3x
                     Receipt_Print = Receipt_Print + "|" + "Appointment: " + dt.Rows(0).Item("subject") + "|" + vbCrLf
                     Receipt_Print = Receipt_Print + "|" + "App Date: " + dt.Rows(0).Item("events_time") + "|" + vbCrLf
 
-                    If BMOAdmin3x.varPrintAppDtl = True Then
+                    If WELSALIXAdmin3x.varPrintAppDtl = True Then
                         Receipt_Print = Receipt_Print + "|" + "Desc: " + dt.Rows(0).Item("events_body") + "|" + vbCrLf
                     End If
                 End If
 
             End If
 
-            If BMOAdmin3x.varPrintCarSumm = True Then
+            If WELSALIXAdmin3x.varPrintCarSumm = True Then
                 Dim my_sql As String = "select v.regno, v.model, v.maker, v.color, v.remark, vd.mileage from vehicle_doc vd left join vehicle v on v.vhcuuid = vd.vhcuuid where vd.refuuid = @posuuid and (vd.offline != '3' or vd.offline is null);"
                 Dim dt As New DataTable
                 Dim thisAdp = getAdp(my_sql)
@@ -659,7 +659,7 @@ Partial Public Class clsReportPrinter3x
                     Receipt_Print = Receipt_Print + "|" + "Reg. No.: " + dt.Rows(0).Item("regno") + "|" + vbCrLf
                     Receipt_Print += "|" & "Mileage: " & dt.Rows(0).Item("mileage").ToString & "|" & vbCrLf
 
-                    If BMOAdmin3x.varPrintCarDtl = True Then
+                    If WELSALIXAdmin3x.varPrintCarDtl = True Then
                         Receipt_Print = Receipt_Print + "|" + "Model: " + dt.Rows(0).Item("model") + "|" + vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Maker: " + dt.Rows(0).Item("maker") + "|" + vbCrLf
                         Receipt_Print = Receipt_Print + "|" + "Color: " + dt.Rows(0).Item("color") + "|" + vbCrLf
@@ -673,23 +673,23 @@ Partial Public Class clsReportPrinter3x
             Receipt_Print += "|" & "Date: " & transdate & "|" & vbCrLf
 
             'store terminalname
-            If BMOAdmin3x.varHeaderTerminalName Then
-                Receipt_Print += "|" & "Terminal:" & BMOAdmin3x.varTerminalName & "|" & vbCrLf
+            If WELSALIXAdmin3x.varHeaderTerminalName Then
+                Receipt_Print += "|" & "Terminal:" & WELSALIXAdmin3x.varTerminalName & "|" & vbCrLf
             End If
 
             Receipt_Print += "| | " & vbCrLf
 
-            If BMOAdmin3x.varTitleFor80Enabled Then
+            If WELSALIXAdmin3x.varTitleFor80Enabled Then
 
-                Receipt_Print += "~~font size~~" & BMOAdmin3x.varTitleFor80Font & vbCrLf
-                Receipt_Print += "|" & If(receipt_label <> "", receipt_label, If(BMOAdmin3x.varTitleFor80 <> "", BMOAdmin3x.varTitleFor80, "Tax Invoice")) & "|" & vbCrLf
+                Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varTitleFor80Font & vbCrLf
+                Receipt_Print += "|" & If(receipt_label <> "", receipt_label, If(WELSALIXAdmin3x.varTitleFor80 <> "", WELSALIXAdmin3x.varTitleFor80, "Tax Invoice")) & "|" & vbCrLf
             End If
 
-            Receipt_Print += "~~font size~~" & BMOAdmin3x.varReceiptNoSize & vbCrLf
-            Receipt_Print += "|(" & If(BMOAdmin3x.varReceiptNoLabel80 <> "", BMOAdmin3x.varReceiptNoLabel80, "Receipt No.") & ": " & receiptno & ")|" & vbCrLf
+            Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varReceiptNoSize & vbCrLf
+            Receipt_Print += "|(" & If(WELSALIXAdmin3x.varReceiptNoLabel80 <> "", WELSALIXAdmin3x.varReceiptNoLabel80, "Receipt No.") & ": " & receiptno & ")|" & vbCrLf
             Receipt_Print += "~~font size~~default" & vbCrLf
 
-            If BMOAdmin3x.varPrintQueueNoInReceipt = True Then
+            If WELSALIXAdmin3x.varPrintQueueNoInReceipt = True Then
                 Receipt_Print += "|Queue No.: " & reportprinter_dll.getQueueNo(posuuid) & "|" & vbCrLf
             End If
 
@@ -711,7 +711,7 @@ Partial Public Class clsReportPrinter3x
             Dim serviceCharge As String = ""
             Dim serviceChargeUuid As String = ""
 
-            If BMOAdmin3x.varCategorizeItem Then
+            If WELSALIXAdmin3x.varCategorizeItem Then
                 With cmd
                     .CommandText = "Select c.category, c.categoryuuid " &
                         "From posdetail" & t_suffix & " as posdetail " &
@@ -759,13 +759,13 @@ Partial Public Class clsReportPrinter3x
                             col_half(1) &= "~~column size~~540|180|110" & vbCrLf
                             col_half(1) &= "~~alignDef~~L|L|R" & vbCrLf
                             Receipt_Print += col_half(1)
-                            Receipt_Print += "ITEM|QTY|" & If(BMOAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
+                            Receipt_Print += "ITEM|QTY|" & If(WELSALIXAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
                         Else
                             col_half(1) &= "~~column size~~270|180|270|110" & vbCrLf
                             col_half(1) &= "~~alignDef~~L|L|R|R" & vbCrLf
                             Receipt_Print += col_half(1)
 
-                            Receipt_Print += "ITEM|QTY|TOTAL (" & BMOAdmin3x.varCurrency & ")|" & If(BMOAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
+                            Receipt_Print += "ITEM|QTY|TOTAL (" & WELSALIXAdmin3x.varCurrency & ")|" & If(WELSALIXAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
                         End If
 
                         Receipt_Print += "~~dottedline~~" & vbCrLf
@@ -858,7 +858,7 @@ Partial Public Class clsReportPrinter3x
                                 serviceChargeUuid = thisItemUuid
                             End If
 
-                            If BMOAdmin3x.varDtlNameWithNick = True And nickname <> "" Then
+                            If WELSALIXAdmin3x.varDtlNameWithNick = True And nickname <> "" Then
                                 itemcode1 = nickname
                             End If
 
@@ -871,7 +871,7 @@ Partial Public Class clsReportPrinter3x
                             ' discount, total and item_count.
                             If setID = "1" Then
                                 strSpace = "--"
-                                If BMOAdmin3x.varDtlHideSetDetails Then
+                                If WELSALIXAdmin3x.varDtlHideSetDetails Then
                                     Continue While
                                 End If
                             Else
@@ -897,7 +897,7 @@ Partial Public Class clsReportPrinter3x
                             End If
 
 
-                            Receipt_Print += "~~font size~~" & BMOAdmin3x.varItemFontSize.ToString & vbCrLf
+                            Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varItemFontSize.ToString & vbCrLf
 
                             If rpt_type = rptType_selection.receipt80Layout11 Then
                                 Receipt_Print += prepareReceiptString80_itemDtl_11(strSpace, posuuid, thisItemUuid, thisItemTotal, thisItemPrice, thisItemQty, itemcode1, itemDesc, item_remark, item_serialno, item_discount, itemUnit, itemOption, instructions, strVoucher, posdetailuuid, type, adminUuid, setID, item_taxType, item_taxAmount, hideFromReceipt, taxcode, barcodedt, serial_ctrl_online, nickname, goodsExchangeDoc, itemcode2, col_half, False)
@@ -915,7 +915,7 @@ Partial Public Class clsReportPrinter3x
                             ' non-zero. When the delivery charge is shown in the footer, it also
                             ' skips the delivery line. Example: 2 x burger, 1 x delivery charge
                             ' gives a count of 2.
-                            If hideFromReceipt = 0 And ((BMOAdmin3x.varFooterDeliveryCharge = True And itemcode2 <> "Delivery Charges") Or BMOAdmin3x.varFooterDeliveryCharge = False) Then
+                            If hideFromReceipt = 0 And ((WELSALIXAdmin3x.varFooterDeliveryCharge = True And itemcode2 <> "Delivery Charges") Or WELSALIXAdmin3x.varFooterDeliveryCharge = False) Then
                                 item_count += Val(thisItemQty)
                             End If
                             If serviceChargeUuid <> "" Then total -= Val(thisItemTotal)
@@ -958,13 +958,13 @@ Partial Public Class clsReportPrinter3x
                         col_half(1) &= "~~column size~~540|180|110" & vbCrLf
                         col_half(1) &= "~~alignDef~~L|L|R" & vbCrLf
                         Receipt_Print += col_half(1)
-                        Receipt_Print += "ITEM|QTY|" & If(BMOAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
+                        Receipt_Print += "ITEM|QTY|" & If(WELSALIXAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
                     Else
                         col_half(1) &= "~~column size~~270|180|270|110" & vbCrLf
                         col_half(1) &= "~~alignDef~~L|L|R|R" & vbCrLf
                         Receipt_Print += col_half(1)
 
-                        Receipt_Print += "ITEM|QTY|TOTAL (" & BMOAdmin3x.varCurrency & ")|" & If(BMOAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
+                        Receipt_Print += "ITEM|QTY|TOTAL (" & WELSALIXAdmin3x.varCurrency & ")|" & If(WELSALIXAdmin3x.varPrintTaxCode, "TAX CODE", "") & vbCrLf
                     End If
 
                     Receipt_Print += "~~dottedline~~" & vbCrLf
@@ -1016,7 +1016,7 @@ Partial Public Class clsReportPrinter3x
                             serviceChargeUuid = thisItemUuid
                         End If
 
-                        If BMOAdmin3x.varDtlNameWithNick = True And nickname <> "" Then
+                        If WELSALIXAdmin3x.varDtlNameWithNick = True And nickname <> "" Then
                             itemcode1 = nickname
                         End If
 
@@ -1026,7 +1026,7 @@ Partial Public Class clsReportPrinter3x
                         Dim strSpace As String = ""
                         If setID = "1" Then
                             strSpace = "--"
-                            If BMOAdmin3x.varDtlHideSetDetails Then
+                            If WELSALIXAdmin3x.varDtlHideSetDetails Then
                                 Continue While
                             End If
                         Else
@@ -1049,7 +1049,7 @@ Partial Public Class clsReportPrinter3x
                             'end of +1 item
                         End If
 
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varItemFontSize.ToString & vbCrLf
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varItemFontSize.ToString & vbCrLf
 
                         If rpt_type = rptType_selection.receipt80Layout11 Then
                             Receipt_Print += prepareReceiptString80_itemDtl_11(strSpace, posuuid, thisItemUuid, thisItemTotal, thisItemPrice, thisItemQty, itemcode1, itemDesc, item_remark, item_serialno, item_discount, itemUnit, itemOption, instructions, strVoucher, posdetailuuid, type, adminUuid, setID, item_taxType, item_taxAmount, hideFromReceipt, taxcode, barcodedt, serial_ctrl_online, nickname, goodsExchangeDoc, itemcode2, col_half, False)
@@ -1057,11 +1057,11 @@ Partial Public Class clsReportPrinter3x
                             Receipt_Print += prepareReceiptString80_itemDtl_6(strSpace, posuuid, thisItemUuid, thisItemTotal, thisItemPrice, thisItemQty, itemcode1, itemDesc, item_remark, item_serialno, item_discount, itemUnit, itemOption, instructions, strVoucher, posdetailuuid, type, adminUuid, setID, item_taxType, item_taxAmount, hideFromReceipt, taxcode, barcodedt, serial_ctrl_online, nickname, goodsExchangeDoc, itemcode2, col_half, False)
                         End If
 
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varItemFontSize.ToString & vbCrLf
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varItemFontSize.ToString & vbCrLf
                         discount += CDec(Val(item_discount))
                         total += Val(thisItemTotal)
 
-                        If hideFromReceipt = 0 And ((BMOAdmin3x.varFooterDeliveryCharge = True And itemcode2 <> "Delivery Charges") Or BMOAdmin3x.varFooterDeliveryCharge = False) Then
+                        If hideFromReceipt = 0 And ((WELSALIXAdmin3x.varFooterDeliveryCharge = True And itemcode2 <> "Delivery Charges") Or WELSALIXAdmin3x.varFooterDeliveryCharge = False) Then
                             item_count += Val(thisItemQty)
                         End If
                         If serviceChargeUuid <> "" Then total -= Val(thisItemTotal)
@@ -1108,7 +1108,7 @@ Partial Public Class clsReportPrinter3x
                     vouc_Val = 0
                 End Try
 
-                If BMOAdmin3x.varPosAttach = True Then
+                If WELSALIXAdmin3x.varPosAttach = True Then
                     Dim dt1 As New DataTable
                     Dim thisSQL As String = "select * from pos_attach where posuuid = @posuuid and (offline is null or offline != '3');"
 
@@ -1136,7 +1136,7 @@ Partial Public Class clsReportPrinter3x
 
                 End If
 
-                If BMOAdmin3x.varCustomerLocker = True And customeruuid <> "" Then
+                If WELSALIXAdmin3x.varCustomerLocker = True And customeruuid <> "" Then
                     Dim dt1 As New DataTable
                     Dim thisSQL As String = "select i.itemcode, cl.qty from customer_locker cl left join inventoryitem i on i.itemuuid = cl.itemuuid " &
                         "where cl.customeruuid = @customeruuid " &
@@ -1166,21 +1166,21 @@ Partial Public Class clsReportPrinter3x
 
                 ' The configured default is kept only if the column read throws. A null column
                 ' gives "" instead.
-                Dim srvcCharge As String = BMOAdmin3x.varSrvcAmount
+                Dim srvcCharge As String = WELSALIXAdmin3x.varSrvcAmount
                 Try
                     srvcCharge = dr("s_charge_amount").ToString
                 Catch ex As Exception
 
                 End Try
 
-                Dim srvc_type As String = BMOAdmin3x.varSrvcType
+                Dim srvc_type As String = WELSALIXAdmin3x.varSrvcType
                 Try
                     srvc_type = dr("s_charge_type").ToString
                 Catch ex As Exception
 
                 End Try
 
-                Dim taxCharge As String = BMOAdmin3x.varTaxAmount
+                Dim taxCharge As String = WELSALIXAdmin3x.varTaxAmount
                 Try
                     taxCharge = dr("otax_amount").ToString
                 Catch ex As Exception
@@ -1239,19 +1239,19 @@ Partial Public Class clsReportPrinter3x
                     Receipt_Print += "~~column size~~377|3|170|170|130" & vbCrLf
                     Receipt_Print += "~~alignDef~~" & paymentInfoAlign() & "|L|R|R|R" & vbCrLf
 
-                    If BMOAdmin3x.varFooterItemCount Then
+                    If WELSALIXAdmin3x.varFooterItemCount Then
                         Receipt_Print += "Item Count|||" & item_count.ToString & "|" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterTotal Then
+                    If WELSALIXAdmin3x.varFooterTotal Then
                         ' The line discounts are added back onto the discounted item total to show
                         ' the gross total.
-                        Receipt_Print += "Total |||" & FormatNumber(Val((total_before_extra_disc + discount).ToString(BMOAdmin3x.setDecimal()))) & "|" & vbCrLf
+                        Receipt_Print += "Total |||" & FormatNumber(Val((total_before_extra_disc + discount).ToString(WELSALIXAdmin3x.setDecimal()))) & "|" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterDisc Or discount > 0 Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varDiscountFontSize.ToString & vbCrLf
-                        Receipt_Print += BMOAdmin3x.varFooterDiscText & "|||" & FormatNumber(Val(discount.ToString("0.00"))) & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varFooterDisc Or discount > 0 Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varDiscountFontSize.ToString & vbCrLf
+                        Receipt_Print += WELSALIXAdmin3x.varFooterDiscText & "|||" & FormatNumber(Val(discount.ToString("0.00"))) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
@@ -1262,11 +1262,11 @@ Partial Public Class clsReportPrinter3x
                         total_before_extra_disc = 1
                     End If
 
-                    If BMOAdmin3x.varFooterExtraDisc Or discount_percent > 0 Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varDiscountFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varFooterExtraDisc Or discount_percent > 0 Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varDiscountFontSize.ToString & vbCrLf
                         ' The percent shown is the extra discount over the item total. Example:
                         ' 15.00 off 300.00 shows "5.00%".
-                        Receipt_Print += "Extra Disc (" & Math.Round(discount_percent / total_before_extra_disc * 100, BMOAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") & "%)|||" & FormatNumber(Val(discount_percent.ToString("0.00"))) & "|" & vbCrLf
+                        Receipt_Print += "Extra Disc (" & Math.Round(discount_percent / total_before_extra_disc * 100, WELSALIXAdmin3x.varExtraDiscPercentDecimal, MidpointRounding.AwayFromZero).ToString("0.00") & "%)|||" & FormatNumber(Val(discount_percent.ToString("0.00"))) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
@@ -1278,11 +1278,11 @@ Partial Public Class clsReportPrinter3x
                         Receipt_Print += "3rd Party Voucher|||" & FormatNumber(Val(t_pty_vouch_val.ToString("0.00"))) & "|" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterSrvc Then
-                        Receipt_Print += BMOAdmin3x.varSrvcChargeLabel & If(BMOAdmin3x.varFooterSrvcDesc, "(" & srvc_string & ")", "") & "|||" & FormatNumber(Val(servChargePrint)) & "|" & vbCrLf
+                    If WELSALIXAdmin3x.varFooterSrvc Then
+                        Receipt_Print += WELSALIXAdmin3x.varSrvcChargeLabel & If(WELSALIXAdmin3x.varFooterSrvcDesc, "(" & srvc_string & ")", "") & "|||" & FormatNumber(Val(servChargePrint)) & "|" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterDeliveryCharge AndAlso deliveryChargeUuid <> "" Then
+                    If WELSALIXAdmin3x.varFooterDeliveryCharge AndAlso deliveryChargeUuid <> "" Then
                         For Each itemDtlRow As ixlavel.clsTax.itemdetail In itemDtlArr
                             If itemDtlRow.itemuuid = deliveryChargeUuid Then
                                 Dim del_charge As Double = 0
@@ -1304,7 +1304,7 @@ Partial Public Class clsReportPrinter3x
                         Next
                     End If
 
-                    If BMOAdmin3x.varFooterServiceCharge AndAlso serviceChargeUuid <> "" Then
+                    If WELSALIXAdmin3x.varFooterServiceCharge AndAlso serviceChargeUuid <> "" Then
                         For Each itemDtlRow As ixlavel.clsTax.itemdetail In itemDtlArr
                             If itemDtlRow.itemuuid = serviceChargeUuid Then
                                 Dim ser_charge As Double = 0
@@ -1323,21 +1323,21 @@ Partial Public Class clsReportPrinter3x
                         Next
                     End If
 
-                    If BMOAdmin3x.varFooterTax Then
+                    If WELSALIXAdmin3x.varFooterTax Then
                         Dim taxDesc As String = ""
-                        If BMOAdmin3x.varFooterTaxDesc Then
-                            taxDesc = "(" & BMOAdmin3x.varTaxAmount.ToString("0.00") & "%)"
+                        If WELSALIXAdmin3x.varFooterTaxDesc Then
+                            taxDesc = "(" & WELSALIXAdmin3x.varTaxAmount.ToString("0.00") & "%)"
                         End If
-                        Receipt_Print += BMOAdmin3x.varTaxLabel & taxDesc & "|||" & FormatNumber(Val(totalAmtAfterDiscWithoutTax.ToString("0.00"))) & "|" & vbCrLf
+                        Receipt_Print += WELSALIXAdmin3x.varTaxLabel & taxDesc & "|||" & FormatNumber(Val(totalAmtAfterDiscWithoutTax.ToString("0.00"))) & "|" & vbCrLf
                     End If
 
                     'Tourism tax
                     If tourismTaxEnabled <> 0 Then
                         Dim tourismTaxDesc As String = ""
-                        If BMOAdmin3x.varTourismTaxDesc <> "" Then
-                            tourismTaxDesc = "(" & BMOAdmin3x.varTourismTaxDesc.Replace("%n", tourismTaxDisplayAmount.ToString("0.00")) & ")"
+                        If WELSALIXAdmin3x.varTourismTaxDesc <> "" Then
+                            tourismTaxDesc = "(" & WELSALIXAdmin3x.varTourismTaxDesc.Replace("%n", tourismTaxDisplayAmount.ToString("0.00")) & ")"
                         End If
-                        Receipt_Print += BMOAdmin3x.varTourismTaxLabel & tourismTaxDesc & "|||" & FormatNumber(Val(tourismTaxValue.ToString("0.00"))) & "|" & vbCrLf
+                        Receipt_Print += WELSALIXAdmin3x.varTourismTaxLabel & tourismTaxDesc & "|||" & FormatNumber(Val(tourismTaxValue.ToString("0.00"))) & "|" & vbCrLf
                     End If
 
                     ' The payable total is tax plus everything else, rounded through roundup in
@@ -1346,18 +1346,18 @@ Partial Public Class clsReportPrinter3x
                     Dim totalAmtAfterDisc_forPayment As Decimal = roundup(totalAmtAfterDisc + totalAmtAfterDiscWithoutTax, 0.05)
                     Dim grandTotal_toPay As Double = Val((totalAmtAfterDisc + totalAmtAfterDiscWithoutTax).ToString("0.00"))
 
-                    If BMOAdmin3x.varFooterBeforeRounding = True Then
+                    If WELSALIXAdmin3x.varFooterBeforeRounding = True Then
                         ' The amount before rounding is only shown when the rounded payable is
                         ' positive.
                         If totalAmtAfterDisc_forPayment > 0 Then
-                            Receipt_Print += BMOAdmin3x.varTextBeforeRounding & "|||" & FormatNumber(grandTotal_toPay) & "|" & vbCrLf
+                            Receipt_Print += WELSALIXAdmin3x.varTextBeforeRounding & "|||" & FormatNumber(grandTotal_toPay) & "|" & vbCrLf
 
                         End If
                     End If
 
 
-                    If BMOAdmin3x.varFooterRoundUp = True Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varRoundFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varFooterRoundUp = True Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varRoundFontSize.ToString & vbCrLf
                         If totalAmtAfterDisc_forPayment <= 0 Then
                             Receipt_Print += "Rounding Adj.|||0.00|" & vbCrLf
                         Else
@@ -1366,10 +1366,10 @@ Partial Public Class clsReportPrinter3x
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterNett = True Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varNettFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varFooterNett = True Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varNettFontSize.ToString & vbCrLf
                         Receipt_Print += "~~dottedline~~" & vbCrLf
-                        Receipt_Print += BMOAdmin3x.varTextNett & "|||" & FormatNumber(Val(totalAmtAfterDisc_forPayment.ToString("0.00"))) & "|" & vbCrLf
+                        Receipt_Print += WELSALIXAdmin3x.varTextNett & "|||" & FormatNumber(Val(totalAmtAfterDisc_forPayment.ToString("0.00"))) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
 
                     End If
@@ -1408,7 +1408,7 @@ Partial Public Class clsReportPrinter3x
                         Receipt_Print += "Cash|||" & FormatNumber(Val((total_paid - vouc_Val).ToString("0.00"))) & "|" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varPrintPaymentHist = True Then
+                    If WELSALIXAdmin3x.varPrintPaymentHist = True Then
                         Dim cmd4 As SqlClient.SqlCommand
                         cmd4 = getCmd()
                         ' This command is opened separately because dr from the payment query
@@ -1419,7 +1419,7 @@ Partial Public Class clsReportPrinter3x
                                         "from pos_payment_hist pph " &
                                         "Left Join pos_payment_type pt On pph.payment_type = pt.payment_type_id where pph.posuuid = @posuuid and pph.companyid = @companyid"
                         cmd4.Parameters.AddWithValue("@posuuid", posuuid)
-                        cmd4.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                        cmd4.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                         Dim dr4 As SqlClient.SqlDataReader
                         dr4 = cmd4.ExecuteReader
 
@@ -1454,7 +1454,7 @@ Partial Public Class clsReportPrinter3x
                             End If
                         End While
 
-                        If BMOAdmin3x.varHistSumPaid Then Receipt_Print += "Total Paid: ||" & FormatNumber(Val(sum_paid.ToString("0.00"))) & "|" & vbCrLf
+                        If WELSALIXAdmin3x.varHistSumPaid Then Receipt_Print += "Total Paid: ||" & FormatNumber(Val(sum_paid.ToString("0.00"))) & "|" & vbCrLf
                         ' The balance is measured against the payable that includes bank and other
                         ' charges.
                         Receipt_Print += "Balance: ||" & FormatNumber(Val((totalAmtAfterDisc_forPayment - sum_paid).ToString("0.00"))) & "|" & vbCrLf
@@ -1468,8 +1468,8 @@ Partial Public Class clsReportPrinter3x
                         Receipt_Print += "~~alignDef~~" & paymentInfoAlign() & "|L|R|R|R" & vbCrLf
                     End If
 
-                    If BMOAdmin3x.varFooterTendered = True And total_paid <> 0 Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varTenderedFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varFooterTendered = True And total_paid <> 0 Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varTenderedFontSize.ToString & vbCrLf
                         Receipt_Print += "Tendered|||" & FormatNumber(Val(total_paid.ToString("0.00"))) & "|" & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                     Else
@@ -1481,8 +1481,8 @@ Partial Public Class clsReportPrinter3x
                             Receipt_Print = Receipt_Print.Replace("|Payment Type: " & paymentType & "|" & vbCrLf, "")
                         End If
                     End If
-                    If BMOAdmin3x.varFooterChange = True And (total_paid - totalAmtAfterDisc_forPayment) <> 0 Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varChangeFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varFooterChange = True And (total_paid - totalAmtAfterDisc_forPayment) <> 0 Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varChangeFontSize.ToString & vbCrLf
                         ' Change is only worked out for payment types containing "Cash", for
                         ' "Multi" or for an empty type. Any other type, a non-positive payable or
                         ' an underpayment prints 0.00. Example: payable 47.65 and paid 50.00
@@ -1511,9 +1511,9 @@ Partial Public Class clsReportPrinter3x
                     ' This layout is reapplied before each footer block because the rows above it
                     ' use the five-column payment layout.
                     Dim artColumn As String = "~~column size~~3|844|3" & vbCrLf
-                    If BMOAdmin3x.varFooterAlignment = "Left" Then
+                    If WELSALIXAdmin3x.varFooterAlignment = "Left" Then
                         artColumn &= "~~alignDef~~L|L|L" & vbCrLf
-                    ElseIf BMOAdmin3x.varFooterAlignment = "Right" Then
+                    ElseIf WELSALIXAdmin3x.varFooterAlignment = "Right" Then
                         artColumn &= "~~alignDef~~R|R|R" & vbCrLf
                     Else
                         artColumn &= "~~alignDef~~C|C|C" & vbCrLf
@@ -1532,7 +1532,7 @@ Partial Public Class clsReportPrinter3x
                             " GROUP BY pt.payment_type,pph.cc_no,pph.card_type,pph.check_no,pph.privilege_card_no,pph.cc_trace_no" &
                             ";"
                         .Parameters.AddWithValue("@posuuid", posuuid)
-                        .Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                        .Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                         dr5 = .ExecuteReader
 
                         While dr5.Read()
@@ -1559,7 +1559,7 @@ Partial Public Class clsReportPrinter3x
 
                             Dim strCCExpiration As String
                             ' The expiration column doubles as the cheque date printed below.
-                            strCCExpiration = DateTime.Parse(dr5("cc_expiration")).ToString(BMOAdmin3x.varHeaderDateFormat)
+                            strCCExpiration = DateTime.Parse(dr5("cc_expiration")).ToString(WELSALIXAdmin3x.varHeaderDateFormat)
 
                             Try
                                 If strType <> "Cash" Then
@@ -1648,7 +1648,7 @@ Partial Public Class clsReportPrinter3x
                         Receipt_Print += " " & vbCrLf
                         Receipt_Print += "~~column size~~30|300|210|210" & vbCrLf
                         Receipt_Print += "~~alignDef~~|L|R|R" & vbCrLf
-                        Receipt_Print += "|" & BMOAdmin3x.varTaxLabel & " summary |Amount|Tax" & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varTaxLabel & " summary |Amount|Tax" & vbCrLf
                         Receipt_Print += "~~dashline~~" & vbCrLf
 
                         ' Only slot 0 is filled. The array is reused for every line so each one is
@@ -1732,14 +1732,14 @@ Partial Public Class clsReportPrinter3x
                     Receipt_Print += "~~column size~~300|" & vbCrLf
                     Receipt_Print += "~~alignDef~~L|L" & vbCrLf
                     Receipt_Print += "~~dottedline~~" & vbCrLf
-                    If BMOAdmin3x.varDtlTransRemark Then
+                    If WELSALIXAdmin3x.varDtlTransRemark Then
                         Dim cmd3 As SqlClient.SqlCommand
                         Dim dr3 As SqlClient.SqlDataReader
                         cmd3 = getCmd()
                         cmd3.Connection.Open()
                         cmd3.CommandText = "Select remark from pos_payment_hist Where posuuid = @posuuid and companyid = @companyid"
                         cmd3.Parameters.AddWithValue("@posuuid", posuuid)
-                        cmd3.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                        cmd3.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                         dr3 = cmd3.ExecuteReader
                         Dim transRemark As String = ""
                         While dr3.Read
@@ -1760,28 +1760,28 @@ Partial Public Class clsReportPrinter3x
                     End If
                     Dim hasLine As Boolean = False
 
-                    If BMOAdmin3x.varHeaderInsertBy Then
+                    If WELSALIXAdmin3x.varHeaderInsertBy Then
                         Receipt_Print += "Printed|: " & Date.Today & vbCrLf
                         hasLine = True
                     End If
 
-                    If BMOAdmin3x.varHeaderOpenedBy And status <> "Delivery" And userCode <> "" Then
+                    If WELSALIXAdmin3x.varHeaderOpenedBy And status <> "Delivery" And userCode <> "" Then
                         Receipt_Print += "Opened By|: " & userCode & vbCrLf
                         hasLine = True
                     End If
 
-                    If BMOAdmin3x.varHeaderTableNo And BMOAdmin3x.varTblNoPositionBtm And Val(tableNo) > 0 Then
-                        Receipt_Print += "~~font size~~" & BMOAdmin3x.varTablePaxFontSize.ToString & vbCrLf
+                    If WELSALIXAdmin3x.varHeaderTableNo And WELSALIXAdmin3x.varTblNoPositionBtm And Val(tableNo) > 0 Then
+                        Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varTablePaxFontSize.ToString & vbCrLf
                         ' The table number text is printed with its label removed, since the label
                         ' goes in the first column.
-                        Receipt_Print += BMOAdmin3x.varHeaderTableNoText & "|" & tableDesc.Replace(BMOAdmin3x.varHeaderTableNoText, "") & vbCrLf
+                        Receipt_Print += WELSALIXAdmin3x.varHeaderTableNoText & "|" & tableDesc.Replace(WELSALIXAdmin3x.varHeaderTableNoText, "") & vbCrLf
                         Receipt_Print += "~~font size~~default" & vbCrLf
                         hasLine = True
                     End If
 
                     If hasLine = True Then Receipt_Print += "~~dashline~~" & vbCrLf
 
-                    If BMOAdmin3x.varFooterCustDltandSign Then
+                    If WELSALIXAdmin3x.varFooterCustDltandSign Then
                         Receipt_Print += prepareFeildForCustDtlandSignString80()
                     End If
 
@@ -1790,16 +1790,16 @@ Partial Public Class clsReportPrinter3x
                     ' footer. The footer logo is printed here only when the matching footer-logo
                     ' setting kept it off the top.
                     If totalAmtAfterDisc_forPayment > total_paid And payType = "Cash" Then
-                        If BMOAdmin3x.varFooterAtOrderReceipt Then
-                            If type.Logo And BMOAdmin3x.varUseLogoOrderFooter = True Then Receipt_Print += col_logo
+                        If WELSALIXAdmin3x.varFooterAtOrderReceipt Then
+                            If type.Logo And WELSALIXAdmin3x.varUseLogoOrderFooter = True Then Receipt_Print += col_logo
                             Receipt_Print += artColumn
-                            Receipt_Print += "|" & BMOAdmin3x.varReceiptFooter.Replace(vbLf, "~~newline~~") & "|" & vbCrLf
+                            Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptFooter.Replace(vbLf, "~~newline~~") & "|" & vbCrLf
                         End If
 
-                    ElseIf BMOAdmin3x.varFooterAtReceipt Then
-                        If type.Logo And BMOAdmin3x.varUseLogoCashFooter = True Then Receipt_Print += col_logo
+                    ElseIf WELSALIXAdmin3x.varFooterAtReceipt Then
+                        If type.Logo And WELSALIXAdmin3x.varUseLogoCashFooter = True Then Receipt_Print += col_logo
                         Receipt_Print += artColumn
-                        Receipt_Print += "|" & BMOAdmin3x.varReceiptFooter.Replace(vbLf, "~~newline~~") & "|" & vbCrLf
+                        Receipt_Print += "|" & WELSALIXAdmin3x.varReceiptFooter.Replace(vbLf, "~~newline~~") & "|" & vbCrLf
                     End If
                 End If
 
@@ -1811,16 +1811,16 @@ Partial Public Class clsReportPrinter3x
             End With
 
 
-            If reprint = True And BMOAdmin3x.varLimitReceiptReprintTxtLoc = "Footer" Then
+            If reprint = True And WELSALIXAdmin3x.varLimitReceiptReprintTxtLoc = "Footer" Then
                 Dim printCount As Integer = reportprinter_dll.getReceiptPrintedCopy(posuuid)
-                Receipt_Print += "~~font size~~" & BMOAdmin3x.varLimitReceiptReprintFontSize.ToString & vbCrLf
-                Receipt_Print += "|" & BMOAdmin3x.varLimitReceiptReprintText.Replace("%n", (printCount + 1).ToString) & "|" & vbCrLf
+                Receipt_Print += "~~font size~~" & WELSALIXAdmin3x.varLimitReceiptReprintFontSize.ToString & vbCrLf
+                Receipt_Print += "|" & WELSALIXAdmin3x.varLimitReceiptReprintText.Replace("%n", (printCount + 1).ToString) & "|" & vbCrLf
                 Receipt_Print += "~~font size~~default" & vbCrLf
             End If
 
 
             'footer
-            If BMOAdmin3x.varReceiptWithBarcodeFooter = True Then
+            If WELSALIXAdmin3x.varReceiptWithBarcodeFooter = True Then
                 ' The footer barcode is separate from the header barcode, and both can be printed.
                 Receipt_Print += "~~barcode_start~~" & receiptno & "~~barcode_end~~" & vbCrLf
 

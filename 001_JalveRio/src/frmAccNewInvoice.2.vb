@@ -63,7 +63,7 @@ Partial Public Class frmAccNewInvoice
 
 #Region "function"
     Private Sub frmAccNewInvoice_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
         DevExpress.XtraEditors.Popup.SimplePopupBaseForm.ForceRemotingCompatibilityMode = True
         ' An existing invoice can only be saved in place. Save-as-new and delivery-order creation
         ' are available only for a new invoice.
@@ -158,7 +158,7 @@ Partial Public Class frmAccNewInvoice
         End If
 
         invoice_cls.populateLoc(cboLocation)
-        cboLocation.SelectedValue = BMO3x.currentBranchUUID
+        cboLocation.SelectedValue = WELSALIX3x.currentBranchUUID
 
 
         If selectedQuoteuuid <> "" Then
@@ -169,7 +169,7 @@ Partial Public Class frmAccNewInvoice
             ' selected_invoice and sets the nett to the quotation's stored total, overwriting the
             ' nett calculated from the lines.
             populateQuotationDtltoInvDtl(selectedQuoteuuid)
-            Dim q As New ixlavel.clsQuotation(BMO3x, db_conn)
+            Dim q As New ixlavel.clsQuotation(WELSALIX3x, db_conn)
             selected_quote = q.getQuotation(selectedQuoteuuid)
             populateQuotationToTextBox(selected_quote)
             populatingQuotationItem = False
@@ -210,7 +210,7 @@ Partial Public Class frmAccNewInvoice
 
                 ' The message closes itself after 1.5 s only when the auto-close setting is on.
                 ' Otherwise the user must press Ok.
-                If Not BMOAdmin3x.varAutoCloseMsgBoxOutOfStock Then
+                If Not WELSALIXAdmin3x.varAutoCloseMsgBoxOutOfStock Then
                     ff.Button1.Text = "Ok"
                     ff.Button1.Visible = True
                     ff.chkBox1.Text = "Auto Close Out Of Stock Message"

@@ -111,7 +111,7 @@ Partial Public Class frmAccNewInvoice
         ' The quote number is looked up again from the quotation uuid rather than trusted from the
         ' grid.
         If oldinv.quoteuuid IsNot Nothing AndAlso oldinv.quoteuuid <> "" Then
-            Dim qttn_cls As New ixlavel.clsQuotation(BMO3x, db_conn)
+            Dim qttn_cls As New ixlavel.clsQuotation(WELSALIX3x, db_conn)
             oldinv.quoteno = qttn_cls.getQuotationNo(oldinv.quoteuuid)
         End If
         oldinv.member_consignmentuuid = ""
@@ -131,8 +131,8 @@ Partial Public Class frmAccNewInvoice
         oldinv.currency_rate = rate
         oldinv.currencyuuid = cboCurrency.SelectedValue
         oldinv.custaddruuid = btnCustAddress.Tag
-        oldinv.insertby = BMO3x.currentAdminID
-        oldinv.updateby = BMO3x.currentAdminID
+        oldinv.insertby = WELSALIX3x.currentAdminID
+        oldinv.updateby = WELSALIX3x.currentAdminID
 
         ' Rounding is stored as the text "0" or "1", not a Boolean.
         oldinv.rounding_enable = "0"
@@ -259,7 +259,7 @@ Partial Public Class frmAccNewInvoice
     Private Function gvInvDtl_To_option(dr As DataRow) As clsInvoice.doc_option
         Dim ops As New clsInvoice.doc_option
         ops.doc_op_uuid = dr("doc_op_uuid")
-        ops.companyid = BMO3x.companyid
+        ops.companyid = WELSALIX3x.companyid
         ops.docuuid = dr("docuuid")
         ops.itemgroupuuid = dr("itemgroupuuid").ToString
         ops.option_name = dr("option_name").ToString
@@ -298,7 +298,7 @@ Partial Public Class frmAccNewInvoice
         invdtl.glacc = dr("glacc").ToString
         invdtl.balanceuuid = dr("balanceuuid")
 
-        invdtl.insertby = Val(BMOAdmin3x.getAdminID)
+        invdtl.insertby = Val(WELSALIXAdmin3x.getAdminID)
         invdtl.invoice_title = dr("invoice_title").ToString
         invdtl.headerid = Val(dr("headerid").ToString)
         invdtl.refuuid = dr("refuuid")
@@ -388,7 +388,7 @@ Partial Public Class frmAccNewInvoice
         dr("GLacc") = i.GLacc
         dr("balanceuuid") = ""
 
-        dr("insertby") = Val(BMOAdmin3x.getAdminID)
+        dr("insertby") = Val(WELSALIXAdmin3x.getAdminID)
 
         dr("invoice_title") = ""
         dr("headerid") = 0

@@ -21,7 +21,7 @@ Partial Public Class frmCategory4x
             qstr = "Select ingredtl.ingredtluuid, ingredtl.itemuuid, ingredtl.ingreuuid, ingredtl.[usage], ingredtl.unituuid, ingredtl.remark,i.itemcode, ingre.ingrename, u.unitname From ingredtl " & _
                   "Left Join inventoryitem i On i.itemuuid = ingredtl.itemuuid " & _
                   "Inner Join ingre On ingre.ingreuuid = ingredtl.ingreuuid " & _
-                  "Inner Join unit u On u.unituuid = ingredtl.unituuid where (ingredtl.offline <> '3' or ingredtl.offline is null) and ingredtl.companyid='" & BMO3x.companyid & "' order by i.itemcode"
+                  "Inner Join unit u On u.unituuid = ingredtl.unituuid where (ingredtl.offline <> '3' or ingredtl.offline is null) and ingredtl.companyid='" & WELSALIX3x.companyid & "' order by i.itemcode"
 
             qstr = tsql_mysql.t_my_select(qstr)
             Dim dbCmd As Data.SqlClient.SqlCommand = getCmd()
@@ -339,7 +339,7 @@ Partial Public Class frmCategory4x
         Next
         sqldbCmd.Connection.Close()
 
-        alert_dll.insertAlert("", "", "", "Price of items of type " & txtTypeName.Text & " updated using base price of " & txtBasePrice.Text & ".", clsAlert3x.alertType.updatePrice, BMO3x.currentAdminUUID, "", 1, False)
+        alert_dll.insertAlert("", "", "", "Price of items of type " & txtTypeName.Text & " updated using base price of " & txtBasePrice.Text & ".", clsAlert3x.alertType.updatePrice, WELSALIX3x.currentAdminUUID, "", 1, False)
         DevExpress.XtraSplashScreen.SplashScreenManager.CloseForm(False)
 
         ' The base price is reset to 0, so the reloaded grid previews workmanship alone until a
@@ -356,7 +356,7 @@ Partial Public Class frmCategory4x
         ' placeholder, so the column exists for the custom-drawn preview.
         qstr = "select i.itemuuid, coalesce(p.priceuuid, '') as priceuuid, i.itemcode, coalesce(p.price_title, '') as price_title, coalesce(p.price, 0) as price, coalesce(i.weight_kg, 0) * 1000 as weight_g, coalesce(i.workmanship, 0) as workmanship, 0.00 as new_price from inventoryitem i left join itemprice p on p.itemuuid = i.itemuuid where i.companyid = @companyid and (p.offline != '3' or p.offline is null) and i.inventory = @typeuuid;"
         Dim sqldbAdp As Data.SqlClient.SqlDataAdapter = getAdp(qstr)
-        sqldbAdp.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        sqldbAdp.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         sqldbAdp.SelectCommand.Parameters.AddWithValue("@typeuuid", typeuuid)
         Dim dt As New DataTable
 
@@ -392,7 +392,7 @@ Partial Public Class frmCategory4x
             ' Each selected item gets its own new link row with a freshly generated igroupuuid. It
             ' is inserted as optional '1', default '0', offline '1'.
             itemgroupItemUUID = Guid.NewGuid.ToString
-            q = "insert into item_group_item(companyid, item_groupuuid, itemuuid, optional, igroupuuid, [default], offline) values('" & BMO3x.companyid & "', '" & itemGUID & "', '" & itemUUID & "', '1', '" & itemgroupItemUUID & "', '0', '1');"
+            q = "insert into item_group_item(companyid, item_groupuuid, itemuuid, optional, igroupuuid, [default], offline) values('" & WELSALIX3x.companyid & "', '" & itemGUID & "', '" & itemUUID & "', '1', '" & itemgroupItemUUID & "', '0', '1');"
             q = ixlavel.tsql_mysql.t_my_select(q)
             sqldbCmd.CommandText = q
             sqldbCmd.ExecuteNonQuery()

@@ -10,7 +10,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Partial Public Class frmContactEdit
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents Bmo3xDataSet As JalveRio.bmo3xDataSet
+    Friend WithEvents Bmo3xDataSet As JalveRio.welsalix3xDataSet
 
 #Region "Waiver"
     ''' <summary>
@@ -147,7 +147,7 @@ Partial Public Class frmContactEdit
         adp = getAdp(SQLstr)
         ' If(..., "") keeps Nothing out of the parameter value. A contact with no customeruuid
         ' matches no rows.
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.SelectCommand.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
         adp.Fill(dt)
 
@@ -238,7 +238,7 @@ Partial Public Class frmContactEdit
 
         Dim adp As SqlDataAdapter
         adp = getAdp(SQLstr)
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         adp.SelectCommand.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
         adp.Fill(altContactDT)
         ' The grid is bound to the customer_address table of Bmo3xDataSet through its DefaultView.
@@ -478,7 +478,7 @@ Partial Public Class frmContactEdit
 
         ' COALESCE turns NULL columns into '' so the CStr calls below never see DBNull.
         cmd.CommandText = "Select COALESCE(email,'') as email,  COALESCE(office_no,'') as phoneno  From customer where companyid=@companyid and customeruuid=@customeruuid"
-        cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
 
         dr = cmd.ExecuteReader
@@ -528,7 +528,7 @@ Partial Public Class frmContactEdit
         arr.Add(customeruuid)
 
         cmd.CommandText = "Select COALESCE(office_no,'') as phoneno From customer where companyid=@companyid and customeruuid=@customeruuid"
-        cmd.Parameters.AddWithValue("@companyid", If(BMO3x.companyid, ""))
+        cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         cmd.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
         Dim ph As String
         ' ExecuteScalar returns Nothing when no customer row matches, and CStr(Nothing) gives "".

@@ -15,13 +15,13 @@ Partial Public Class frmContactEdit4x
             Exit Sub
         End If
 
-        If BMO3x.getPermission(BMO3x.perm_disable_delete_contact) = True Then
-            frmPassword3x.permission_to_verify = BMO3x.perm_disable_delete_contact
+        If WELSALIX3x.getPermission(WELSALIX3x.perm_disable_delete_contact) = True Then
+            frmPassword3x.permission_to_verify = WELSALIX3x.perm_disable_delete_contact
             frmPassword3x.ShowDialog()
         End If
         ' The password dialog only opens when the delete-disabling permission is set. Both
         ' conditions must hold before this check refuses the delete.
-        If frmPassword3x.permission_authenticated = False And BMO3x.getPermission(BMO3x.perm_disable_delete_contact) = True Then
+        If frmPassword3x.permission_authenticated = False And WELSALIX3x.getPermission(WELSALIX3x.perm_disable_delete_contact) = True Then
 
             MsgBox("You do not have permission to delete contact.", , "")
             Exit Sub
@@ -124,7 +124,7 @@ Partial Public Class frmContactEdit4x
         ' save into.
         If Not Directory.Exists(dirpath) Then Directory.CreateDirectory(dirpath)
         frmCamera.savePath = dirpath
-        frmCamera.TopMost = BMOAdmin3x.varTopMost
+        frmCamera.TopMost = WELSALIXAdmin3x.varTopMost
         frmCamera.ShowDialog()
         ' The Tag holds the path of the last captured file. An empty value means nothing was
         ' saved, and the picture is left unchanged.
@@ -219,7 +219,7 @@ Partial Public Class frmContactEdit4x
         customercontact_list = ""
 
         With cmd
-            .Parameters.AddWithValue("@companyid", BMO3x.companyid)
+            .Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
             .Parameters.AddWithValue("@customeruuid", selectedCustomeruuid)
             .CommandText = "Select COALESCE(email,'') as email,  COALESCE(office_no,'') as phoneno " & _
                 " From customer where companyid=@companyid and customeruuid=@customeruuid"
@@ -308,7 +308,7 @@ Partial Public Class frmContactEdit4x
         selected_custuuid = New ArrayList()
         selected_custuuid.Add(selectedCustomeruuid)
         With cmd
-            .Parameters.AddWithValue("@companyid", BMO3x.companyid)
+            .Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
             .Parameters.AddWithValue("@customeruuid", selectedCustomeruuid)
             .CommandText = "Select COALESCE(office_no,'') as phoneno From customer where companyid=@companyid and customeruuid=@customeruuid"
             ' When no customer row matches, CStr of the empty scalar gives "", so the phone field

@@ -33,7 +33,7 @@ Partial Class frmContactGroupRecurTool
         Me.gvContactNotInGroup = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.gcContactInGroup = New DevExpress.XtraGrid.GridControl()
         Me.gvContactInGroup = New DevExpress.XtraGrid.Views.Grid.GridView()
-        Me.Bmo3xDataSet = New JalveRio.bmo3xDataSet()
+        Me.Bmo3xDataSet = New JalveRio.welsalix3xDataSet()
         Me.gcContactGroup = New DevExpress.XtraGrid.GridControl()
         Me.gvContactGroup = New DevExpress.XtraGrid.Views.Grid.GridView()
         CType(Me.gcContactNotInGroup, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -188,7 +188,7 @@ Partial Class frmContactGroupRecurTool
     Friend WithEvents gvContactNotInGroup As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents gcContactInGroup As DevExpress.XtraGrid.GridControl
     Friend WithEvents gvContactInGroup As DevExpress.XtraGrid.Views.Grid.GridView
-    Friend WithEvents Bmo3xDataSet As JalveRio.bmo3xDataSet
+    Friend WithEvents Bmo3xDataSet As JalveRio.welsalix3xDataSet
     Friend WithEvents gcContactGroup As DevExpress.XtraGrid.GridControl
     Friend WithEvents gvContactGroup As DevExpress.XtraGrid.Views.Grid.GridView
 End Class

@@ -8,7 +8,7 @@ Public Class frmContactGroupRecurTool
     Private Sub frmItemOptionTool_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' This overrides the designer's TopMost = True with the shared setting.
-        TopMost = BMOAdmin3x.varTopMost
+        TopMost = WELSALIXAdmin3x.varTopMost
 
         populateContactGroup()
 
@@ -22,7 +22,7 @@ Public Class frmContactGroupRecurTool
 
         ' Lists this company's groups, skipping those flagged '3'; a null flag counts as live.
         Dim adpOption As SqlDataAdapter = getAdp("Select cg.groupname, cg.groupuuid, status, recurrence_times_yearly, registrationfee, adminfee, processingfee , otherfee, recurrencefee, start_on, itemuuid From customer_group cg where cg.companyid=@companyid and (cg.offline is null or cg.offline != '3') order by cg.groupname")
-        adpOption.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        adpOption.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         adpOption.Fill(dtOption)
 
         gcContactGroup.DataSource = dtOption
@@ -138,13 +138,13 @@ Public Class frmContactGroupRecurTool
                 cmd.CommandText = qstring
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("@cguuid", cguuid)
-                cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                 cmd.Parameters.AddWithValue("@customeruuid", customeruuid)
                 ' The target group is read from the focused row of the group grid.
                 cmd.Parameters.AddWithValue("@groupuuid", gvContactGroup.GetDataRow(gvContactGroup.FocusedRowHandle)("groupuuid"))
                 ' created_on is sent as local time formatted to text, not as a DateTime value.
                 cmd.Parameters.AddWithValue("@created_on", Date.Now.ToString("yyyy-MM-dd HH:mm:ss"))
-                cmd.Parameters.AddWithValue("@created_by", BMO3x.currentAdminID)
+                cmd.Parameters.AddWithValue("@created_by", WELSALIX3x.currentAdminID)
                 cmd.ExecuteNonQuery()
             Next
             cmd.Connection.Close()

@@ -32,8 +32,8 @@ Partial Public Class frmContactList
         Dim where_clause As String
         Dim field_to_select As String
         Dim group_by As String
-        Dim contact_sls As New ixlaVel.clsLayoutSetting(SettingLoc)
-        Dim savedColumn As String = contact_sls.loadSavedField(ixlaVel.clsLayoutSetting.GridName.ContactList)
+        Dim contact_sls As New clsLayoutSetting(SettingLoc)
+        Dim savedColumn As String = contact_sls.loadSavedField(clsLayoutSetting.GridName.ContactList)
         Dim columnSelected As String = ""
 
         ' Age is counted from whole months since dob minus one, split into years and months by
@@ -133,7 +133,7 @@ Partial Public Class frmContactList
 
         ' Rows with offline 3 are dropped. The explicit NULL test is needed because != alone would
         ' also drop rows whose offline is NULL.
-        where_clause = " where (c.offline!=3 or c.offline is null) and c.companyid=" & BMO3x.companyid
+        where_clause = " where (c.offline!=3 or c.offline is null) and c.companyid=" & WELSALIX3x.companyid
         join_clause = ""
 
         If chkThingsLocker.Checked = True Then
@@ -262,13 +262,13 @@ Partial Public Class frmContactList
         End If
 
         ' Contacts with no branch set stay visible along with those of the current branch.
-        If ElriZo3x.varDisplayCurrentBranchCust = True Then where_clause += " and (c.branchuuid is null or c.branchuuid = '' or c.branchuuid = '" & BMO3x.currentBranchUUID & "') "
+        If ElriZo3x.varDisplayCurrentBranchCust = True Then where_clause += " and (c.branchuuid is null or c.branchuuid = '' or c.branchuuid = '" & WELSALIX3x.currentBranchUUID & "') "
 
         'Only Display data which assign to user who login if user's usertype is not admin
-        Dim adType As String = BMO3x.getUserTypeFromAdminID(BMO3x.currentAdminID)
+        Dim adType As String = WELSALIX3x.getUserTypeFromAdminID(WELSALIX3x.currentAdminID)
         If adType <> "ADMIN" Then
             ' An assignment with offline 3 does not grant visibility.
-            where_clause += " and c.customeruuid in (Select ca.customeruuid From contact_assignto ca where ca.adminuuid='" & BMO3x.currentAdminUUID & "' and (ca.offline is null or ca.offline != '3')) "
+            where_clause += " and c.customeruuid in (Select ca.customeruuid From contact_assignto ca where ca.adminuuid='" & WELSALIX3x.currentAdminUUID & "' and (ca.offline is null or ca.offline != '3')) "
         End If
 
         If customeruuid = "" Then

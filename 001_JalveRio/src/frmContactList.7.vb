@@ -207,7 +207,7 @@ Partial Public Class frmContactList
         ' The parameter is added once and reused by every later command in this method, since
         ' Parameters is never cleared here. Appending "" turns a Nothing terminal name into an
         ' empty string.
-        cmd.Parameters.AddWithValue("@terminal", BMOAdmin3x.varTerminalName & "")
+        cmd.Parameters.AddWithValue("@terminal", WELSALIXAdmin3x.varTerminalName & "")
         ' The "is null" test is needed because "called != 'Done'" is not true for NULL, so rows
         ' never marked would otherwise not be counted.
         strSQL = "select count(*) from crm_call_temp2 where (called != 'Done' or called is null) and terminal = @terminal;"

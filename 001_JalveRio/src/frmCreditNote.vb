@@ -9,7 +9,7 @@ Public Class frmCreditNote
     Private selected_cn_cndtl() As creditNoteDtl
     Private selected_cndtl As creditNoteDtl
     Public selectedCNuuid As String
-    Dim bk As BookKeeping = New BookKeeping(db_conn, BMO3x)
+    Dim bk As BookKeeping = New BookKeeping(db_conn, WELSALIX3x)
     Private isUpdate As Boolean = False
 
 
@@ -50,7 +50,7 @@ Public Class frmCreditNote
     End Sub
 
     Private Sub frmCreditNote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         cn_cls.layoutCNDtl(dgwCNdtl)
         ' With a note id the stored header and lines are loaded. Otherwise only a new note number
@@ -236,11 +236,11 @@ Public Class frmCreditNote
         selected_cndtl.cn.itemuuid = selected_item.itemuuid
         selected_cndtl.cn.itemqty = Val(txtQty.Text)
         selected_cndtl.cn.tax = txtItemDtlTax.Text
-        selected_cndtl.cn.companyid = BMO3x.companyid
+        selected_cndtl.cn.companyid = WELSALIX3x.companyid
         selected_cndtl.cn.datecreation = Now
-        selected_cndtl.cn.insertby = BMO3x.currentAdminID
+        selected_cndtl.cn.insertby = WELSALIX3x.currentAdminID
         selected_cndtl.cn.itemcode = txtItemCode.Text
-        selected_cndtl.cn.locuuid = BMO3x.locuuid
+        selected_cndtl.cn.locuuid = WELSALIX3x.locuuid
         selected_cndtl.cn.description = txtDesc.Text
         selected_cndtl.cn.uprice = Val(txtUnitPrice.Text)
         selected_cndtl.cn.refno = cboReference.Text
@@ -382,7 +382,7 @@ Public Class frmCreditNote
         End If
         ' When called from tsBtnUpdate, the permission has already been checked there.
         If Not isUpdate Then
-            frmPassword3x.permission_to_verify = BMO3x.perm_Void_Receipt
+            frmPassword3x.permission_to_verify = WELSALIX3x.perm_Void_Receipt
             frmPassword3x.ShowDialog()
             If Not frmPassword3x.permission_authenticated Then
                 Exit Sub
@@ -400,8 +400,8 @@ Public Class frmCreditNote
             cn.cnno = txtCNno.Text
         End If
         cn.customeruuid = txtCustomerName.Tag
-        cn.companyid = BMO3x.companyid
-        cn.branchuuid = BMO3x.currentBranchUUID
+        cn.companyid = WELSALIX3x.companyid
+        cn.branchuuid = WELSALIX3x.currentBranchUUID
         cn.cnno = txtCNno.Text
         cn.cndate = dtpcndate.Value
         ' The total is read back from the status label, so it is whatever reNumber last wrote
@@ -420,8 +420,8 @@ Public Class frmCreditNote
 
 
         cn.dateupdate = Now
-        cn.insertby = BMO3x.currentAdminID
-        cn.updateby = BMO3x.currentAdminID
+        cn.insertby = WELSALIX3x.currentAdminID
+        cn.updateby = WELSALIX3x.currentAdminID
 
         ' With no rows the upper bound is -1, which gives an empty array and a header-only save.
         Dim creditMemoDetail((dgwCNdtl.Rows.Count) - 1) As creditNoteDtl
@@ -430,21 +430,21 @@ Public Class frmCreditNote
             creditMemoDetail(i).cn.creditmemodetailuuid = dgwCNdtl("creditmemodetailuuid", i).Value
             creditMemoDetail(i).cn.datecreation = Now
 
-            creditMemoDetail(i).cn.companyid = BMO3x.companyid
+            creditMemoDetail(i).cn.companyid = WELSALIX3x.companyid
             creditMemoDetail(i).cn.cnuuid = cn.cnuuid
             creditMemoDetail(i).cn.itemuuid = dgwCNdtl("Itemuuid", i).Value
             creditMemoDetail(i).cn.itemcode = dgwCNdtl("Item", i).Value
             creditMemoDetail(i).cn.itemqty = dgwCNdtl("Qty", i).Value
             creditMemoDetail(i).cn.unituuid = dgwCNdtl("unituuid", i).Value
-            creditMemoDetail(i).cn.insertby = BMO3x.currentAdminID
+            creditMemoDetail(i).cn.insertby = WELSALIX3x.currentAdminID
             creditMemoDetail(i).cn.tax = dgwCNdtl("tax", i).Value
-            creditMemoDetail(i).cn.locuuid = BMO3x.locuuid
+            creditMemoDetail(i).cn.locuuid = WELSALIX3x.locuuid
             creditMemoDetail(i).cn.refdtluuid = dgwCNdtl("Refuuid", i).Value
             creditMemoDetail(i).cn.refno = dgwCNdtl("Ref", i).Value
             creditMemoDetail(i).cn.description = dgwCNdtl("Desc", i).Value
             creditMemoDetail(i).cn.uprice = dgwCNdtl("Unit price", i).Value
 
-            creditMemoDetail(i).gled.companyid = BMO3x.companyid
+            creditMemoDetail(i).gled.companyid = WELSALIX3x.companyid
             creditMemoDetail(i).gled.glaccuuid = dgwCNdtl("glaccuuid", i).Value
             creditMemoDetail(i).gled.refuuid = dgwCNdtl("refuuuid", i).Value
             creditMemoDetail(i).gled.itemuuid = dgwCNdtl("itemuuid", i).Value
@@ -528,7 +528,7 @@ Public Class frmCreditNote
             Exit Sub
         End If
 
-        frmPassword3x.permission_to_verify = BMO3x.perm_Void_Receipt
+        frmPassword3x.permission_to_verify = WELSALIX3x.perm_Void_Receipt
         frmPassword3x.ShowDialog()
         If Not frmPassword3x.permission_authenticated Then
             Exit Sub
@@ -549,13 +549,13 @@ Public Class frmCreditNote
     Private Sub tsBtnPrint_Click(sender As Object, e As EventArgs) Handles tsBtnPrint.Click
         ' The preview is built from the stored note selectedCNuuid, not from unsaved grid rows.
         If dgwCNdtl.RowCount > 0 Then
-            Dim pdoc As New clsReportPrinter3x(BMOAdmin3x.varReceiptPrinterA4Setting)
+            Dim pdoc As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterA4Setting)
             Dim data_To_Print As String = ""
             data_To_Print = reportprinter_dll.prepareCreditNoteStringReport(selectedCNuuid, ixlavel.clsReportPrinter.rptType_selection.Credit_note)
             pdoc.g_dataToPrint = data_To_Print
 
 
-            frmReportPreview.printerSetting = BMOAdmin3x.varReceiptPrinterA4Setting
+            frmReportPreview.printerSetting = WELSALIXAdmin3x.varReceiptPrinterA4Setting
             frmReportPreview.g_dataToPrint = pdoc.g_dataToPrint
             frmReportPreview.prtPreview.Document = pdoc.printDoc
             pdoc.print_preview()

@@ -48,7 +48,7 @@ Public Class frmInfo3x
 
     Private Sub frmInfo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Replaces the designer's TopMost=True with the configured setting.
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         Me.Text = Me.Text & setVersionName(Me.Text)
 
@@ -93,24 +93,24 @@ Public Class frmInfo3x
 
         addRow("Version", myFileVersionInfo.FileVersion.ToString())
 
-        ' Without BMO3x, the permission and tax rows are skipped, but the hardware key and
+        ' Without WELSALIX3x, the permission and tax rows are skipped, but the hardware key and
         ' round-up rows still show.
-        If Not BMO3x Is Nothing Then
-            If BMO3x.getPermission(BMO3x.perm_Voucher_online) Then
+        If Not WELSALIX3x Is Nothing Then
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_Voucher_online) Then
                 addRow("Voucher", "Online, speed will be affected by broadband speed.")
             End If
-            If BMO3x.getPermission(BMO3x.perm_Item_serial_online) Then
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online) Then
                 addRow("Item Serial", "Online, speed will be affected by broadband speed.")
             End If
 
-            If BMOAdmin3x.varTaxOnline Then
+            If WELSALIXAdmin3x.varTaxOnline Then
                 addRow("Tax control", "Online")
             End If
 
             If overalltax_enable Then
                 ' The tax type is fetched once and then kept in the shared variable.
                 If overalltax_type Is Nothing Then
-                    overalltax_type = BMO3x.getOverallTax_type()
+                    overalltax_type = WELSALIX3x.getOverallTax_type()
                 End If
                 addRow("Overal Tax", "Overall Tax enabled at " & overalltax_type.ToString() & " " & overalltax.ToString())
             End If
@@ -120,7 +120,7 @@ Public Class frmInfo3x
 
         addRow("Hardware Key", SN3x.getSerial())
         ' varRoundUp is a fraction, so 0.05 * 100 gives "5"; format "0" drops any decimals.
-        addRow("Round Up", "System auto round up to nearest " & (BMOAdmin3x.varRoundUp * 100).ToString("0"))
+        addRow("Round Up", "System auto round up to nearest " & (WELSALIXAdmin3x.varRoundUp * 100).ToString("0"))
 
         iconCredits()
 
@@ -128,7 +128,7 @@ Public Class frmInfo3x
 
     Private Sub loadPerm()
 
-        If BMO3x.getPermission(BMO3x.perm_Perform_Price_Change) = False Then
+        If WELSALIX3x.getPermission(WELSALIX3x.perm_Perform_Price_Change) = False Then
             perm(0) = "Perform_Price_Change=false"
         Else
             perm(0) = "Perform_Price_Change=true"

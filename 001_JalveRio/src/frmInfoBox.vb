@@ -1,6 +1,6 @@
 Public Class frmInfoBox
     Private Sub frmInfoBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         Me.Text = Me.Text & setVersionName(Me.Text)
     End Sub

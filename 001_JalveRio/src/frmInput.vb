@@ -3,7 +3,7 @@ Public Class frmInput
     Public inputText As String = ""
 
     Private Sub frmInfoBox_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         Me.Text = Me.Text & setVersionName(Me.Text)
 

@@ -24,8 +24,8 @@ Partial Public Class frmInventory3x
         Me.Dispose()
         ' Only admin mode 1 logs the user out and brings the login screen back; other modes just
         ' close.
-        If BMOAdmin3x.varBMOModule = 1 Then
-            BMO3x.clearUser()
+        If WELSALIXAdmin3x.varBMOModule = 1 Then
+            WELSALIX3x.clearUser()
             With frmLogin4x
                 ' Clear what the login screen showed for the previous sign-in before showing it
                 ' again.
@@ -36,12 +36,12 @@ Partial Public Class frmInventory3x
                 .txtUserName.Focus()
                 ' Both stored values must be non-empty, or the login fields keep whatever they
                 ' held.
-                If BMOAdmin3x.varAuto_loginUsername <> "" And BMOAdmin3x.varAuto_loginPassword <> "" Then
-                    .txtUserName.Text = BMOAdmin3x.varAuto_loginUsername
-                    .txtPassword.Text = BMOAdmin3x.varAuto_loginPassword
+                If WELSALIXAdmin3x.varAuto_loginUsername <> "" And WELSALIXAdmin3x.varAuto_loginPassword <> "" Then
+                    .txtUserName.Text = WELSALIXAdmin3x.varAuto_loginUsername
+                    .txtPassword.Text = WELSALIXAdmin3x.varAuto_loginPassword
                     ' Credentials are filled in even when auto-login is off; only this flag starts
                     ' the timer and shows the cancel button.
-                    If BMOAdmin3x.varAuto_loginUse Then
+                    If WELSALIXAdmin3x.varAuto_loginUse Then
                         .btnCancelAutoLogin.Visible = True
                         .tmAutoLogin.Enabled = True
                         .tmAutoLogin.Start()

@@ -256,7 +256,7 @@ Partial Public Class frmItem4x
         ' SQL literal.
         Dim sql As String = "SELECT ingreuuid, ingrename, [usage], unituuid, unitname, remark FROM ingre where" _
                              & " (offline <> '3' or offline is null)" _
-                             & " and companyid='" & Replace(BMO3x.companyid, "'", "''") & "';"
+                             & " and companyid='" & Replace(WELSALIX3x.companyid, "'", "''") & "';"
 
         sql = tsql_mysql.t_my_select(sql)
         Dim sql3 As String
@@ -342,7 +342,7 @@ Partial Public Class frmItem4x
         Dim sql As String = "SELECT ingredtluuid, itemuuid, ingreuuid, [usage], unituuid, unitname, remark FROM ingredtl where" _
                              & " itemuuid='" & Replace(selectedItemuuid, "'", "''") & "' and" _
                              & " (offline <> '3' or offline is null)" _
-                             & " and companyid='" & Replace(BMO3x.companyid, "'", "''") & "';"
+                             & " and companyid='" & Replace(WELSALIX3x.companyid, "'", "''") & "';"
 
         sql = tsql_mysql.t_my_select(sql)
         Dim sql3 As String

@@ -58,28 +58,28 @@ Partial Public Class frmItem4x
 
         ' These grouping, alert, tax and service settings are global admin settings, not per item.
         ' They are refilled on every load.
-        If BMOAdmin3x.varDtlGroup = ixlavel.clsAdmin3x.dtlGroup.Same_Item Then
+        If WELSALIXAdmin3x.varDtlGroup = ixlavel.clsAdmin3x.dtlGroup.Same_Item Then
             rdoGroupSameItem.Checked = True
         Else
             rdoGroupSingleItem.Checked = True
         End If
-        If BMOAdmin3x.varMinimumQtyCond = True Then
+        If WELSALIXAdmin3x.varMinimumQtyCond = True Then
             rdoAllItemsFollow.Checked = True
         Else
             rdoOnlyOneItem.Checked = True
         End If
-        chkAutoPop.Checked = BMOAdmin3x.varAutoAlertPopLogin
-        chkAlertPriceLessThanCost.Checked = BMOAdmin3x.varAlertPriceLessThanCost
-        chkRejectPriceLessThanCost.Checked = BMOAdmin3x.varRejectPriceLessThanCost
+        chkAutoPop.Checked = WELSALIXAdmin3x.varAutoAlertPopLogin
+        chkAlertPriceLessThanCost.Checked = WELSALIXAdmin3x.varAlertPriceLessThanCost
+        chkRejectPriceLessThanCost.Checked = WELSALIXAdmin3x.varRejectPriceLessThanCost
 
-        chkTaxOnline.Checked = BMOAdmin3x.varTaxOnline
-        cboTaxTypeSett.Text = BMOAdmin3x.varTaxType
-        txtTaxAmount.Text = BMOAdmin3x.varTaxAmount
-        cboTaxCode.SelectedValue = BMOAdmin3x.varTaxCode
+        chkTaxOnline.Checked = WELSALIXAdmin3x.varTaxOnline
+        cboTaxTypeSett.Text = WELSALIXAdmin3x.varTaxType
+        txtTaxAmount.Text = WELSALIXAdmin3x.varTaxAmount
+        cboTaxCode.SelectedValue = WELSALIXAdmin3x.varTaxCode
         Dim status As Boolean = False
         ' Any failure is swallowed and leaves status False, which unchecks online tax below.
         Try ' to get the centralized_tax_status for 1st time after opening
-            status = BMO3x.getCentralized_tax_control
+            status = WELSALIX3x.getCentralized_tax_control
         Catch ex As Exception
 
         End Try
@@ -89,22 +89,22 @@ Partial Public Class frmItem4x
         If status = True Then
 
             chkTaxOnline.Checked = True
-            Me.cboTaxType.Text = BMO3x.getOverallTax_type
-            Me.txtTaxAmount.Text = BMO3x.getOverallTax_txt
+            Me.cboTaxType.Text = WELSALIX3x.getOverallTax_type
+            Me.txtTaxAmount.Text = WELSALIX3x.getOverallTax_txt
         Else
             chkTaxOnline.Checked = False
         End If
         ' The enabled flag always comes from the local admin setting, even under central control.
-        chkTaxEnable.Checked = BMOAdmin3x.varTaxEnabled
+        chkTaxEnable.Checked = WELSALIXAdmin3x.varTaxEnabled
 
-        chkSrvcOnline.Checked = BMOAdmin3x.varSrvcOnline
-        chkSrvcEnabled.Checked = BMOAdmin3x.varSrvcEnabled
-        cboChargeType.Text = BMOAdmin3x.varSrvcType
-        txtChargeAmt.Text = BMOAdmin3x.varSrvcAmount
+        chkSrvcOnline.Checked = WELSALIXAdmin3x.varSrvcOnline
+        chkSrvcEnabled.Checked = WELSALIXAdmin3x.varSrvcEnabled
+        cboChargeType.Text = WELSALIXAdmin3x.varSrvcType
+        txtChargeAmt.Text = WELSALIXAdmin3x.varSrvcAmount
 
         If Not item Is Nothing Then
             If item.itemuuid <> "" Then
-                populatePricesGV(item.itemuuid, BMO3x.locuuid, selectedItemPriceuuid)
+                populatePricesGV(item.itemuuid, WELSALIX3x.locuuid, selectedItemPriceuuid)
 
                 ' Reset so the next price clicked in the grid is compared against this load, not a
                 ' previous item.
@@ -156,7 +156,7 @@ Partial Public Class frmItem4x
 
                     ' Payload joins item, company, location and price ids with "|s|", e.g.
                     ' "A|s|B|s|C|s|D".
-                    Dim string_time As String = item.itemuuid & "|s|" & BMO3x.companyid & "|s|" & BMO3x.locuuid & "|s|" & item.priceuuid
+                    Dim string_time As String = item.itemuuid & "|s|" & WELSALIX3x.companyid & "|s|" & WELSALIX3x.locuuid & "|s|" & item.priceuuid
                     'encoding into base64
                     Dim base64 As String
                     Dim bytes As Byte()
@@ -228,26 +228,26 @@ Partial Public Class frmItem4x
                 Me.txtMfgCode.Text = mfgcode
                 ' The default unit is applied only when it has 36 characters, the length of a
                 ' hyphenated GUID string (8-4-4-4-12).
-                If BMOAdmin3x.varDefaultUnit.Length = 36 Then
-                    Me.cboUnit.SelectedValue = BMOAdmin3x.varDefaultUnit
+                If WELSALIXAdmin3x.varDefaultUnit.Length = 36 Then
+                    Me.cboUnit.SelectedValue = WELSALIXAdmin3x.varDefaultUnit
                 End If
             End If
         Else
             clearTextBox()
             Me.txtMfgCode.Text = mfgcode
-            If BMOAdmin3x.varDefaultUnit.Length = 36 Then
-                Me.cboUnit.SelectedValue = BMOAdmin3x.varDefaultUnit
+            If WELSALIXAdmin3x.varDefaultUnit.Length = 36 Then
+                Me.cboUnit.SelectedValue = WELSALIXAdmin3x.varDefaultUnit
             End If
             ' A new item takes its ledger accounts from the admin defaults, each only when set.
-            If BMOAdmin3x.varDefItemSalesGL <> "" Then
-                Me.leSalesGL.EditValue = BMOAdmin3x.varDefItemSalesGL
+            If WELSALIXAdmin3x.varDefItemSalesGL <> "" Then
+                Me.leSalesGL.EditValue = WELSALIXAdmin3x.varDefItemSalesGL
             End If
-            If BMOAdmin3x.varDefItemPurchaseGL <> "" Then
-                Me.lePurchaseGL.EditValue = BMOAdmin3x.varDefItemPurchaseGL
+            If WELSALIXAdmin3x.varDefItemPurchaseGL <> "" Then
+                Me.lePurchaseGL.EditValue = WELSALIXAdmin3x.varDefItemPurchaseGL
             End If
 
-            If BMOAdmin3x.varDefItemCOGGL <> "" Then
-                Me.leCogGL.EditValue = BMOAdmin3x.varDefItemCOGGL
+            If WELSALIXAdmin3x.varDefItemCOGGL <> "" Then
+                Me.leCogGL.EditValue = WELSALIXAdmin3x.varDefItemCOGGL
             End If
         End If
 
@@ -259,10 +259,10 @@ Partial Public Class frmItem4x
 
         ' The permissions are "disable" flags, hence the negation. A granted permission locks the
         ' control.
-        txtcost.Enabled = Not BMO3x.getPermission(BMO3x.perm_Disable_Edit_Cost)
-        cbocosttype.Enabled = Not BMO3x.getPermission(BMO3x.perm_Disable_Edit_Cost_Type)
+        txtcost.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_Disable_Edit_Cost)
+        cbocosttype.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_Disable_Edit_Cost_Type)
         ' The label is hidden together with the combo so no orphan caption remains.
-        If BMO3x.getPermission(BMO3x.perm_Disable_View_Cost_Type) = True Then
+        If WELSALIX3x.getPermission(WELSALIX3x.perm_Disable_View_Cost_Type) = True Then
             cbocosttype.Visible = False
             lblCostType.Visible = False
         Else
@@ -270,10 +270,10 @@ Partial Public Class frmItem4x
             lblCostType.Visible = True
         End If
 
-        tsBtnNewItem.Enabled = Not BMO3x.getPermission(BMO3x.perm_Disable_New_item)
-        tsBtnSave.Enabled = Not BMO3x.getPermission(BMO3x.perm_disable_edit_item)
-        tsBtnQuickReceive.Enabled = Not BMO3x.getPermission(BMO3x.perm_disable_quick_receive)
-        tsBtnReceive.Enabled = Not BMO3x.getPermission(BMO3x.perm_disable_receive)
+        tsBtnNewItem.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_Disable_New_item)
+        tsBtnSave.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_disable_edit_item)
+        tsBtnQuickReceive.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_disable_quick_receive)
+        tsBtnReceive.Enabled = Not WELSALIX3x.getPermission(WELSALIX3x.perm_disable_receive)
 
         ' Layout is applied before the saved layout streams are restored below.
         itemProp.layout(Me.PropertyGridControl1)
@@ -339,7 +339,7 @@ Partial Public Class frmItem4x
             ' A null item means a new item is being created.
             If Not item Is Nothing Then
                 ' when existing item
-                If BMOAdmin3x.varNeverShowReminderAverageCostEditItem = False Then
+                If WELSALIXAdmin3x.varNeverShowReminderAverageCostEditItem = False Then
                     Dim tMsg As New frmTopMsgBox
 
                     tMsg.Label1.Text = "If you set Average Cost as your cost type for existing item, please remember to receive stock or recalculate the cost"
@@ -353,13 +353,13 @@ Partial Public Class frmItem4x
                     tMsg.chkBox1.Text = "Do not show this reminder again (By disabling this reminder, you agree that any future " & vbCrLf & "details that this reminder entails that you overlooked will be your own responsibility)"
                     tMsg.ShowDialog()
                     If tMsg.chkBox1.Checked = True Then
-                        BMOAdmin3x.varNeverShowReminderAverageCostEditItem = True
-                        BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, BMO3x.currentAdminUUID, False)
+                        WELSALIXAdmin3x.varNeverShowReminderAverageCostEditItem = True
+                        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
                     End If
                 End If
             Else
                 ' when new item
-                If BMOAdmin3x.varNeverShowReminderAverageCostNewItem = False Then
+                If WELSALIXAdmin3x.varNeverShowReminderAverageCostNewItem = False Then
                     Dim tMsg As New frmTopMsgBox
                     tMsg.Label1.Text = "If you set Average Cost as your cost type for new item, please remember to enter initail on hand quantity"
                     tMsg.Label1.Visible = True
@@ -371,14 +371,14 @@ Partial Public Class frmItem4x
                     tMsg.chkBox1.Text = "Do not show this reminder again (By disabling this reminder, you agree that any future " & vbCrLf & "details that this reminder entails that you overlooked will be your own responsibility)"
                     tMsg.ShowDialog()
                     If tMsg.chkBox1.Checked = True Then
-                        BMOAdmin3x.varNeverShowReminderAverageCostNewItem = True
-                        BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, BMO3x.currentAdminUUID, False)
+                        WELSALIXAdmin3x.varNeverShowReminderAverageCostNewItem = True
+                        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
                     End If
                 End If
             End If
             ' The cost box stays locked when editing cost is forbidden, even with Average Cost
             ' chosen.
-            If BMO3x.getPermission(BMO3x.perm_Disable_Edit_Cost) = True Then
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_Disable_Edit_Cost) = True Then
                 txtcost.Enabled = False
             End If
         Else

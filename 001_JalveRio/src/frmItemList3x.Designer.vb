@@ -38,7 +38,7 @@ Partial Class frmItemList3x
         Me.gvInventoryItem = New DevExpress.XtraGrid.Views.Grid.GridView()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.tsInventory = New System.Windows.Forms.ToolStripButton()
-        Me.Bmo3xDataSet = New Global.JalveRio.bmo3xDataSet()
+        Me.Bmo3xDataSet = New Global.JalveRio.welsalix3xDataSet()
         Me.cboStatus = New System.Windows.Forms.ComboBox()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.ToolStripContainer1.ContentPanel.SuspendLayout()
@@ -227,7 +227,7 @@ Partial Class frmItemList3x
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents txtItemDesc As System.Windows.Forms.TextBox
-    Friend WithEvents Bmo3xDataSet As Global.JalveRio.bmo3xDataSet
+    Friend WithEvents Bmo3xDataSet As Global.JalveRio.welsalix3xDataSet
     Friend WithEvents gcInventoryItem As DevExpress.XtraGrid.GridControl
     Friend WithEvents gvInventoryItem As DevExpress.XtraGrid.Views.Grid.GridView
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip

@@ -58,7 +58,7 @@ Public Class frmItemList3x
 
     Private Sub frmItemList_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         Dim sql_con As SqlConnection
         Dim sql_cmd As SqlCommand
@@ -110,7 +110,7 @@ Public Class frmItemList3x
         Dim dtcategory As New DataTable
         Dim sql As String = ""
         sql = "Select categoryuuid, category, companyid From itemcategory where  companyid=" &
-            BMO3x.companyid & " AND (online_only = 0 or online_only is null) AND (datedelete is null or datedelete ='' or datedelete<'2010-01-01 00:00:00') and (offline != '3' or offline is null) order by category "
+            WELSALIX3x.companyid & " AND (online_only = 0 or online_only is null) AND (datedelete is null or datedelete ='' or datedelete<'2010-01-01 00:00:00') and (offline != '3' or offline is null) order by category "
         Dim adp As SqlDataAdapter = getAdp(sql)
         Try
             adp.Fill(dtcategory)
@@ -168,7 +168,7 @@ Public Class frmItemList3x
         Dim sql_additionalJoin As String = ""
         Dim sql_additionalWhere As String = ""
         Dim sql As String = ""
-        Dim locuuid As String = BMO3x.locuuid
+        Dim locuuid As String = WELSALIX3x.locuuid
         Dim price_str As String = "p.price"
 
         If itemcode & "" <> "" Then
@@ -219,7 +219,7 @@ Public Class frmItemList3x
             " Left Join a_barcode_setting abs On abs.barcodeuuid = i.usage5unituuid " &
             " left join inventoryitem_onhand_cache ioc on ioc.itemuuid = i.itemuuid and ioc.locuuid = '" & locuuid & "' " &
             sql_additionalJoin &
-            " where i.companyid=" & BMO3x.companyid & " and (L.locuuid='" & locuuid & "' or p.allbranch=1) and (p.offline <> '3' or p.offline is null)" &
+            " where i.companyid=" & WELSALIX3x.companyid & " and (L.locuuid='" & locuuid & "' or p.allbranch=1) and (p.offline <> '3' or p.offline is null)" &
             " and i.status = '" & cboStatus.Text & "' " &
             sql_where &
             sql_additionalWhere &
@@ -342,7 +342,7 @@ Public Class frmItemList3x
         Dim ls_trader As New clsLayoutSetting(SettingLoc)
         ls_trader.loadSetting(gvInventoryItem, clsLayoutSetting.GridName.ItemList)
 
-        If BMO3x.getPermission(BMO3x.perm_disable_all_column_chooser) = True Then
+        If WELSALIX3x.getPermission(WELSALIX3x.perm_disable_all_column_chooser) = True Then
             For Each col In gvInventoryItem.Columns
                 col.OptionsColumn.AllowShowHide = False
             Next
@@ -397,9 +397,9 @@ Public Class frmItemList3x
         frmItem4x.removeAllProp()
         frmItem4x.tsBtnSave.Enabled = False
         frmItem4x.txtonHand.ReadOnly = True
-        frmItem4x.cboTaxType.SelectedValue = BMOAdmin3x.varTaxType
-        frmItem4x.txtTaxAmount.Text = BMOAdmin3x.varTaxAmount.ToString
-        frmItem4x.chkTaxEnabled.Checked = BMOAdmin3x.varTaxEnabled
+        frmItem4x.cboTaxType.SelectedValue = WELSALIXAdmin3x.varTaxType
+        frmItem4x.txtTaxAmount.Text = WELSALIXAdmin3x.varTaxAmount.ToString
+        frmItem4x.chkTaxEnabled.Checked = WELSALIXAdmin3x.varTaxEnabled
         frmItem4x.cboColour.SelectedIndex = -1
         frmItem4x.Show()
         frmItem4x.loaditem("", "", Nothing)

@@ -23,8 +23,8 @@ Partial Public Class frmLayout3x
                                                 "pos_layout_scrapped, created_by, created_on, pos_floor, offline) values('" & _
                                                 uuid & "', '" & _
                                                 layoutNo & "', '" & _
-                                                BMO3x.companyid & "', '" & _
-                                                BMO3x.currentBranchUUID & "', " & _
+                                                WELSALIX3x.companyid & "', '" & _
+                                                WELSALIX3x.currentBranchUUID & "', " & _
                                                 "'tbl', '" & _
                                                 itm.isFlip.ToString & "', '" & _
                                                 itm.isMirror.ToString & "', '" & _
@@ -32,7 +32,7 @@ Partial Public Class frmLayout3x
                                                 "'" & _
                                                 itm.currentY.ToString & "', " & _
                                                 "@name, '0', '" & _
-                                                BMO3x.currentAdminID & "', " & _
+                                                WELSALIX3x.currentAdminID & "', " & _
                                                 "'" & _
                                                 Date.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', @floor, '1')"
                     .Parameters.Clear()
@@ -140,7 +140,7 @@ Partial Public Class frmLayout3x
             tableOccupied()
             ' The second display is cleared and filled with the same floor, so both screens stay
             ' in step.
-            If BMOAdmin3x.varDualScreenLayout Then
+            If WELSALIXAdmin3x.varDualScreenLayout Then
                 frm2ndDisplayLayout3x.Reset()
                 frm2ndDisplayLayout3x.Populate(tableNo, "")
             End If
@@ -213,7 +213,7 @@ Partial Public Class frmLayout3x
             pos_cls.pos_btnClearClick(False, False)
             ' With the keep-open setting the layout stays up and the POS is told directly;
             ' otherwise closing the form hands back the selection.
-            If BMOAdmin3x.varKeepLayoutOpen Then
+            If WELSALIXAdmin3x.varKeepLayoutOpen Then
                 pos_cls.pos_btnReceiptLayoutClick2()
             Else
                 Me.Close()
@@ -258,7 +258,7 @@ Partial Public Class frmLayout3x
         End Try
 
         If selectMode And Not bln_close Then
-            If BMOAdmin3x.varKeepLayoutOpen Then
+            If WELSALIXAdmin3x.varKeepLayoutOpen Then
                 pos_cls.pos_btnReceiptLayoutClick2()
             Else
                 Me.Close()
@@ -301,7 +301,7 @@ Partial Public Class frmLayout3x
         End Try
 
         If selectMode And Not bln_close Then
-            If BMOAdmin3x.varKeepLayoutOpen Then
+            If WELSALIXAdmin3x.varKeepLayoutOpen Then
                 pos_cls.pos_btnReceiptLayoutClick2()
             Else
                 Me.Close()
@@ -387,16 +387,16 @@ Partial Public Class frmLayout3x
                     scmd.Parameters.AddWithValue("@transno", selectedReceiptNumber)
                     scmd.ExecuteNonQuery()
 
-                    If BMOAdmin3x.varFullItemPrint Then
-                        Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(BMOAdmin3x.varItemPrinterSetting)
-                        reportPrinter.prepareFullKitchenItemString(BMOAdmin3x.varItemPrinterSetting, receiptNo, tableNoNow, tableNoChanged)
+                    If WELSALIXAdmin3x.varFullItemPrint Then
+                        Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(WELSALIXAdmin3x.varItemPrinterSetting)
+                        reportPrinter.prepareFullKitchenItemString(WELSALIXAdmin3x.varItemPrinterSetting, receiptNo, tableNoNow, tableNoChanged)
                     End If
 
                     ' Follows the checkbox on this form, which saves the setting as soon as it
                     ' changes.
-                    If BMOAdmin3x.varNotifyKitchenChangeTable Then
-                        Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(BMOAdmin3x.varItemPrinterSetting)
-                        reportPrinter.fontsize = BMOAdmin3x.varItemFontSize
+                    If WELSALIXAdmin3x.varNotifyKitchenChangeTable Then
+                        Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(WELSALIXAdmin3x.varItemPrinterSetting)
+                        reportPrinter.fontsize = WELSALIXAdmin3x.varItemFontSize
                         reportPrinter.g_dataToPrint = reportPrinter.prepareKitchenChangeTable(receiptNo, tableNoNow, tableNoChanged)
                         reportPrinter.print()
                     End If
@@ -421,7 +421,7 @@ Partial Public Class frmLayout3x
             ' The floor holding the target table is drawn, so a move to another floor switches the
             ' view there.
             Populate(layout_cls.getTableFloorByTableID(cboChangeTable.SelectedValue), "")
-            If BMOAdmin3x.varDualScreenLayout Then
+            If WELSALIXAdmin3x.varDualScreenLayout Then
                 frm2ndDisplayLayout3x.Reset()
                 frm2ndDisplayLayout3x.Populate(layout_cls.getTableFloorByTableID(cboChangeTable.SelectedValue), "")
             End If
@@ -444,14 +444,14 @@ Partial Public Class frmLayout3x
                 receiptNo = pos_cls.getPosuuidFromReceiptNo(selectedReceiptNumber)
                 If Not receiptNo = "" Then
                     Dim content As clsReportPrinter3x.receiptContent
-                    content.Logo = BMOAdmin3x.varUseLogoOrder
+                    content.Logo = WELSALIXAdmin3x.varUseLogoOrder
                     content.Header = True
                     content.TransInfo = True
                     content.ItemDetails = True
                     content.PaymentInfo = True
                     content.Footer = True
 
-                    Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(BMOAdmin3x.varReceiptPrinterSetting)
+                    Dim reportPrinter As clsReportPrinter3x = New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
                     Dim dataTemp As String = ""
 
                     dataTemp = reportPrinter.prepareReceipt80Layout(receiptNo, content, False, False)
@@ -462,10 +462,10 @@ Partial Public Class frmLayout3x
                         ' not printed.
                         If dataTemp = "Custom Layout" Then
                             Dim reportDB As clsReportDB = New clsReportDB
-                            Dim xtrareports As DevExpress.XtraReports.UI.XtraReport = DevExpress.XtraReports.UI.XtraReport.FromFile(BMOAdmin3x.varReceiptCustomLayout80, True)
+                            Dim xtrareports As DevExpress.XtraReports.UI.XtraReport = DevExpress.XtraReports.UI.XtraReport.FromFile(WELSALIXAdmin3x.varReceiptCustomLayout80, True)
                             reportDB.setReportDataSource(xtrareports, " and p.posuuid = '" & receiptNo & "'", "", Nothing, "")
                             Dim printTool As DevExpress.XtraReports.UI.ReportPrintTool = New DevExpress.XtraReports.UI.ReportPrintTool(xtrareports)
-                            printTool.Print(BMOAdmin3x.varReceiptPrinterSetting.PrinterName)
+                            printTool.Print(WELSALIXAdmin3x.varReceiptPrinterSetting.PrinterName)
                         Else
                             reportPrinter.g_dataToPrint = dataTemp
                             reportPrinter.print()
@@ -517,7 +517,7 @@ Partial Public Class frmLayout3x
         End Try
 
         If selectMode And Not bln_close Then
-            If BMOAdmin3x.varKeepLayoutOpen Then
+            If WELSALIXAdmin3x.varKeepLayoutOpen Then
                 pos_cls.pos_btnReceiptLayoutClick2()
                 Reset()
                 Populate(cboFloor.SelectedValue, "")
@@ -535,7 +535,7 @@ Partial Public Class frmLayout3x
                 ' this form. It is then restored from the setting, not from its previous value.
                 Me.TopMost = False
                 runningReceipt3x.voidReceipt(receiptNo)
-                Me.TopMost = BMOAdmin3x.varTopMost
+                Me.TopMost = WELSALIXAdmin3x.varTopMost
                 Reset()
                 Populate(cboFloor.SelectedValue, "")
             End If
@@ -558,14 +558,14 @@ Partial Public Class frmLayout3x
     Private Sub tsClearTable_Click(sender As Object, e As EventArgs) Handles tsClearTable.Click
         ' Clearing is allowed only when manual clear is turned on; otherwise the user gets an
         ' explanation and nothing changes.
-        If BMOAdmin3x.varManualClearTable Then
+        If WELSALIXAdmin3x.varManualClearTable Then
             If Not selectedReceiptNumber = "" Or Not eventuuid = "" Then
                 Dim posuuid As String = ""
                 Dim receiptNo As String = ""
                 If Not selectedReceiptNumber = "" Then
                     posuuid = pos_cls.getPosuuidFromReceiptNo(selectedReceiptNumber)
                     If Not posuuid = "" Then
-                        If BMOAdmin3x.varAbleShareTable Then
+                        If WELSALIXAdmin3x.varAbleShareTable Then
                             ' With table sharing on, the shared-table record is updated before the
                             ' occupied flag is cleared.
                             runningReceipt3x.updateShareTableReceipt(posuuid, selectedidx, True)
@@ -630,9 +630,9 @@ Partial Public Class frmLayout3x
 
     Private Sub chkNotifyKitchenChangeTable_CheckedChanged(sender As Object, e As EventArgs) Handles chkNotifyKitchenChangeTable.CheckedChanged
         If Not loadingForm Then
-            BMOAdmin3x.varNotifyKitchenChangeTable = chkNotifyKitchenChangeTable.Checked
+            WELSALIXAdmin3x.varNotifyKitchenChangeTable = chkNotifyKitchenChangeTable.Checked
             ' The setting is saved as soon as it changes, so it lasts beyond this session.
-            BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+            WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
         End If
     End Sub
 

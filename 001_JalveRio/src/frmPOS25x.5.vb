@@ -57,7 +57,7 @@ Partial Public Class frmPOS25x
                         ' changed here must be changed there too. A report name matching no branch
                         ' uploads nothing.
                         If WELSALIXAdmin3x.varFTPPOSOff And getFTPPOSOFFBetweenTime() Then
-                            Dim report As New ixlavel.clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
+                            Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
                             If WELSALIXAdmin3x.varFTPReport = "JalraVan Hourly Report" Then
                                 report.ftpUploadJalraVanReport(Nothing)
                             ElseIf WELSALIXAdmin3x.varFTPReport = "Far East Organization" Then
@@ -121,7 +121,7 @@ Partial Public Class frmPOS25x
         Else
             Try
                 If WELSALIXAdmin3x.varFTPPOSOff And getFTPPOSOFFBetweenTime() Then
-                    Dim report As New ixlavel.clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
+                    Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
                     If WELSALIXAdmin3x.varFTPReport = "JalraVan Hourly Report" Then
                         report.ftpUploadJalraVanReport(Nothing)
                     ElseIf WELSALIXAdmin3x.varFTPReport = "Far East Organization" Then

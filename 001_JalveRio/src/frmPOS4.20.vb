@@ -28,7 +28,7 @@ Partial Public Class frmPOS4
             Return False
         End If
 
-        If BMOAdmin3x.varOrderAllowZeroTrans = False AndAlso posReceipt.roundUp = 0 Then
+        If WELSALIXAdmin3x.varOrderAllowZeroTrans = False AndAlso posReceipt.roundUp = 0 Then
             Dim msg As New frmTopMsgBox : msg.showMsg("There is no value for this transaction", True, "Ok")
             Return False
         End If
@@ -47,19 +47,19 @@ Partial Public Class frmPOS4
             Return False
         End If
 
-        If BMOAdmin3x.varMustEnterTableNo = "True" Then
+        If WELSALIXAdmin3x.varMustEnterTableNo = "True" Then
             If rcpPayment.tableNo = 0 Then
                 Dim msg As New frmTopMsgBox : msg.showMsg("Please enter table number", True, "Ok")
                 Return False
             End If
         End If
 
-        If BMOAdmin3x.varUseHeaderCustom Then
+        If WELSALIXAdmin3x.varUseHeaderCustom Then
             Dim ctrl() As Control = panelReceiptProp.Controls.Find("cboReceiptHeader", True)
             If ctrl.Length > 0 Then
                 Dim cbo As ComboBox = ctrl(0)
                 If cbo.SelectedValue = "" Then
-                    Dim currentHeader = BMO3x.getCurrentHeader
+                    Dim currentHeader = WELSALIX3x.getCurrentHeader
                     If currentHeader = "" Then
                         frmPosHeader.ShowDialog()
                     Else
@@ -112,7 +112,7 @@ Partial Public Class frmPOS4
         subtotal_Decimal = pos_cls.createItemArr(itemArr, POSds)
 
         'check kitchen queue if got delete any item to print to kitchen of the deleted item 
-        If BMOAdmin3x.varPrintKitchenAfterVoid And ss.amc <> "" Then
+        If WELSALIXAdmin3x.varPrintKitchenAfterVoid And ss.amc <> "" Then
             'need to send a kitchen copy
             Dim delItem As String = ""
             ' Only lines already saved (with a posdetailuuid) are listed, in the form uuid~qty
@@ -217,7 +217,7 @@ Partial Public Class frmPOS4
         End If
 
         Dim headerUuid As String = ""
-        If BMOAdmin3x.varUseHeaderCustom Then
+        If WELSALIXAdmin3x.varUseHeaderCustom Then
             headerUuid = ""
             Dim ctrl() As Control = panelReceiptProp.Controls.Find("cboReceiptHeader", True)
             If ctrl.Length > 0 Then
@@ -261,15 +261,15 @@ Partial Public Class frmPOS4
                 ' When editing, the cash status is applied only if nothing is owed (roundUp <= 0).
                 ' Any other status the user picked is kept.
                 If btnStatus.Tag.ToString = "" Or btnStatus.Tag.ToString = "Pending" Or btnStatus.Tag.ToString = "None" Then
-                    If BMOAdmin3x.varAutoPosStatusCash <> "" And posReceipt.roundUp <= 0 Then
-                        btnStatus.Tag = BMOAdmin3x.varAutoPosStatusCash
+                    If WELSALIXAdmin3x.varAutoPosStatusCash <> "" And posReceipt.roundUp <= 0 Then
+                        btnStatus.Tag = WELSALIXAdmin3x.varAutoPosStatusCash
                     End If
                 End If
 
                 Dim processed As Integer = 0
                 'Add to capture if member is used then member purchase
                 runningReceipt3x.updateReceipt(posReceipt.receiptno, POSds, ss.amc, itemArr, itemTag, CDec(tendered), "", "",
-                                               posReceipt.extraDisc, custuuid, paytyp, number, BMO3x.getAdminIDFromAdminUsercode(btnUser.Text),
+                                               posReceipt.extraDisc, custuuid, paytyp, number, WELSALIX3x.getAdminIDFromAdminUsercode(btnUser.Text),
                                                rcpPayment.tableNo, rcpPayment.taxAmt, dt_PickUpDate_tmp, dt_Warranty, dt_Service, posReceipt.srvcPct,
                                                posReceipt.pax_store_as_customerid, btnStatus.Tag.ToString, True, Nothing, Nothing, dt_Warranty_serv, Nothing,
                                                dt_PickUpDate_Alert1, dt_Service_Alert2, cancel_dt, headerUuid, transRemark, otherValue, bankValue, thirdPartyValue,
@@ -335,14 +335,14 @@ Partial Public Class frmPOS4
                     Dim chkInstallment As CheckBox : chkInstallment = CType(panelReceiptProp.Controls.Find("chkInstallment", True)(0), CheckBox)
                     Dim nuInstallment As NumericUpDown : nuInstallment = CType(panelReceiptProp.Controls.Find("nuInstallRemindFre", True)(0), NumericUpDown)
                     If chkInstallment.Checked = True Or
-                    (BMOAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
-                    selectedLocation <> "" Or selectedTimeSlot <> "" Or BMOAdmin3x.varHeaderPrepaidCredit Then
+                    (WELSALIXAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
+                    selectedLocation <> "" Or selectedTimeSlot <> "" Or WELSALIXAdmin3x.varHeaderPrepaidCredit Then
                         pos_cls.saveInstallmentAndTableOccupied(ss.amc, chkInstallment.Checked, Convert.ToInt32(nuInstallment.Value), "0", contact_dll.getMemberCreditBalance(custuuid))
                     End If
                 Else
                     If frmPOS25x.chkInstallment.Checked = True Or
-                    (BMOAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
-                    selectedLocation <> "" Or selectedTimeSlot <> "" Or BMOAdmin3x.varHeaderPrepaidCredit Then
+                    (WELSALIXAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
+                    selectedLocation <> "" Or selectedTimeSlot <> "" Or WELSALIXAdmin3x.varHeaderPrepaidCredit Then
                         pos_cls.saveInstallmentAndTableOccupied(ss.amc, False, 0, "0", contact_dll.getMemberCreditBalance(custuuid))
                     End If
                 End If
@@ -357,13 +357,13 @@ Partial Public Class frmPOS4
 
             End If
         Else
-            If BMOAdmin3x.varDisableNewOrder = True Then
+            If WELSALIXAdmin3x.varDisableNewOrder = True Then
                 Dim msg As New frmTopMsgBox : msg.showMsg("New order cannot be created.", True, "Ok")
                 Return False
             End If
             ' The receipt number is assigned before the confirm dialog. After a cancel,
             ' posReceipt.receiptno keeps it.
-            posReceipt.receiptno = BMOAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
+            posReceipt.receiptno = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
             Dim dr As MsgBoxResult
 
             ' A confirm is asked only when varOrderConfirm is set, the order is not flagged by
@@ -371,7 +371,7 @@ Partial Public Class frmPOS4
             If suppressMsgBox = False Then
                 If justCreateOrder Then
                     dr = MsgBoxResult.Ok
-                ElseIf BMOAdmin3x.varOrderConfirm Then
+                ElseIf WELSALIXAdmin3x.varOrderConfirm Then
                     dr = MsgBox("Create a new order?", MsgBoxStyle.OkCancel)
                 Else
                     dr = MsgBoxResult.Ok
@@ -386,25 +386,25 @@ Partial Public Class frmPOS4
             ' blank, Pending or None status takes it whatever the amount owed. The block below
             ' then only ever applies varAutoPosStatusOrder.
             If btnStatus.Tag = "" Or btnStatus.Tag = "Pending" Or btnStatus.Tag = "None" Then
-                If BMOAdmin3x.varAutoPosStatusCash <> "" Then
-                    btnStatus.Tag = BMOAdmin3x.varAutoPosStatusCash
+                If WELSALIXAdmin3x.varAutoPosStatusCash <> "" Then
+                    btnStatus.Tag = WELSALIXAdmin3x.varAutoPosStatusCash
                 End If
             End If
 
             If dr = MsgBoxResult.Ok Then
                 If btnStatus.Tag = "" Or btnStatus.Tag = "None" Then
-                    If BMOAdmin3x.varAutoPosStatusCash <> "" And posReceipt.roundUp <= 0 Then
-                        btnStatus.Tag = BMOAdmin3x.varAutoPosStatusCash
+                    If WELSALIXAdmin3x.varAutoPosStatusCash <> "" And posReceipt.roundUp <= 0 Then
+                        btnStatus.Tag = WELSALIXAdmin3x.varAutoPosStatusCash
                     Else
-                        If BMOAdmin3x.varAutoPosStatusOrder <> "" Then
-                            btnStatus.Tag = BMOAdmin3x.varAutoPosStatusOrder
+                        If WELSALIXAdmin3x.varAutoPosStatusOrder <> "" Then
+                            btnStatus.Tag = WELSALIXAdmin3x.varAutoPosStatusOrder
                         End If
                     End If
                 End If
 
                 Dim processed As Integer = 0
                 ss.amc = runningReceipt3x.saveReceipt(posReceipt.receiptno, POSds, itemTag, CDec(tendered), "", "",
-                                       posReceipt.extraDisc, custuuid, paytyp, number, BMO3x.getAdminIDFromAdminUsercode(btnUser.Text),
+                                       posReceipt.extraDisc, custuuid, paytyp, number, WELSALIX3x.getAdminIDFromAdminUsercode(btnUser.Text),
                                        rcpPayment.tableNo, rcpPayment.taxAmt, dt_PickUpDate_tmp, dt_Warranty, dt_Service, posReceipt.srvcPct,
                                        posReceipt.pax_store_as_customerid, btnStatus.Tag.ToString, False,
                                        dt_PickUpDate_Alert1, dt_Service_Alert2, cancel_dt, headerUuid, transRemark, otherValue, bankValue, thirdPartyValue,
@@ -466,26 +466,26 @@ Partial Public Class frmPOS4
                     Dim chkInstallment As CheckBox : chkInstallment = CType(panelReceiptProp.Controls.Find("chkInstallment", True)(0), CheckBox)
                     Dim nuInstallment As NumericUpDown : nuInstallment = CType(panelReceiptProp.Controls.Find("nuInstallRemindFre", True)(0), NumericUpDown)
                     If chkInstallment.Checked = True Or
-                    (BMOAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
-                    selectedLocation <> "" Or selectedTimeSlot <> "" Or BMOAdmin3x.varHeaderPrepaidCredit Then
+                    (WELSALIXAdmin3x.varManualClearTable And rcpPayment.tableNo > 0) Or
+                    selectedLocation <> "" Or selectedTimeSlot <> "" Or WELSALIXAdmin3x.varHeaderPrepaidCredit Then
                         pos_cls.saveInstallmentAndTableOccupied(ss.amc, chkInstallment.Checked, Convert.ToInt32(nuInstallment.Value), "0", contact_dll.getMemberCreditBalance(custuuid))
                     End If
                 End If
 
                 ' Order stickers are printed only for new orders, not when an existing receipt is
                 ' updated.
-                If BMOAdmin3x.varOrderStickerCopy > 0 And BMOAdmin3x.varPrintOrderSticker Then
-                    Dim report As New clsReportPrinter3x(BMOAdmin3x.varOrderStickerPrinterSetting)
+                If WELSALIXAdmin3x.varOrderStickerCopy > 0 And WELSALIXAdmin3x.varPrintOrderSticker Then
+                    Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varOrderStickerPrinterSetting)
                     report.printOrderSticker(ss.amc, Nothing)
                 End If
             Else
                 ' On cancel nothing is saved. The total is shown on both displays, the pending
                 ' bank charges are cleared and the method returns False.
-                pos_cls.sendToDisplay1("Total " & BMOAdmin3x.varCurrency & " " & posReceipt.roundUp.ToString("0.00"), "   ")
+                pos_cls.sendToDisplay1("Total " & WELSALIXAdmin3x.varCurrency & " " & posReceipt.roundUp.ToString("0.00"), "   ")
 
                 If SerialPortDisplay2.IsOpen Then
                     pos_cls.clearStandDisplay2(SerialPortDisplay2)
-                    SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("Total " & BMOAdmin3x.varCurrency & " " & posReceipt.roundUp.ToString("0.00")))
+                    SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("Total " & WELSALIXAdmin3x.varCurrency & " " & posReceipt.roundUp.ToString("0.00")))
                     SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("   "))
                 End If
                 ccBankCharges.Rows.Clear()
@@ -518,7 +518,7 @@ Partial Public Class frmPOS4
                     msg.Timer_autooff.Enabled = False
                     msg.ShowDialog()
 
-                    Dim event3x As New ixlavel.clsEvent3x(db_conn, BMO3x)
+                    Dim event3x As New ixlavel.clsEvent3x(db_conn, WELSALIX3x)
                     event3x.saveDoc_event(ss.amc, myText.Tag, msg.clicked)
                 End If
             End If
@@ -584,7 +584,7 @@ Partial Public Class frmPOS4
                 End If
 
                 If txtPetJobSheet.Tag.ToString <> "" Then 'link petJobSheet to receipt
-                    Dim petJobsheet As New ixlavel.clsPets(db_conn, BMO3x)
+                    Dim petJobsheet As New ixlavel.clsPets(db_conn, WELSALIX3x)
                     petJobsheet.savePetJobSheetrefuuid(txtPetJobSheet.Tag.ToString, ss.amc)
                 End If
             End If
@@ -611,9 +611,9 @@ Partial Public Class frmPOS4
         ' And binds tighter than Or, so this reads as ((splitPay And varAutoOpenCashDrawer) Or
         ' varAutoOpenDrawerOrder) And varCashDrawer And Not disableAllPrintJob. Without split pay,
         ' only varAutoOpenDrawerOrder can open the drawer.
-        If (splitPay = True And BMOAdmin3x.varAutoOpenCashDrawer = True Or BMOAdmin3x.varAutoOpenDrawerOrder = True) _
-            And BMOAdmin3x.varCashDrawer = True And disableAllPrintJob = False Then
-            If BMOAdmin3x.varOpenDrawerOnlyCash Then
+        If (splitPay = True And WELSALIXAdmin3x.varAutoOpenCashDrawer = True Or WELSALIXAdmin3x.varAutoOpenDrawerOrder = True) _
+            And WELSALIXAdmin3x.varCashDrawer = True And disableAllPrintJob = False Then
+            If WELSALIXAdmin3x.varOpenDrawerOnlyCash Then
                 ' With cash-only drawer opening, type 1 always opens the drawer. Types 5 and 9
                 ' open it only when something was tendered.
                 If paytyp.payment_type = 1 Or ((paytyp.payment_type = 5 Or paytyp.payment_type = 9) And CDbl(tendered) > 0) Then
@@ -642,51 +642,51 @@ Partial Public Class frmPOS4
 
         ' Item stickers, split-pay info and category kitchen prints are not gated by
         ' disableAllPrintJob.
-        If CBool(BMOAdmin3x.varPrintItemSticker) Then
-            Dim report As New clsReportPrinter3x(BMOAdmin3x.varItemStickerPrinterSetting)
+        If CBool(WELSALIXAdmin3x.varPrintItemSticker) Then
+            Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varItemStickerPrinterSetting)
             report.printItemSticker(ss.amc)
         End If
 
-        If BMOAdmin3x.varPrintOrder And disableAllPrintJob = False Then
+        If WELSALIXAdmin3x.varPrintOrder And disableAllPrintJob = False Then
             Dim reportCopy As Integer = 0
             ' The copy count comes from the 80mm setting first, then A4. With neither set, 0
             ' copies are passed.
-            If BMOAdmin3x.varReceipt80mm Then
-                reportCopy = BMOAdmin3x.varReceiptCopy
-            ElseIf BMOAdmin3x.varReceiptA4 Then
-                reportCopy = BMOAdmin3x.varReceiptCopyA4
+            If WELSALIXAdmin3x.varReceipt80mm Then
+                reportCopy = WELSALIXAdmin3x.varReceiptCopy
+            ElseIf WELSALIXAdmin3x.varReceiptA4 Then
+                reportCopy = WELSALIXAdmin3x.varReceiptCopyA4
             End If
 
             ' A print failure becomes an alert and does not stop the order, which is already
             ' saved.
             Try
-                pos_cls.print_posuuid(ss.amc, False, reportCopy, BMOAdmin3x.varReceiptless, False, "order", splitPay, "")
+                pos_cls.print_posuuid(ss.amc, False, reportCopy, WELSALIXAdmin3x.varReceiptless, False, "order", splitPay, "")
             Catch ex As Exception
                 alert_dll.insertAlert("", "", "", "Unable to print receipt, please check printer driver.",
                                       ixlavel.clsAlert3x.alertType.PrintError,
-                                      BMO3x.currentAdminUUID, "", 1, False)
+                                      WELSALIX3x.currentAdminUUID, "", 1, False)
             End Try
 
         End If
 
-        If BMOAdmin3x.varPrintSplitPayInfo Then
+        If WELSALIXAdmin3x.varPrintSplitPayInfo Then
             Dim rpt As New clsReportPrinter3x.receiptContent
 
-            rpt.Logo = BMOAdmin3x.varUseLogo
+            rpt.Logo = WELSALIXAdmin3x.varUseLogo
             rpt.Header = True
             rpt.TransInfo = True
             rpt.ItemDetails = True
             rpt.PaymentInfo = True
             rpt.Footer = True
 
-            Dim report As New clsReportPrinter3x(BMOAdmin3x.varReceiptPrinterSetting)
+            Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterSetting)
             Dim dataToPrint As String = report.prepareReceiptSplitPay(ss.amc, rpt, False)
             report.g_dataToPrint = dataToPrint
             report.print()
         End If
 
-        If BMOAdmin3x.varPrintItemSeparatelyOrder = CBool("True") And disableAllPrintJob = False Then
-            Dim itemContent As clsReceipt3x.receiptContent
+        If WELSALIXAdmin3x.varPrintItemSeparatelyOrder = CBool("True") And disableAllPrintJob = False Then
+            Dim itemContent As clsReportPrinter3x.receiptContent
             itemContent.ItemDetails = True
             itemContent.TransInfo = True
             ' posuuid is set to the saved receipt before each kitchen or item print.
@@ -694,23 +694,23 @@ Partial Public Class frmPOS4
             pos_btnPrintItemClick(tableNo, pax, splitPay)
         End If
 
-        If BMOAdmin3x.varFullItemPrint And disableAllPrintJob = False Then
+        If WELSALIXAdmin3x.varFullItemPrint And disableAllPrintJob = False Then
             'print to kitchen by item
             posReceipt.posuuid = ss.amc
-            Dim report As New clsReportPrinter3x(BMOAdmin3x.varItemPrinterSetting)
-            report.prepareFullKitchenItemString(BMOAdmin3x.varItemPrinterSetting, ss.amc, tableNo, pax)
+            Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varItemPrinterSetting)
+            report.prepareFullKitchenItemString(WELSALIXAdmin3x.varItemPrinterSetting, ss.amc, tableNo, pax)
         End If
 
-        If CBool(BMOAdmin3x.varFullCategoryPrint) Then
+        If CBool(WELSALIXAdmin3x.varFullCategoryPrint) Then
             'print to kitchen by category
             posReceipt.posuuid = ss.amc
-            Dim report As New clsReportPrinter3x(BMOAdmin3x.varItemPrinterSetting)
-            report.prepareFullCategoryKitchenItemString(BMOAdmin3x.varItemPrinterSetting, ss.amc, tableNo, pax, splitPay)
+            Dim report As New clsReportPrinter3x(WELSALIXAdmin3x.varItemPrinterSetting)
+            report.prepareFullCategoryKitchenItemString(WELSALIXAdmin3x.varItemPrinterSetting, ss.amc, tableNo, pax, splitPay)
         End If
 
         ' The receipt number is read back by uuid, so the display shows the stored number.
         Dim receiptno As String = runningReceipt3x.getReceiptNOviaUUID(ss.amc, False)
-        If BMOAdmin3x.varDualScreen And BMOAdmin3x.varDualScreenTranInfo Then
+        If WELSALIXAdmin3x.varDualScreen And WELSALIXAdmin3x.varDualScreenTranInfo Then
             frm2ndTransInfo3x.txtReceiptNo.Text = receiptno
             If btnCustomer.Tag.ToString <> "" Then
                 frm2ndTransInfo3x.txtCust.Text = btnCustomer.Text
@@ -742,7 +742,7 @@ Partial Public Class frmPOS4
 
             ' These later assignments replace the served-by and customer text set above. The
             ' customer text is shown only when a customer uuid was resolved.
-            frm2ndTransInfo3x.txtServBy.Text = If(btnUser.Text = "User" Or btnUser.Text = "", "", BMOAdmin3x_local.getUserCode_Table(BMO3x.currentAdminUUID))
+            frm2ndTransInfo3x.txtServBy.Text = If(btnUser.Text = "User" Or btnUser.Text = "", "", WELSALIXAdmin3x_local.getUserCode_Table(WELSALIX3x.currentAdminUUID))
 
             frm2ndTransInfo3x.txtCust.Text = If(custuuid = "", "", btnCustomer.Text)
 
@@ -759,18 +759,18 @@ Partial Public Class frmPOS4
 
         ' serialportLock suppresses exactly one display update and is reset here.
         If serialportLock = False Then
-            pos_cls.sendToDisplay1("Total " & BMOAdmin3x.varCurrency & " " & Val(frmTransInfo3x.txtRoundUp.Text).ToString("0.00"), "   ")
+            pos_cls.sendToDisplay1("Total " & WELSALIXAdmin3x.varCurrency & " " & Val(frmTransInfo3x.txtRoundUp.Text).ToString("0.00"), "   ")
 
             If SerialPortDisplay2.IsOpen Then
                 pos_cls.clearStandDisplay2(SerialPortDisplay2)
-                SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("Total " & BMOAdmin3x.varCurrency & " " & Val(frmTransInfo3x.txtRoundUp.Text).ToString("0.00")))
+                SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("Total " & WELSALIXAdmin3x.varCurrency & " " & Val(frmTransInfo3x.txtRoundUp.Text).ToString("0.00")))
                 SerialPortDisplay2.Write(pos_cls.stringStandDisplay2("   "))
             End If
         Else
             serialportLock = False
         End If
 
-        pos_cls.resettxtfield(BMOAdmin3x.varShowTransForm)
+        pos_cls.resettxtfield(WELSALIXAdmin3x.varShowTransForm)
 
         pos_cls.updatePettyCashDisplay()
         posReceipt.posuuid = ss.amc
@@ -779,7 +779,7 @@ Partial Public Class frmPOS4
         st1.Start()
         Dim elapsed As TimeSpan = Now.Subtract(st)
 
-        If BMOAdmin3x.varDualScreenStock And (BMOAdmin3x.varBMOModule = ixlavel.clsAdmin3x.bmoModule.retail Or BMOAdmin3x.varBMOModule = ixlavel.clsAdmin3x.bmoModule.f_n_b) Then
+        If WELSALIXAdmin3x.varDualScreenStock And (WELSALIXAdmin3x.varBMOModule = ixlavel.clsAdmin3x.bmoModule.retail Or WELSALIXAdmin3x.varBMOModule = ixlavel.clsAdmin3x.bmoModule.f_n_b) Then
             frm2ndStockRemain.populateStockRemaining()
         End If
 
@@ -788,7 +788,7 @@ Partial Public Class frmPOS4
         ' it with posReceipt.receiptno and writes into a folder per day.
         receiptSnapshotName = receiptno & Now.ToString("HHmmss")
 
-        If BMOAdmin3x.varCCTVEnable And SN3x.getModule("4ipcam") = 1 Then
+        If WELSALIXAdmin3x.varCCTVEnable And SN3x.getModule("4ipcam") = 1 Then
             Dim strToday = Now.ToString("yyyy-MM-dd")
             Dim loc As String = SettingLoc & "\receipt_snapshot\\" & strToday & "\\"
 
@@ -798,14 +798,14 @@ Partial Public Class frmPOS4
             End If
             receiptSnapshotName = posReceipt.receiptno
             Dim cctv As New clsCCTV
-            cctv.Snapshot(BMOAdmin3x.varCCTVModel, BMOAdmin3x.varCCTVAdminUn, BMOAdmin3x.varCCTVAdminPwd, BMOAdmin3x.varCCTVIP, receiptSnapshotName, "camall", loc)
+            cctv.Snapshot(WELSALIXAdmin3x.varCCTVModel, WELSALIXAdmin3x.varCCTVAdminUn, WELSALIXAdmin3x.varCCTVAdminPwd, WELSALIXAdmin3x.varCCTVIP, receiptSnapshotName, "camall", loc)
         End If
 
-        If BMOAdmin3x.varShowLayoutFirst Then
+        If WELSALIXAdmin3x.varShowLayoutFirst Then
             pos_btnReceiptLayoutClick()
         End If
 
-        If BMOAdmin3x.varShowSalesAlert Then
+        If WELSALIXAdmin3x.varShowSalesAlert Then
 
             Dim st2 As New Threading.Thread(AddressOf showAlertBanner)
             st2.Start()
@@ -817,7 +817,7 @@ Partial Public Class frmPOS4
 
         ' Bookkeeping runs last, after every receipt, payment and link step has been saved.
         If SN3x.getModule("accounting") = 1 Then
-            Dim bookKeep As New BookKeeping(db_conn, BMO3x)
+            Dim bookKeep As New BookKeeping(db_conn, WELSALIX3x)
             bookKeep.bookKeeping_newPOSReceipt(ss.amc)
         End If
 

@@ -159,7 +159,7 @@ Partial Public Class frmPOS4
     ''' image 100.
     ''' </summary>
     Public Sub refreshPOSAlert()
-        If BMO3x.getPermission(BMO3x.perm_disable_view_alert) Then
+        If WELSALIX3x.getPermission(WELSALIX3x.perm_disable_view_alert) Then
             btnAlert.Image = imgList.Images(0)
         Else
             Dim alert As Integer = alert_dll.getUnreadAlertCount_All
@@ -183,7 +183,7 @@ Partial Public Class frmPOS4
 
         ' Starts as No so a declined confirmation returns No before any receipt field is changed.
         Dim msgResult As MsgBoxResult = MsgBoxResult.No
-        If BMOAdmin3x.varExactConfirm AndAlso suppressMsgBox = False Then
+        If WELSALIXAdmin3x.varExactConfirm AndAlso suppressMsgBox = False Then
             msgResult = MsgBox("Please make sure you are receiving exact payment.", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "XW POS")
             If msgResult = MsgBoxResult.No Then
                 Return msgResult

@@ -41,7 +41,7 @@ Partial Public Class frmPayment4
         ' Clears any QR code from the customer screen and stops both e-wallet polling timers.
         ' Switching to another method then never leaves an earlier poll running or an old code on
         ' display.
-        If BMOAdmin3x.varDualScreen Then
+        If WELSALIXAdmin3x.varDualScreen Then
             frm2ndDisplay3x.pbAlipay.ImageLocation = ""
             frm2ndDisplay3x.tlpAlipay.Visible = False
         End If
@@ -65,8 +65,8 @@ Partial Public Class frmPayment4
             grpCreditCard.Location = New Point(treePaymentType.Location.X + treePaymentType.Width + 20, treePaymentType.Location.Y)
             ' The credit card charge percentage applies only at or above the configured minimum
             ' amount. Below it, the percentage is set to 0.
-            If Val(txtBalCreditCard.Text) >= BMOAdmin3x.varCCChargesMinPayAmount Then
-                txtCCBankChargesPercent.Text = BMOAdmin3x.varCCCharges.ToString
+            If Val(txtBalCreditCard.Text) >= WELSALIXAdmin3x.varCCChargesMinPayAmount Then
+                txtCCBankChargesPercent.Text = WELSALIXAdmin3x.varCCCharges.ToString
             Else
                 txtCCBankChargesPercent.Text = "0"
             End If
@@ -88,7 +88,7 @@ Partial Public Class frmPayment4
             grpDebitCard.Parent = Me
             grpDebitCard.Visible = True
             grpDebitCard.Location = New Point(treePaymentType.Location.X + treePaymentType.Width + 20, treePaymentType.Location.Y)
-            txtDCBankChargesPercent.Text = BMOAdmin3x.varDCCharges.ToString
+            txtDCBankChargesPercent.Text = WELSALIXAdmin3x.varDCCharges.ToString
             txtBalDebitCard.Text = (frmPOS4.posReceipt.roundUp - frmPOS4.posReceipt.paidHist - frmPOS4.posReceipt.tendered).ToString("0.00")
             txtBalDebitCard.Text = Val(txtBalDebitCard.Text) + Val(txtDCBankChargesValue.Text)
             txtDCPay.Text = txtBalDebitCard.Text
@@ -115,15 +115,15 @@ Partial Public Class frmPayment4
         ElseIf groupname = "Prepaid Credit" Or groupname = "Redeem" Then
             ' With online prepaid control, selection stops here when there is no internet. No
             ' prepaid panel is shown.
-            If BMOAdmin3x.varPrepaidCtrlOnline And groupname = "Prepaid Credit" Then
+            If WELSALIXAdmin3x.varPrepaidCtrlOnline And groupname = "Prepaid Credit" Then
                 If Not internet Then
                     MsgBox("Prepaid credit control online enabled but no internet connection detected." & vbCrLf & "Please check your internet connection.")
                     Exit Sub
                 End If
             End If
 
-            If BMOAdmin3x.varRedeemNoDiscountsAllowed And groupname = "Redeem" Then
-                If Not BMOAdmin3x.varNeverAskConfirmationRemoveDiscForRedeem Then
+            If WELSALIXAdmin3x.varRedeemNoDiscountsAllowed And groupname = "Redeem" Then
+                If Not WELSALIXAdmin3x.varNeverAskConfirmationRemoveDiscForRedeem Then
                     Dim msg As New frmTopMsgBox
                     msg.Label1.Text = "All discounts will be removed, proceed?"
                     msg.Label1.Visible = True
@@ -141,8 +141,8 @@ Partial Public Class frmPayment4
                     ' The "do not show" choice is saved before the Cancel check, so it is kept
                     ' even when the user cancels.
                     If msg.chkBox1.Checked = True Then
-                        BMOAdmin3x.varNeverAskConfirmationRemoveDiscForRedeem = True
-                        BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, BMO3x.currentAdminUUID, False)
+                        WELSALIXAdmin3x.varNeverAskConfirmationRemoveDiscForRedeem = True
+                        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
                     End If
                     ' A clicked value of 1 leaves without touching discounts and without showing
                     ' any panel, since all panels were hidden above.
@@ -174,11 +174,11 @@ Partial Public Class frmPayment4
             txtBalPrepaidCredit.Text = (frmPOS4.posReceipt.roundUp - frmPOS4.posReceipt.paidHist - frmPOS4.posReceipt.tendered).ToString("0.00")
             ' The points label appears only for Redeem with a ratio above 1. For example, a
             ' balance of 12.50 at a ratio of 10 needs 125 points.
-            If BMOAdmin3x.varRedeemRatio > 1 And groupname = "Redeem" Then
+            If WELSALIXAdmin3x.varRedeemRatio > 1 And groupname = "Redeem" Then
                 lblRedeemPointsRequired.Visible = True
                 lblRedeemRatio.Visible = True
-                lblRedeemRatio.Text = "RM 1 = " & BMOAdmin3x.varRedeemRatio
-                lblRedeemPointsRequired.Text = (Val(txtBalPrepaidCredit.Text) * BMOAdmin3x.varRedeemRatio).ToString
+                lblRedeemRatio.Text = "RM 1 = " & WELSALIXAdmin3x.varRedeemRatio
+                lblRedeemPointsRequired.Text = (Val(txtBalPrepaidCredit.Text) * WELSALIXAdmin3x.varRedeemRatio).ToString
             End If
             grpPrepaid.Parent = Me
             grpPrepaid.Text = groupname
@@ -189,9 +189,9 @@ Partial Public Class frmPayment4
             txtBalance.Text = "0"
             populateContacttoCbo(cboContacts, groupname)
             btnOK.Enabled = False
-            btnExact.Visible = BMOAdmin3x.varPrepaidExactButton
-            btnAll.Visible = BMOAdmin3x.varPrepaidAllButton
-            btnPayPrepaid.Visible = BMOAdmin3x.varPrepaidAcceptButton
+            btnExact.Visible = WELSALIXAdmin3x.varPrepaidExactButton
+            btnAll.Visible = WELSALIXAdmin3x.varPrepaidAllButton
+            btnPayPrepaid.Visible = WELSALIXAdmin3x.varPrepaidAcceptButton
             txtAmount.Select()
 
         ElseIf groupname = "Groupon" Then
@@ -202,10 +202,10 @@ Partial Public Class frmPayment4
 
             populateContacttoCbo(cboEmployee, groupname)
 
-            If groupname = "Allowance (OC)" And BMOAdmin3x.varDefaultAllowanceOCDisc > 0 Then
-                lblAutoDiscount.Text = "Discount: " & BMOAdmin3x.varDefaultAllowanceOCDisc & " %"
-            ElseIf groupname = "Allowance (Entertainment)" And BMOAdmin3x.varDefaultAllowanceEnterDisc > 0 Then
-                lblAutoDiscount.Text = "Discount: " & BMOAdmin3x.varDefaultAllowanceEnterDisc & " %"
+            If groupname = "Allowance (OC)" And WELSALIXAdmin3x.varDefaultAllowanceOCDisc > 0 Then
+                lblAutoDiscount.Text = "Discount: " & WELSALIXAdmin3x.varDefaultAllowanceOCDisc & " %"
+            ElseIf groupname = "Allowance (Entertainment)" And WELSALIXAdmin3x.varDefaultAllowanceEnterDisc > 0 Then
+                lblAutoDiscount.Text = "Discount: " & WELSALIXAdmin3x.varDefaultAllowanceEnterDisc & " %"
             Else
                 lblAutoDiscount.Text = ""
             End If
@@ -297,7 +297,7 @@ Partial Public Class frmPayment4
             If SN3x.checkModule("e_wallet_payment", False) Then
                 ' If any Alipay merchant setting is blank, the settings dialog opens on the Alipay
                 ' tab instead of the payment panel.
-                If BMOAdmin3x.varAlipayMD5Key = "" Or BMOAdmin3x.varAlipaySubject = "" Or BMOAdmin3x.varAlipayRequestGateway = "" Or BMOAdmin3x.varAlipayMerchantID = "" Or BMOAdmin3x.varAlipayMerchantIndustry = "" Or BMOAdmin3x.varAlipayMerchantName = "" Or BMOAdmin3x.varAlipayPartnerID = "" Or BMOAdmin3x.varAlipayStoreID = "" Or BMOAdmin3x.varAlipayStoreName = "" Then
+                If WELSALIXAdmin3x.varAlipayMD5Key = "" Or WELSALIXAdmin3x.varAlipaySubject = "" Or WELSALIXAdmin3x.varAlipayRequestGateway = "" Or WELSALIXAdmin3x.varAlipayMerchantID = "" Or WELSALIXAdmin3x.varAlipayMerchantIndustry = "" Or WELSALIXAdmin3x.varAlipayMerchantName = "" Or WELSALIXAdmin3x.varAlipayPartnerID = "" Or WELSALIXAdmin3x.varAlipayStoreID = "" Or WELSALIXAdmin3x.varAlipayStoreName = "" Then
                     clsTopMostMessageBox.Show("", "Please setup your Alipay merchant details before using this payment method", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     frmPaymentSetting.tabPayment.SelectTab("tAlipay")
                     frmPaymentSetting.ShowDialog()
@@ -314,7 +314,7 @@ Partial Public Class frmPayment4
                     txtAlipayAmount.Text = txtBalAlipay.Text
                     btnOK.Enabled = False
 
-                    Dim ding As New ixlavel.Alipay(db_conn, BMO3x, BMOAdmin3x)
+                    Dim ding As New ixlavel.Alipay(db_conn, WELSALIX3x, WELSALIXAdmin3x)
                     alipayposuuid = frmPOS4.posReceipt.posuuid
                     ' An unsaved receipt has no posuuid, so a fresh GUID is used as the order
                     ' reference. The field keeps that value for later status queries.
@@ -339,7 +339,7 @@ Partial Public Class frmPayment4
                     ' error text. Only the first starts polling, and the error text is shown as
                     ' is.
                     If shortJSON.Contains("alipay.jpg") Then
-                        If BMOAdmin3x.varDualScreen Then
+                        If WELSALIXAdmin3x.varDualScreen Then
                             frm2ndDisplay3x.pbAlipay.ImageLocation = shortJSON
                             frm2ndDisplay3x.tlpAlipay.Dock = DockStyle.Fill
                             frm2ndDisplay3x.pbAlipay.BackColor = Color.White
@@ -368,7 +368,7 @@ Partial Public Class frmPayment4
             If SN3x.checkModule("e_wallet_payment", False) Then
                 ' If the merchant key or code is blank, the settings dialog opens on the IPay88
                 ' tab.
-                If BMOAdmin3x.varIpay88MerchantKey = "" Or BMOAdmin3x.varIpay88MerchantCode = "" Then
+                If WELSALIXAdmin3x.varIpay88MerchantKey = "" Or WELSALIXAdmin3x.varIpay88MerchantCode = "" Then
                     clsTopMostMessageBox.Show("", "Please setup your IPay88 merchant details before using this payment method", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     frmPaymentSetting.tabPayment.SelectTab("tIpay88")
                     frmPaymentSetting.ShowDialog()
@@ -404,7 +404,7 @@ Partial Public Class frmPayment4
             groupname = "MBB Customer Scan" Or groupname = "Grabpay Customer Scan" Or groupname = "MyRapidTap Customer Scan" Or
             groupname = "Unified Customer Scan" Then
             If SN3x.checkModule("e_wallet_payment", False) Then
-                If BMOAdmin3x.varIpay88MerchantKey = "" Or BMOAdmin3x.varIpay88MerchantCode = "" Then
+                If WELSALIXAdmin3x.varIpay88MerchantKey = "" Or WELSALIXAdmin3x.varIpay88MerchantCode = "" Then
                     clsTopMostMessageBox.Show("", "Please setup your IPay88 merchant details before using this payment method", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     frmPaymentSetting.tabPayment.SelectTab("tIpay88")
                     frmPaymentSetting.ShowDialog()
@@ -432,7 +432,7 @@ Partial Public Class frmPayment4
                     txtIpay88Amount.Text = txtBalIpay88.Text
                     btnOK.Enabled = False
 
-                    Dim ding As New ixlavel.Alipay(db_conn, BMO3x, BMOAdmin3x)
+                    Dim ding As New ixlavel.Alipay(db_conn, WELSALIX3x, WELSALIXAdmin3x)
                     alipayposuuid = frmPOS4.posReceipt.posuuid
                     If alipayposuuid = "" Then alipayposuuid = Guid.NewGuid.ToString
                     Dim amount As Double
@@ -482,7 +482,7 @@ Partial Public Class frmPayment4
                             Dim reader1 As SqlClient.SqlDataReader
                             Cmd1.Connection.Open()
                             Cmd1.CommandText = "select * from companyinfo where companyid = @companyid"
-                            Cmd1.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                            Cmd1.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                             reader1 = Cmd1.ExecuteReader
                             If reader1.Read Then
                                 custname = If(custname = "", reader1("companyname").ToString, custname)
@@ -497,7 +497,7 @@ Partial Public Class frmPayment4
                         Dim reader1 As SqlClient.SqlDataReader
                         Cmd1.Connection.Open()
                         Cmd1.CommandText = "select * from companyinfo where companyid = @companyid"
-                        Cmd1.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                        Cmd1.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                         reader1 = Cmd1.ExecuteReader
                         If reader1.Read Then
                             custname = reader1("companyname").ToString
@@ -540,7 +540,7 @@ Partial Public Class frmPayment4
                     ' The check is case-insensitive. Any result without ".png" is treated as a
                     ' failure and polling is not started.
                     If longJSON.ToLower.Contains(".png") Then 'if qrcode exists
-                        If BMOAdmin3x.varDualScreen Then
+                        If WELSALIXAdmin3x.varDualScreen Then
                             frm2ndDisplay3x.pbAlipay.ImageLocation = longJSON
                             frm2ndDisplay3x.tlpAlipay.Dock = DockStyle.Fill
                             frm2ndDisplay3x.pbAlipay.BackColor = Color.White

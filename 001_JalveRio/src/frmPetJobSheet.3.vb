@@ -11,7 +11,7 @@ Partial Public Class frmPetJobSheet
     ''' generalImgPath\petjobsheet\&lt;sheet uuid&gt;.
     ''' </summary>
     Sub loadJStoTextBox(ByVal pjs As clsPets.petJobsheet)
-        Dim pets As New clsPets(db_conn, BMO3x)
+        Dim pets As New clsPets(db_conn, WELSALIX3x)
 
         txtJobNo.Text = pjs.pet_jobsheet_no
         ' The Tag holds the job sheet uuid. The body-view paths below use it as the folder name,
@@ -263,7 +263,7 @@ Partial Public Class frmPetJobSheet
 
         pet_jobsheet = populateJS()
 
-        Dim pets As New clsPets(db_conn, BMO3x)
+        Dim pets As New clsPets(db_conn, WELSALIX3x)
 
         Dim js As Integer = pets.getJobNumber
 
@@ -360,7 +360,7 @@ Partial Public Class frmPetJobSheet
         ' the sheet that was loaded or last saved.
         pet_jobsheet.pet_jobsheetuuid = selectedpetjobuuid
 
-        Dim pets As New clsPets(db_conn, BMO3x)
+        Dim pets As New clsPets(db_conn, WELSALIX3x)
 
         ' Only a result of 1 counts as success. Any other value shows the failure message and
         ' copies no images.

@@ -77,7 +77,7 @@ Partial Public Class frmPetJobSheet
 
     Private Sub tsBtnSetting_Click(sender As System.Object, e As System.EventArgs) Handles tsBtnSetting.Click
         ' Reloaded each time the panel opens, so a prefix typed earlier but not saved is dropped.
-        txtPetJobSheetPrefix.Text = BMOAdmin3x.varPetJobSheetPrefix
+        txtPetJobSheetPrefix.Text = WELSALIXAdmin3x.varPetJobSheetPrefix
         FPSettings.ShowPopup()
     End Sub
 
@@ -270,10 +270,10 @@ Partial Public Class frmPetJobSheet
 
     Private Sub SBtnSave_Click(sender As System.Object, e As System.EventArgs) Handles SBtnSave.Click
         ' Set before saveSetting_Adhoc so the saved settings hold the new prefix.
-        BMOAdmin3x.varPetJobSheetPrefix = txtPetJobSheetPrefix.Text
-        BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, BMO3x.currentAdminUUID, False)
+        WELSALIXAdmin3x.varPetJobSheetPrefix = txtPetJobSheetPrefix.Text
+        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
         ixlavel.BmoOnline.clsTopMostMessageBox.Show("", "Setting saved.", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         ' Kept in step with the saved value so the form shows the prefix now in use.
-        txtPrefix.Text = BMOAdmin3x.varPetJobSheetPrefix
+        txtPrefix.Text = WELSALIXAdmin3x.varPetJobSheetPrefix
     End Sub
 End Class

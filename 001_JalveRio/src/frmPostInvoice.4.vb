@@ -21,10 +21,10 @@ Partial Public Class frmPostInvoice
         Dim accountTable As Object
 
         accServer = Me.CreateSQLAccServer
-        username = bmoadmin3x.varSQLAccUsername
-        password = bmoadmin3x.varSQLAccPassword
-        DBPath = bmoadmin3x.varSQLAccDBPath
-        DBName = bmoadmin3x.varSQLAccDBName
+        username = WELSALIXAdmin3x.varSQLAccUsername
+        password = WELSALIXAdmin3x.varSQLAccPassword
+        DBPath = WELSALIXAdmin3x.varSQLAccDBPath
+        DBName = WELSALIXAdmin3x.varSQLAccDBName
         If Not accServer.IsLogin Then
             Try
                 accServer.Login(username, password, DBPath, DBName)
@@ -61,8 +61,8 @@ Partial Public Class frmPostInvoice
                 masterTable.FindField("POSTDATE").value = dgwSimplifiedMain.Item("POSTDATE", SQLCounter).Value
                 ' CODE and COMPANYNAME come from configured defaults rather than the grid row, so
                 ' every invoice gets the same values.
-                masterTable.FindField("CODE").value = bmoadmin3x.varSQLAccDefaultGLDebit
-                masterTable.FindField("COMPANYNAME").value = bmoadmin3x.varSQLAccDefaultCompany
+                masterTable.FindField("CODE").value = WELSALIXAdmin3x.varSQLAccDefaultGLDebit
+                masterTable.FindField("COMPANYNAME").value = WELSALIXAdmin3x.varSQLAccDefaultCompany
                 masterTable.FindField("TERMS").value = dgwSimplifiedMain.Item("TERMS", SQLCounter).Value
                 masterTable.FindField("DESCRIPTION").value = dgwSimplifiedMain.Item("DESCRIPTION", SQLCounter).Value
                 masterTable.FindField("CANCELLED").value = dgwSimplifiedMain.Item("CANCELLED", SQLCounter).Value

@@ -11,10 +11,10 @@ Public Class frmPresetAddress
 #Region "Form fixed function"
 
     Private Sub frmPresetAddress_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        TopMost = BMOAdmin3x.varTopMost
+        TopMost = WELSALIXAdmin3x.varTopMost
 
         ' Must exist before populatePrefix, which reads the list through it.
-        prefix = New Preset(db_conn, db_collate, BMO3x.currentAdminID, BMO3x.companyid, internet, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency, BMOAdmin3x.varSystemDatabaseType, sqlceloc, sqlServerloc)
+        prefix = New Preset(db_conn, db_collate, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, internet, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, WELSALIXAdmin3x.varSystemDatabaseType, sqlceloc, sqlServerloc)
 
         ' Columns are created first because populatePrefix adds rows by column position.
         layoutPrefix()

@@ -4,7 +4,7 @@ Imports System.Drawing.Drawing2D
 Public Class frmPrintCategory
     Public posuuid As String = ""
     Private Sub frmPrintCategory_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        TopMost = BMOAdmin3x.varTopMost
+        TopMost = WELSALIXAdmin3x.varTopMost
 
         ' posuuid must be set by the caller before the form loads; otherwise the category list
         ' stays empty.
@@ -26,7 +26,7 @@ Public Class frmPrintCategory
         ' max() gives each group a single name.
         sqlstr = "select max(c.category) as category, c.categoryuuid from pos p left join posdetail pd on pd.posuuid = p.posuuid left join inventoryitem i on i.itemuuid = pd.itemuuid left join itemcategory c on c.categoryuuid = i.categoryuuid where p.companyid = @companyid and p.posuuid = @posuuid group by c.categoryuuid;"
         Dim adp As SqlDataAdapter = getAdp(sqlstr)
-        adp.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        adp.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         adp.SelectCommand.Parameters.AddWithValue("@posuuid", posuuid)
         adp.Fill(dt)
 
@@ -45,30 +45,30 @@ Public Class frmPrintCategory
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
         If posuuid <> "" Then
-            Dim reportPrint As New clsReportPrinter3x(BMOAdmin3x.varItemPrinterSetting)
-            reportPrint.fontsize = BMOAdmin3x.varItemFontSize
+            Dim reportPrint As New clsReportPrinter3x(WELSALIXAdmin3x.varItemPrinterSetting)
+            reportPrint.fontsize = WELSALIXAdmin3x.varItemFontSize
             Dim strKitchenPrint As String = ""
             Dim dt As Object
             ' "Custom Layout" also goes through the Layout 1 call, and dt is then given to the
             ' report file below. A layout name not listed here prints an empty string.
-            If BMOAdmin3x.varItemPrinterLayout = "Layout 1" Or BMOAdmin3x.varItemPrinterLayout = "Custom Layout" Then
+            If WELSALIXAdmin3x.varItemPrinterLayout = "Layout 1" Or WELSALIXAdmin3x.varItemPrinterLayout = "Custom Layout" Then
                 strKitchenPrint = reportPrint.prepareKitchenItemString(posuuid, "", cboCategory.SelectedValue, "", False, dt, 0, 0)
 
-            ElseIf BMOAdmin3x.varItemPrinterLayout = "Layout 2" Then
+            ElseIf WELSALIXAdmin3x.varItemPrinterLayout = "Layout 2" Then
                 strKitchenPrint = reportPrint.prepareKitchenItemStringLayout2(posuuid, "", cboCategory.SelectedValue, "", 0, 0)
 
-            ElseIf BMOAdmin3x.varItemPrinterLayout = "Layout 3" Then
+            ElseIf WELSALIXAdmin3x.varItemPrinterLayout = "Layout 3" Then
                 strKitchenPrint = reportPrint.prepareKitchenItemStringLayout3(posuuid, "", cboCategory.SelectedValue, "", 0, 0)
 
             End If
             ' Custom layouts print the report file on the item printer, and the text string is not
             ' used.
-            If BMOAdmin3x.varItemPrinterLayout = "Custom Layout" Then 'Custom Layout
+            If WELSALIXAdmin3x.varItemPrinterLayout = "Custom Layout" Then 'Custom Layout
                 Dim rptDB As New clsReportDB
-                Dim rpt As DevExpress.XtraReports.UI.XtraReport = DevExpress.XtraReports.UI.XtraReport.FromFile(BMOAdmin3x.varKitchenCustomLayoutCustomer, True)
+                Dim rpt As DevExpress.XtraReports.UI.XtraReport = DevExpress.XtraReports.UI.XtraReport.FromFile(WELSALIXAdmin3x.varKitchenCustomLayoutCustomer, True)
                 rpt.DataSource = dt
                 Dim printtool As New DevExpress.XtraReports.UI.ReportPrintTool(rpt)
-                printtool.Print(BMOAdmin3x.varItemPrinterSetting.PrinterName)
+                printtool.Print(WELSALIXAdmin3x.varItemPrinterSetting.PrinterName)
             Else
                 reportPrint.g_dataToPrint = strKitchenPrint
 

@@ -25,16 +25,16 @@ Public Class frmRFIDPayment
             ' Two characters or fewer count as a stray Return, not a card. Either way str is
             ' cleared below.
             If str.Length > 2 Then
-                str = BMOAdmin3x.RFIDremoveLeadingTrailingChar(str)
+                str = WELSALIXAdmin3x.RFIDremoveLeadingTrailingChar(str)
 
                 customeruuid = contact_dll.selectContactbyMemNo_returnuuid(str)
 
                 If customeruuid = "" Then
                     clsTopMostMessageBox.Show("", "Customer not found", MessageBoxButtons.OK, MessageBoxIcon.Hand)
-                ElseIf BMOAdmin3x.varSetRFIDAllowedTime = True And BMOAdmin3x.varRFIDByPassAllowedTime <> "" Then
+                ElseIf WELSALIXAdmin3x.varSetRFIDAllowedTime = True And WELSALIXAdmin3x.varRFIDByPassAllowedTime <> "" Then
                     ' This is a substring test on a plain string, so any bypass entry containing
                     ' the uuid lets the card skip the allowed-hours check.
-                    If BMOAdmin3x.varRFIDByPassAllowedTime.Contains(customeruuid) = True Then
+                    If WELSALIXAdmin3x.varRFIDByPassAllowedTime.Contains(customeruuid) = True Then
                         frmPOS25x.leContacts.EditValue = customeruuid
                         ' Payment runs only if the sale has lines. Otherwise the contact is just
                         ' selected.
@@ -102,7 +102,7 @@ Public Class frmRFIDPayment
             Dim row As DataRow = frmPOS25x.gvPOS.GetDataRow(q)
             If row("itemuuid") = prepaidItemUuid Then
                 frmPOS25x.gvPOS.DeleteRow(q)
-                If BMOAdmin3x.varDualScreen = True Then
+                If WELSALIXAdmin3x.varDualScreen = True Then
                     Try
                         ' This assumes the second display lists items in the same order as gvPOS.
                         ' A failed removal is ignored.
@@ -133,7 +133,7 @@ Public Class frmRFIDPayment
         ' also ends here.
         If Val(cutomerPrepaid) = 0 Then
             MsgBox("Balance is zero or no customer selected")
-            If BMOAdmin3x.varRFIDPayKeepOpen Then
+            If WELSALIXAdmin3x.varRFIDPayKeepOpen Then
                 Exit Sub
             Else
                 Me.Close()
@@ -152,7 +152,7 @@ Public Class frmRFIDPayment
             frmInvSetting.ShowDialog()
         Else
 
-            If BMOAdmin3x.varLimitPrepaidEachTrans = True Or BMOAdmin3x.varLimitPrepaidEachDay = True Then
+            If WELSALIXAdmin3x.varLimitPrepaidEachTrans = True Or WELSALIXAdmin3x.varLimitPrepaidEachDay = True Then
 
                 Dim zero As String
                 Dim cur_deposit, bal As Double
@@ -169,13 +169,13 @@ Public Class frmRFIDPayment
                 ' include an earlier prepaid deduction.
                 pos_cls.removeItemFromPOSByitemuuid(prepaidItemUuid)
                 pos_cls.calcAll()
-                If BMOAdmin3x.varLimitPrepaidEachTrans = True Then
+                If WELSALIXAdmin3x.varLimitPrepaidEachTrans = True Then
                     Dim c = contact_dll.selectContact(getPOSfrm().leContacts.EditValue, False)
 
                     Dim max As Double = 0
                     Dim maxType As String = ""
                     pos_cls.getMembershipMaxPrepaidLimitTrans(c.membership_category_uuid, max, maxType)
-                    If BMOAdmin3x.varMaxPrepaidEachTrans > 0 Or max > 0 Then
+                    If WELSALIXAdmin3x.varMaxPrepaidEachTrans > 0 Or max > 0 Then
                         Dim grandTotal As Double = frmPOS25x.posReceipt.grandTotal
                         ' A membership-category limit takes priority over the global per-sale
                         ' limit.
@@ -188,10 +188,10 @@ Public Class frmRFIDPayment
                             End If
                         Else
 
-                            If BMOAdmin3x.varMaxPrepaidEachTransType = "Percentage" Then
-                                bal = Val((grandTotal * BMOAdmin3x.varMaxPrepaidEachTrans / 100).ToString("0.00"))
+                            If WELSALIXAdmin3x.varMaxPrepaidEachTransType = "Percentage" Then
+                                bal = Val((grandTotal * WELSALIXAdmin3x.varMaxPrepaidEachTrans / 100).ToString("0.00"))
                             Else
-                                bal = BMOAdmin3x.varMaxPrepaidEachTrans
+                                bal = WELSALIXAdmin3x.varMaxPrepaidEachTrans
                             End If
                         End If
 
@@ -204,15 +204,15 @@ Public Class frmRFIDPayment
                 End If
                 Dim limitToday As Double
                 limitToday = 0
-                If BMOAdmin3x.varLimitPrepaidEachDay = True Then
+                If WELSALIXAdmin3x.varLimitPrepaidEachDay = True Then
                     Dim c = contact_dll.selectContact(getPOSfrm().leContacts.EditValue, False)
                     Dim MaxPerDayByMembership As Double = pos_cls.getMembershipMaxPrepaidLimitDay(c.membership_category_uuid)
                     ' If no daily max is configured, bal keeps the per-sale figure from above, and
                     ' that figure is then reduced by today's usage.
                     If MaxPerDayByMembership <> 0 Then
                         bal = MaxPerDayByMembership
-                    ElseIf BMOAdmin3x.varMaxPrepaidEachDay > 0 Then
-                        bal = BMOAdmin3x.varMaxPrepaidEachDay
+                    ElseIf WELSALIXAdmin3x.varMaxPrepaidEachDay > 0 Then
+                        bal = WELSALIXAdmin3x.varMaxPrepaidEachDay
                     End If
                     Dim totalPrepaidUsedToday As Double = pos_cls.getTotalPrepaidUsedToday(customeruuid)
                     bal = bal - totalPrepaidUsedToday
@@ -229,12 +229,12 @@ Public Class frmRFIDPayment
                 End If
 
                 ' The monthly check runs only inside the per-sale/daily block.
-                If BMOAdmin3x.varLimitPrepaidEachMonth = True Then
+                If WELSALIXAdmin3x.varLimitPrepaidEachMonth = True Then
                     Dim c = contact_dll.selectContact(getPOSfrm().leContacts.EditValue, False)
-                    Dim maxPerMonth As Double = BMOAdmin3x.varMaxPrepaidEachMonth
+                    Dim maxPerMonth As Double = WELSALIXAdmin3x.varMaxPrepaidEachMonth
                     ' When the daily limit is on, the monthly figure starts from today's remaining
                     ' amount, not from the configured monthly max.
-                    If BMOAdmin3x.varLimitPrepaidEachDay = True Then
+                    If WELSALIXAdmin3x.varLimitPrepaidEachDay = True Then
                         If maxPerMonth > limitToday Then maxPerMonth = limitToday
                     End If
 
@@ -253,7 +253,7 @@ Public Class frmRFIDPayment
                 price = ""
                 isAllow = False
                 convert = inventory3x_cls.getItemTax(prepaidItemUuid, price, isAllow)
-                If BMOAdmin3x.varPrepaidChargeTax = True And price.Contains("Inclusive") = False Then
+                If WELSALIXAdmin3x.varPrepaidChargeTax = True And price.Contains("Inclusive") = False Then
                     ' The prepaid line is a negative price that cancels the amount due. Example:
                     ' grandTotal 50, extraDisc 5 and tax 3 give -48.00 here, or -45.00 on the
                     ' branch below.
@@ -298,7 +298,7 @@ Public Class frmRFIDPayment
                                                prepaidItemUuid,
                                                zero,
                                                itemcode,
-                                               BMO3x.locuuid,
+                                               WELSALIX3x.locuuid,
                                                line_unit_uuid,
                                                item_name,
                                                tag,
@@ -307,12 +307,12 @@ Public Class frmRFIDPayment
                     ' A roundUp above 0 after the prepaid line means a shortfall remains. The
                     ' default payment type is swapped to the fallback only for this call, then
                     ' restored, because it is a shared setting.
-                    If BMOAdmin3x.varPrepaidInsufficientEnabled And frmPOS25x.posReceipt.roundUp > 0 Then
+                    If WELSALIXAdmin3x.varPrepaidInsufficientEnabled And frmPOS25x.posReceipt.roundUp > 0 Then
 
-                        Dim varDefaultPaymentType1x As Integer = BMOAdmin3x.varDefaultPaymentType
-                        BMOAdmin3x.varDefaultPaymentType = BMOAdmin3x.varPrepaidInsufficient
+                        Dim varDefaultPaymentType1x As Integer = WELSALIXAdmin3x.varDefaultPaymentType
+                        WELSALIXAdmin3x.varDefaultPaymentType = WELSALIXAdmin3x.varPrepaidInsufficient
                         frmPOS25x.btnFrontOtherTrigger()
-                        BMOAdmin3x.varDefaultPaymentType = varDefaultPaymentType1x
+                        WELSALIXAdmin3x.varDefaultPaymentType = varDefaultPaymentType1x
                     Else
                         frmPOS25x.operationreturnS = pos_cls.pos_btnCashClick(frmPOS25x.POSds, False, False, False, False, "")
                         frmPOS25x.operationType = "Cash"
@@ -334,16 +334,16 @@ Public Class frmRFIDPayment
                                            prepaidItemUuid,
                                            zero,
                                            itemcode,
-                                           BMO3x.locuuid,
+                                           WELSALIX3x.locuuid,
                                            line_unit_uuid,
                                            item_name,
                                            tag,
                                            "", "", 1, "0.0", "0.0", "", False, False, True, False, True, False, "", "", "", "", False)
-                If BMOAdmin3x.varPrepaidInsufficientEnabled Then
-                    Dim varDefaultPaymentType1x As Integer = BMOAdmin3x.varDefaultPaymentType
-                    BMOAdmin3x.varDefaultPaymentType = BMOAdmin3x.varPrepaidInsufficient
+                If WELSALIXAdmin3x.varPrepaidInsufficientEnabled Then
+                    Dim varDefaultPaymentType1x As Integer = WELSALIXAdmin3x.varDefaultPaymentType
+                    WELSALIXAdmin3x.varDefaultPaymentType = WELSALIXAdmin3x.varPrepaidInsufficient
                     frmPOS25x.btnFrontOtherTrigger()
-                    BMOAdmin3x.varDefaultPaymentType = varDefaultPaymentType1x
+                    WELSALIXAdmin3x.varDefaultPaymentType = varDefaultPaymentType1x
                 Else
                     ' The prepaid line stays on the sale. Only the message is shown, and no
                     ' payment is triggered.
@@ -356,7 +356,7 @@ Public Class frmRFIDPayment
                 Dim tax As Decimal
                 Dim isAllow As Boolean = Nothing
                 tax = inventory3x_cls.getItemTax(prepaidItemUuid, price, isAllow)
-                If BMOAdmin3x.varPrepaidChargeTax = True And price.Contains("Inclusive") = False Then
+                If WELSALIXAdmin3x.varPrepaidChargeTax = True And price.Contains("Inclusive") = False Then
                     zero = (-1 * (frmPOS25x.posReceipt.grandTotal - frmPOS25x.posReceipt.extraDisc + frmPOS25x.posReceipt.tax)).ToString("0.00")
                 Else
                     zero = (-1 * (frmPOS25x.posReceipt.grandTotal - frmPOS25x.posReceipt.extraDisc)).ToString("0.00")
@@ -388,7 +388,7 @@ Public Class frmRFIDPayment
                                            prepaidItemUuid,
                                            zero,
                                            itemcode,
-                                           BMO3x.locuuid,
+                                           WELSALIX3x.locuuid,
                                            itemUUID,
                                            item_name,
                                            tag,
@@ -404,7 +404,7 @@ Public Class frmRFIDPayment
 
         ' The form closes after each payment attempt unless the keep-open setting is on. Errors
         ' shown in KeyDown leave it open.
-        If BMOAdmin3x.varRFIDPayKeepOpen = True Then
+        If WELSALIXAdmin3x.varRFIDPayKeepOpen = True Then
         Else
             Me.Close()
         End If

@@ -306,7 +306,7 @@ Partial Public Class frmReports
         Catch ex As Exception
         End Try
         If posuuid = "" Then Exit Sub
-        Dim content1 As clsReceipt3x.receiptContent
+        Dim content1 As clsReportPrinter3x.receiptContent
         content1.ItemDetails = True
         content1.TransInfo = True
         runningReceipt3x.printItem(posuuid, content1, WELSALIXAdmin3x.varItemPrinterSetting)

@@ -199,46 +199,46 @@ Partial Public Class frmRunner
         ' The string round trip sets the time to midnight today. CDate parses with the current
         ' culture, so the month abbreviation written by ToString must read back in that culture.
         DateTimePicker1.Value = CDate(DateTime.Now.ToString("dd MMM yyyy 00:00"))
-        If BMOAdmin3x.varSharedImages Then
-            generalImgPath = BMOAdmin3x.varSharedFolder & "\img"
+        If WELSALIXAdmin3x.varSharedImages Then
+            generalImgPath = WELSALIXAdmin3x.varSharedFolder & "\img"
         End If
-        If BMOAdmin3x.varSharedAdmin Then
-            generalAdminFileLoc = BMOAdmin3x.varSharedFolder & "\oldbad.inf"
+        If WELSALIXAdmin3x.varSharedAdmin Then
+            generalAdminFileLoc = WELSALIXAdmin3x.varSharedFolder & "\oldbad.inf"
         End If
 
         ' The shared-folder paths must be set first because they are handed to this constructor.
-        BMO3x = New ixlavel.BmoOnline(BMOAdmin3x.getAdminID(), BMOAdmin3x.getCompanyID(), BMOAdmin3x.varAPIKey, BMOAdmin3x.getBranchID(),
-                                          BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc, generalAdminFileLoc, tLabel, generalImgPath, BMOAdmin3x.varBMOLink, BMOAdmin3x.varTerminalNo)
+        WELSALIX3x = New ixlavel.BmoOnline(WELSALIXAdmin3x.getAdminID(), WELSALIXAdmin3x.getCompanyID(), WELSALIXAdmin3x.varAPIKey, WELSALIXAdmin3x.getBranchID(),
+                                          WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, generalAdminFileLoc, tLabel, generalImgPath, WELSALIXAdmin3x.varBMOLink, WELSALIXAdmin3x.varTerminalNo)
 
         Dim dbNameCountry As String = ""
 
         ' The location falls back from the runner setting, to the default location, to the name
         ' looked up from the branch.
-        If BMOAdmin3x.varRunnerInvLoc <> "" Then
-            dbNameCountry = BMOAdmin3x.varRunnerInvLoc
-        ElseIf BMOAdmin3x.varRunnerInvLoc = "" And BMOAdmin3x.varDefLoc <> "" Then
-            dbNameCountry = BMOAdmin3x.varDefLoc
-        ElseIf BMOAdmin3x.varRunnerInvLoc = "" Then
-            dbNameCountry = BMO3x.getLocNameFromBranchID(BMOAdmin3x.getBranchID())
+        If WELSALIXAdmin3x.varRunnerInvLoc <> "" Then
+            dbNameCountry = WELSALIXAdmin3x.varRunnerInvLoc
+        ElseIf WELSALIXAdmin3x.varRunnerInvLoc = "" And WELSALIXAdmin3x.varDefLoc <> "" Then
+            dbNameCountry = WELSALIXAdmin3x.varDefLoc
+        ElseIf WELSALIXAdmin3x.varRunnerInvLoc = "" Then
+            dbNameCountry = WELSALIX3x.getLocNameFromBranchID(WELSALIXAdmin3x.getBranchID())
         End If
 
         ' On a wrong username or password the method returns with the form still open. None of the
         ' helpers below are created and no job runs.
-        If BMO3x.validateUser(BMOAdmin3x.varRunnerUserName.ToLower, BMOAdmin3x.varRunnerPassword.ToLower, dbNameCountry) = False Then
+        If WELSALIX3x.validateUser(WELSALIXAdmin3x.varRunnerUserName.ToLower, WELSALIXAdmin3x.varRunnerPassword.ToLower, dbNameCountry) = False Then
             MsgBox("Runner username and password wrong, please modify setting")
             Return
         End If
 
-        ' These helpers read company, branch and admin values from BMO3x, so they must be built
+        ' These helpers read company, branch and admin values from WELSALIX3x, so they must be built
         ' after it.
-        email_cls = New ixlavel.Email(db_conn, BMO3x, BMOAdmin3x.varAPIKey, BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc, BMOAdmin3x)
-        inventory3x_cls = New clsInventory3x(sqlceloc, BMO3x.companyid, BMO3x.locuuid, BMO3x.currentAdminID, BMO3x.getPermission(BMO3x.perm_Item_serial_online))
-        contact_dll = New ixlavel.Contacts(BMO3x, BMO3x.companyid, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc)
-        alert_dll = New ixlavel.clsAlert3x(db_conn, BMO3x, BMOAdmin3x, sqlceloc, sqlServerloc, BMOAdmin3x.varAlertPushNotification)
+        email_cls = New ixlavel.Email(db_conn, WELSALIX3x, WELSALIXAdmin3x.varAPIKey, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIXAdmin3x)
+        inventory3x_cls = New clsInventory3x(sqlceloc, WELSALIX3x.companyid, WELSALIX3x.locuuid, WELSALIX3x.currentAdminID, WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online))
+        contact_dll = New ixlavel.Contacts(WELSALIX3x, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc)
+        alert_dll = New ixlavel.clsAlert3x(db_conn, WELSALIX3x, WELSALIXAdmin3x, sqlceloc, sqlServerloc, WELSALIXAdmin3x.varAlertPushNotification)
         pos_cls = New clsPOS
-        pettycash3x_dll = New ixlavel.PettyCash(db_conn, BMO3x.currentAdminID, BMO3x.companyid, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency,
-                                                    sqlceloc, sqlServerloc, BMO3x.currentBranchUUID, BMO3x.branch_config, BMOAdmin3x.varTerminalNo)
-        category_dll = New ixlavel.Category(db_conn, BMO3x.currentAdminID, BMO3x.companyid, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc, BMO3x.currentBranchUUID, BMO3x.branch_config)
+        pettycash3x_dll = New ixlavel.PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency,
+                                                    sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, WELSALIXAdmin3x.varTerminalNo)
+        category_dll = New ixlavel.Category(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config)
 
 
         ' The copy is made only when the file is missing, and overwrite is False, so an existing
@@ -246,15 +246,15 @@ Partial Public Class frmRunner
         If Not IO.File.Exists(DBloc & "\lzdb.sdf") Then
             IO.File.Copy(Application.StartupPath() & "\lzdb.sdf", DBloc & "\lzdb.sdf", False)
         End If
-        DB = New lzDB(SettingLoc, BMOAdmin3x.varServerIP, BMOAdmin3x.varServerPort, BMOAdmin3x.varServerUser,
-                      BMOAdmin3x.varServerPwd, BMOAdmin3x.varServerDBName, db_connlz)
-        reportprinter_dll = New ixlavel.clsReportPrinter(db_conn, BMO3x, BMOAdmin3x, pettycash3x_dll, contact_dll, category_dll, db_connlz)
+        DB = New lzDB(SettingLoc, WELSALIXAdmin3x.varServerIP, WELSALIXAdmin3x.varServerPort, WELSALIXAdmin3x.varServerUser,
+                      WELSALIXAdmin3x.varServerPwd, WELSALIXAdmin3x.varServerDBName, db_connlz)
+        reportprinter_dll = New ixlavel.clsReportPrinter(db_conn, WELSALIX3x, WELSALIXAdmin3x, pettycash3x_dll, contact_dll, category_dll, db_connlz)
 
         ' The SMS response check runs only when both the username and the password are set.
-        If BMOAdmin3x.variSMSusername <> "" And BMOAdmin3x.variSMSpassword <> "" Then
-            Dim ismsClient As Isms = New Isms(BMO3x, BMO3x.currentAdminID, BMO3x.companyid, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc, BMOAdmin3x.variSMSusername, BMOAdmin3x.variSMSpassword, BMOAdmin3x.varARKey, BMOAdmin3x.varSMSheader)
+        If WELSALIXAdmin3x.variSMSusername <> "" And WELSALIXAdmin3x.variSMSpassword <> "" Then
+            Dim ismsClient As Isms = New Isms(WELSALIX3x, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIXAdmin3x.variSMSusername, WELSALIXAdmin3x.variSMSpassword, WELSALIXAdmin3x.varARKey, WELSALIXAdmin3x.varSMSheader)
 
-            Dim i_response As Integer = ismsClient.getISMS_AT_Response(BMOAdmin3x.variSMSusername, BMOAdmin3x.variSMSpassword)
+            Dim i_response As Integer = ismsClient.getISMS_AT_Response(WELSALIXAdmin3x.variSMSusername, WELSALIXAdmin3x.variSMSpassword)
             If i_response > 0 Then
                 lstTasks.Items.Add("Found " & CStr(i_response) & " SMS MO response ")
                 lstTasks.TopIndex = lstTasks.Items.Count - 1
@@ -267,7 +267,7 @@ Partial Public Class frmRunner
 
         ' A runnerwindow value of 1 starts the form minimized, and any other value starts it
         ' normal.
-        If BMOAdmin3x.runnerwindow = 1 Then
+        If WELSALIXAdmin3x.runnerwindow = 1 Then
             Me.WindowState = FormWindowState.Minimized
         Else
             Me.WindowState = FormWindowState.Normal
@@ -275,91 +275,91 @@ Partial Public Class frmRunner
 
         generateReceiptForRecurrence()
 
-        If BMOAdmin3x.varEnableMembershipReminder1 Then
-            Member_expired_daysAlert(BMOAdmin3x.varMembershipReminderDay1, 1)
+        If WELSALIXAdmin3x.varEnableMembershipReminder1 Then
+            Member_expired_daysAlert(WELSALIXAdmin3x.varMembershipReminderDay1, 1)
         End If
-        If BMOAdmin3x.varEnableMembershipReminder2 Then
-            Member_expired_daysAlert(BMOAdmin3x.varMembershipReminderDay2, 2)
+        If WELSALIXAdmin3x.varEnableMembershipReminder2 Then
+            Member_expired_daysAlert(WELSALIXAdmin3x.varMembershipReminderDay2, 2)
         End If
-        If BMOAdmin3x.varEnableMembershipReminder3 Then
-            Member_expired_daysAlert(BMOAdmin3x.varMembershipReminderDay3, 3)
+        If WELSALIXAdmin3x.varEnableMembershipReminder3 Then
+            Member_expired_daysAlert(WELSALIXAdmin3x.varMembershipReminderDay3, 3)
         End If
         ' Collective reset wins when both are enabled, so only one of the two runs.
-        If BMOAdmin3x.varPrepaidResetCollectively Then
+        If WELSALIXAdmin3x.varPrepaidResetCollectively Then
             prepaidCreditResetCollectively()
-        ElseIf BMOAdmin3x.varPrepaidResetIndividually Then
+        ElseIf WELSALIXAdmin3x.varPrepaidResetIndividually Then
             prepaidCreditResetIndividually()
         End If
-        If BMOAdmin3x.varEnableMFGExpiryReminder1 Then
-            mfg_expired_daysAlert(BMOAdmin3x.varMFGExpiryReminderDay1, clsAlert3x.alertType.item_mfg_expired1)
+        If WELSALIXAdmin3x.varEnableMFGExpiryReminder1 Then
+            mfg_expired_daysAlert(WELSALIXAdmin3x.varMFGExpiryReminderDay1, clsAlert3x.alertType.item_mfg_expired1)
         End If
-        If BMOAdmin3x.varEnableMFGExpiryReminder2 Then
-            mfg_expired_daysAlert(BMOAdmin3x.varMFGExpiryReminderDay2, clsAlert3x.alertType.item_mfg_expired7)
+        If WELSALIXAdmin3x.varEnableMFGExpiryReminder2 Then
+            mfg_expired_daysAlert(WELSALIXAdmin3x.varMFGExpiryReminderDay2, clsAlert3x.alertType.item_mfg_expired7)
         End If
-        If BMOAdmin3x.varEnableMFGExpiryReminder3 Then
-            mfg_expired_daysAlert(BMOAdmin3x.varMFGExpiryReminderDay3, clsAlert3x.alertType.item_mfg_expired14)
+        If WELSALIXAdmin3x.varEnableMFGExpiryReminder3 Then
+            mfg_expired_daysAlert(WELSALIXAdmin3x.varMFGExpiryReminderDay3, clsAlert3x.alertType.item_mfg_expired14)
         End If
-        If BMOAdmin3x.varEnableCustomExpiryReminder1 Then
-            custom_expired_daysAlert(BMOAdmin3x.varCustomExpiryReminderDay1, clsAlert3x.alertType.item_custom_expired1)
+        If WELSALIXAdmin3x.varEnableCustomExpiryReminder1 Then
+            custom_expired_daysAlert(WELSALIXAdmin3x.varCustomExpiryReminderDay1, clsAlert3x.alertType.item_custom_expired1)
         End If
-        If BMOAdmin3x.varEnableCustomExpiryReminder1 Then
-            custom_expired_daysAlert(BMOAdmin3x.varCustomExpiryReminderDay2, clsAlert3x.alertType.item_custom_expired7)
+        If WELSALIXAdmin3x.varEnableCustomExpiryReminder1 Then
+            custom_expired_daysAlert(WELSALIXAdmin3x.varCustomExpiryReminderDay2, clsAlert3x.alertType.item_custom_expired7)
         End If
-        If BMOAdmin3x.varEnableCustomExpiryReminder1 Then
-            custom_expired_daysAlert(BMOAdmin3x.varCustomExpiryReminderDay3, clsAlert3x.alertType.item_custom_expired14)
+        If WELSALIXAdmin3x.varEnableCustomExpiryReminder1 Then
+            custom_expired_daysAlert(WELSALIXAdmin3x.varCustomExpiryReminderDay3, clsAlert3x.alertType.item_custom_expired14)
         End If
         ' Road tax alerts use fixed offsets of 5, 3 and 1 days rather than settings.
         road_tax_expired_daysAlert(5)
         road_tax_expired_daysAlert(3)
         road_tax_expired_daysAlert(1)
 
-        If BMOAdmin3x.varEmailReport <> "" Then
+        If WELSALIXAdmin3x.varEmailReport <> "" Then
             autoEmailReport("day")
         End If
-        If BMOAdmin3x.varSendLastWeekReport Then
+        If WELSALIXAdmin3x.varSendLastWeekReport Then
             autoEmailReport("weekly")
         End If
-        If BMOAdmin3x.varSendLastMonthReport Then
+        If WELSALIXAdmin3x.varSendLastMonthReport Then
             autoEmailReport("monthly")
         End If
-        If BMOAdmin3x.varEmailVendorReport <> "" Then
+        If WELSALIXAdmin3x.varEmailVendorReport <> "" Then
             autoEmailVendorReport("day")
         End If
         ' Weekly and monthly vendor reports also need a vendor report address, while the day
         ' report checks only the address.
-        If BMOAdmin3x.varSendLastWeekReport And BMOAdmin3x.varEmailVendorReport <> "" Then
+        If WELSALIXAdmin3x.varSendLastWeekReport And WELSALIXAdmin3x.varEmailVendorReport <> "" Then
             autoEmailVendorReport("weekly")
         End If
-        If BMOAdmin3x.varSendLastMonthReport And BMOAdmin3x.varEmailVendorReport <> "" Then
+        If WELSALIXAdmin3x.varSendLastMonthReport And WELSALIXAdmin3x.varEmailVendorReport <> "" Then
             autoEmailVendorReport("monthly")
         End If
 
-        If BMOAdmin3x.varLocalReport <> "" Then
+        If WELSALIXAdmin3x.varLocalReport <> "" Then
             autoGenerateReport()
         End If
 
 
-        If BMOAdmin3x.varEnableVendorReorderStockEmail Then
+        If WELSALIXAdmin3x.varEnableVendorReorderStockEmail Then
             vendorReorderEmailAlert()
         End If
 
-        If BMOAdmin3x.varEnableItemUnderSalesEmail Then
+        If WELSALIXAdmin3x.varEnableItemUnderSalesEmail Then
             itemUnderSalesEmailAlert(False)
         End If
 
-        If BMOAdmin3x.varEnableStockSummaryEmail Then
+        If WELSALIXAdmin3x.varEnableStockSummaryEmail Then
             stockSummaryAlert()
         End If
 
 
-        If BMOAdmin3x.varEnableBirthdayReminder1 Then
-            birthdayReminder(BMOAdmin3x.varBirthdayReminderDay1, 1)
+        If WELSALIXAdmin3x.varEnableBirthdayReminder1 Then
+            birthdayReminder(WELSALIXAdmin3x.varBirthdayReminderDay1, 1)
         End If
-        If BMOAdmin3x.varEnableBirthdayReminder2 Then
-            birthdayReminder(BMOAdmin3x.varBirthdayReminderDay2, 2)
+        If WELSALIXAdmin3x.varEnableBirthdayReminder2 Then
+            birthdayReminder(WELSALIXAdmin3x.varBirthdayReminderDay2, 2)
         End If
-        If BMOAdmin3x.varEnableBirthdayReminder3 Then
-            birthdayReminder(BMOAdmin3x.varBirthdayReminderDay3, 3)
+        If WELSALIXAdmin3x.varEnableBirthdayReminder3 Then
+            birthdayReminder(WELSALIXAdmin3x.varBirthdayReminderDay3, 3)
         End If
 
 
@@ -369,39 +369,39 @@ Partial Public Class frmRunner
         uploadOneUtamaZeroSalesRecord()
         service_history_reminder()
 
-        If BMOAdmin3x.varLayoutEnableCountDown Or BMOAdmin3x.varLayoutReminder Then
+        If WELSALIXAdmin3x.varLayoutEnableCountDown Or WELSALIXAdmin3x.varLayoutReminder Then
             layoutReminder()
         End If
 
 
-        If BMOAdmin3x.varEnableCustomerNoTransAlert1 Then
-            customerNoTransReminder(BMOAdmin3x.varCustomerNoTransAlert1, clsAlert3x.alertType.customer_not_tran_1)
+        If WELSALIXAdmin3x.varEnableCustomerNoTransAlert1 Then
+            customerNoTransReminder(WELSALIXAdmin3x.varCustomerNoTransAlert1, clsAlert3x.alertType.customer_not_tran_1)
         End If
-        If BMOAdmin3x.varEnableCustomerNoTransAlert2 Then
-            customerNoTransReminder(BMOAdmin3x.varCustomerNoTransAlert2, clsAlert3x.alertType.customer_not_tran_2)
+        If WELSALIXAdmin3x.varEnableCustomerNoTransAlert2 Then
+            customerNoTransReminder(WELSALIXAdmin3x.varCustomerNoTransAlert2, clsAlert3x.alertType.customer_not_tran_2)
         End If
-        If BMOAdmin3x.varEnableCustomerNoTransAlert3 Then
-            customerNoTransReminder(BMOAdmin3x.varCustomerNoTransAlert3, clsAlert3x.alertType.customer_not_tran_3)
-        End If
-
-        If BMOAdmin3x.varEnableCustomerAgingAlert1 Then
-            customerAgingAlert(BMOAdmin3x.varCustomerAgingAlert1, clsAlert3x.alertType.customer_aging_1)
-        End If
-        If BMOAdmin3x.varEnableCustomerAgingAlert2 Then
-            customerAgingAlert(BMOAdmin3x.varCustomerAgingAlert2, clsAlert3x.alertType.customer_aging_2)
-        End If
-        If BMOAdmin3x.varEnableCustomerAgingAlert3 Then
-            customerAgingAlert(BMOAdmin3x.varCustomerAgingAlert3, clsAlert3x.alertType.customer_aging_3)
+        If WELSALIXAdmin3x.varEnableCustomerNoTransAlert3 Then
+            customerNoTransReminder(WELSALIXAdmin3x.varCustomerNoTransAlert3, clsAlert3x.alertType.customer_not_tran_3)
         End If
 
-        If BMOAdmin3x.varEnableVehicleNextServiceReminder1 Then
-            vehicleNextServiceReminder(BMOAdmin3x.varVehicleNextServiceReminderDay1, clsAlert3x.alertType.vehicle_next_service_dateline_1)
+        If WELSALIXAdmin3x.varEnableCustomerAgingAlert1 Then
+            customerAgingAlert(WELSALIXAdmin3x.varCustomerAgingAlert1, clsAlert3x.alertType.customer_aging_1)
         End If
-        If BMOAdmin3x.varEnableVehicleNextServiceReminder2 Then
-            vehicleNextServiceReminder(BMOAdmin3x.varVehicleNextServiceReminderDay2, clsAlert3x.alertType.vehicle_next_service_dateline_2)
+        If WELSALIXAdmin3x.varEnableCustomerAgingAlert2 Then
+            customerAgingAlert(WELSALIXAdmin3x.varCustomerAgingAlert2, clsAlert3x.alertType.customer_aging_2)
         End If
-        If BMOAdmin3x.varEnableVehicleNextServiceReminder3 Then
-            vehicleNextServiceReminder(BMOAdmin3x.varVehicleNextServiceReminderDay3, clsAlert3x.alertType.vehicle_next_service_dateline_3)
+        If WELSALIXAdmin3x.varEnableCustomerAgingAlert3 Then
+            customerAgingAlert(WELSALIXAdmin3x.varCustomerAgingAlert3, clsAlert3x.alertType.customer_aging_3)
+        End If
+
+        If WELSALIXAdmin3x.varEnableVehicleNextServiceReminder1 Then
+            vehicleNextServiceReminder(WELSALIXAdmin3x.varVehicleNextServiceReminderDay1, clsAlert3x.alertType.vehicle_next_service_dateline_1)
+        End If
+        If WELSALIXAdmin3x.varEnableVehicleNextServiceReminder2 Then
+            vehicleNextServiceReminder(WELSALIXAdmin3x.varVehicleNextServiceReminderDay2, clsAlert3x.alertType.vehicle_next_service_dateline_2)
+        End If
+        If WELSALIXAdmin3x.varEnableVehicleNextServiceReminder3 Then
+            vehicleNextServiceReminder(WELSALIXAdmin3x.varVehicleNextServiceReminderDay3, clsAlert3x.alertType.vehicle_next_service_dateline_3)
         End If
         serviceHistoryTaskDueDate(clsAlert3x.alertType.thisSqcHaveTask)
         vehicleNextServiceDate(ixlavel.clsAlert3x.alertType.vehicle_next_service_date)
@@ -415,7 +415,7 @@ Partial Public Class frmRunner
         Dim cnt As Integer = alert_dll.getUnreadAlertCount_All
         lstTasks.Items.Add("Found " & cnt & " alerts")
         lstTasks.TopIndex = lstTasks.Items.Count - 1
-        If cnt > 0 And BMOAdmin3x.varRunnerPopUpAlert Then
+        If cnt > 0 And WELSALIXAdmin3x.varRunnerPopUpAlert Then
             frmAlert3x.showUnReadOnly = True
             frmAlert3x.dtFr = alert_dll.getUnreadFromDate
             frmAlert3x.dtTo = alert_dll.getUnreadToDate
@@ -427,20 +427,20 @@ Partial Public Class frmRunner
         ' Every alert, report and backup job above has already run by this point. When background
         ' sync is off or there is no internet, the runner closes and exits instead of staying
         ' open.
-        If BMOAdmin3x.backgroundSync And generalFile.checkInternet() Then
+        If WELSALIXAdmin3x.backgroundSync And generalFile.checkInternet() Then
             ' A failed account check also closes and exits, so no sync of any kind runs.
-            If BMO3x.checkAccountActive(tLabel) Then    'license checking
+            If WELSALIX3x.checkAccountActive(tLabel) Then    'license checking
                 Dim rnd As New Random
                 Dim i As Integer = rnd.Next(0, 100)
                 ' i falls in 0 to 99, so a chance of 30 runs the full sync for i from 0 to 29,
                 ' about 30 runs in 100. A chance of 0 never runs it and 100 always does.
-                If i < BMOAdmin3x.varBackgroundSyncFullChance Or BMOAdmin3x.varBackgroundSyncFullChance = 100 Then
+                If i < WELSALIXAdmin3x.varBackgroundSyncFullChance Or WELSALIXAdmin3x.varBackgroundSyncFullChance = 100 Then
                     lstTasks.Items.Add("Start general DB sync.")
                     syncdb()
                 End If
                 ' Attendance sync runs only on the draws that skipped the full sync, so the two
                 ' never start in the same run. At a chance of 100 it never runs.
-                If BMOAdmin3x.varBackgroundSyncAttn And i >= BMOAdmin3x.varBackgroundSyncFullChance And BMOAdmin3x.varBackgroundSyncFullChance <> 100 Then
+                If WELSALIXAdmin3x.varBackgroundSyncAttn And i >= WELSALIXAdmin3x.varBackgroundSyncFullChance And WELSALIXAdmin3x.varBackgroundSyncFullChance <> 100 Then
                     lstTasks.Items.Add("Start attendance sync.")
                     syncAttn()
                 End If
@@ -448,7 +448,7 @@ Partial Public Class frmRunner
                 Dim cmd As SqlClient.SqlCommand = getCmd()
 
                 cmd.CommandText = "SELECT COUNT(*) as cn from pos p left join pos_uuid pu on pu.pos_uuid = p.posuuid where p.offline =2  or ( pos_uuid is null and (void is null or void = '0') )  and companyid=@companyid"
-                cmd.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                cmd.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                 cmd.Connection.Open()
                 Dim idr As Integer
                 ' The count only feeds the label, and receipt sync starts even when it is zero.
@@ -469,7 +469,7 @@ Partial Public Class frmRunner
     Private Sub syncdb()
         Dim s As New dq()
 
-        Dim ok As Date = BMO3x.expirydate
+        Dim ok As Date = WELSALIX3x.expirydate
 
         ' Nothing is synced once the expiry date has been reached, including a run at the exact
         ' expiry moment.

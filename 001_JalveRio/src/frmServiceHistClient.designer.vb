@@ -31,7 +31,7 @@ Partial Class frmServiceHistClient
         Me.OpenFileDlg = New System.Windows.Forms.OpenFileDialog()
         Me.gcServiceHistClient = New DevExpress.XtraGrid.GridControl()
         Me.gvServiceHistClient = New DevExpress.XtraGrid.Views.Grid.GridView()
-        Me.Bmo3xDataSet = New JalveRio.bmo3xDataSet()
+        Me.Bmo3xDataSet = New JalveRio.welsalix3xDataSet()
         CType(Me.gcServiceHistClient, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.gvServiceHistClient, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Bmo3xDataSet, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -114,5 +114,5 @@ Partial Class frmServiceHistClient
     Friend WithEvents OpenFileDlg As System.Windows.Forms.OpenFileDialog
     Friend WithEvents gcServiceHistClient As DevExpress.XtraGrid.GridControl
     Friend WithEvents gvServiceHistClient As DevExpress.XtraGrid.Views.Grid.GridView
-    Friend WithEvents Bmo3xDataSet As JalveRio.bmo3xDataSet
+    Friend WithEvents Bmo3xDataSet As JalveRio.welsalix3xDataSet
 End Class

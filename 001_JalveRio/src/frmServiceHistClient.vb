@@ -5,7 +5,7 @@ Public Class frmServiceHistClient
 
     Private Sub frmServiceStatus_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' This replaces the TopMost value set in the designer.
-        Me.TopMost = BMOAdmin3x.varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         serviceHistClientDT = New DataTable("servicehist")
         If Not Bmo3xDataSet.Tables.Contains("servicehist") Then
@@ -36,7 +36,7 @@ Public Class frmServiceHistClient
         sSQL = "select '' as no, contacthistory_clientuuid, contacthistory_client_name from contacthistory_client where companyid = @companyid and (offline != '3' or offline is null);"
 
         Dim da As SqlClient.SqlDataAdapter = getAdp(sSQL)
-        da.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+        da.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
         serviceHistClientDT.Clear()
         da.Fill(serviceHistClientDT)
 

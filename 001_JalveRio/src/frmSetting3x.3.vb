@@ -60,8 +60,8 @@ Partial Public Class frmSetting3x
                         If File.Exists(My.Settings.fileLoc + "\sync.inf") Then
                             zip1.AddFile(My.Settings.fileLoc + "\sync.inf")
                         End If
-                        If File.Exists(My.Settings.DBLoc + "\bmo_offline.s3db") Then
-                            zip1.AddFile(My.Settings.DBLoc + "\bmo_offline.s3db")
+                        If File.Exists(My.Settings.DBLoc + "\welsalix_offline.s3db") Then
+                            zip1.AddFile(My.Settings.DBLoc + "\welsalix_offline.s3db")
                         End If
 
                         Dim strFile As String
@@ -187,19 +187,19 @@ Partial Public Class frmSetting3x
         ' Any exception is swallowed without a message, and the boxes keep whatever state they had
         ' reached.
         Try
-            Dim bmo As New ixlavel.BmoOnline(BMOAdmin3x.getAdminID, BMOAdmin3x.getCompanyID,
-                                    BMOAdmin3x.varAPIKey, BMOAdmin3x.getBranchID,
-                                    BMOAdmin3x.varCurrency, sqlceloc,
+            Dim bmo As New ixlavel.BmoOnline(WELSALIXAdmin3x.getAdminID, WELSALIXAdmin3x.getCompanyID,
+                                    WELSALIXAdmin3x.varAPIKey, WELSALIXAdmin3x.getBranchID,
+                                    WELSALIXAdmin3x.varCurrency, sqlceloc,
                                     sqlServerloc,
                                     generalAdminFileLoc, tLabel,
-                                    generalImgPath, BMOAdmin3x.varBMOLink, BMOAdmin3x.varTerminalNo)
+                                    generalImgPath, WELSALIXAdmin3x.varBMOLink, WELSALIXAdmin3x.varTerminalNo)
 
             Dim tag() As String
             Dim dt As DataTable
             ' The same branch is loaded twice. The string array feeds the runner box and the
             ' DataTable binds the default-location box.
-            tag = bmo.loadInventoryLocation(BMOAdmin3x.getBranchID)
-            dt = bmo.loadInventoryLocation_dt(BMOAdmin3x.getBranchID)
+            tag = bmo.loadInventoryLocation(WELSALIXAdmin3x.getBranchID)
+            dt = bmo.loadInventoryLocation_dt(WELSALIXAdmin3x.getBranchID)
 
             cboDefLocation.Items.Clear()
             cboRunnerLoc.Items.Clear()
@@ -218,7 +218,7 @@ Partial Public Class frmSetting3x
             cboDefLocation.DisplayMember = "locname"
             cboDefLocation.ValueMember = "locuuid"
             ' Preselects the saved default location by its UUID.
-            cboDefLocation.SelectedValue = BMOAdmin3x.varDefLocUUID
+            cboDefLocation.SelectedValue = WELSALIXAdmin3x.varDefLocUUID
 
         Catch ex As Exception
 
@@ -491,13 +491,13 @@ Partial Public Class frmSetting3x
     End Sub
 
     Private Sub populateCategory()
-        If BMO3x IsNot Nothing Then
+        If WELSALIX3x IsNot Nothing Then
             Dim dt As New DataTable
             ' The null checks are needed because an SQL comparison with NULL is never true.
             ' Without them, rows with no delete date or no offline value would drop out.
             Dim query As String = "Select categoryuuid, category From itemcategory where  companyid=@companyid AND (datedelete is null or datedelete ='' or datedelete<'2010-01-01 00:00:01') and (offline <> '3' or offline is null) order by category;"
             Dim da As SqlClient.SqlDataAdapter = getAdp(query)
-            da.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+            da.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
             da.Fill(dt)
 
             cboCategoryDiscount.DataSource = dt

@@ -15,7 +15,7 @@ Partial Public Class frmSetting3x
 
     Partial Friend Class em
             ''' <summary>
-            ''' Each handler in this class writes straight into BMOAdmin3x as its control changes.
+            ''' Each handler in this class writes straight into WELSALIXAdmin3x as its control changes.
             ''' Nothing is persisted until saveSetting_Adhoc runs, and in this class only the reset
             ''' button calls it.
             ''' </summary>
@@ -39,23 +39,23 @@ Partial Public Class frmSetting3x
 
 
             ''' <summary>
-            ''' Fills the connection boxes with a preset and then copies them into BMOAdmin3x, so
+            ''' Fills the connection boxes with a preset and then copies them into WELSALIXAdmin3x, so
             ''' the fields and the globals hold the same values. The values are not saved here.
             ''' </summary>
             Public Sub btnOnlineServerLocal_Click(sender As Object, e As EventArgs)
                 txtServerLocal_IP.Text = "(LocalDB)\MSSQLLocalDB"
-                txtServerLocal_DB.Text = "bmo_offline"
+                txtServerLocal_DB.Text = "welsalix_offline"
                 txtServerLocal_Port.Text = "1433"
                 txtServerLocal_User.Text = "posuser"
                 Me.txtServerLocal_Pw.Text = "bmo4 localdb password"
 
                 ' Reads back from the text boxes rather than the literals, so the globals always
                 ' match what is displayed.
-                BMOAdmin3x.varServerIP = txtServerLocal_IP.Text
-                BMOAdmin3x.varServerDBName = txtServerLocal_DB.Text
-                BMOAdmin3x.varServerPort = txtServerLocal_Port.Text
-                BMOAdmin3x.varServerUser = txtServerLocal_User.Text
-                BMOAdmin3x.varServerPwd = txtServerLocal_Pw.Text
+                WELSALIXAdmin3x.varServerIP = txtServerLocal_IP.Text
+                WELSALIXAdmin3x.varServerDBName = txtServerLocal_DB.Text
+                WELSALIXAdmin3x.varServerPort = txtServerLocal_Port.Text
+                WELSALIXAdmin3x.varServerUser = txtServerLocal_User.Text
+                WELSALIXAdmin3x.varServerPwd = txtServerLocal_Pw.Text
             End Sub
 
             ''' <summary>
@@ -63,55 +63,55 @@ Partial Public Class frmSetting3x
             ''' </summary>
             Public Sub btnOnlineServerCloud_Click(sender As Object, e As EventArgs)
                 txtServerLocal_IP.Text = "localhost"
-                txtServerLocal_DB.Text = "bmo_offline"
+                txtServerLocal_DB.Text = "welsalix_offline"
                 txtServerLocal_Port.Text = "3306"
                 txtServerLocal_User.Text = "root"
                 Me.txtServerLocal_Pw.Text = "bmo5 mysql password"
 
-                BMOAdmin3x.varServerIP = txtServerLocal_IP.Text
-                BMOAdmin3x.varServerDBName = txtServerLocal_DB.Text
-                BMOAdmin3x.varServerPort = txtServerLocal_Port.Text
-                BMOAdmin3x.varServerUser = txtServerLocal_User.Text
-                BMOAdmin3x.varServerPwd = txtServerLocal_Pw.Text
+                WELSALIXAdmin3x.varServerIP = txtServerLocal_IP.Text
+                WELSALIXAdmin3x.varServerDBName = txtServerLocal_DB.Text
+                WELSALIXAdmin3x.varServerPort = txtServerLocal_Port.Text
+                WELSALIXAdmin3x.varServerUser = txtServerLocal_User.Text
+                WELSALIXAdmin3x.varServerPwd = txtServerLocal_Pw.Text
             End Sub
 
 
             Public Sub chkAutoSync_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoSync = chkAutoSync.Checked
+                WELSALIXAdmin3x.varAutoSync = chkAutoSync.Checked
             End Sub
 
             Public Sub chkShutDownAfterSync_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varShutDownAfterSync = chkShutDownAfterSync.Checked
+                WELSALIXAdmin3x.varShutDownAfterSync = chkShutDownAfterSync.Checked
             End Sub
 
             Public Sub cboAutoSyncFrequency_SelectedValueChanged(sender As Object, e As EventArgs)
                 ' Stores the displayed text, not the index, so the global holds the label exactly
                 ' as shown in the list.
-                BMOAdmin3x.varAutoSyncFrequency = cboAutoSyncFrequency.Text
+                WELSALIXAdmin3x.varAutoSyncFrequency = cboAutoSyncFrequency.Text
             End Sub
 
             Public Sub numAutoSyncHour_ValueChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoSyncHour = numAutoSyncHour.Value
+                WELSALIXAdmin3x.varAutoSyncHour = numAutoSyncHour.Value
             End Sub
 
             Public Sub numAutoSyncMin_ValueChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoSyncMin = numAutoSyncMin.Value
+                WELSALIXAdmin3x.varAutoSyncMin = numAutoSyncMin.Value
             End Sub
 
             Public Sub cboAMPM_SelectedValueChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoSyncAMPM = cboAMPM.Text
+                WELSALIXAdmin3x.varAutoSyncAMPM = cboAMPM.Text
             End Sub
 
             Public Sub chkAutoSyncAllowDelay_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoSyncAllowDelay = chkAutoSyncAllowDelay.Checked
+                WELSALIXAdmin3x.varAutoSyncAllowDelay = chkAutoSyncAllowDelay.Checked
             End Sub
 
             Public Sub chkShutDownAfterAutoSync_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varShutDownAfterAutoSync = chkShutDownAfterAutoSync.Checked
+                WELSALIXAdmin3x.varShutDownAfterAutoSync = chkShutDownAfterAutoSync.Checked
             End Sub
 
             Public Sub chkPosBorder_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varPosBorder = chkPosBorder.Checked
+                WELSALIXAdmin3x.varPosBorder = chkPosBorder.Checked
             End Sub
 
             Public Sub btnFormBackColor(sender As Object, e As EventArgs)
@@ -123,12 +123,12 @@ Partial Public Class frmSetting3x
                 If colorPicker.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
                     ' Colours are stored as decimal "R,G,B" text with alpha dropped, for example
                     ' "55,97,128", and FromArgb with three parts then gives an opaque colour.
-                    BMOAdmin3x.varThemeBackColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
+                    WELSALIXAdmin3x.varThemeBackColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
 
                     Dim tempColor() As String
                     ' Re-parses the stored string so the preview shows exactly what was saved in
                     ' the global.
-                    tempColor = Split(BMOAdmin3x.varThemeBackColor, ",")
+                    tempColor = Split(WELSALIXAdmin3x.varThemeBackColor, ",")
                     ' The string parts are converted implicitly to Integer. Each must be 0 to 255
                     ' or FromArgb throws ArgumentException.
                     btnOnlineServerLocal.BackColor = Color.FromArgb(tempColor(0), tempColor(1), tempColor(2))
@@ -137,7 +137,7 @@ Partial Public Class frmSetting3x
                     Dim tempForeColor() As String
                     ' varThemeForeColor must already hold three comma-separated parts, or reading
                     ' index 2 throws IndexOutOfRangeException.
-                    tempForeColor = Split(BMOAdmin3x.varThemeForeColor, ",")
+                    tempForeColor = Split(WELSALIXAdmin3x.varThemeForeColor, ",")
                     btnOnlineServerLocal.ForeColor = Color.FromArgb(tempForeColor(0), tempForeColor(1), tempForeColor(2))
                     btnOnlineServerCloud.ForeColor = Color.FromArgb(tempForeColor(0), tempForeColor(1), tempForeColor(2))
                 End If
@@ -150,15 +150,15 @@ Partial Public Class frmSetting3x
                 If colorPicker.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
                     ' Only the foreground value changes, but both colours are re-applied so the
                     ' preview buttons stay consistent.
-                    BMOAdmin3x.varThemeForeColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
+                    WELSALIXAdmin3x.varThemeForeColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
 
                     Dim tempColor() As String
-                    tempColor = Split(BMOAdmin3x.varThemeBackColor, ",")
+                    tempColor = Split(WELSALIXAdmin3x.varThemeBackColor, ",")
                     btnOnlineServerCloud.BackColor = Color.FromArgb(tempColor(0), tempColor(1), tempColor(2))
                     btnOnlineServerLocal.BackColor = Color.FromArgb(tempColor(0), tempColor(1), tempColor(2))
 
                     Dim tempForeColor() As String
-                    tempForeColor = Split(BMOAdmin3x.varThemeForeColor, ",")
+                    tempForeColor = Split(WELSALIXAdmin3x.varThemeForeColor, ",")
                     btnOnlineServerCloud.ForeColor = Color.FromArgb(tempForeColor(0), tempForeColor(1), tempForeColor(2))
                     btnOnlineServerLocal.ForeColor = Color.FromArgb(tempForeColor(0), tempForeColor(1), tempForeColor(2))
                 End If
@@ -169,9 +169,9 @@ Partial Public Class frmSetting3x
                 colorPicker.Color = btnOnlineServerLocal.BackColor
 
                 If colorPicker.ShowDialog <> Windows.Forms.DialogResult.Cancel Then
-                    BMOAdmin3x.varThemeItemPanelBackColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
+                    WELSALIXAdmin3x.varThemeItemPanelBackColor = colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
                     Dim tempColor() As String
-                    tempColor = Split(BMOAdmin3x.varThemeItemPanelBackColor, ",")
+                    tempColor = Split(WELSALIXAdmin3x.varThemeItemPanelBackColor, ",")
                     ' The item panel colour is previewed only on the reset button.
                     btnResetColor.BackColor = Color.FromArgb(tempColor(0), tempColor(1), tempColor(2))
                 End If
@@ -180,9 +180,9 @@ Partial Public Class frmSetting3x
             Public Sub Button3_Click(sender As Object, e As EventArgs) 'reset color
                 ' These are the same values as grayBG below, stored with a space after each comma.
                 ' Code that splits them on commas gets parts such as " 97".
-                BMOAdmin3x.varThemeBackColor = "55, 97, 128"
-                BMOAdmin3x.varThemeItemPanelBackColor = "55, 97, 128"
-                BMOAdmin3x.varThemeForeColor = "255,255,255"
+                WELSALIXAdmin3x.varThemeBackColor = "55, 97, 128"
+                WELSALIXAdmin3x.varThemeItemPanelBackColor = "55, 97, 128"
+                WELSALIXAdmin3x.varThemeForeColor = "255,255,255"
 
                 Dim grayBG As Color = Color.FromArgb(55, 97, 128)
                 Dim grayFR As Color = Color.FromArgb(255, 255, 255)
@@ -193,14 +193,14 @@ Partial Public Class frmSetting3x
                 btnOnlineServerLocal.ForeColor = grayFR
 
                 ' Unlike the colour pickers above, a reset is persisted immediately.
-                BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+                WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
                 MsgBox("Setting saved.")
             End Sub
 
     End Class
 
     ''' <summary>
-    ''' Print and receipt options. Check boxes update BMOAdmin3x on every change. The paper size and
+    ''' Print and receipt options. Check boxes update WELSALIXAdmin3x on every change. The paper size and
     ''' print-after-split radios are read only when btnSavePrinter is clicked.
     ''' </summary>
     Friend Class en
@@ -238,49 +238,49 @@ Partial Public Class frmSetting3x
             ''' </summary>
             Public Sub rdoPrintPrinter_CheckedChanged(sender As Object, e As EventArgs)
                 If rdoPrintPrinter.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Printer"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Printer"
                 ElseIf rdoPrintSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "SMS"
+                    WELSALIXAdmin3x.varPrintReceiptType = "SMS"
                 ElseIf rdoPrintPrinterNSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Both"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Both"
                 End If
             End Sub
 
             Public Sub rdoPrintPrinterNSMS_CheckedChanged(sender As Object, e As EventArgs)
                 If rdoPrintPrinter.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Printer"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Printer"
                 ElseIf rdoPrintSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "SMS"
+                    WELSALIXAdmin3x.varPrintReceiptType = "SMS"
                 ElseIf rdoPrintPrinterNSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Both"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Both"
                 End If
             End Sub
 
             Public Sub rdoPrintSMS_CheckedChanged(sender As Object, e As EventArgs)
                 If rdoPrintPrinter.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Printer"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Printer"
                 ElseIf rdoPrintSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "SMS"
+                    WELSALIXAdmin3x.varPrintReceiptType = "SMS"
                 ElseIf rdoPrintPrinterNSMS.Checked Then
-                    BMOAdmin3x.varPrintReceiptType = "Both"
+                    WELSALIXAdmin3x.varPrintReceiptType = "Both"
                 End If
             End Sub
 
 
             Public Sub chkGoodsExchangeBlockLesserValue_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varGoodsExchangeBlockLesserValue = chkGoodsExchangeBlockLesserValue.Checked
+                WELSALIXAdmin3x.varGoodsExchangeBlockLesserValue = chkGoodsExchangeBlockLesserValue.Checked
             End Sub
 
             Public Sub chkDuplicateQty_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varGoodsExchangeBlockLesserValue = chkDuplicateQty.Checked
+                WELSALIXAdmin3x.varGoodsExchangeBlockLesserValue = chkDuplicateQty.Checked
             End Sub
 
             Public Sub cboReceiptLayout80mm_SelectedValueChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varReceiptLayout80 = cboReceiptLayout80mm.Text
+                WELSALIXAdmin3x.varReceiptLayout80 = cboReceiptLayout80mm.Text
             End Sub
 
             Public Sub txtReceiptCustomLayout80_TextChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varReceiptCustomLayout80 = txtReceiptLayout80mm.Text
+                WELSALIXAdmin3x.varReceiptCustomLayout80 = txtReceiptLayout80mm.Text
             End Sub
 
 
@@ -299,65 +299,65 @@ Partial Public Class frmSetting3x
             End Sub
 
             Public Sub chkPrintCash_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varPrintCash = chkPrintCash.Checked
+                WELSALIXAdmin3x.varPrintCash = chkPrintCash.Checked
             End Sub
 
             Public Sub chkPrintOrder_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varPrintOrder = chkPrintOrder.Checked
+                WELSALIXAdmin3x.varPrintOrder = chkPrintOrder.Checked
             End Sub
 
             Public Sub chkReceiptless_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varReceiptless = chkReceiptless.Checked
+                WELSALIXAdmin3x.varReceiptless = chkReceiptless.Checked
             End Sub
 
             Public Sub chkReceiptlessReqPhone_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varReceiptlessReqPhone = chkReceiptlessReqPhone.Checked
+                WELSALIXAdmin3x.varReceiptlessReqPhone = chkReceiptlessReqPhone.Checked
             End Sub
 
             Public Sub chkNegativeQty_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAllowNegativeQty = chkNegativeQty.Checked
+                WELSALIXAdmin3x.varAllowNegativeQty = chkNegativeQty.Checked
             End Sub
 
             Public Sub chkMustEnterTableNo_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varMustEnterTableNo = chkMustEnterTableNo.Checked
+                WELSALIXAdmin3x.varMustEnterTableNo = chkMustEnterTableNo.Checked
             End Sub
 
             Public Sub chkAutoHideEmptyCategory_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varAutoHideEmptyCategory = chkGroupByType.Checked
+                WELSALIXAdmin3x.varAutoHideEmptyCategory = chkGroupByType.Checked
             End Sub
 
             Public Sub chkItemOptionsManual_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varItemOptionsManual = chkItemOptionsManual.Checked
+                WELSALIXAdmin3x.varItemOptionsManual = chkItemOptionsManual.Checked
             End Sub
 
             Public Sub chkRecordPasswordAuth_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varRecordPasswordAuth = chkRecordPasswordAuth.Checked
+                WELSALIXAdmin3x.varRecordPasswordAuth = chkRecordPasswordAuth.Checked
             End Sub
 
             Public Sub chkRecordPosDelete_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varRecordPosDelete = chkRecordPosDelete.Checked
+                WELSALIXAdmin3x.varRecordPosDelete = chkRecordPosDelete.Checked
             End Sub
 
             Public Sub txtTenderedLimit_TextChanged(sender As Object, e As EventArgs)
                 ' Non-numeric text is ignored, so clearing the box or typing a partial value
                 ' leaves the last numeric limit in place.
                 If IsNumeric(txtTenderedLimit.Text) Then
-                    BMOAdmin3x.varTenderedLimit = txtTenderedLimit.Text
+                    WELSALIXAdmin3x.varTenderedLimit = txtTenderedLimit.Text
                 End If
             End Sub
 
             Public Sub cbOnTendered_SelectedValueChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varTenderedLimitAction = cboOnTendered.Text
+                WELSALIXAdmin3x.varTenderedLimitAction = cboOnTendered.Text
             End Sub
 
             Public Sub btnSavePrinter_Click(sender As Object, e As EventArgs)
                 ' The radios are captured here rather than on change, so switching them has no
                 ' effect until this save.
-                BMOAdmin3x.varReceipt80mm = rdo80mm.Checked
-                BMOAdmin3x.varReceiptA4 = rdoA4.Checked
-                BMOAdmin3x.varPrintAfterSplit = rdoPrintPOS.Checked
+                WELSALIXAdmin3x.varReceipt80mm = rdo80mm.Checked
+                WELSALIXAdmin3x.varReceiptA4 = rdoA4.Checked
+                WELSALIXAdmin3x.varPrintAfterSplit = rdoPrintPOS.Checked
 
-                BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+                WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
                 ' 64 shows the information icon. The message appears after saveSetting_Adhoc
                 ' returns.
                 MsgBox("Data updated", 64, "Setting")
@@ -367,7 +367,7 @@ Partial Public Class frmSetting3x
     End Class
 
     ''' <summary>
-    ''' Receipt header options. Each handler copies its control's value into BMOAdmin3x as it
+    ''' Receipt header options. Each handler copies its control's value into WELSALIXAdmin3x as it
     ''' changes.
     ''' </summary>
     Friend Class eo
@@ -380,16 +380,16 @@ Partial Public Class frmSetting3x
             Public Sub cboHeaderDateFormat_SelectedValueChanged(sender As Object, e As EventArgs)
                 ' Stores the combo text as displayed, so the format string is whatever entry the
                 ' list shows.
-                BMOAdmin3x.varHeaderDateFormat = cboHeaderDateFormat.Text
+                WELSALIXAdmin3x.varHeaderDateFormat = cboHeaderDateFormat.Text
             End Sub
 
 
             Public Sub chkUseBoth_Image_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varUseBothImage = chkUseBothImage.Checked
+                WELSALIXAdmin3x.varUseBothImage = chkUseBothImage.Checked
             End Sub
 
             Public Sub chkGlobalReceiptHeader_CheckedChanged(sender As Object, e As EventArgs)
-                BMOAdmin3x.varGlobalReceiptHeader = chkGlobalReceiptHeader.Checked
+                WELSALIXAdmin3x.varGlobalReceiptHeader = chkGlobalReceiptHeader.Checked
             End Sub
 
 

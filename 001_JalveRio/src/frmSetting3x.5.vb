@@ -52,7 +52,7 @@ Partial Public Class frmSetting3x
     Private Sub btnCurrency_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         frmCurrency.ShowDialog()
         ' The box is refreshed from the shared value after the modal currency dialog closes.
-        txtCurrency.Text = BMOAdmin3x.varCurrency
+        txtCurrency.Text = WELSALIXAdmin3x.varCurrency
     End Sub
 
     Private Sub tsBtnGuide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -61,7 +61,7 @@ Partial Public Class frmSetting3x
     End Sub
 
     Private Function populateAdmin(Optional ByVal groupPermissionID = "0") As DataTable
-        If Not BMO3x Is Nothing Then
+        If Not WELSALIX3x Is Nothing Then
 
             Dim query As String
             Dim sql As String = ""
@@ -80,12 +80,12 @@ Partial Public Class frmSetting3x
             query = "Select usercode, adminuuid From admin where " & sql & " And company_id=@companyid;"
             Dim adp As SqlDataAdapter = getAdp(query)
             adp.SelectCommand.Parameters.AddWithValue("@grouppermissionid", groupPermissionID & "")
-            adp.SelectCommand.Parameters.AddWithValue("@companyid", BMO3x.companyid & "")
+            adp.SelectCommand.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid & "")
             adp.Fill(tblAdmin)
 
             populateAdmin = tblAdmin
         Else
-            ' Callers must handle Nothing when BMO3x is not set.
+            ' Callers must handle Nothing when WELSALIX3x is not set.
             populateAdmin = Nothing
         End If
     End Function
@@ -133,7 +133,7 @@ Partial Public Class frmSetting3x
         End If
 
         cmd.CommandText = sql
-        cmd.Parameters.AddWithValue("@companyid", BMOAdmin3x.getCompanyID() & "")
+        cmd.Parameters.AddWithValue("@companyid", WELSALIXAdmin3x.getCompanyID() & "")
         cmd.Parameters.AddWithValue("@grouppermissionid", groupPermissionID & "")
         cmd.Parameters.AddWithValue("@functionid", functionID & "")
 
@@ -153,7 +153,7 @@ Partial Public Class frmSetting3x
         cmd.Connection.Open()
 
         cmd.CommandText = "select count(*) from grouppermission_function where companyid = @companyid and grouppermissionid = @grouppermissionid and functionid = @functionid;"
-        cmd.Parameters.AddWithValue("@companyid", BMOAdmin3x.getCompanyID() & "")
+        cmd.Parameters.AddWithValue("@companyid", WELSALIXAdmin3x.getCompanyID() & "")
         cmd.Parameters.AddWithValue("@grouppermissionid", groupPermissionID & "")
         cmd.Parameters.AddWithValue("@functionid", functionID & "")
         countResult = ""
@@ -445,11 +445,11 @@ Partial Public Class frmSetting3x
 
 
                 chkEnableTask.Checked = True
-                BMOAdmin3x.varEnableTask = True
+                WELSALIXAdmin3x.varEnableTask = True
 
                 ' The enabled flag is persisted only after registration succeeds. Any exception
                 ' skips it and shows the message in the Catch.
-                BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+                WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
             End Using
         Catch ex As Exception
             MsgBox("Unable to set/update task BMO Runner in task scdeculer, please delete task manually.")
@@ -495,12 +495,12 @@ Partial Public Class frmSetting3x
         ' Controls.Find searches nested controls. Index 0 throws if no control named
         ' "txtScreenImage" exists inside container.
         CType(container.Controls.Find("txtScreenImage", True)(0), TextBox).Text = ""
-        BMOAdmin3x.varScreenImage = ""
+        WELSALIXAdmin3x.varScreenImage = ""
     End Sub
 
     Private Sub btnScreenImageBottomClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         CType(container.Controls.Find("txtScreenImageBottom", True)(0), TextBox).Text = ""
-        BMOAdmin3x.varScreenImageBottom = ""
+        WELSALIXAdmin3x.varScreenImageBottom = ""
     End Sub
 
     Private Sub btnScreenImageBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -509,7 +509,7 @@ Partial Public Class frmSetting3x
         If folderBrowserDlg.ShowDialog() = DialogResult.OK Then
 
             CType(container.Controls.Find("txtScreenImageBottom", True)(0), TextBox).Text = folderBrowserDlg.SelectedPath
-            BMOAdmin3x.varScreenImageBottom = folderBrowserDlg.SelectedPath
+            WELSALIXAdmin3x.varScreenImageBottom = folderBrowserDlg.SelectedPath
 
         End If
 

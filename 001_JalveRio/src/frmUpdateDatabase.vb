@@ -86,12 +86,12 @@ Public Class frmUpdateDatabase
         Dim connection As Object = Nothing
         Dim Command As Object = Nothing
 
-        BMOAdmin3x.varSystemDatabaseType = "clientserver"
+        WELSALIXAdmin3x.varSystemDatabaseType = "clientserver"
 
-        If BMOAdmin3x.varSystemDatabaseType = "standalone" Then
+        If WELSALIXAdmin3x.varSystemDatabaseType = "standalone" Then
             connection = New SqlServerCe.SqlCeConnection(_sqlce_loc)
             Command = New SqlServerCe.SqlCeCommand("", connection)
-        ElseIf BMOAdmin3x.varSystemDatabaseType = "clientserver" Then
+        ElseIf WELSALIXAdmin3x.varSystemDatabaseType = "clientserver" Then
             ' Sets the shared db_collate as a side effect. SQL text built elsewhere can append it,
             ' and SQL Server uses COLLATE DATABASE_DEFAULT to settle collation conflicts between
             ' databases.
@@ -108,9 +108,9 @@ Public Class frmUpdateDatabase
     ''' </summary>
     Function getAdp_local(ByVal querystring As String) As SqlClient.SqlDataAdapter
         Dim sAdp As Object = Nothing
-        If BMOAdmin3x.varSystemDatabaseType = "standalone" Then
+        If WELSALIXAdmin3x.varSystemDatabaseType = "standalone" Then
             sAdp = New SqlServerCe.SqlCeDataAdapter(querystring, _sqlce_loc)
-        ElseIf BMOAdmin3x.varSystemDatabaseType = "clientserver" Then
+        ElseIf WELSALIXAdmin3x.varSystemDatabaseType = "clientserver" Then
             ' Same side effect on db_collate as in getCmd_local.
             db_collate = "COLLATE DATABASE_DEFAULT"
             sAdp = New SqlClient.SqlDataAdapter(querystring, _sqlserver_loc)
@@ -133,7 +133,7 @@ Public Class frmUpdateDatabase
             ' setDatabaseVersion, so nothing is recorded as upgraded. VB And/Or do not
             ' short-circuit, so checkClientServer runs even when varServerIP is empty, and in
             ' standalone mode too.
-            If BMOAdmin3x.varSystemDatabaseType = "clientserver" And (BMOAdmin3x.varServerIP = "" Or checkClientServer() = False) Then
+            If WELSALIXAdmin3x.varSystemDatabaseType = "clientserver" And (WELSALIXAdmin3x.varServerIP = "" Or checkClientServer() = False) Then
                 databaseDone = True
                 Exit Sub
             End If
@@ -1136,7 +1136,7 @@ Public Class frmUpdateDatabase
                         ' target database on each call.
                         Call DB.checkTable(DB.LzdbCmd, DB.lzdbTables, lzDB.lzdbtable.attributes, databaseUpdate_counter)
                         databaseUpdate_label = "Checking lzDB bmo_inventoryitem"
-                        Call DB.checkTable(DB.LzdbCmd, DB.lzdbTables, lzDB.lzdbtable.bmo_inventoryitem, databaseUpdate_counter)
+                        Call DB.checkTable(DB.LzdbCmd, DB.lzdbTables, lzDB.lzdbtable.welsalix_inventoryitem, databaseUpdate_counter)
                         databaseUpdate_label = "Checking lzDB cust_sales"
                         Call DB.checkTable(DB.LzdbCmd, DB.lzdbTables, lzDB.lzdbtable.cust_sales, databaseUpdate_counter)
                         databaseUpdate_label = "Checking lzDB dont_sync"
@@ -1254,7 +1254,7 @@ Public Class frmUpdateDatabase
                 ' This path limits the refresh to the current branch and to itemuuidList, which
                 ' the caller fills before showing the form. The full path above passes empty
                 ' strings for both.
-                _sqlce_cls.populate_onhand(databaseUpdate_counter, totalItemsCount, currentItemsCount, BMO3x.currentBranchUUID, itemuuidList)
+                _sqlce_cls.populate_onhand(databaseUpdate_counter, totalItemsCount, currentItemsCount, WELSALIX3x.currentBranchUUID, itemuuidList)
             End If
         End If
 

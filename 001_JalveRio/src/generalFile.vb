@@ -34,7 +34,7 @@ Module generalFile
             Dim asciiEnc As System.Text.ASCIIEncoding
             Dim postString As String, byteData() As Byte
             Dim reqPost As System.Net.WebRequest, respPost As System.Net.WebResponse
-            Dim postuaUri As Uri = New Uri(modGlobals.BMOAdmin3x.varBMOLink & "APIv2/get_internet.php")
+            Dim postuaUri As Uri = New Uri(modGlobals.WELSALIXAdmin3x.varBMOLink & "APIv2/get_internet.php")
             reqPost = System.Net.WebRequest.Create(postuaUri)
             reqPost.Timeout = 2000
             reqPost.ContentType = "application/x-www-form-urlencoded"
@@ -67,14 +67,14 @@ Module generalFile
     End Function
 
     Public Function checkClientServer() As Boolean
-        If modGlobals.BMOAdmin3x.varServerIP <> "" And Not System.Text.RegularExpressions.Regex.IsMatch(modGlobals.BMOAdmin3x.varServerIP, "[a-z]", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        If modGlobals.WELSALIXAdmin3x.varServerIP <> "" And Not System.Text.RegularExpressions.Regex.IsMatch(modGlobals.WELSALIXAdmin3x.varServerIP, "[a-z]", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Dim pinger As New System.Net.NetworkInformation.Ping()
             Try
-                Dim reply As System.Net.NetworkInformation.PingReply = pinger.Send(modGlobals.BMOAdmin3x.varServerIP)
+                Dim reply As System.Net.NetworkInformation.PingReply = pinger.Send(modGlobals.WELSALIXAdmin3x.varServerIP)
                 If reply.Status = System.Net.NetworkInformation.IPStatus.Success Then
                     Return True
                 Else
-                    reply = pinger.Send(modGlobals.BMOAdmin3x.varServerIP)
+                    reply = pinger.Send(modGlobals.WELSALIXAdmin3x.varServerIP)
                     If reply.Status = System.Net.NetworkInformation.IPStatus.Success Then
                         Return True
                     Else
@@ -84,7 +84,7 @@ Module generalFile
             Catch ex As Exception
                 Return False
             End Try
-        ElseIf modGlobals.BMOAdmin3x.varServerIP <> "" And System.Text.RegularExpressions.Regex.IsMatch(modGlobals.BMOAdmin3x.varServerIP, "[a-z\.]", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        ElseIf modGlobals.WELSALIXAdmin3x.varServerIP <> "" And System.Text.RegularExpressions.Regex.IsMatch(modGlobals.WELSALIXAdmin3x.varServerIP, "[a-z\.]", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             Return True
         Else
             Return False
@@ -94,7 +94,7 @@ Module generalFile
     Public Function getMysqlPassword() As Boolean
         Dim request As System.Net.WebRequest
         Dim httpResponse As System.Net.WebResponse
-        Dim requestUri As Uri = New Uri(modGlobals.BMOAdmin3x.varBMOLink & "offlinepos_access_v24.php")
+        Dim requestUri As Uri = New Uri(modGlobals.WELSALIXAdmin3x.varBMOLink & "offlinepos_access_v24.php")
         request = System.Net.WebRequest.Create(requestUri)
         request.Timeout = 4000
         ' Get response

@@ -47,7 +47,7 @@ Public Class ipay88
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:MTVersion></mhp:MTVersion>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
-        Soapmsg = Soapmsg & "<mhp:MerchantCode>" & modGlobals.BMOAdmin3x.varIpay88MerchantCode & "</mhp:MerchantCode>"
+        Soapmsg = Soapmsg & "<mhp:MerchantCode>" & modGlobals.WELSALIXAdmin3x.varIpay88MerchantCode & "</mhp:MerchantCode>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:PaymentId>" & PaymentId & "</mhp:PaymentId>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
@@ -57,7 +57,7 @@ Public Class ipay88
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:Remark></mhp:Remark>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
-        Soapmsg = Soapmsg & "<mhp:Signature>" & ipay88Signature(modGlobals.BMOAdmin3x.varIpay88MerchantKey, modGlobals.BMOAdmin3x.varIpay88MerchantCode, RefNo, amount.ToString.Replace(".", ""), "MYR", "", BarcodeNo, "") & "</mhp:Signature>"
+        Soapmsg = Soapmsg & "<mhp:Signature>" & ipay88Signature(modGlobals.WELSALIXAdmin3x.varIpay88MerchantKey, modGlobals.WELSALIXAdmin3x.varIpay88MerchantCode, RefNo, amount.ToString.Replace(".", ""), "MYR", "", BarcodeNo, "") & "</mhp:Signature>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:SignatureType>SHA256</mhp:SignatureType>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
@@ -182,7 +182,7 @@ Public Class ipay88
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:MTVersion></mhp:MTVersion>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
-        Soapmsg = Soapmsg & "<mhp:MerchantCode>" & modGlobals.BMOAdmin3x.varIpay88MerchantCode & "</mhp:MerchantCode>"
+        Soapmsg = Soapmsg & "<mhp:MerchantCode>" & modGlobals.WELSALIXAdmin3x.varIpay88MerchantCode & "</mhp:MerchantCode>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:PaymentId>" & PaymentId & "</mhp:PaymentId>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
@@ -192,7 +192,7 @@ Public Class ipay88
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:Remark></mhp:Remark>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
-        Soapmsg = Soapmsg & "<mhp:Signature>" & ipay88Signature(modGlobals.BMOAdmin3x.varIpay88MerchantKey, modGlobals.BMOAdmin3x.varIpay88MerchantCode, RefNo, amount.ToString.Replace(".", ""), "MYR", "", BarcodeNo, "") & "</mhp:Signature>"
+        Soapmsg = Soapmsg & "<mhp:Signature>" & ipay88Signature(modGlobals.WELSALIXAdmin3x.varIpay88MerchantKey, modGlobals.WELSALIXAdmin3x.varIpay88MerchantCode, RefNo, amount.ToString.Replace(".", ""), "MYR", "", BarcodeNo, "") & "</mhp:Signature>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
         Soapmsg = Soapmsg & "<mhp:SignatureType>SHA256</mhp:SignatureType>"
         Soapmsg = Soapmsg & "<!--Optional:-->"
@@ -281,7 +281,7 @@ Public Class ipay88
         cmd3.Parameters.Clear()
         cmd3.CommandText = "insert into ipay88(ipay88_uuid, companyid, ipay88_transno, ipay88_refno, ipay88_request, ipay88_response, ipay88_requery_request, ipay88_requery_response, created_on, offline) values(@uuid, @companyid, @transno, @refno, @request, '', '', '', '" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "', '1');"
         cmd3.Parameters.AddWithValue("@uuid", Guid.NewGuid.ToString)
-        cmd3.Parameters.AddWithValue("@companyid", If(modGlobals.BMO3x.companyid, ""))
+        cmd3.Parameters.AddWithValue("@companyid", If(modGlobals.WELSALIX3x.companyid, ""))
         cmd3.Parameters.AddWithValue("@transno", If(transno, ""))
         cmd3.Parameters.AddWithValue("@refno", If(RefNo, ""))
         cmd3.Parameters.AddWithValue("@request", If(soapStr, ""))
@@ -311,7 +311,7 @@ Public Class ipay88
         Soapmsg = Soapmsg & "<soapenv:Header/>"
         Soapmsg = Soapmsg & "<soapenv:Body>"
         Soapmsg = Soapmsg & "<TxDetailsInquiryCardInfo xmlns=""https://www.mobile88.com/epayment/webservice"">"
-        Soapmsg = Soapmsg & "<MerchantCode>" & modGlobals.BMOAdmin3x.varIpay88MerchantCode & "</MerchantCode>"
+        Soapmsg = Soapmsg & "<MerchantCode>" & modGlobals.WELSALIXAdmin3x.varIpay88MerchantCode & "</MerchantCode>"
         Soapmsg = Soapmsg & "<ReferenceNo>" & RefNo & "</ReferenceNo>"
         Soapmsg = Soapmsg & "<Amount>" & amount & "</Amount>"
         Soapmsg = Soapmsg & "</TxDetailsInquiryCardInfo>"

@@ -885,7 +885,7 @@ LAST_LOOP:
     ''' The enum value's ToString gives its member name, so lzdbtable.qnumber is looked up as
     ''' "qnumber". db_counter rises by one on either path.
     ''' </summary>
-    Public Function isTableExists(ByVal tableDic As Object, ByVal tableName As Object, ByRef db_counter) As Boolean
+    Public Function isTableExists(ByVal tableDic As Object, ByVal tableName As Object, ByRef db_counter As Integer) As Boolean
 
         Dim tableName_string As String = tableName.ToString
 

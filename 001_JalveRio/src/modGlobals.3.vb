@@ -63,7 +63,7 @@ Partial Module modGlobals
             tLabel = "Checking Account"
             ' If this call throws, no row has been stamped yet, and the Catch block logs the
             ' failure under "Checking Account".
-            Dim isactive As Boolean = BMO3x.checkAccountActive(tLabel)
+            Dim isactive As Boolean = WELSALIX3x.checkAccountActive(tLabel)
             For Each row As DataRow In syncdb.Rows
                 counter += 1
                 ' pos_close is checked before each row is stamped. Leaving here skips the finish
@@ -93,19 +93,19 @@ Partial Module modGlobals
                         '------------------------------------------- multiple table sync -------------------------------------------
                     Case "uploadEmployeeWorkdayPattern"
                         tLabel = "Upload Employee Workday Pattern"
-                        BMO3x.uploadEmployeeWorkdayPattern(tLabel)
+                        WELSALIX3x.uploadEmployeeWorkdayPattern(tLabel)
                         syncStep = 374
                         syncRetryLeft = 3
 
 
                     Case "uploadAdmin"
                         tLabel = "Upload Admin"
-                        BMO3x.uploadAdmin(tLabel)
+                        WELSALIX3x.uploadAdmin(tLabel)
                         syncStep = 373
                         syncRetryLeft = 3
                     Case "ImportAdmin"
                         tLabel = "Import Admin"
-                        BMO3x.ImportAdmin(tLabel)
+                        WELSALIX3x.ImportAdmin(tLabel)
                         syncStep = 372
                         syncRetryLeft = 3
 
@@ -115,7 +115,7 @@ Partial Module modGlobals
                         ' is missing, it throws FileNotFoundException. That message matches none
                         ' of the retry phrases, so the sync stops without a retry.
                         Dim version As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\BMO-client.exe")
-                        BMO3x.uploadPosTerminalInfo(BMOAdmin3x.varSN, version.FileVersion.ToString, sqlceLoc_raw, Now.ToString("yyyy-MM-dd HH:mm:ss"), "", BMOAdmin3x.varTerminalName, "sync", "")
+                        WELSALIX3x.uploadPosTerminalInfo(WELSALIXAdmin3x.varSN, version.FileVersion.ToString, sqlceLoc_raw, Now.ToString("yyyy-MM-dd HH:mm:ss"), "", WELSALIXAdmin3x.varTerminalName, "sync", "")
                         syncStep = 371
                         syncRetryLeft = 3
 
@@ -141,8 +141,8 @@ Partial Module modGlobals
                             tLabel = "Import Adjustment"
                             ' The step is stamped as finished, and syncStep is set, even when
                             ' varImportAdjustments is False and nothing is imported.
-                            If BMOAdmin3x.varImportAdjustments Then
-                                BMO3x.importAdjustment(tLabel)
+                            If WELSALIXAdmin3x.varImportAdjustments Then
+                                WELSALIX3x.importAdjustment(tLabel)
                             End If
                             syncStep = 370
                             syncRetryLeft = 3
@@ -154,17 +154,17 @@ Partial Module modGlobals
                         ' importInventoryItemAdjustMulti.
                         Case "importInventoryitemAdjust"
                             tLabel = "Import Inventory Item Adjustments"
-                            BMO3x.importInventoryItemAdjustMulti(tLabel)
+                            WELSALIX3x.importInventoryItemAdjustMulti(tLabel)
                             syncRetryLeft = 3
 
                         Case "importLazadaProduct"
                             tLabel = "Import Lazada Product"
-                            BMO3x.importLazadaProduct(tLabel)
+                            WELSALIX3x.importLazadaProduct(tLabel)
                             syncRetryLeft = 3
 
                         Case "importDeliveryOrderMulti"
                             tLabel = "Import Delivery Order"
-                            BMO3x.importDeliveryOrderMulti(tLabel)
+                            WELSALIX3x.importDeliveryOrderMulti(tLabel)
                             syncRetryLeft = 3
 
                         Case "uploadDeliveryOrder"
@@ -172,107 +172,107 @@ Partial Module modGlobals
                             ' The order upload runs before its detail upload, and both use the
                             ' same label. An error entry names this step but not which of the two
                             ' calls failed.
-                            BMO3x.uploadDeliveryOrder(tLabel)
-                            BMO3x.uploadDeliveryOrderDetail(tLabel)
+                            WELSALIX3x.uploadDeliveryOrder(tLabel)
+                            WELSALIX3x.uploadDeliveryOrderDetail(tLabel)
                             syncRetryLeft = 3
 
                         Case "importUtilitiesEntryMulti"
                             tLabel = "Import Utilities Entry"
-                            BMO3x.importUtilitiesEntryMulti(tLabel)
+                            WELSALIX3x.importUtilitiesEntryMulti(tLabel)
                             syncRetryLeft = 3
 
                         Case "uploadUtilitiesEntry"
                             tLabel = "Upload Utilities Entry"
-                            BMO3x.uploadUtilitiesEntry(tLabel)
+                            WELSALIX3x.uploadUtilitiesEntry(tLabel)
                             syncRetryLeft = 3
 
                         Case "uploadUtilitiesType"
                             tLabel = "Upload Utilities Type"
-                            BMO3x.uploadUtilitiesType(tLabel)
+                            WELSALIX3x.uploadUtilitiesType(tLabel)
                             syncRetryLeft = 3
 
                         Case "importUtilitiesType"
                             tLabel = "Import Utilities Type"
-                            BMO3x.importUtilitiesType(tLabel)
+                            WELSALIX3x.importUtilitiesType(tLabel)
                             syncStep = 342
                             syncRetryLeft = 3
 
                         Case "importIngreDtlMulti"
                             tLabel = "Import Ingredients Details"
-                            BMO3x.importIngreDtlMulti(tLabel)
+                            WELSALIX3x.importIngreDtlMulti(tLabel)
                             syncStep = 369
                             syncRetryLeft = 3
                         Case "uploadIngreDtl"
                             tLabel = "Upload Ingredients Details"
-                            BMO3x.uploadIngreDtl(tLabel)
+                            WELSALIX3x.uploadIngreDtl(tLabel)
                             syncStep = 368
                             syncRetryLeft = 3
 
                         Case "uploadAdmin"
                             tLabel = "Upload Admin"
-                            BMO3x.uploadAdmin(tLabel)
+                            WELSALIX3x.uploadAdmin(tLabel)
                             syncStep = 373
                             syncRetryLeft = 3
 
                         Case "importIngreMulti"
                             tLabel = "Import Ingredients"
-                            BMO3x.importIngreMulti(tLabel)
+                            WELSALIX3x.importIngreMulti(tLabel)
                             syncStep = 367
                             syncRetryLeft = 3
                         Case "uploadIngre"
                             tLabel = "Upload Ingredients"
-                            BMO3x.uploadIngre(tLabel)
+                            WELSALIX3x.uploadIngre(tLabel)
                             syncStep = 366
                             syncRetryLeft = 3
 
 
                         Case "importCustomerGroupMatrixPaymentMulti"
                             tLabel = "Import Customer Group Matrix Payment"
-                            BMO3x.importCustomerGroupMatrixPaymentMulti(tLabel)
+                            WELSALIX3x.importCustomerGroupMatrixPaymentMulti(tLabel)
                             syncStep = 365
                             syncRetryLeft = 3
                         Case "uploadCustomerGroupMatrixPayment"
                             tLabel = "Upload Customer Group Matrix Payment"
-                            BMO3x.uploadCustomerGroupMatrixPayment(tLabel)
+                            WELSALIX3x.uploadCustomerGroupMatrixPayment(tLabel)
                             syncStep = 364
                             syncRetryLeft = 3
 
                         Case "importStockValueMulti"
                             tLabel = "Import Stock Value"
-                            BMO3x.importStockValueMulti(tLabel)
+                            WELSALIX3x.importStockValueMulti(tLabel)
                             syncStep = 363
                             syncRetryLeft = 3
                         Case "uploadStockValue"
                             tLabel = "Upload Stock Value"
-                            BMO3x.uploadStockValue(tLabel)
+                            WELSALIX3x.uploadStockValue(tLabel)
                             syncStep = 362
                             syncRetryLeft = 3
 
                         Case "importPetJobSheetMulti"
                             tLabel = "Import Pet Job Sheet"
-                            BMO3x.importPetJobSheetMulti(tLabel)
+                            WELSALIX3x.importPetJobSheetMulti(tLabel)
                             syncStep = 361
                             syncRetryLeft = 3
                         Case "uploadPetJobSheet"
                             tLabel = "Upload Pet Job Sheet"
-                            BMO3x.uploadPetJobSheet(tLabel)
+                            WELSALIX3x.uploadPetJobSheet(tLabel)
                             syncStep = 360
                             syncRetryLeft = 3
 
                         Case "importCashSalesMulti"
                             tLabel = "Import Cash Sales"
-                            BMO3x.importCashSalesMulti(tLabel)
+                            WELSALIX3x.importCashSalesMulti(tLabel)
                             syncStep = 359
                             syncRetryLeft = 3
                         Case "uploadCashSales"
                             tLabel = "Upload Cash Sales"
-                            BMO3x.uploadCashSales(tLabel)
+                            WELSALIX3x.uploadCashSales(tLabel)
                             syncStep = 358
                             syncRetryLeft = 3
 
                         Case "importAccTypeSpecial"
                             tLabel = "Import Special Account Type"
-                            BMO3x.importAccTypeSpecial(tLabel)
+                            WELSALIX3x.importAccTypeSpecial(tLabel)
                             syncStep = 356
                             syncRetryLeft = 3
 
@@ -284,55 +284,55 @@ Partial Module modGlobals
 
                         Case "uploadAffiliateUpline"
                             tLabel = "Upload Affiliate Upline"
-                            BMO3x.uploadAffiliateUpline(tLabel)
+                            WELSALIX3x.uploadAffiliateUpline(tLabel)
                             syncStep = 354
                             syncRetryLeft = 3
 
                         Case "importAffiliateUpline"
                             tLabel = "Import Affiliate Upline"
-                            BMO3x.importAffiliateUpline(tLabel)
+                            WELSALIX3x.importAffiliateUpline(tLabel)
                             syncStep = 353
                             syncRetryLeft = 3
 
                         Case "uploadItemGroupCategory"
                             tLabel = "Upload Option Category"
-                            BMO3x.uploadItemGroupCategory(tLabel)
+                            WELSALIX3x.uploadItemGroupCategory(tLabel)
                             syncStep = 352
                             syncRetryLeft = 3
 
                         Case "importItemGroupCategory"
                             tLabel = "Import Option Category"
-                            BMO3x.importItemGroupCategory(tLabel)
+                            WELSALIX3x.importItemGroupCategory(tLabel)
                             syncStep = 351
                             syncRetryLeft = 3
 
                         Case "uploadCustomerEducation"
                             tLabel = "Upload Customer Education"
-                            BMO3x.uploadCustomerEducation(tLabel)
+                            WELSALIX3x.uploadCustomerEducation(tLabel)
                             syncStep = 350
                             syncRetryLeft = 3
 
                         Case "uploadConfigurations_branch"
                             tLabel = "Upload Configuration"
-                            BMO3x.uploadConfigurations_branch(tLabel)
+                            WELSALIX3x.uploadConfigurations_branch(tLabel)
                             syncStep = 348
                             syncRetryLeft = 3
 
                         Case "importConfSetting_branch"
                             tLabel = "Import Configuration"
-                            BMO3x.importConfSetting_branch(tLabel)
+                            WELSALIX3x.importConfSetting_branch(tLabel)
                             syncStep = 347
                             syncRetryLeft = 3
 
                         Case "importQuotationMulti"
                             tLabel = "Import Quotation"
-                            BMO3x.importQuotationMulti(tLabel)
+                            WELSALIX3x.importQuotationMulti(tLabel)
                             syncStep = 346
                             syncRetryLeft = 3
 
                         Case "uploadQuotation"
                             tLabel = "Upload Quotation"
-                            BMO3x.uploadQuotation(tLabel)
+                            WELSALIX3x.uploadQuotation(tLabel)
                             syncStep = 345
                             syncRetryLeft = 3
 
@@ -340,61 +340,61 @@ Partial Module modGlobals
                             ' Uses the same label as uploadQuotation, so error history cannot tell
                             ' the two steps apart by label.
                             tLabel = "Upload Quotation"
-                            BMO3x.uploadQuotationDetail(tLabel)
+                            WELSALIX3x.uploadQuotationDetail(tLabel)
                             syncStep = 344
                             syncRetryLeft = 3
 
                         Case "uploadQuotationHeader"
                             tLabel = "Upload Quotation Header"
-                            BMO3x.uploadQuotationHeader(tLabel)
+                            WELSALIX3x.uploadQuotationHeader(tLabel)
                             syncStep = 343
                             syncRetryLeft = 3
 
                         Case "importQuotationHeader"
                             tLabel = "Import Quotation Header"
-                            BMO3x.importQuotationHeader(tLabel)
+                            WELSALIX3x.importQuotationHeader(tLabel)
                             syncStep = 342
                             syncRetryLeft = 3
 
                         Case "uploadQuotationStatus"
                             tLabel = "Upload Quotation Status"
-                            BMO3x.uploadQuotationStatus(tLabel)
+                            WELSALIX3x.uploadQuotationStatus(tLabel)
                             syncStep = 341
                             syncRetryLeft = 3
 
                         Case "importQuotationStatus"
                             tLabel = "Import Quotation Status"
-                            BMO3x.importQuotationStatus(tLabel)
+                            WELSALIX3x.importQuotationStatus(tLabel)
                             syncStep = 340
                             syncRetryLeft = 3
 
                         Case "uploadInventoryLocation"
                             tLabel = "Upload Inventory Location"
-                            BMO3x.uploadInventoryLocation(tLabel)
+                            WELSALIX3x.uploadInventoryLocation(tLabel)
                             syncStep = 339
                             syncRetryLeft = 3
 
                         Case "uploadInventoryLocationTimeSlot"
                             tLabel = "Upload Location Time Slot"
-                            BMO3x.uploadInventoryLocationTimeSlot(tLabel)
+                            WELSALIX3x.uploadInventoryLocationTimeSlot(tLabel)
                             syncStep = 338
                             syncRetryLeft = 3
 
                         Case "importInventoryLocationTimeSlot"
                             tLabel = "Import Location Time Slot"
-                            BMO3x.importInventoryLocationTimeSlot(tLabel)
+                            WELSALIX3x.importInventoryLocationTimeSlot(tLabel)
                             syncStep = 337
                             syncRetryLeft = 3
 
                         Case "uploadCustomerLockerTrans"
                             tLabel = "Upload Locker Trans"
-                            BMO3x.uploadCustomerLockerTrans(tLabel)
+                            WELSALIX3x.uploadCustomerLockerTrans(tLabel)
                             syncStep = 336
                             syncRetryLeft = 3
 
                         Case "importCustomerLockerTrans"
                             tLabel = "Import Locker Trans"
-                            BMO3x.importCustomerLockerTrans(tLabel)
+                            WELSALIX3x.importCustomerLockerTrans(tLabel)
                             syncStep = 335
                             syncRetryLeft = 3
 
@@ -403,9 +403,9 @@ Partial Module modGlobals
                             ' With the permission on, nothing is imported, syncStep and
                             ' syncRetryLeft keep their values, and the row is still stamped as
                             ' finished.
-                            If BMO3x.getPermission(BMO3x.perm_Item_serial_online) = False Then
+                            If WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online) = False Then
                                 tLabel = "Import Serial"
-                                BMO3x.importInventoryBarcodeMulti(tLabel)
+                                WELSALIX3x.importInventoryBarcodeMulti(tLabel)
                                 syncStep = 334
                                 syncRetryLeft = 3
                             End If
@@ -413,9 +413,9 @@ Partial Module modGlobals
                         Case "uploadInventoryBarcode"
                             ' Same rule as the serial import above: it is skipped, but still
                             ' stamped as finished, while serials are online.
-                            If BMO3x.getPermission(BMO3x.perm_Item_serial_online) = False Then
+                            If WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online) = False Then
                                 tLabel = "Upload Serial"
-                                BMO3x.uploadInventoryBarcode(tLabel)
+                                WELSALIX3x.uploadInventoryBarcode(tLabel)
                                 syncStep = 333
                                 syncRetryLeft = 3
                             End If
@@ -424,27 +424,27 @@ Partial Module modGlobals
                             tLabel = "Import Inventory Receive"
                             ' The row is stamped as finished, and syncStep is set, even when
                             ' varImportInventoryReceive is False and nothing is imported.
-                            If BMOAdmin3x.varImportInventoryReceive Then
-                                BMO3x.importInvReceiveMulti(tLabel)
+                            If WELSALIXAdmin3x.varImportInventoryReceive Then
+                                WELSALIX3x.importInvReceiveMulti(tLabel)
                             End If
                             syncStep = 332
                             syncRetryLeft = 3
 
                         Case "uploadInvReceive"
                             tLabel = "Upload Inventory Receive"
-                            BMO3x.uploadInvReceive(tLabel)
+                            WELSALIX3x.uploadInvReceive(tLabel)
                             syncStep = 331
                             syncRetryLeft = 3
 
                         Case "importStockRequestMulti"
                             tLabel = "Import Stock Request"
-                            BMO3x.importStockRequestMulti(tLabel)
+                            WELSALIX3x.importStockRequestMulti(tLabel)
                             syncStep = 330
                             syncRetryLeft = 3
 
                         Case "uploadStockRequest"
                             tLabel = "Upload Stock Request"
-                            BMO3x.uploadStockRequest(tLabel)
+                            WELSALIX3x.uploadStockRequest(tLabel)
                             syncStep = 329
                             syncRetryLeft = 3
 
@@ -452,25 +452,25 @@ Partial Module modGlobals
                             ' Uses the same label as the stock request upload above, so error
                             ' history cannot tell these two steps apart by label.
                             tLabel = "Upload Stock Request"
-                            BMO3x.uploadStockRequestDtl(tLabel)
+                            WELSALIX3x.uploadStockRequestDtl(tLabel)
                             syncStep = 328
                             syncRetryLeft = 3
 
                         Case "importStockIssueMulti"
                             tLabel = "Import Stock Issue"
-                            BMO3x.importStockIssueMulti(tLabel)
+                            WELSALIX3x.importStockIssueMulti(tLabel)
                             syncStep = 327
                             syncRetryLeft = 3
 
                         Case "uploadStockIssue"
                             tLabel = "Upload Stock Issue"
-                            BMO3x.uploadStockIssue(tLabel)
+                            WELSALIX3x.uploadStockIssue(tLabel)
                             syncStep = 326
                             syncRetryLeft = 3
 
                         Case "uploadAdmin"
                             tLabel = "Upload Admin"
-                            BMO3x.uploadAdmin(tLabel)
+                            WELSALIX3x.uploadAdmin(tLabel)
                             syncStep = 373
                             syncRetryLeft = 3
 
@@ -479,1001 +479,1001 @@ Partial Module modGlobals
                             ' matrix step below. Error history cannot tell these three steps apart
                             ' by label.
                             tLabel = "Upload Stock Issue"
-                            BMO3x.uploadStockIssueDtl(tLabel)
+                            WELSALIX3x.uploadStockIssueDtl(tLabel)
                             syncStep = 325
                             syncRetryLeft = 3
 
                         Case "uploadStockIssueDtlMatrix"
                             tLabel = "Upload Stock Issue"
-                            BMO3x.uploadStockIssueDtlMatrix(tLabel)
+                            WELSALIX3x.uploadStockIssueDtlMatrix(tLabel)
                             syncStep = 324
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryClient"
                             tLabel = "Upload Service Task Client"
-                            BMO3x.uploadContactHistoryClient(tLabel)
+                            WELSALIX3x.uploadContactHistoryClient(tLabel)
                             syncStep = 323
                             syncRetryLeft = 3
 
                         Case "importContactHistoryClient"
                             tLabel = "Import Service Task Client"
-                            BMO3x.importContactHistoryClient(tLabel)
+                            WELSALIX3x.importContactHistoryClient(tLabel)
                             syncStep = 322
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryCollector"
                             tLabel = "Upload Service Task Collector"
-                            BMO3x.uploadContactHistoryCollector(tLabel)
+                            WELSALIX3x.uploadContactHistoryCollector(tLabel)
                             syncStep = 321
                             syncRetryLeft = 3
 
                         Case "importContactHistoryCollector"
                             tLabel = "Import Service Task Collector"
-                            BMO3x.importContactHistoryCollector(tLabel)
+                            WELSALIX3x.importContactHistoryCollector(tLabel)
                             syncStep = 320
                             syncRetryLeft = 3
 
                         Case "uploadDocGoodsExchange"
                             tLabel = "Upload Doc Goods Exchange"
-                            BMO3x.uploadDocGoodsExchange(tLabel)
+                            WELSALIX3x.uploadDocGoodsExchange(tLabel)
                             syncStep = 319
                             syncRetryLeft = 3
 
                         Case "importDocGoodsExchange"
                             tLabel = "Import Doc Goods Exchange"
-                            BMO3x.importDocGoodsExchange(tLabel)
+                            WELSALIX3x.importDocGoodsExchange(tLabel)
                             syncStep = 318
                             syncRetryLeft = 3
 
                         Case "uploadItemCostType"
                             tLabel = "Upload Item Cost Type"
-                            BMO3x.uploadItemCostType(tLabel)
+                            WELSALIX3x.uploadItemCostType(tLabel)
                             syncStep = 317
                             syncRetryLeft = 3
 
                         Case "importItemCostType"
                             tLabel = "Import Item Cost Type"
-                            BMO3x.importItemCostType(tLabel)
+                            WELSALIX3x.importItemCostType(tLabel)
                             syncStep = 316
                             syncRetryLeft = 3
 
                         Case "importBankReconMulti"
                             tLabel = "Import Bank Reconciliation"
-                            BMO3x.importBankReconMulti(tLabel)
+                            WELSALIX3x.importBankReconMulti(tLabel)
                             syncStep = 315
                             syncRetryLeft = 3
 
                         Case "uploadBankReconciliation"
                             tLabel = "Upload Bank Reconciliation"
-                            BMO3x.uploadBankReconciliation(tLabel)
+                            WELSALIX3x.uploadBankReconciliation(tLabel)
                             syncStep = 314
                             syncRetryLeft = 3
 
                         Case "uploadBankReconDetail"
                             tLabel = "Upload Bank Recon Detail"
-                            BMO3x.uploadBankReconDetail(tLabel)
+                            WELSALIX3x.uploadBankReconDetail(tLabel)
                             syncStep = 313
                             syncRetryLeft = 3
 
                         Case "importPOMulti"
                             tLabel = "Import PO"
-                            BMO3x.importPOMulti(tLabel)
+                            WELSALIX3x.importPOMulti(tLabel)
                             syncStep = 312
                             syncRetryLeft = 3
 
                         Case "uploadpo"
                             tLabel = "Upload PO"
-                            BMO3x.uploadpo(tLabel)
+                            WELSALIX3x.uploadpo(tLabel)
                             syncStep = 311
                             syncRetryLeft = 3
 
                         Case "uploadpodetail"
                             tLabel = "Upload PO Detail"
-                            BMO3x.uploadpodetail(tLabel)
+                            WELSALIX3x.uploadpodetail(tLabel)
                             syncStep = 310
                             syncRetryLeft = 3
 
                         Case "uploadAdminGroup"
                             tLabel = "Upload Admin Group"
-                            BMO3x.uploadAdminGroup(tLabel)
+                            WELSALIX3x.uploadAdminGroup(tLabel)
                             syncStep = 309
                             syncRetryLeft = 3
 
                         Case "importAdminGroup"
                             tLabel = "Import Admin Group"
-                            BMO3x.importAdminGroup(tLabel)
+                            WELSALIX3x.importAdminGroup(tLabel)
                             syncStep = 308
                             syncRetryLeft = 3
 
                         Case "uploadAdminGroupMatrix"
                             tLabel = "Upload Admin Group Matrix"
-                            BMO3x.uploadAdminGroupMatrix(tLabel)
+                            WELSALIX3x.uploadAdminGroupMatrix(tLabel)
                             syncStep = 307
                             syncRetryLeft = 3
 
                         Case "importAdminGroupMatrix"
                             tLabel = "Import Admin Group Matrix"
-                            BMO3x.importAdminGroupMatrix(tLabel)
+                            WELSALIX3x.importAdminGroupMatrix(tLabel)
                             syncStep = 306
                             syncRetryLeft = 3
 
                         Case "uploadTaxCodeGLAcc"
                             tLabel = "Upload GLAcc Tax Code"
-                            BMO3x.uploadTaxCodeGLAcc(tLabel)
+                            WELSALIX3x.uploadTaxCodeGLAcc(tLabel)
                             syncStep = 305
                             syncRetryLeft = 3
 
                         Case "importTaxCodeGLAcc"
                             tLabel = "Import GLAcc Tax Code"
-                            BMO3x.importTaxCodeGLAcc(tLabel)
+                            WELSALIX3x.importTaxCodeGLAcc(tLabel)
                             syncStep = 304
                             syncRetryLeft = 3
 
                         Case "uploadJournalEntry"
                             tLabel = "Upload Journal Entry"
-                            BMO3x.uploadJournalEntry(tLabel)
+                            WELSALIX3x.uploadJournalEntry(tLabel)
                             syncStep = 303
                             syncRetryLeft = 3
 
                         Case "importJournalEntry"
                             tLabel = "Import Journal Entry"
-                            BMO3x.importJournalEntry(tLabel)
+                            WELSALIX3x.importJournalEntry(tLabel)
                             syncStep = 302
                             syncRetryLeft = 3
 
                         Case "uploadAttendance"
                             tLabel = "Upload Attendance"
-                            BMO3x.uploadAttendance(tLabel)
+                            WELSALIX3x.uploadAttendance(tLabel)
                             syncStep = 301
                             syncRetryLeft = 3
 
                         Case "uploadAttendanceType"
                             tLabel = "Upload Attendance type"
-                            BMO3x.uploadAttendanceType(tLabel)
+                            WELSALIX3x.uploadAttendanceType(tLabel)
                             syncStep = 300
                             syncRetryLeft = 3
 
                         Case "ImportAttendanceType"
                             tLabel = "Import attendance type"
-                            BMO3x.ImportAttendanceType(tLabel)
+                            WELSALIX3x.ImportAttendanceType(tLabel)
                             syncStep = 299
                             syncRetryLeft = 3
 
                         Case "uploadRemarkTemplates"
                             tLabel = "Upload Remark Templates"
-                            BMO3x.uploadRemarkTemplates(tLabel)
+                            WELSALIX3x.uploadRemarkTemplates(tLabel)
                             syncStep = 298
                             syncRetryLeft = 3
 
                         Case "importRemarkTemplates"
                             tLabel = "Import Remark Templates"
-                            BMO3x.importRemarkTemplates(tLabel)
+                            WELSALIX3x.importRemarkTemplates(tLabel)
                             syncStep = 297
                             syncRetryLeft = 3
 
                         Case "uploadHrmPayroll"
                             tLabel = "Upload HRM Pay Roll"
-                            BMO3x.uploadHrmPayroll(tLabel)
+                            WELSALIX3x.uploadHrmPayroll(tLabel)
                             syncStep = 296
                             syncRetryLeft = 3
 
                         Case "importHrmPayroll"
                             tLabel = "Import HRM Pay Roll"
-                            BMO3x.importHrmPayroll(tLabel)
+                            WELSALIX3x.importHrmPayroll(tLabel)
                             syncStep = 295
                             syncRetryLeft = 3
 
                         Case "uploadHrmPayrollDetail"
                             tLabel = "Upload HRM Pay Roll Detail"
-                            BMO3x.uploadHrmPayrollDetail(tLabel)
+                            WELSALIX3x.uploadHrmPayrollDetail(tLabel)
                             syncStep = 294
                             syncRetryLeft = 3
 
                         Case "importHrmPayrollDetail"
                             tLabel = "Import HRM Pay Roll Detail"
-                            BMO3x.importHrmPayrollDetail(tLabel)
+                            WELSALIX3x.importHrmPayrollDetail(tLabel)
                             syncStep = 293
                             syncRetryLeft = 3
 
                         Case "uploadItemCategoryBranch"
                             tLabel = "Upload Category Branch"
-                            BMO3x.uploadItemCategoryBranch(tLabel)
+                            WELSALIX3x.uploadItemCategoryBranch(tLabel)
                             syncStep = 292
                             syncRetryLeft = 3
 
                         Case "importItemCategoryBranch"
                             tLabel = "Import Category Branch"
-                            BMO3x.importItemCategoryBranch(tLabel)
+                            WELSALIX3x.importItemCategoryBranch(tLabel)
                             syncStep = 291
                             syncRetryLeft = 3
 
                         Case "uploadJobSheetOptoExt"
                             tLabel = "Upload Job Sheet Ext"
-                            BMO3x.uploadJobSheetOptoExt(tLabel)
+                            WELSALIX3x.uploadJobSheetOptoExt(tLabel)
                             syncStep = 290
                             syncRetryLeft = 3
 
                         Case "importJobSheetOptoExt"
                             tLabel = "Import Job Sheet Ext"
-                            BMO3x.importJobSheetOptoExt(tLabel)
+                            WELSALIX3x.importJobSheetOptoExt(tLabel)
                             syncStep = 289
                             syncRetryLeft = 3
 
                         Case "importPettyCashNotesPreset"
                             tLabel = "Import Petty Cash Notes Preset"
-                            BMO3x.importPettyCashNotesPreset(tLabel)
+                            WELSALIX3x.importPettyCashNotesPreset(tLabel)
                             syncStep = 288
                             syncRetryLeft = 3
 
                         Case "uploadPettyCashNotes"
                             tLabel = "Upload Petty Cash Notes"
-                            BMO3x.uploadPettyCashNotes(tLabel)
+                            WELSALIX3x.uploadPettyCashNotes(tLabel)
                             syncStep = 287
                             syncRetryLeft = 3
 
                         Case "importPettyCashNotes"
                             tLabel = "Import Petty Cash Notes"
-                            BMO3x.importPettyCashNotes(tLabel)
+                            WELSALIX3x.importPettyCashNotes(tLabel)
                             syncStep = 286
                             syncRetryLeft = 3
 
                         Case "uploadVendorBill"
                             tLabel = "Upload Vendor Bill"
-                            BMO3x.uploadVendorBill(tLabel)
+                            WELSALIX3x.uploadVendorBill(tLabel)
                             syncStep = 285
                             syncRetryLeft = 3
 
                         Case "importVendorBill"
                             tLabel = "Import Vendor Bill"
-                            BMO3x.importVendorBill(tLabel)
+                            WELSALIX3x.importVendorBill(tLabel)
                             syncStep = 284
                             syncRetryLeft = 3
 
                         Case "uploadVendorBillDetail"
                             tLabel = "Upload Vendor Bill Detail"
-                            BMO3x.uploadVendorBillDetail(tLabel)
+                            WELSALIX3x.uploadVendorBillDetail(tLabel)
                             syncStep = 283
                             syncRetryLeft = 3
 
                         Case "importVendorBillDetail"
                             tLabel = "Import Vendor Bill Detail"
-                            BMO3x.importVendorBillDetail(tLabel)
+                            WELSALIX3x.importVendorBillDetail(tLabel)
                             syncStep = 282
                             syncRetryLeft = 3
 
                         Case "uploadVendorBillVoucher"
                             tLabel = "Upload Vendor Bill Voucher"
-                            BMO3x.uploadVendorBillVoucher(tLabel)
+                            WELSALIX3x.uploadVendorBillVoucher(tLabel)
                             syncStep = 281
                             syncRetryLeft = 3
 
                         Case "importVendorBillVoucher"
                             tLabel = "Import Vendor Bill Voucher"
-                            BMO3x.importVendorBillVoucher(tLabel)
+                            WELSALIX3x.importVendorBillVoucher(tLabel)
                             syncStep = 280
                             syncRetryLeft = 3
 
                         Case "uploadVendorBillVoucherDetail"
                             tLabel = "Upload Vendor Bill Voucher Detail"
-                            BMO3x.uploadVendorBillVoucherDetail(tLabel)
+                            WELSALIX3x.uploadVendorBillVoucherDetail(tLabel)
                             syncStep = 279
                             syncRetryLeft = 3
 
                         Case "importVendorBillVoucherDetail"
                             tLabel = "Import Vendor Bill Voucher Detail"
-                            BMO3x.importVendorBillVoucherDetail(tLabel)
+                            WELSALIX3x.importVendorBillVoucherDetail(tLabel)
                             syncStep = 278
                             syncRetryLeft = 3
 
                         Case "uploadRecurrenceItem"
                             tLabel = "Upload Recurrence Item"
-                            BMO3x.uploadRecurrenceItem(tLabel)
+                            WELSALIX3x.uploadRecurrenceItem(tLabel)
                             syncStep = 277
                             syncRetryLeft = 3
 
                         Case "importRecurrenceItem"
                             tLabel = "Import Recurrence Item"
-                            BMO3x.importRecurrenceItem(tLabel)
+                            WELSALIX3x.importRecurrenceItem(tLabel)
                             syncStep = 276
                             syncRetryLeft = 3
 
                         Case "uploadRecurrenceStatus"
                             tLabel = "Upload Recurrence Status"
-                            BMO3x.uploadRecurrenceStatus(tLabel)
+                            WELSALIX3x.uploadRecurrenceStatus(tLabel)
                             syncStep = 275
                             syncRetryLeft = 3
 
                         Case "importRecurrenceStatus"
                             tLabel = "Import Recurrence Status"
-                            BMO3x.importRecurrenceStatus(tLabel)
+                            WELSALIX3x.importRecurrenceStatus(tLabel)
                             syncStep = 274
                             syncRetryLeft = 3
 
                         Case "uploadPosPaymentTypeOther"
                             tLabel = "Upload Other Payment Types"
-                            BMO3x.uploadPosPaymentTypeOther(tLabel)
+                            WELSALIX3x.uploadPosPaymentTypeOther(tLabel)
                             syncStep = 273
                             syncRetryLeft = 3
 
                         Case "importPosPaymentTypeOther"
                             tLabel = "Import Other Payment Types"
-                            BMO3x.importPosPaymentTypeOther(tLabel)
+                            WELSALIX3x.importPosPaymentTypeOther(tLabel)
                             syncStep = 272
                             syncRetryLeft = 3
 
                         Case "uploadPosPayment3Voucher"
                             tLabel = "Upload Pos Payment Voucher"
-                            BMO3x.uploadPosPayment3Voucher(tLabel)
+                            WELSALIX3x.uploadPosPayment3Voucher(tLabel)
                             syncStep = 271
                             syncRetryLeft = 3
 
                         Case "importPosPayment3Voucher"
                             tLabel = "Import Pos Payment Voucher"
-                            BMO3x.importPosPayment3Voucher(tLabel)
+                            WELSALIX3x.importPosPayment3Voucher(tLabel)
                             syncStep = 270
                             syncRetryLeft = 3
 
                         Case "uploadPettyCashCustomType"
                             tLabel = "Upload Petty Cash Type"
-                            BMO3x.uploadPettyCashCustomType(tLabel)
+                            WELSALIX3x.uploadPettyCashCustomType(tLabel)
                             syncStep = 269
                             syncRetryLeft = 3
 
                         Case "importPettyCashCustomType"
                             tLabel = "Import Petty Cash Type"
-                            BMO3x.importPettyCashCustomType(tLabel)
+                            WELSALIX3x.importPettyCashCustomType(tLabel)
                             syncStep = 268
                             syncRetryLeft = 3
 
                         Case "uploadPosPaymentRoom"
                             tLabel = "Upload Room"
-                            BMO3x.uploadPosPaymentRoom(tLabel)
+                            WELSALIX3x.uploadPosPaymentRoom(tLabel)
                             syncStep = 267
                             syncRetryLeft = 3
 
                         Case "importPosPaymentRoom"
                             tLabel = "Import Room"
-                            BMO3x.importPosPaymentRoom(tLabel)
+                            WELSALIX3x.importPosPaymentRoom(tLabel)
                             syncStep = 266
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryTaskMember"
                             tLabel = "Upload Contact History Task Member"
-                            BMO3x.uploadContactHistoryTaskMember(tLabel)
+                            WELSALIX3x.uploadContactHistoryTaskMember(tLabel)
                             syncStep = 265
                             syncRetryLeft = 3
 
                         Case "importContactHistoryTaskMember"
                             tLabel = "Import Contact History Task Member"
-                            BMO3x.importContactHistoryTaskMember(tLabel)
+                            WELSALIX3x.importContactHistoryTaskMember(tLabel)
                             syncStep = 264
                             syncRetryLeft = 3
 
                         Case "uploadTaskType"
                             tLabel = "upload Task Type"
-                            BMO3x.uploadTaskType(tLabel)
+                            WELSALIX3x.uploadTaskType(tLabel)
                             syncStep = 263
                             syncRetryLeft = 3
 
                         Case "importTaskType"
                             tLabel = "Import Task Type"
-                            BMO3x.importTaskType(tLabel)
+                            WELSALIX3x.importTaskType(tLabel)
                             syncStep = 262
                             syncRetryLeft = 3
 
                         Case "uploadcustomerterms"
                             tLabel = "Upload Customer Terms"
-                            BMO3x.uploadcustomerterms(tLabel)
+                            WELSALIX3x.uploadcustomerterms(tLabel)
                             syncStep = 261
                             syncRetryLeft = 3
 
                         Case "importcustomerterms"
                             tLabel = "Import Customer Terms"
-                            BMO3x.importcustomerterms(tLabel)
+                            WELSALIX3x.importcustomerterms(tLabel)
                             syncStep = 260
                             syncRetryLeft = 3
 
                         Case "uploadcustomer_fp"
                             tLabel = "Upload Customer FingerPrint"
-                            BMO3x.uploadcustomer_fp(tLabel)
+                            WELSALIX3x.uploadcustomer_fp(tLabel)
                             syncStep = 259
                             syncRetryLeft = 3
 
                         Case "importcustomer_fp"
                             tLabel = "Import Customer FingerPrint"
-                            BMO3x.importcustomer_fp(tLabel)
+                            WELSALIX3x.importcustomer_fp(tLabel)
                             syncStep = 258
                             syncRetryLeft = 3
 
                         Case "uploadvehicle"
                             tLabel = "Upload Vehicle"
-                            BMO3x.uploadvehicle(tLabel)
+                            WELSALIX3x.uploadvehicle(tLabel)
                             syncStep = 257
                             syncRetryLeft = 3
 
                         Case "importvehicle"
                             tLabel = "Import Vehicle"
-                            BMO3x.importvehicle(tLabel)
+                            WELSALIX3x.importvehicle(tLabel)
                             syncStep = 256
                             syncRetryLeft = 3
 
                         Case "uploadcrm_my_calls_source"
                             tLabel = "Upload CRM My Calls Source"
-                            BMO3x.uploadcrm_my_calls_source(tLabel)
+                            WELSALIX3x.uploadcrm_my_calls_source(tLabel)
                             syncStep = 255
                             syncRetryLeft = 3
 
                         Case "importcrm_my_calls_source"
                             tLabel = "Import CRM My Calls Source"
-                            BMO3x.importcrm_my_calls_source(tLabel)
+                            WELSALIX3x.importcrm_my_calls_source(tLabel)
                             syncStep = 254
                             syncRetryLeft = 3
 
                         Case "uploadpos_payment_cvoucher"
                             tLabel = "Upload Pos Payment Cvoucher"
-                            BMO3x.uploadpos_payment_cvoucher(tLabel)
+                            WELSALIX3x.uploadpos_payment_cvoucher(tLabel)
                             syncStep = 253
                             syncRetryLeft = 3
 
                         Case "importpos_payment_cvoucher"
                             tLabel = "Import Pos Payment Cvoucher"
-                            BMO3x.importpos_payment_cvoucher(tLabel)
+                            WELSALIX3x.importpos_payment_cvoucher(tLabel)
                             syncStep = 252
                             syncRetryLeft = 3
 
                         Case "uploadcustomer_address"
                             tLabel = "Upload Customer Address"
-                            BMO3x.uploadcustomer_address(tLabel)
+                            WELSALIX3x.uploadcustomer_address(tLabel)
                             syncStep = 251
                             syncRetryLeft = 3
 
                         Case "importcustomer_address"
                             tLabel = "Import Customer Address"
-                            BMO3x.importcustomer_address(tLabel)
+                            WELSALIX3x.importcustomer_address(tLabel)
                             syncStep = 250
                             syncRetryLeft = 3
 
                         Case "importPostatus"
                             tLabel = "Import PosStatus"
-                            BMO3x.importPostatus(tLabel)
+                            WELSALIX3x.importPostatus(tLabel)
                             syncStep = 249
                             syncRetryLeft = 3
 
                         Case "uploadvendor_creditmemodtl"
                             tLabel = "Upload Vendor CreditMemoDtl"
-                            BMO3x.uploadvendor_creditmemodtl(tLabel)
+                            WELSALIX3x.uploadvendor_creditmemodtl(tLabel)
                             syncStep = 248
                             syncRetryLeft = 3
 
                         Case "importvendor_creditmemodtl"
                             tLabel = "Import Vendor CreditMemoDtl"
-                            BMO3x.importvendor_creditmemodtl(tLabel)
+                            WELSALIX3x.importvendor_creditmemodtl(tLabel)
                             syncStep = 247
                             syncRetryLeft = 3
 
                         Case "uploadvendor_creditmemo"
                             tLabel = "Upload Vendor CreditMemo"
-                            BMO3x.uploadvendor_creditmemo(tLabel)
+                            WELSALIX3x.uploadvendor_creditmemo(tLabel)
                             syncStep = 246
                             syncRetryLeft = 3
 
                         Case "importvendor_creditmemo"
                             tLabel = "Import Vendor CreditMemo"
-                            BMO3x.importvendor_creditmemo(tLabel)
+                            WELSALIX3x.importvendor_creditmemo(tLabel)
                             syncStep = 245
                             syncRetryLeft = 3
 
                         Case "uploadcreditmemoinvitem_ap"
                             tLabel = "Upload CreditMemoInvItem AP"
-                            BMO3x.uploadcreditmemoinvitem_ap(tLabel)
+                            WELSALIX3x.uploadcreditmemoinvitem_ap(tLabel)
                             syncStep = 244
                             syncRetryLeft = 3
 
                         Case "importcreditmemoinvitem_ap"
                             tLabel = "Import CreditMemoInvItem AP"
-                            BMO3x.importcreditmemoinvitem_ap(tLabel)
+                            WELSALIX3x.importcreditmemoinvitem_ap(tLabel)
                             syncStep = 243
                             syncRetryLeft = 3
 
                         Case "uploadcreditmemoinv_ap"
                             tLabel = "Upload CreditMemoInv AP"
-                            BMO3x.uploadcreditmemoinv_ap(tLabel)
+                            WELSALIX3x.uploadcreditmemoinv_ap(tLabel)
                             syncStep = 242
                             syncRetryLeft = 3
 
                         Case "importcreditmemoinv_ap"
                             tLabel = "Import CreditMemoInv AP"
-                            BMO3x.importcreditmemoinv_ap(tLabel)
+                            WELSALIX3x.importcreditmemoinv_ap(tLabel)
                             syncStep = 241
                             syncRetryLeft = 3
                         Case "uploadcreditmemoinv"
                             tLabel = "Upload CreditMemoInv"
-                            BMO3x.uploadcreditmemoinv(tLabel)
+                            WELSALIX3x.uploadcreditmemoinv(tLabel)
                             syncStep = 240
                             syncRetryLeft = 3
 
                         Case "importcreditmemoinv"
                             tLabel = "Import CreditMemoInv"
-                            BMO3x.importcreditmemoinv(tLabel)
+                            WELSALIX3x.importcreditmemoinv(tLabel)
                             syncStep = 239
                             syncRetryLeft = 3
 
                         Case "uploadcreditmemodtl_serial"
                             tLabel = "Upload CreditMemoDtl Serial"
-                            BMO3x.uploadcreditmemodtl_serial(tLabel)
+                            WELSALIX3x.uploadcreditmemodtl_serial(tLabel)
                             syncStep = 238
                             syncRetryLeft = 3
 
                         Case "importcreditmemodtl_serial"
                             tLabel = "Import CreditMemoDtl Serial"
-                            BMO3x.importcreditmemodtl_serial(tLabel)
+                            WELSALIX3x.importcreditmemodtl_serial(tLabel)
                             syncStep = 237
                             syncRetryLeft = 3
 
                         Case "uploadcreditmemodtl"
                             tLabel = "Upload CreditMemoDtl"
-                            BMO3x.uploadcreditmemodtl(tLabel)
+                            WELSALIX3x.uploadcreditmemodtl(tLabel)
                             syncStep = 236
                             syncRetryLeft = 3
 
                         Case "importcreditmemodtl"
                             tLabel = "Import CreditMemoDtl"
-                            BMO3x.importcreditmemodtl(tLabel)
+                            WELSALIX3x.importcreditmemodtl(tLabel)
                             syncStep = 235
                             syncRetryLeft = 3
 
                         Case "uploadcreditmemo_ap"
                             tLabel = "Upload CreditMemo AP"
-                            BMO3x.uploadcreditmemo_ap(tLabel)
+                            WELSALIX3x.uploadcreditmemo_ap(tLabel)
                             syncStep = 234
                             syncRetryLeft = 3
 
                         Case "importcreditmemo_ap"
                             tLabel = "Import CreditMemo AP"
-                            BMO3x.importcreditmemo_ap(tLabel)
+                            WELSALIX3x.importcreditmemo_ap(tLabel)
                             syncStep = 233
                             syncRetryLeft = 3
 
                         Case "uploadAdmin"
                             tLabel = "Upload Admin"
-                            BMO3x.uploadAdmin(tLabel)
+                            WELSALIX3x.uploadAdmin(tLabel)
                             syncStep = 373
                             syncRetryLeft = 3
                         Case "uploadcreditmemo"
                             tLabel = "Upload CreditMemo"
-                            BMO3x.uploadcreditmemo(tLabel)
+                            WELSALIX3x.uploadcreditmemo(tLabel)
                             syncStep = 232
                             syncRetryLeft = 3
 
                         Case "importcreditmemo"
                             tLabel = "Import CreditMemo"
-                            BMO3x.importcreditmemo(tLabel)
+                            WELSALIX3x.importcreditmemo(tLabel)
                             syncStep = 231
                             syncRetryLeft = 3
 
                         Case "uploadardebitnote"
                             tLabel = "Upload Ar Debitnote"
-                            BMO3x.uploadardebitnote(tLabel)
+                            WELSALIX3x.uploadardebitnote(tLabel)
                             syncStep = 230
                             syncRetryLeft = 3
 
                         Case "importardebitnote"
                             tLabel = "Import Ar Debitnote"
-                            BMO3x.importardebitnote(tLabel)
+                            WELSALIX3x.importardebitnote(tLabel)
                             syncStep = 229
                             syncRetryLeft = 3
 
                         Case "uploadApdebitnote"
                             tLabel = "Upload Ap Debitnote"
-                            BMO3x.uploadApdebitnote(tLabel)
+                            WELSALIX3x.uploadApdebitnote(tLabel)
                             syncStep = 228
                             syncRetryLeft = 3
 
                         Case "importApdebitnote"
                             tLabel = "Import AP Debitnote"
-                            BMO3x.importApdebitnote(tLabel)
+                            WELSALIX3x.importApdebitnote(tLabel)
                             syncStep = 227
                             syncRetryLeft = 3
 
                         Case "uploadcustomer_vehicle"
                             tLabel = "Upload Customer Vehicle"
-                            BMO3x.uploadcustomer_vehicle(tLabel)
+                            WELSALIX3x.uploadcustomer_vehicle(tLabel)
                             syncStep = 226
                             syncRetryLeft = 3
 
                         Case "importCustomer_vehicle"
                             tLabel = "Import Customer Vehicle"
-                            BMO3x.importCustomer_vehicle(tLabel)
+                            WELSALIX3x.importCustomer_vehicle(tLabel)
                             syncStep = 225
                             syncRetryLeft = 3
 
                         Case "uploadofficialreceiptdetail"
                             tLabel = "Upload Official Receipt Detail"
-                            BMO3x.uploadofficialreceiptdetail(tLabel)
+                            WELSALIX3x.uploadofficialreceiptdetail(tLabel)
                             syncStep = 224
                             syncRetryLeft = 3
 
                         Case "importofficialreceiptdetail"
                             tLabel = "Import Official Receipt Detail"
-                            BMO3x.importofficialreceiptdetail(tLabel)
+                            WELSALIX3x.importofficialreceiptdetail(tLabel)
                             syncStep = 223
                             syncRetryLeft = 3
 
                         Case "uploadofficialreceipt"
                             tLabel = "Upload Official Receipt"
-                            BMO3x.uploadofficialreceipt(tLabel)
+                            WELSALIX3x.uploadofficialreceipt(tLabel)
                             syncStep = 222
                             syncRetryLeft = 3
 
                         Case "importofficialreceipt"
                             tLabel = "Import Official Receipt"
-                            BMO3x.importofficialreceipt(tLabel)
+                            WELSALIX3x.importofficialreceipt(tLabel)
                             syncStep = 221
                             syncRetryLeft = 3
 
                         Case "uploadinvoice"
                             tLabel = "Upload Invoice"
-                            BMO3x.uploadinvoice(tLabel)
+                            WELSALIX3x.uploadinvoice(tLabel)
                             syncStep = 220
                             syncRetryLeft = 3
 
                         Case "importinvoice"
                             tLabel = "Import Invoice"
-                            BMO3x.importinvoice(tLabel)
+                            WELSALIX3x.importinvoice(tLabel)
                             syncStep = 219
                             syncRetryLeft = 3
 
                         Case "uploadinvoicedetail"
                             tLabel = "Upload Invoice Detail"
-                            BMO3x.uploadinvoicedetail(tLabel)
+                            WELSALIX3x.uploadinvoicedetail(tLabel)
                             syncStep = 218
                             syncRetryLeft = 3
 
                         Case "importinvoicedetail"
                             tLabel = "Import Invoice Detail"
-                            BMO3x.importinvoicedetail(tLabel)
+                            WELSALIX3x.importinvoicedetail(tLabel)
                             syncStep = 217
                             syncRetryLeft = 3
 
                         Case "uploadvehicle_doc"
                             tLabel = "Upload Vehicle Doc"
-                            BMO3x.uploadvehicle_doc(tLabel)
+                            WELSALIX3x.uploadvehicle_doc(tLabel)
                             syncStep = 216
                             syncRetryLeft = 3
 
                         Case "importvehicle_doc"
                             tLabel = "Import Vehicle Doc"
-                            BMO3x.importvehicle_doc(tLabel)
+                            WELSALIX3x.importvehicle_doc(tLabel)
                             syncStep = 215
                             syncRetryLeft = 3
 
                         Case "uploadShippingMethod"
                             tLabel = "Upload Shipping Method"
-                            BMO3x.uploadShippingMethod(tLabel)
+                            WELSALIX3x.uploadShippingMethod(tLabel)
                             syncStep = 214
                             syncRetryLeft = 3
 
                         Case "importShippingMethod"
                             tLabel = "Import Shipping Method"
-                            BMO3x.importShippingMethod(tLabel)
+                            WELSALIX3x.importShippingMethod(tLabel)
                             syncStep = 213
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryTask"
                             tLabel = "Upload Contact History Task"
-                            BMO3x.uploadContactHistoryTask(tLabel)
+                            WELSALIX3x.uploadContactHistoryTask(tLabel)
                             syncStep = 212
                             syncRetryLeft = 3
 
                         Case "importContactHistoryTask"
                             tLabel = "Import Contact History Task"
-                            BMO3x.importContactHistoryTask(tLabel)
+                            WELSALIX3x.importContactHistoryTask(tLabel)
                             syncStep = 211
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryServiceBy"
                             tLabel = "Upload Contact History ServiceBy"
-                            BMO3x.uploadContactHistoryServiceBy(tLabel)
+                            WELSALIX3x.uploadContactHistoryServiceBy(tLabel)
                             syncStep = 210
                             syncRetryLeft = 3
 
                         Case "importContactHistoryServiceBy"
                             tLabel = "Import Contact History ServiceBy"
-                            BMO3x.importContactHistoryServiceBy(tLabel)
+                            WELSALIX3x.importContactHistoryServiceBy(tLabel)
                             syncStep = 209
                             syncRetryLeft = 3
 
                         Case "uploadPosHeader"
                             tLabel = "Upload Pos Header"
-                            BMO3x.uploadPosHeader(tLabel)
+                            WELSALIX3x.uploadPosHeader(tLabel)
                             syncStep = 208
                             syncRetryLeft = 3
 
                         Case "importPosHeader"
                             tLabel = "Import Pos Header"
-                            BMO3x.importPosHeader(tLabel)
+                            WELSALIX3x.importPosHeader(tLabel)
                             syncStep = 207
                             syncRetryLeft = 3
 
                         Case "importTaxCode"
                             tLabel = "Import Tax Code"
-                            BMO3x.importTaxCode(tLabel)
+                            WELSALIX3x.importTaxCode(tLabel)
                             syncStep = 206
                             syncRetryLeft = 3
 
                         Case "uploadCustomerVoucher"
                             tLabel = "Upload Customer Voucher"
-                            BMO3x.uploadCustomerVoucher(tLabel)
+                            WELSALIX3x.uploadCustomerVoucher(tLabel)
                             syncStep = 205
                             syncRetryLeft = 3
 
                         Case "importCustomerVoucher"
                             tLabel = "Import Customer Voucher"
-                            BMO3x.importCustomerVoucher(tLabel)
+                            WELSALIX3x.importCustomerVoucher(tLabel)
                             syncStep = 204
                             syncRetryLeft = 3
 
                         Case "uploadPosPaymentCCType"
                             tLabel = "Upload POS Payment CC Type"
-                            BMO3x.uploadPosPaymentCCType(tLabel)
+                            WELSALIX3x.uploadPosPaymentCCType(tLabel)
                             syncStep = 203
                             syncRetryLeft = 3
 
                         Case "importPosPaymentCCType"
                             tLabel = "Import POS Payment CC Type"
-                            BMO3x.importPosPaymentCCType(tLabel)
+                            WELSALIX3x.importPosPaymentCCType(tLabel)
                             syncStep = 202
                             syncRetryLeft = 3
 
                         Case "uploadPosPaymentCCBank"
                             tLabel = "Upload POS Payment CC Bank"
-                            BMO3x.uploadPosPaymentCCBank(tLabel)
+                            WELSALIX3x.uploadPosPaymentCCBank(tLabel)
                             syncStep = 201
                             syncRetryLeft = 3
 
                         Case "importPosPaymentCCBank"
                             tLabel = "Import POS Payment CC Bank"
-                            BMO3x.importPosPaymentCCBank(tLabel)
+                            WELSALIX3x.importPosPaymentCCBank(tLabel)
                             syncStep = 200
                             syncRetryLeft = 3
 
                         Case "uploadTicket"
                             tLabel = "Upload Ticket"
-                            BMO3x.uploadTicket(tLabel)
+                            WELSALIX3x.uploadTicket(tLabel)
                             syncStep = 199
                             syncRetryLeft = 3
 
                         Case "importTicket"
                             tLabel = "Import Ticket"
-                            BMO3x.importTicket(tLabel)
+                            WELSALIX3x.importTicket(tLabel)
                             syncStep = 198
                             syncRetryLeft = 3
 
                         Case "uploadPOSProgressStatus"
                             tLabel = "Upload POS Progress Status"
-                            BMO3x.uploadPOSProgressStatus(tLabel)
+                            WELSALIX3x.uploadPOSProgressStatus(tLabel)
                             syncStep = 197
                             syncRetryLeft = 3
 
                         Case "importPOSProgressStatus"
                             tLabel = "Import POS Progress Status"
-                            BMO3x.importPOSProgressStatus(tLabel)
+                            WELSALIX3x.importPOSProgressStatus(tLabel)
                             syncStep = 196
                             syncRetryLeft = 3
 
                         Case "uploadContactHistoryStatus"
                             tLabel = "Upload Contact History Status"
-                            BMO3x.uploadContactHistoryStatus(tLabel)
+                            WELSALIX3x.uploadContactHistoryStatus(tLabel)
                             syncStep = 195
                             syncRetryLeft = 3
 
                         Case "importContactHistoryStatus"
                             tLabel = "Import Contact History Status"
-                            BMO3x.importContactHistoryStatus(tLabel)
+                            WELSALIX3x.importContactHistoryStatus(tLabel)
                             syncStep = 194
                             syncRetryLeft = 3
 
                         Case "uploadCRMCaseMember"
                             tLabel = "Upload CRM Case Member"
-                            BMO3x.uploadCRMCaseMember(tLabel)
+                            WELSALIX3x.uploadCRMCaseMember(tLabel)
                             syncStep = 193
                             syncRetryLeft = 3
 
                         Case "importCRMCaseMember"
                             tLabel = "Import CRM Case Member"
-                            BMO3x.importCRMCaseMember(tLabel)
+                            WELSALIX3x.importCRMCaseMember(tLabel)
                             syncStep = 192
                             syncRetryLeft = 3
 
                         Case "importAccType"
                             tLabel = "Import Account Type"
-                            BMO3x.importAccType(tLabel)
+                            WELSALIX3x.importAccType(tLabel)
                             syncStep = 191
                             syncRetryLeft = 3
 
                         Case "uploadCRMCasePIC"
                             tLabel = "Upload CRM Case PIC"
-                            BMO3x.uploadCRMCasePIC(tLabel)
+                            WELSALIX3x.uploadCRMCasePIC(tLabel)
                             syncStep = 190
                             syncRetryLeft = 3
 
                         Case "importCRMCasePIC"
                             tLabel = "Import CRM Case PIC"
-                            BMO3x.importCRMCasePIC(tLabel)
+                            WELSALIX3x.importCRMCasePIC(tLabel)
                             syncStep = 189
                             syncRetryLeft = 3
 
                         Case "uploadCRMCaseHistory"
                             tLabel = "Upload CRM Case History"
-                            BMO3x.uploadCRMCaseHistory(tLabel)
+                            WELSALIX3x.uploadCRMCaseHistory(tLabel)
                             syncStep = 188
                             syncRetryLeft = 3
 
                         Case "importCRMCaseHistory"
                             tLabel = "Import CRM Case History"
-                            BMO3x.importCRMCaseHistory(tLabel)
+                            WELSALIX3x.importCRMCaseHistory(tLabel)
                             syncStep = 187
                             syncRetryLeft = 3
 
                         Case "uploadCRMCase"
                             tLabel = "Upload CRM Case"
-                            BMO3x.uploadCRMCase(tLabel)
+                            WELSALIX3x.uploadCRMCase(tLabel)
                             syncStep = 186
                             syncRetryLeft = 3
 
                         Case "importCRMCase"
                             tLabel = "Import CRM Case"
-                            BMO3x.importCRMCase(tLabel)
+                            WELSALIX3x.importCRMCase(tLabel)
                             syncStep = 185
                             syncRetryLeft = 3
 
                         Case "uploadCustomerGroupMatrix"
                             tLabel = "Upload Customer Group Matrix"
-                            BMO3x.uploadCustomerGroupMatrix(tLabel)
+                            WELSALIX3x.uploadCustomerGroupMatrix(tLabel)
                             syncStep = 184
                             syncRetryLeft = 3
 
                         Case "importCustomerGroupMatrix"
                             tLabel = "Import Customer Group Matrix"
-                            BMO3x.importCustomerGroupMatrix(tLabel)
+                            WELSALIX3x.importCustomerGroupMatrix(tLabel)
                             syncStep = 183
                             syncRetryLeft = 3
 
                         Case "uploadContactAssignto"
                             tLabel = "Upload Customer Assignto"
-                            BMO3x.uploadContactAssignto(tLabel)
+                            WELSALIX3x.uploadContactAssignto(tLabel)
                             syncStep = 182
                             syncRetryLeft = 3
 
                         Case "importContactAssignto"
                             tLabel = "Import Customer Assignto"
-                            BMO3x.importContactAssignto(tLabel)
+                            WELSALIX3x.importContactAssignto(tLabel)
                             syncStep = 181
                             syncRetryLeft = 3
 
                         Case "uploadCustomerFamilyRelation"
                             tLabel = "Upload Customer Family Relation"
-                            BMO3x.uploadCustomerFamilyRelation(tLabel)
+                            WELSALIX3x.uploadCustomerFamilyRelation(tLabel)
                             syncStep = 180
                             syncRetryLeft = 3
 
                         Case "importCustomerFamilyRelation"
                             tLabel = "Import Customer Family Relation"
-                            BMO3x.importCustomerFamilyRelation(tLabel)
+                            WELSALIX3x.importCustomerFamilyRelation(tLabel)
                             syncStep = 179
                             syncRetryLeft = 3
 
                         Case "uploadCustomerFamily"
                             tLabel = "Upload Customer Family"
-                            BMO3x.uploadCustomerFamily(tLabel)
+                            WELSALIX3x.uploadCustomerFamily(tLabel)
                             syncStep = 178
                             syncRetryLeft = 3
 
                         Case "importCustomerFamily"
                             tLabel = "Import Customer Family"
-                            BMO3x.importCustomerFamily(tLabel)
+                            WELSALIX3x.importCustomerFamily(tLabel)
                             syncStep = 177
                             syncRetryLeft = 3
 
                         Case "uploadInventoryitemBalance"
                             tLabel = "Upload Inventory Item Balance"
-                            BMO3x.uploadInventoryitemBalance(tLabel)
+                            WELSALIX3x.uploadInventoryitemBalance(tLabel)
                             syncStep = 176
                             syncRetryLeft = 3
 
                         Case "importContactRelation"
                             tLabel = "Import Contact Relation"
-                            BMO3x.importContactRelation(tLabel)
+                            WELSALIX3x.importContactRelation(tLabel)
                             syncStep = 174
                             syncRetryLeft = 3
 
                         Case "uploadCustomerGroup"
                             tLabel = "Upload Customer Group"
-                            BMO3x.uploadCustomerGroup(tLabel)
+                            WELSALIX3x.uploadCustomerGroup(tLabel)
                             syncStep = 173
                             syncRetryLeft = 3
 
                         Case "importCustomerGroup"
                             tLabel = "Import Customer Group"
-                            BMO3x.importCustomerGroup(tLabel)
+                            WELSALIX3x.importCustomerGroup(tLabel)
                             syncStep = 172
                             syncRetryLeft = 3
 
                         Case "uploadVendorTerms"
                             tLabel = "Upload Vendor Terms"
-                            BMO3x.uploadVendorTerms(tLabel)
+                            WELSALIX3x.uploadVendorTerms(tLabel)
                             syncStep = 171
                             syncRetryLeft = 3
 
                         Case "importVendorTerms"
                             tLabel = "Import Vendor Terms"
-                            BMO3x.importVendorTerms(tLabel)
+                            WELSALIX3x.importVendorTerms(tLabel)
                             syncStep = 170
                             syncRetryLeft = 3
 
                         Case "uploadVendorOrderContacts"
                             tLabel = "Upload Vendor Order Contacts"
-                            BMO3x.uploadVendorOrderContacts(tLabel)
+                            WELSALIX3x.uploadVendorOrderContacts(tLabel)
                             syncStep = 169
                             syncRetryLeft = 3
 
                         Case "importVendorOrderContacts"
                             tLabel = "Import Vendor Order Contacts"
-                            BMO3x.importVendorOrderContacts(tLabel)
+                            WELSALIX3x.importVendorOrderContacts(tLabel)
                             syncStep = 168
                             syncRetryLeft = 3
 
                         Case "uploadVendorContacts"
                             tLabel = "Upload Vendor Contacts"
-                            BMO3x.uploadVendorContacts(tLabel)
+                            WELSALIX3x.uploadVendorContacts(tLabel)
                             syncStep = 167
                             syncRetryLeft = 3
 
                         Case "importVendorContacts"
                             tLabel = "Import Vendor Contacts"
-                            BMO3x.importVendorContacts(tLabel)
+                            WELSALIX3x.importVendorContacts(tLabel)
                             syncStep = 166
                             syncRetryLeft = 3
 
                         Case "uploadVendorItem"
                             tLabel = "Upload Vendor Item"
-                            BMO3x.uploadVendorItem(tLabel)
+                            WELSALIX3x.uploadVendorItem(tLabel)
                             syncStep = 165
                             syncRetryLeft = 3
 
                         Case "importVendorItem"
                             tLabel = "Import Vendor Item"
-                            BMO3x.importVendorItem(tLabel)
+                            WELSALIX3x.importVendorItem(tLabel)
                             syncStep = 164
                             syncRetryLeft = 3
 
                         Case "uploadVendor"
                             tLabel = "Upload Vendor"
-                            BMO3x.uploadVendor(tLabel)
+                            WELSALIX3x.uploadVendor(tLabel)
                             syncStep = 163
                             syncRetryLeft = 3
 
                         Case "importVendor"
                             tLabel = "Import Vendor"
-                            BMO3x.importVendor(tLabel)
+                            WELSALIX3x.importVendor(tLabel)
                             syncStep = 162
                             syncRetryLeft = 3
 
                         Case "importContactHistory_temp"
                             tLabel = "import Contact Hist temp"
-                            BMO3x.importContactHistory_temp(tLabel)
+                            WELSALIX3x.importContactHistory_temp(tLabel)
                             syncStep = 160
                             syncRetryLeft = 3
 
                         Case "importContactHistory"
                             tLabel = "Import Contact History"
-                            BMO3x.importContactHistory(tLabel)
+                            WELSALIX3x.importContactHistory(tLabel)
                             syncStep = 159
                             syncRetryLeft = 3
 
                         Case "uploadAcNotice"
                             tLabel = "Upload AC Notice"
-                            BMO3x.uploadAcNotice(tLabel)
+                            WELSALIX3x.uploadAcNotice(tLabel)
                             syncStep = 158
                             syncRetryLeft = 3
 
@@ -1484,73 +1484,73 @@ Partial Module modGlobals
 
                         Case "uploadLeaveTypeBurnSchedule"
                             tLabel = "Upload Leave Type Burn Schedule"
-                            BMO3x.uploadLeaveTypeBurnSchedule(tLabel)
+                            WELSALIX3x.uploadLeaveTypeBurnSchedule(tLabel)
                             syncStep = 156
                             syncRetryLeft = 3
 
                         Case "importLeaveTypeBurnSchedule"
                             tLabel = "Import Leave Type Burn Schedule"
-                            BMO3x.importLeaveTypeBurnSchedule(tLabel)
+                            WELSALIX3x.importLeaveTypeBurnSchedule(tLabel)
                             syncStep = 155
                             syncRetryLeft = 3
 
                         Case "importEmployeeWorkdayPattern"
                             tLabel = "Import Employee Workday Pattern"
-                            BMO3x.importEmployeeWorkdayPattern(tLabel)
+                            WELSALIX3x.importEmployeeWorkdayPattern(tLabel)
                             syncStep = 152
                             syncRetryLeft = 3
 
                         Case "importEmployeeWorkdayPatternTime"
                             tLabel = "Import Employee Workday Pattern Time"
-                            BMO3x.importEmployeeWorkdayPatternTime(tLabel)
+                            WELSALIX3x.importEmployeeWorkdayPatternTime(tLabel)
                             syncStep = 151
                             syncRetryLeft = 3
 
                         Case "importEventStatus"
                             tLabel = "Import Event Status"
-                            BMO3x.importEventStatus(tLabel)
+                            WELSALIX3x.importEventStatus(tLabel)
                             syncStep = 150
                             syncRetryLeft = 3
 
                         Case "importEventCalendarType"
                             tLabel = "Import Event Calendar Type"
-                            BMO3x.importEventCalendarType(tLabel)
+                            WELSALIX3x.importEventCalendarType(tLabel)
                             syncStep = 149
                             syncRetryLeft = 3
 
                         Case "uploadPosLayout"
                             tLabel = "Upload Pos Layout"
-                            BMO3x.uploadPosLayout(tLabel)
+                            WELSALIX3x.uploadPosLayout(tLabel)
                             syncStep = 148
                             syncRetryLeft = 3
 
                         Case "importPosLayout"
                             tLabel = "Import Pos Layout"
-                            BMO3x.importPosLayout(tLabel)
+                            WELSALIX3x.importPosLayout(tLabel)
                             syncStep = 147
                             syncRetryLeft = 3
 
                         Case "uploadDocServiceBy"
                             tLabel = "Upload Doc Service By"
-                            BMO3x.uploadDocServiceBy(tLabel)
+                            WELSALIX3x.uploadDocServiceBy(tLabel)
                             syncStep = 146
                             syncRetryLeft = 3
 
                         Case "importDocServiceBy"
                             tLabel = "Import Doc Service By"
-                            BMO3x.importDocServiceBy(tLabel)
+                            WELSALIX3x.importDocServiceBy(tLabel)
                             syncStep = 145
                             syncRetryLeft = 3
 
                         Case "uploadAdmin"
                             tLabel = "Upload Admin"
-                            BMO3x.uploadAdmin(tLabel)
+                            WELSALIX3x.uploadAdmin(tLabel)
                             syncStep = 373
                             syncRetryLeft = 3
 
                         Case "uploadJobSheetOpto"
                             tLabel = "Upload Job Sheet"
-                            BMO3x.uploadJobSheetOpto(tLabel)
+                            WELSALIX3x.uploadJobSheetOpto(tLabel)
                             syncStep = 144
                             syncRetryLeft = 3
 
@@ -1559,109 +1559,109 @@ Partial Module modGlobals
                             ' The syncdb row is named importJobSheetOpto, but the method called is
                             ' importJobSheetOptoMulti. Renaming either one does not rename the
                             ' other.
-                            BMO3x.importJobSheetOptoMulti(tLabel)
+                            WELSALIX3x.importJobSheetOptoMulti(tLabel)
                             syncStep = 143
                             syncRetryLeft = 3
 
                         Case "uploadLeaveType"
                             tLabel = "Upload Leave Type"
-                            BMO3x.uploadLeaveType(tLabel)
+                            WELSALIX3x.uploadLeaveType(tLabel)
                             syncStep = 142
                             syncRetryLeft = 3
 
                         Case "importLeaveType"
                             tLabel = "Import Leave Type"
-                            BMO3x.importLeaveType(tLabel)
+                            WELSALIX3x.importLeaveType(tLabel)
                             syncStep = 141
                             syncRetryLeft = 3
 
                         Case "importLeaveStatus"
                             tLabel = "Import Leave Status"
-                            BMO3x.importLeaveStatus(tLabel)
+                            WELSALIX3x.importLeaveStatus(tLabel)
                             syncStep = 140
                             syncRetryLeft = 3
 
                         Case "uploadLeavePermission"
                             tLabel = "Upload Leave Permission"
-                            BMO3x.uploadLeavePermission(tLabel)
+                            WELSALIX3x.uploadLeavePermission(tLabel)
                             syncStep = 139
                             syncRetryLeft = 3
 
                         Case "importLeavePermission"
                             tLabel = "Import Leave Permission"
-                            BMO3x.importLeavePermission(tLabel)
+                            WELSALIX3x.importLeavePermission(tLabel)
                             syncStep = 138
                             syncRetryLeft = 3
 
                         Case "uploadLeaveMatrix"
                             tLabel = "Upload Leave Matrix"
-                            BMO3x.uploadLeaveMatrix(tLabel)
+                            WELSALIX3x.uploadLeaveMatrix(tLabel)
                             syncStep = 137
                             syncRetryLeft = 3
 
                         Case "importLeaveMatrix"
                             tLabel = "Import Leave Matrix"
-                            BMO3x.importLeaveMatrix(tLabel)
+                            WELSALIX3x.importLeaveMatrix(tLabel)
                             syncStep = 136
                             syncRetryLeft = 3
 
                         Case "importLeaveDaytype"
                             tLabel = "Import Leave Day Type"
-                            BMO3x.importLeaveDaytype(tLabel)
+                            WELSALIX3x.importLeaveDaytype(tLabel)
                             syncStep = 135
                             syncRetryLeft = 3
 
                         Case "uploadLeaveApprovalType"
                             tLabel = "Upload Leave Approval Type"
-                            BMO3x.uploadLeaveApprovalType(tLabel)
+                            WELSALIX3x.uploadLeaveApprovalType(tLabel)
                             syncStep = 134
                             syncRetryLeft = 3
 
                         Case "importLeaveApprovalType"
                             tLabel = "Import Leave Approval Type"
-                            BMO3x.importLeaveApprovalType(tLabel)
+                            WELSALIX3x.importLeaveApprovalType(tLabel)
                             syncStep = 133
                             syncRetryLeft = 3
 
                         Case "uploadLeaveApprovalSetting"
                             tLabel = "Upload Leave Approval Setting"
-                            BMO3x.uploadLeaveApprovalSetting(tLabel)
+                            WELSALIX3x.uploadLeaveApprovalSetting(tLabel)
                             syncStep = 132
                             syncRetryLeft = 3
 
                         Case "importLeaveApprovalSetting"
                             tLabel = "Import Leave Approval Setting"
-                            BMO3x.importLeaveApprovalSetting(tLabel)
+                            WELSALIX3x.importLeaveApprovalSetting(tLabel)
                             syncStep = 131
                             syncRetryLeft = 3
 
                         Case "uploadLeaveApprovalHistory"
                             tLabel = "Upload Leave Approval History"
-                            BMO3x.uploadLeaveApprovalHistory(tLabel)
+                            WELSALIX3x.uploadLeaveApprovalHistory(tLabel)
                             syncStep = 130
                             syncRetryLeft = 3
 
                         Case "importLeaveApprovalHistory"
                             tLabel = "Import Leave Approval History"
-                            BMO3x.importLeaveApprovalHistory(tLabel)
+                            WELSALIX3x.importLeaveApprovalHistory(tLabel)
                             syncStep = 129
                             syncRetryLeft = 3
 
                         Case "uploadLeaveApplyHistory"
                             tLabel = "Upload Leave Apply History"
-                            BMO3x.uploadLeaveApplyHistory(tLabel)
+                            WELSALIX3x.uploadLeaveApplyHistory(tLabel)
                             syncStep = 128
                             syncRetryLeft = 3
 
                         Case "importLeaveApplyHistory"
                             tLabel = "Import Leave Apply History"
-                            BMO3x.importLeaveApplyHistory(tLabel)
+                            WELSALIX3x.importLeaveApplyHistory(tLabel)
                             syncStep = 127
                             syncRetryLeft = 3
 
                         Case "uploadPosExt"
                             tLabel = "Upload Pos Ext"
-                            BMO3x.uploadPosExt(tLabel)
+                            WELSALIX3x.uploadPosExt(tLabel)
                             syncStep = 126
                             syncRetryLeft = 3
 
@@ -1672,139 +1672,139 @@ Partial Module modGlobals
 
                         Case "uploadPosAttach"
                             tLabel = "Upload Pos Attach"
-                            BMO3x.uploadPosAttach(tLabel)
+                            WELSALIX3x.uploadPosAttach(tLabel)
                             syncStep = 124
                             syncRetryLeft = 3
 
                         Case "importPosAttach"
                             tLabel = "Import Pos Attach"
-                            BMO3x.importPosAttach(tLabel)
+                            WELSALIX3x.importPosAttach(tLabel)
                             syncStep = 123
                             syncRetryLeft = 3
 
                         Case "uploadCustomerLocker"
                             tLabel = "Upload Customer Locker"
-                            BMO3x.uploadCustomerLocker(tLabel)
+                            WELSALIX3x.uploadCustomerLocker(tLabel)
                             syncStep = 122
                             syncRetryLeft = 3
 
                         Case "importCustomerLocker"
                             tLabel = "Import Customer Locker"
-                            BMO3x.importCustomerLocker(tLabel)
+                            WELSALIX3x.importCustomerLocker(tLabel)
                             syncStep = 121
                             syncRetryLeft = 3
 
                         Case "uploadPublisher"
                             tLabel = "Upload Publisher"
-                            BMO3x.uploadPublisher(tLabel)
+                            WELSALIX3x.uploadPublisher(tLabel)
                             syncStep = 120
                             syncRetryLeft = 3
 
                         Case "importPublisher"
                             tLabel = "Import Publisher"
-                            BMO3x.importPublisher(tLabel)
+                            WELSALIX3x.importPublisher(tLabel)
                             syncStep = 119
                             syncRetryLeft = 3
 
                         Case "importCompanyProp"
                             tLabel = "Import Company Properties"
-                            BMO3x.importCompanyProp(tLabel)
+                            WELSALIX3x.importCompanyProp(tLabel)
                             syncStep = 118
                             syncRetryLeft = 3
 
                         Case "importInventoryProperties"
                             tLabel = "Import Inventory Properties"
-                            BMO3x.importInventoryProperties(tLabel)
+                            WELSALIX3x.importInventoryProperties(tLabel)
                             syncStep = 117
                             syncRetryLeft = 3
 
                         Case "importInventoryPropertiesDetails"
                             tLabel = "Import Inventory Properties Details"
-                            BMO3x.importInventoryPropertiesDetails(tLabel)
+                            WELSALIX3x.importInventoryPropertiesDetails(tLabel)
                             syncStep = 116
                             syncRetryLeft = 3
 
                         Case "uploadInventoryPropertiesBook"
                             tLabel = "Upload Inventory Properties Book"
-                            BMO3x.uploadInventoryPropertiesBook(tLabel)
+                            WELSALIX3x.uploadInventoryPropertiesBook(tLabel)
                             syncStep = 115
                             syncRetryLeft = 3
 
                         Case "importInventoryPropertiesBook"
                             tLabel = "Import Inventory Properties Book"
-                            BMO3x.importInventoryPropertiesBook(tLabel)
+                            WELSALIX3x.importInventoryPropertiesBook(tLabel)
                             syncStep = 114
                             syncRetryLeft = 3
 
                         Case "importMarcCodeLang"
                             tLabel = "Import Marc Code Lang"
-                            BMO3x.importMarcCodeLang(tLabel)
+                            WELSALIX3x.importMarcCodeLang(tLabel)
                             syncStep = 113
                             syncRetryLeft = 3
 
                         Case "uploadAffiliateModelDetail"
                             tLabel = "Upload Affiliate Model Detail"
-                            BMO3x.uploadAffiliateModelDetail(tLabel)
+                            WELSALIX3x.uploadAffiliateModelDetail(tLabel)
                             syncStep = 112
                             syncRetryLeft = 3
 
                         Case "importAffiliateModelDetail"
                             tLabel = "Import Affiliate Model Detail"
-                            BMO3x.importAffiliateModelDetail(tLabel)
+                            WELSALIX3x.importAffiliateModelDetail(tLabel)
                             syncStep = 111
                             syncRetryLeft = 3
 
                         Case "uploadAffiliateModel"
                             tLabel = "Upload Affiliate Model"
-                            BMO3x.uploadAffiliateModel(tLabel)
+                            WELSALIX3x.uploadAffiliateModel(tLabel)
                             syncStep = 110
                             syncRetryLeft = 3
 
                         Case "importAffiliateModel"
                             tLabel = "Import Affiliate Model"
-                            BMO3x.importAffiliateModel(tLabel)
+                            WELSALIX3x.importAffiliateModel(tLabel)
                             syncStep = 109
                             syncRetryLeft = 3
 
                         Case "uploadAffiliateCommissionHistory"
                             tLabel = "Upload Affiliate Comm Request"
-                            BMO3x.uploadAffiliateCommissionHistory(tLabel)
+                            WELSALIX3x.uploadAffiliateCommissionHistory(tLabel)
                             syncStep = 108
                             syncRetryLeft = 3
 
                         Case "importAffiliateCommissionHistory"
                             tLabel = "Import Affiliate Comm Request"
-                            BMO3x.importAffiliateCommissionHistory(tLabel)
+                            WELSALIX3x.importAffiliateCommissionHistory(tLabel)
                             syncStep = 107
                             syncRetryLeft = 3
 
                         Case "uploadAffiliateCommRequest"
                             tLabel = "Upload Affiliate Comm Request"
-                            BMO3x.uploadAffiliateCommRequest(tLabel)
+                            WELSALIX3x.uploadAffiliateCommRequest(tLabel)
                             syncStep = 106
                             syncRetryLeft = 3
 
                         Case "importAffiliateCommRequest"
                             tLabel = "Import Affiliate Comm Request"
-                            BMO3x.importAffiliateCommRequest(tLabel)
+                            WELSALIX3x.importAffiliateCommRequest(tLabel)
                             syncStep = 105
                             syncRetryLeft = 3
 
                         Case "syncContact"
                             tLabel = "Sync Contact"
-                            BMO3x.syncContact(tLabel)
+                            WELSALIX3x.syncContact(tLabel)
                             syncStep = 104
                             syncRetryLeft = 3
 
                         Case "uploadCustomerCreditTrans"
                             tLabel = "Upload Customer Credit Trans"
-                            BMO3x.uploadCustomerCreditTrans(tLabel)
+                            WELSALIX3x.uploadCustomerCreditTrans(tLabel)
                             syncStep = 103
                             syncRetryLeft = 3
 
                         Case "importCustomerCreditTrans"
                             tLabel = "Import Customer Credit Trans"
-                            BMO3x.importCustomerCreditTrans(tLabel)
+                            WELSALIX3x.importCustomerCreditTrans(tLabel)
                             syncStep = 102
                             syncRetryLeft = 3
 
@@ -1812,182 +1812,182 @@ Partial Module modGlobals
                             ' Uses the same labels as the customer credit trans steps above, so
                             ' error history cannot tell the company variant apart by label.
                             tLabel = "Upload Customer Credit Trans"
-                            BMO3x.uploadCustCreditTransCompany(tLabel)
+                            WELSALIX3x.uploadCustCreditTransCompany(tLabel)
                             syncStep = 101
                             syncRetryLeft = 3
 
                         Case "importCustCreditTransCompany"
                             tLabel = "Import Customer Credit Trans"
-                            BMO3x.importCustCreditTransCompany(tLabel)
+                            WELSALIX3x.importCustCreditTransCompany(tLabel)
                             syncStep = 100
                             syncRetryLeft = 3
 
                         Case "importCreditBalance"
                             tLabel = "Import Credit Balance"
-                            BMO3x.importCreditBalance(tLabel)
+                            WELSALIX3x.importCreditBalance(tLabel)
                             syncStep = 99
                             syncRetryLeft = 3
 
 
                         Case "uploadEmployeeType"
                             tLabel = "Upload Employee Type"
-                            BMO3x.uploadEmployeeType(tLabel)
+                            WELSALIX3x.uploadEmployeeType(tLabel)
                             syncStep = 98
                             syncRetryLeft = 3
 
                         Case "importEmployeeType"
                             tLabel = "Import Employee Type"
-                            BMO3x.importEmployeeType(tLabel)
+                            WELSALIX3x.importEmployeeType(tLabel)
                             syncStep = 97
                             syncRetryLeft = 3
 
                         Case "uploadDepartment"
                             tLabel = "Upload Department"
-                            BMO3x.uploadDepartment(tLabel)
+                            WELSALIX3x.uploadDepartment(tLabel)
                             syncStep = 96
                             syncRetryLeft = 3
 
                         Case "importDepartment"
                             tLabel = "Import Department"
-                            BMO3x.importDepartment(tLabel)
+                            WELSALIX3x.importDepartment(tLabel)
                             syncStep = 95
                             syncRetryLeft = 3
 
                         Case "uploadSection"
                             tLabel = "Upload Section"
-                            BMO3x.uploadSection(tLabel)
+                            WELSALIX3x.uploadSection(tLabel)
                             syncStep = 94
                             syncRetryLeft = 3
 
                         Case "importSection"
                             tLabel = "Import Section"
-                            BMO3x.importSection(tLabel)
+                            WELSALIX3x.importSection(tLabel)
                             syncStep = 93
                             syncRetryLeft = 3
 
                         Case "uploadDocPIM"
                             tLabel = "Upload Doc PIM"
-                            BMO3x.uploadDocPIM(tLabel)
+                            WELSALIX3x.uploadDocPIM(tLabel)
                             syncStep = 92
                             syncRetryLeft = 3
 
                         Case "importDocPIM"
                             tLabel = "Import Doc PIM"
-                            BMO3x.importDocPIM(tLabel)
+                            WELSALIX3x.importDocPIM(tLabel)
                             syncStep = 91
                             syncRetryLeft = 3
 
                         Case "uploadDocEvent"
                             tLabel = "Upload Doc Event"
-                            BMO3x.uploadDocEvent(tLabel)
+                            WELSALIX3x.uploadDocEvent(tLabel)
                             syncStep = 90
                             syncRetryLeft = 3
 
                         Case "importDocEvent"
                             tLabel = "Import Doc Event"
-                            BMO3x.importDocEvent(tLabel)
+                            WELSALIX3x.importDocEvent(tLabel)
                             syncStep = 89
                             syncRetryLeft = 3
 
                         Case "uploadEventApply"
                             tLabel = "Upload Event Apply"
-                            BMO3x.uploadEventApply(tLabel)
+                            WELSALIX3x.uploadEventApply(tLabel)
                             syncStep = 88
                             syncRetryLeft = 3
 
                         Case "importEventApply"
                             tLabel = "Import Event Apply"
-                            BMO3x.importEventApply(tLabel)
+                            WELSALIX3x.importEventApply(tLabel)
                             syncStep = 87
                             syncRetryLeft = 3
 
                         Case "uploadEventCategory"
                             tLabel = "Upload Event Category"
-                            BMO3x.uploadEventCategory(tLabel)
+                            WELSALIX3x.uploadEventCategory(tLabel)
                             syncStep = 86
                             syncRetryLeft = 3
 
                         Case "importEventCategory"
                             tLabel = "Import Event Category"
-                            BMO3x.importEventCategory(tLabel)
+                            WELSALIX3x.importEventCategory(tLabel)
                             syncStep = 85
                             syncRetryLeft = 3
 
                         Case "uploadEventsAttendance"
                             tLabel = "Upload Event Attendance"
-                            BMO3x.uploadEventsAttendance(tLabel)
+                            WELSALIX3x.uploadEventsAttendance(tLabel)
                             syncStep = 84
                             syncRetryLeft = 3
 
                         Case "importEventsAttendance"
                             tLabel = "Import Event Attendance"
-                            BMO3x.importEventsAttendance(tLabel)
+                            WELSALIX3x.importEventsAttendance(tLabel)
                             syncStep = 83
                             syncRetryLeft = 3
 
                         Case "uploadEvents"
                             tLabel = "Upload Events"
-                            BMO3x.uploadEvents(tLabel)
+                            WELSALIX3x.uploadEvents(tLabel)
                             syncStep = 82
                             syncRetryLeft = 3
 
                         Case "importEvents"
                             tLabel = "Import Events"
-                            BMO3x.importEvents(tLabel)
+                            WELSALIX3x.importEvents(tLabel)
                             syncStep = 81
                             syncRetryLeft = 3
 
                         Case "importAConvertion"
                             tLabel = "Import Convertion Table"
-                            BMO3x.importAConvertion(tLabel)
+                            WELSALIX3x.importAConvertion(tLabel)
                             syncStep = 80
                             syncRetryLeft = 3
 
                         Case "uploadAttendanceLocation"
                             tLabel = "Upload Attendance Location"
-                            BMO3x.uploadAttendanceLocation(tLabel)
+                            WELSALIX3x.uploadAttendanceLocation(tLabel)
                             syncStep = 79
                             syncRetryLeft = 3
 
                         Case "importAttendanceLocation"
                             tLabel = "Import Attendance Location"
-                            BMO3x.importAttendanceLocation(tLabel)
+                            WELSALIX3x.importAttendanceLocation(tLabel)
                             syncStep = 78
                             syncRetryLeft = 3
 
                         Case "uploadABarcodeSetting"
                             tLabel = "Upload Barcode Set"
-                            BMO3x.uploadABarcodeSetting(tLabel)
+                            WELSALIX3x.uploadABarcodeSetting(tLabel)
                             syncStep = 77
                             syncRetryLeft = 3
 
                         Case "importABarcodeSetting"
                             tLabel = "Import Barcode Set"
-                            BMO3x.importABarcodeSetting(tLabel)
+                            WELSALIX3x.importABarcodeSetting(tLabel)
                             syncStep = 76
                             syncRetryLeft = 3
 
                         Case "syncCompanyInfo"
                             tLabel = "Sync Info"
-                            BMO3x.syncCompanyInfo()
+                            WELSALIX3x.syncCompanyInfo()
                             syncStep = 75
                             syncRetryLeft = 3
 
                         Case "register_companyid"
                             tLabel = "Set Serial"
-                            SN3x.register_companyid(BMO3x.companyid)
+                            SN3x.register_companyid(WELSALIX3x.companyid)
                             syncStep = 74
                             syncRetryLeft = 3
 
                         Case "getCompanyModule"
                             tLabel = "Get Comp Module"
-                            BMO3x.getCompanyModule(tLabel)
+                            WELSALIX3x.getCompanyModule(tLabel)
                             syncStep = 73
                             syncRetryLeft = 3
 
                         Case "uploadPermission"
                             tLabel = "Upload Perm"
-                            BMO3x.uploadPermission(tLabel)
+                            WELSALIX3x.uploadPermission(tLabel)
                             syncStep = 72
                             syncRetryLeft = 3
 
@@ -1997,7 +1997,7 @@ Partial Module modGlobals
                             ' "Sync", this row stays at sync_status 0, and nothing after the loop
                             ' runs. There is then no "Sync End" entry, no online warnings, no
                             ' syncRetryLeft reset and no backup check.
-                            Dim comp_run As Boolean = BMO3x.syncPermission(tLabel)
+                            Dim comp_run As Boolean = WELSALIX3x.syncPermission(tLabel)
                             If comp_run = False Then
                                 tLabel = "Sync"
                                 Exit Sub
@@ -2008,71 +2008,71 @@ Partial Module modGlobals
 
                         Case "setCompanyBranch"
                             tLabel = "Set Branch"
-                            BMO3x.setCompanyBranch(tLabel)
+                            WELSALIX3x.setCompanyBranch(tLabel)
                             syncStep = 70
                             syncRetryLeft = 3
 
                         Case "getCompanyBranch"
                             tLabel = "Get Branch"
-                            BMO3x.getCompanyBranch(tLabel)
+                            WELSALIX3x.getCompanyBranch(tLabel)
                             syncStep = 69
                             syncRetryLeft = 3
 
                         Case "setCreditLimit"
                             ' Credit limits are sent only with the modify permission. Without it,
                             ' the step still sets syncStep and is stamped as finished.
-                            If BMO3x.getPermission(BMO3x.perm_Modify_Credit_Limit) Then
+                            If WELSALIX3x.getPermission(WELSALIX3x.perm_Modify_Credit_Limit) Then
                                 tLabel = "Set Credit Limit"
-                                BMO3x.setCreditLimit(tLabel)
+                                WELSALIX3x.setCreditLimit(tLabel)
                             End If
                             syncStep = 68
                             syncRetryLeft = 3
 
                         Case "importContactCredit"
                             tLabel = "Import Credit Limit"
-                            BMO3x.importContactCredit(tLabel)
+                            WELSALIX3x.importContactCredit(tLabel)
                             syncStep = 67
                             syncRetryLeft = 3
 
                         Case "uploadCurrencies"
                             tLabel = "Upload Currencies"
-                            BMO3x.uploadCurrencies(tLabel)
+                            WELSALIX3x.uploadCurrencies(tLabel)
                             syncStep = 66
                             syncRetryLeft = 3
 
                         Case "importCurrencies"
                             tLabel = "Import Currencies"
-                            BMO3x.importCurrencies(tLabel)
+                            WELSALIX3x.importCurrencies(tLabel)
                             syncStep = 65
                             syncRetryLeft = 3
 
                         Case "importGroupPerm"
                             tLabel = "Import Group Permission"
-                            BMO3x.importGroupPerm(tLabel)
+                            WELSALIX3x.importGroupPerm(tLabel)
                             syncStep = 64
                             syncRetryLeft = 3
 
                         Case "importMenuFunction"
                             tLabel = "Import Menu Function"
-                            BMO3x.importMenuFunction(tLabel)
+                            WELSALIX3x.importMenuFunction(tLabel)
                             syncStep = 63
                             syncRetryLeft = 3
 
                         Case "importMemberStatus"
                             tLabel = "Import Membership Status"
-                            BMO3x.importMemberStatus(tLabel)
+                            WELSALIX3x.importMemberStatus(tLabel)
                             syncStep = 62
                             syncRetryLeft = 3
 
                         Case "syncMemberCategory"
                             tLabel = "Import Membership Category"
-                            BMO3x.syncMemberCategory(tLabel)
+                            WELSALIX3x.syncMemberCategory(tLabel)
                             syncStep = 61
                             syncRetryLeft = 3
 
                         Case "ExportAdjustment"
                             tLabel = "Export Adjustment"
-                            BMO3x.ExportAdjustment(tLabel)
+                            WELSALIX3x.ExportAdjustment(tLabel)
                             syncStep = 60
                             syncRetryLeft = 3
 
@@ -2080,8 +2080,8 @@ Partial Module modGlobals
                             tLabel = "Import Adjustment"
                             ' Same rule as the other gated imports: the step is counted as done
                             ' when varImportAdjustments is False.
-                            If BMOAdmin3x.varImportAdjustments Then
-                                BMO3x.importAdjustmentMulti(tLabel)
+                            If WELSALIXAdmin3x.varImportAdjustments Then
+                                WELSALIX3x.importAdjustmentMulti(tLabel)
                             End If
                             syncStep = 59
                             syncRetryLeft = 3
@@ -2091,143 +2091,143 @@ Partial Module modGlobals
                             ' The row is importInventoryitemBalance, but the Multi method is
                             ' called. When varImportInventoryItemBalance is False, nothing is
                             ' imported and the row is still stamped as finished.
-                            If BMOAdmin3x.varImportInventoryItemBalance Then
-                                BMO3x.importInventoryItemBalanceMulti(tLabel)
+                            If WELSALIXAdmin3x.varImportInventoryItemBalance Then
+                                WELSALIX3x.importInventoryItemBalanceMulti(tLabel)
                             End If
                             syncStep = 58
                             syncRetryLeft = 3
 
                         Case "uploadItem"
                             tLabel = "Export Item"
-                            BMO3x.uploadItem(tLabel)
+                            WELSALIX3x.uploadItem(tLabel)
                             syncStep = 57
                             syncRetryLeft = 3
 
                         Case "uploadConfigurations"
                             tLabel = "Upload Conf Setting"
-                            BMO3x.uploadConfigurations(tLabel)
+                            WELSALIX3x.uploadConfigurations(tLabel)
                             syncStep = 56
                             syncRetryLeft = 3
 
                         Case "importConfSetting"
                             tLabel = "Import Conf Setting"
-                            BMO3x.importConfSetting(tLabel)
+                            WELSALIX3x.importConfSetting(tLabel)
                             syncStep = 55
                             syncRetryLeft = 3
 
                         Case "importAdminMenu"
                             tLabel = "Import Admin Menu"
-                            BMO3x.importAdminMenu(tLabel)
+                            WELSALIX3x.importAdminMenu(tLabel)
                             syncStep = 54
                             syncRetryLeft = 3
 
                         Case "getModule_admin_menu"
                             tLabel = "Import Module Menu"
-                            BMO3x.getModule_admin_menu(tLabel)
+                            WELSALIX3x.getModule_admin_menu(tLabel)
                             syncStep = 53
                             syncRetryLeft = 3
 
                         Case "getModule_admin_submenu"
                             tLabel = "Import Module subMenu"
-                            BMO3x.getModule_admin_submenu(tLabel)
+                            WELSALIX3x.getModule_admin_submenu(tLabel)
                             syncStep = 52
                             syncRetryLeft = 3
 
 
                         Case "getModule_admin_subsubmenu"
                             tLabel = "Import Module subsubMenu"
-                            BMO3x.getModule_admin_subsubmenu(tLabel)
+                            WELSALIX3x.getModule_admin_subsubmenu(tLabel)
                             syncStep = 51
                             syncRetryLeft = 3
 
 
                         Case "importAdmin_full"
                             tLabel = "Import Full Admin"
-                            BMO3x.importAdmin_full(tLabel)
+                            WELSALIX3x.importAdmin_full(tLabel)
                             syncStep = 50
                             syncRetryLeft = 3
 
                         Case "importLocation"
                             tLabel = "Import Location"
-                            BMO3x.importLocation(tLabel)
+                            WELSALIX3x.importLocation(tLabel)
                             syncStep = 49
                             syncRetryLeft = 3
 
                         Case "upload_itemtype"
                             tLabel = "Upload Item Type"
-                            BMO3x.upload_itemtype(tLabel)
+                            WELSALIX3x.upload_itemtype(tLabel)
                             syncStep = 48
                             syncRetryLeft = 3
 
                         Case "importItemType"
                             tLabel = "Import Item Type"
-                            BMO3x.importItemType(tLabel)
+                            WELSALIX3x.importItemType(tLabel)
                             syncStep = 47
                             syncRetryLeft = 3
 
                         Case "importCategory"
                             tLabel = "Import Category"
-                            BMO3x.importCategory(tLabel)
+                            WELSALIX3x.importCategory(tLabel)
                             syncStep = 46
                             syncRetryLeft = 3
 
                         Case "importItemBatch"
                             tLabel = "Import Item Batch"
-                            BMO3x.importItemBatch(tLabel)
+                            WELSALIX3x.importItemBatch(tLabel)
                             syncStep = 45
                             syncRetryLeft = 3
 
                         Case "uploadReceive"
                             tLabel = "upload receive"
-                            BMO3x.uploadReceive(tLabel)
+                            WELSALIX3x.uploadReceive(tLabel)
                             syncStep = 44
                             syncRetryLeft = 3
 
                         Case "deletemember_price"
                             tLabel = "Delete member Price"
-                            BMO3x.deletemember_price(tLabel)
+                            WELSALIX3x.deletemember_price(tLabel)
                             syncStep = 43
                             syncRetryLeft = 3
 
                         Case "importPriceBatch"
                             tLabel = "Import Price Batch"
-                            BMO3x.importPriceBatch(tLabel)
+                            WELSALIX3x.importPriceBatch(tLabel)
                             syncStep = 42
                             syncRetryLeft = 3
 
                         Case "importCompositeItem"
                             tLabel = "Import Composite"
-                            BMO3x.importCompositeItem(tLabel)
+                            WELSALIX3x.importCompositeItem(tLabel)
                             syncStep = 41
                             syncRetryLeft = 3
 
                         Case "importPaymentType"
                             tLabel = "Import Payment Type"
-                            BMO3x.importPaymentType(tLabel)
+                            WELSALIX3x.importPaymentType(tLabel)
                             syncStep = 40
                             syncRetryLeft = 3
 
                         Case "ImportPaymentType_table"
                             tLabel = "Import Full Payment Type"
-                            BMO3x.ImportPaymentType_table(tLabel)
+                            WELSALIX3x.ImportPaymentType_table(tLabel)
                             syncStep = 39
                             syncRetryLeft = 3
 
                         Case "uploadUnit"
                             tLabel = "Upload Unit"
-                            BMO3x.uploadUnit(tLabel)
+                            WELSALIX3x.uploadUnit(tLabel)
                             syncStep = 38
                             syncRetryLeft = 3
 
                         Case "importUnit"
                             tLabel = "Sync Unit"
-                            BMO3x.importUnit(tLabel)
+                            WELSALIX3x.importUnit(tLabel)
                             syncStep = 37
                             syncRetryLeft = 3
 
                         Case "importItemUnit"
                             tLabel = "Import Item Unit"
-                            BMO3x.importItemUnit(tLabel)
+                            WELSALIX3x.importItemUnit(tLabel)
                             syncStep = 36
                             syncRetryLeft = 3
 
@@ -2243,7 +2243,7 @@ Partial Module modGlobals
 
                         Case "importVoucherCategory" '34
                             tLabel = "Sync voucher"
-                            BMO3x.importVoucherCategory(tLabel)
+                            WELSALIX3x.importVoucherCategory(tLabel)
                             syncStep = 34
                             syncRetryLeft = 3
 
@@ -2259,7 +2259,7 @@ Partial Module modGlobals
 
                         Case "syncGLAcc"
                             tLabel = "Sync GL Account"
-                            BMO3x.syncGLAcc(tLabel)
+                            WELSALIX3x.syncGLAcc(tLabel)
                             syncStep = 32
                             syncRetryLeft = 3
 
@@ -2271,16 +2271,16 @@ Partial Module modGlobals
                             ' open connection for the stamps.
                             Dim tcmdtemp As SqlCommand = getCmd()
                             tcmdtemp.CommandText = "SELECT COUNT(*) as cn from pos p left join pos_uuid pu on pu.pos_uuid = p.posuuid where p.offline =2  or ( pos_uuid is null and (void is null or void = '0') )  and companyid=@companyid"
-                            tcmdtemp.Parameters.AddWithValue("@companyid", BMO3x.companyid)
+                            tcmdtemp.Parameters.AddWithValue("@companyid", WELSALIX3x.companyid)
                             tcmdtemp.Connection.Open()
                             ' COUNT(*) always returns one row, so ExecuteScalar yields a number
                             ' here, 0 when nothing matches.
                             Dim tcount As Integer = CInt(tcmdtemp.ExecuteScalar())
                             tcmdtemp.Connection.Close()
                             If tcount > 0 Then
-                                BMO3x.syncReceipt(tLabel, False, 0, "")
+                                WELSALIX3x.syncReceipt(tLabel, False, 0, "")
                             Else
-                                BMO3x.syncReceipt(tLabel, BMOAdmin3x.varImportReceiptList, 0, "")
+                                WELSALIX3x.syncReceipt(tLabel, WELSALIXAdmin3x.varImportReceiptList, 0, "")
                             End If
                             syncStep = 31
                             syncRetryLeft = 3
@@ -2289,114 +2289,114 @@ Partial Module modGlobals
                             tLabel = "Sync Date"
                             ' This step takes generalLastSyncFile instead of a label. tLabel is
                             ' still set so that a failure is logged as "Sync Date".
-                            BMO3x.setlastSync(generalLastSyncFile)
+                            WELSALIX3x.setlastSync(generalLastSyncFile)
                             syncStep = 30
                             syncRetryLeft = 3
 
                         Case "syncOnHand"
                             tLabel = "Sync On Hand"
-                            BMO3x.syncOnHand(tLabel)
+                            WELSALIX3x.syncOnHand(tLabel)
                             syncStep = 29
                             syncRetryLeft = 3
 
                         Case "syncOnlinePrepaidCategoryReloadOnly"
                             tLabel = "Sync Prepaid Cat"
-                            BMO3x.syncOnlinePrepaidCategoryReloadOnly(tLabel)
+                            WELSALIX3x.syncOnlinePrepaidCategoryReloadOnly(tLabel)
                             syncStep = 28
                             syncRetryLeft = 3
 
                         Case "syncOnlineItemPINOnly"
                             tLabel = "Sync Prepaid Item"
-                            BMO3x.syncOnlineItemPINOnly(tLabel)
+                            WELSALIX3x.syncOnlineItemPINOnly(tLabel)
                             syncStep = 27
                             syncRetryLeft = 3
 
                         Case "uploaditem_group"
                             tLabel = "Sync Item Group"
-                            BMO3x.uploaditem_group(tLabel)
+                            WELSALIX3x.uploaditem_group(tLabel)
                             syncStep = 26
                             syncRetryLeft = 3
 
                         Case "uploaditem_group_item"
                             tLabel = "Sync Item Group Item"
-                            BMO3x.uploaditem_group_item(tLabel)
+                            WELSALIX3x.uploaditem_group_item(tLabel)
                             syncStep = 25
                             syncRetryLeft = 3
 
                         Case "uploaddoc_option"
                             tLabel = "Sync Option Data"
-                            BMO3x.uploaddoc_option(tLabel)
+                            WELSALIX3x.uploaddoc_option(tLabel)
                             syncStep = 24
                             syncRetryLeft = 3
 
                         Case "importItemGroupOption"
                             tLabel = "Import Option Data"
-                            BMO3x.importItemGroupOption(tLabel)
+                            WELSALIX3x.importItemGroupOption(tLabel)
                             syncStep = 23
                             syncRetryLeft = 3
                         Case "importdoc_option"
                             tLabel = "Import Doc Option"
-                            BMO3x.importdoc_option(tLabel)
+                            WELSALIX3x.importdoc_option(tLabel)
                             syncStep = 22
                             syncRetryLeft = 3
 
                         Case "importItemGroupOption_item"
                             tLabel = "Import Option Item"
-                            BMO3x.importItemGroupOption_item()
+                            WELSALIX3x.importItemGroupOption_item()
                             syncStep = 21
                             syncRetryLeft = 3
 
                         Case "getAdjustmentReason"
                             tLabel = "Sync Adjustment"
-                            BMO3x.getAdjustmentReason(tLabel)
+                            WELSALIX3x.getAdjustmentReason(tLabel)
                             syncStep = 20
                             syncRetryLeft = 3
 
                         Case "upload_item_set"
                             tLabel = "Upload Item Set"
-                            BMO3x.upload_item_set(tLabel)
+                            WELSALIX3x.upload_item_set(tLabel)
                             syncStep = 19
                             syncRetryLeft = 3
 
                         Case "Import_item_set"
                             tLabel = "Get Item Set"
-                            BMO3x.Import_item_set(tLabel)
+                            WELSALIX3x.Import_item_set(tLabel)
                             syncStep = 18
                             syncRetryLeft = 3
 
                         Case "uploaditem_set_item"
                             tLabel = "Upload Item Set Item"
-                            BMO3x.uploaditem_set_item(tLabel)
+                            WELSALIX3x.uploaditem_set_item(tLabel)
                             syncStep = 17
                             syncRetryLeft = 3
 
                         Case "Import_item_set_item"
                             tLabel = "Get Item Set Item"
-                            BMO3x.Import_item_set_item(tLabel)
+                            WELSALIX3x.Import_item_set_item(tLabel)
                             syncStep = 16
                             syncRetryLeft = 3
 
                         Case "getIncomeList"
                             tLabel = "Get Income List"
-                            BMO3x.getIncomeList(tLabel)
+                            WELSALIX3x.getIncomeList(tLabel)
                             syncStep = 15
                             syncRetryLeft = 3
 
                         Case "uploadFingerPrint"
                             tLabel = "Upload Finger Print"
-                            BMO3x.uploadFingerPrint(tLabel)
+                            WELSALIX3x.uploadFingerPrint(tLabel)
                             syncStep = 14
                             syncRetryLeft = 3
 
                         Case "importFingerPrint"
                             tLabel = "Import Finger Print"
-                            BMO3x.importFingerPrint(tLabel)
+                            WELSALIX3x.importFingerPrint(tLabel)
                             syncStep = 13
                             syncRetryLeft = 3
 
                         Case "syncPettyCashGL"
                             tLabel = "Sync Petty Cash"
-                            BMO3x.syncPettyCashGL(tLabel)
+                            WELSALIX3x.syncPettyCashGL(tLabel)
 
                             ' tLabel changes between the two calls, so an error names either the
                             ' petty cash sync or the delete that follows it.
@@ -2408,71 +2408,71 @@ Partial Module modGlobals
 
                         Case "uploadGLTaxDtl"
                             tLabel = "Sync Petty Cash Details"
-                            BMO3x.uploadGLTaxDtl(tLabel)
+                            WELSALIX3x.uploadGLTaxDtl(tLabel)
                             syncStep = 11
                             syncRetryLeft = 3
 
                         Case "importPettyCashGL"
                             tLabel = "Import Petty Cash"
-                            Dim tpc As New PettyCash(db_conn, BMO3x.currentAdminID, BMO3x.companyid, BMOAdmin3x.varAPIKey, BMO3x.branchid, BMOAdmin3x.varCurrency, sqlceloc, sqlServerloc, BMO3x.currentBranchUUID, CBool(BMO3x.branch_config), BMOAdmin3x.varTerminalNo)
+                            Dim tpc As New PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, CBool(WELSALIX3x.branch_config), WELSALIXAdmin3x.varTerminalNo)
                             ' The default petty cash in and out accounts are looked up before the
                             ' import and passed to it. tpc is built from the terminal's current
                             ' company, branch, admin and connection settings.
                             Dim defPcAccUUID As String = tpc.getDefaultPettyCashAccuuid("")
                             Dim defoutPcAccUUID As String = tpc.getDefaultPettyCashOutAccuuid("")
-                            BMO3x.importPettyCashGL(tLabel, defPcAccUUID, defoutPcAccUUID)
+                            WELSALIX3x.importPettyCashGL(tLabel, defPcAccUUID, defoutPcAccUUID)
                             syncStep = 10
                             syncRetryLeft = 3
 
                         Case "importGeneralLedgerMulti"
                             tLabel = "Sync General Ledger"
-                            If BMOAdmin3x.varImportGeneralLedger Then
+                            If WELSALIXAdmin3x.varImportGeneralLedger Then
                                 ' The row is stamped as finished, and syncStep is set, even when
                                 ' varImportGeneralLedger is False and nothing is imported.
-                                BMO3x.importGeneralLedgerMulti(tLabel)
+                                WELSALIX3x.importGeneralLedgerMulti(tLabel)
                             End If
                             syncStep = 9
                             syncRetryLeft = 3
 
                         Case "uploadImgLocal"
                             tLabel = "Upload image local"
-                            BMO3x.uploadImgLocal(tLabel)
+                            WELSALIX3x.uploadImgLocal(tLabel)
                             syncStep = 8
                             syncRetryLeft = 3
 
                         Case "ImportImageLocal"
                             tLabel = "Import image local"
-                            BMO3x.ImportImageLocal(tLabel)
+                            WELSALIX3x.ImportImageLocal(tLabel)
                             syncStep = 7
                             syncRetryLeft = 3
 
                         Case "uploadImgLocal_attch"
                             tLabel = "Upload image local attch"
-                            BMO3x.uploadImgLocal_attch(tLabel)
+                            WELSALIX3x.uploadImgLocal_attch(tLabel)
                             syncStep = 6
                             syncRetryLeft = 3
 
                         Case "ImportImageLocal_attch"
                             tLabel = "Import image local attch"
-                            BMO3x.ImportImageLocal_attch(tLabel)
+                            WELSALIX3x.ImportImageLocal_attch(tLabel)
                             syncStep = 5
                             syncRetryLeft = 3
 
                         Case "importPayAlertType"
                             tLabel = "Import Pay Alert Type"
-                            BMO3x.importPayAlertType(tLabel)
+                            WELSALIX3x.importPayAlertType(tLabel)
                             syncStep = 4
                             syncRetryLeft = 3
 
                         Case "importRecurrenceAction"
                             tLabel = "Import Recurrence Action"
-                            BMO3x.importRecurrenceAction(tLabel)
+                            WELSALIX3x.importRecurrenceAction(tLabel)
                             syncStep = 3
                             syncRetryLeft = 3
 
                         Case "importSchedulePayDate"
                             tLabel = "Import schedule pay date"
-                            BMO3x.importSchedulePayDate(tLabel)
+                            WELSALIX3x.importSchedulePayDate(tLabel)
                             syncStep = 2
                             syncRetryLeft = 3
 
@@ -2512,7 +2512,7 @@ Partial Module modGlobals
 
             ' The alert is raised for every failure, including ones that are retried, so one sync
             ' can leave several alerts.
-            alert_dll.insertAlert("", "", "", "Sync Ended With Error.", clsAlert3x.alertType.SystemError, BMO3x.currentAdminUUID, "", 1, False)
+            alert_dll.insertAlert("", "", "", "Sync Ended With Error.", clsAlert3x.alertType.SystemError, WELSALIX3x.currentAdminUUID, "", 1, False)
 
             ' The history entry keeps the failing step's label, the message and the full stack
             ' trace, separated by blank lines.
@@ -2535,14 +2535,14 @@ Partial Module modGlobals
         ' Inner retry calls skip this block. The online warnings and the reset of syncRetryLeft
         ' happen only in the outermost call.
         If Not retry Then
-            If BMO3x.getPermission(BMO3x.perm_Voucher_online) Then
-                If Not (BMOAdmin3x.varBMOModule = clsAdmin3x.bmoModule.Computer Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.BeautyHealth Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.clinic Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Retail Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Optical Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.PetShop Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Restaurant) Then
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_Voucher_online) Then
+                If Not (WELSALIXAdmin3x.varBMOModule = clsAdmin3x.bmoModule.Computer Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.BeautyHealth Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.clinic Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Retail Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Optical Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.PetShop Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Restaurant) Then
                     MsgBox("Voucher online, speed will be affected by broadband speed.")
                 End If
             End If
 
-            If BMO3x.getPermission(BMO3x.perm_Item_serial_online) Then
-                If Not (BMOAdmin3x.varBMOModule = clsAdmin3x.bmoModule.Computer Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.BeautyHealth Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.clinic Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Retail Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Optical Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.PetShop Or BMOAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Restaurant) Then
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online) Then
+                If Not (WELSALIXAdmin3x.varBMOModule = clsAdmin3x.bmoModule.Computer Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.BeautyHealth Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.clinic Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Retail Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Optical Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.PetShop Or WELSALIXAdmin3x.varBMOModule <> clsAdmin3x.bmoModule.Restaurant) Then
                     MsgBox("Item serial online, speed will be affected by broadband speed.")
                 End If
             End If

@@ -8,8 +8,31 @@ Imports System.Net
 
 Partial Module modGlobals
 
-    Public BMOAdmin3x As clsAdmin3x
-    Public BMO3x As BmoOnline
+    ''' <summary>The older names of the settings and web-service objects: the same objects as WELSALIXAdmin3x, WELSALIX3x and WELSALIXAdmin3x_local.</summary>
+    Public Property BMOAdmin3x As clsAdmin3x
+        Get
+            Return WELSALIXAdmin3x
+        End Get
+        Set(ByVal value As clsAdmin3x)
+            WELSALIXAdmin3x = value
+        End Set
+    End Property
+    Public Property BMO3x As WelsalixOnline
+        Get
+            Return WELSALIX3x
+        End Get
+        Set(ByVal value As WelsalixOnline)
+            WELSALIX3x = value
+        End Set
+    End Property
+    Public Property BMOAdmin3x_local As clsAdmin3x_local
+        Get
+            Return WELSALIXAdmin3x_local
+        End Get
+        Set(ByVal value As clsAdmin3x_local)
+            WELSALIXAdmin3x_local = value
+        End Set
+    End Property
 
     'Structure needed to tell the spooler information about our document
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)> _
@@ -37,7 +60,7 @@ Partial Module modGlobals
         cmdtext = ""
         Dim ruid As String = Guid.NewGuid.ToString
         ' The time is local and formatted as yyyy-MM-dd HH:mm:ss, for example 2024-03-05 14:07:09.
-        cmdtext = "insert into sync_history(sync_history_uuid, companyid, sync_history_time, sync_history_desc, offline) values('" + ruid + "', '" + BMO3x.companyid + "', '" + Now.ToString("yyyy-MM-dd HH:mm:ss") + "', '" + qualifySQL(description) + "', '1');"
+        cmdtext = "insert into sync_history(sync_history_uuid, companyid, sync_history_time, sync_history_desc, offline) values('" + ruid + "', '" + WELSALIX3x.companyid + "', '" + Now.ToString("yyyy-MM-dd HH:mm:ss") + "', '" + qualifySQL(description) + "', '1');"
 
         Connection.CommandText = cmdtext
         Connection.ExecuteNonQuery()
@@ -68,35 +91,35 @@ Partial Module modGlobals
         Dim onlinetax As Boolean = False
         ' If the call throws, onlinetax stays False and the existing tax settings are kept.
         Try
-            onlinetax = BMO3x.getCentralized_tax_control()
+            onlinetax = WELSALIX3x.getCentralized_tax_control()
         Catch ex As Exception
             'can ignore coz is solving problem of system upgrading from the lowest version
         End Try
         If onlinetax = True Then
-            BMOAdmin3x.varTaxEnabled = BMO3x.getConfigPara("enable_tax")
-            BMOAdmin3x.varTaxType = BMO3x.getOverallTax_type()
-            BMOAdmin3x.varTaxAmount = Val(BMO3x.getOverallTax_txt())
+            WELSALIXAdmin3x.varTaxEnabled = WELSALIX3x.getConfigPara("enable_tax")
+            WELSALIXAdmin3x.varTaxType = WELSALIX3x.getOverallTax_type()
+            WELSALIXAdmin3x.varTaxAmount = Val(WELSALIX3x.getOverallTax_txt())
         End If
 
-        If BMOAdmin3x.varSrvcOnline = True Then
+        If WELSALIXAdmin3x.varSrvcOnline = True Then
             ' Val gives 0 for a missing or non-numeric value, which leaves the service charge
             ' disabled.
-            BMOAdmin3x.varSrvcEnabled = Not (Val(BMO3x.getConfigPara("enable_srvc_charge")) = 0)
-            Dim srvc_val As String = BMO3x.getConfigPara("overall_srvc_charge")
+            WELSALIXAdmin3x.varSrvcEnabled = Not (Val(WELSALIX3x.getConfigPara("enable_srvc_charge")) = 0)
+            Dim srvc_val As String = WELSALIX3x.getConfigPara("overall_srvc_charge")
             ' For "10%" the amount is 10 and the type is Percentage. For "5.50" the amount is 5.5
             ' and the type is Amount.
-            BMOAdmin3x.varSrvcAmount = Val(srvc_val.ToString.Replace("%", ""))
+            WELSALIXAdmin3x.varSrvcAmount = Val(srvc_val.ToString.Replace("%", ""))
             If srvc_val.Contains("%") = True Then
-                BMOAdmin3x.varSrvcType = "Percentage"
+                WELSALIXAdmin3x.varSrvcType = "Percentage"
             Else
-                BMOAdmin3x.varSrvcType = "Amount"
+                WELSALIXAdmin3x.varSrvcType = "Amount"
             End If
 
         End If
 
         ' Settings are saved only when at least one of the two values came from online.
-        If onlinetax = True Or BMOAdmin3x.varSrvcOnline = True Then
-            BMOAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, BMO3x.currentAdminUUID, False)
+        If onlinetax = True Or WELSALIXAdmin3x.varSrvcOnline = True Then
+            WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
         End If
 
     End Sub
@@ -161,23 +184,23 @@ Partial Module modGlobals
     End Sub
 
     ''' <summary>
-    ''' The parameter hides the module-level BMOAdmin3x. Each path changes only when its flag is set
+    ''' The parameter hides the module-level WELSALIXAdmin3x. Each path changes only when its flag is set
     ''' and otherwise keeps its previous value.
     ''' </summary>
-    Public Sub reloadSharedGlobal(ByVal BMOAdmin3x As clsAdmin3x)
-        If BMOAdmin3x.varSharedImages = True Then
-            generalImgPath = BMOAdmin3x.varSharedFolder + "\img"
+    Public Sub reloadSharedGlobal(ByVal WELSALIXAdmin3x As clsAdmin3x)
+        If WELSALIXAdmin3x.varSharedImages = True Then
+            generalImgPath = WELSALIXAdmin3x.varSharedFolder + "\img"
         End If
 
-        If BMOAdmin3x.varSharedAdmin = True Then
-            generalAdminFileLoc = BMOAdmin3x.varSharedFolder + "\oldbad.inf"
+        If WELSALIXAdmin3x.varSharedAdmin = True Then
+            generalAdminFileLoc = WELSALIXAdmin3x.varSharedFolder + "\oldbad.inf"
         End If
     End Sub
 
     Public Function getComCountry() As String
         Dim claimC As SqlCommand = getCmd()
         claimC.Connection.Open()
-        claimC.CommandText = "select COALESCE(companycountry, '') from companyinfo where companyid = '" + BMO3x.companyid + "';"
+        claimC.CommandText = "select COALESCE(companycountry, '') from companyinfo where companyid = '" + WELSALIX3x.companyid + "';"
 
         getComCountry = ""
         ' If no companyinfo row matches, ExecuteScalar returns Nothing and so does this function.
@@ -254,7 +277,7 @@ Partial Module modGlobals
 
         Dim ip As String = ""
         Try
-            ip = BMO3x.checkExternalIP()
+            ip = WELSALIX3x.checkExternalIP()
         Catch ex As Exception
 
         End Try
@@ -314,12 +337,12 @@ Partial Module modGlobals
 
     Public Sub recordPasswordAuth(ByVal usercode As String, ByVal functionid As String, ByVal permissionToVerify2 As String, ByVal description As String, ByVal authType As String, ByVal remark As String)
         ' Nothing is written unless password-auth recording is enabled.
-        If BMOAdmin3x.varRecordPasswordAuth = True Then
+        If WELSALIXAdmin3x.varRecordPasswordAuth = True Then
             Dim security_groupC = getCmd()
             security_groupC.Connection.Open()
 
             ' The usercode is lowercased before the admin lookup.
-            Dim admuuid As String = BMO3x.getAdminUUID(BMO3x.getAdminIDFromAdminUsercode(usercode.ToLower))
+            Dim admuuid As String = WELSALIX3x.getAdminUUID(WELSALIX3x.getAdminIDFromAdminUsercode(usercode.ToLower))
 
             ' For "Void", "P2" and remark "wrong item" this gives "Void(P2): wrong item".
             If permissionToVerify2 <> "" Then
@@ -331,7 +354,7 @@ Partial Module modGlobals
             End If
 
             Dim cmdtext As String = ""
-            cmdtext = "insert into password_auth_log(password_auth_log_uuid, companyid, adminuuid, functionid, description, authdate, authType, offline) values('" + Guid.NewGuid.ToString + "', '" + BMO3x.companyid + "', '" + admuuid + "', '" + functionid + "', '" + qualifySQL(description) + "', '" + Now.ToString("yyyy-MM-dd HH:mm:ss") + "', '" + authType + "', '1');"
+            cmdtext = "insert into password_auth_log(password_auth_log_uuid, companyid, adminuuid, functionid, description, authdate, authType, offline) values('" + Guid.NewGuid.ToString + "', '" + WELSALIX3x.companyid + "', '" + admuuid + "', '" + functionid + "', '" + qualifySQL(description) + "', '" + Now.ToString("yyyy-MM-dd HH:mm:ss") + "', '" + authType + "', '1');"
 
             security_groupC.CommandText = cmdtext
             security_groupC.ExecuteNonQuery()
@@ -403,7 +426,7 @@ Partial Module modGlobals
         If strText.Contains(Version) = False Then
             ' This is the last folder of the startup path with underscores turned into spaces.
             ' "LocalDB" is added when the server IP contains LOCALDB in any case.
-            Return " " + Version + " " + pathArr(pathArr.Count - 1).Replace("_", " ") + " " + If(BMOAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") = True, "LocalDB", "")
+            Return " " + Version + " " + pathArr(pathArr.Count - 1).Replace("_", " ") + " " + If(WELSALIXAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") = True, "LocalDB", "")
         End If
 
         Return ""
@@ -444,7 +467,7 @@ Partial Module modGlobals
         retC = CreateComm()
         Dim retO As Boolean
         Dim result As String = ""
-        retO = openport(BMOAdmin3x.varWeightPort, BMOAdmin3x.varWeightBaud)
+        retO = openport(WELSALIXAdmin3x.varWeightPort, WELSALIXAdmin3x.varWeightBaud)
         If retO = False Then
             MsgBox("Error connecting to weight machine.")
         Else

@@ -110,8 +110,8 @@ Namespace My
 
             Dim appPath As String = AppDomain.CurrentDomain.BaseDirectory
 
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "bmo3x.sdf") Then
-                System.IO.File.Copy(appPath + "bmo3x.sdf", modGlobals.DBloc + "\bmo3x.sdf")
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "WELSALIX3x.sdf") Then
+                System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + "\WELSALIX3x.sdf")
                 modGlobals.newCreateEmptyDB = True
                 System.Threading.Thread.Sleep(1500)
             End If
@@ -121,8 +121,8 @@ Namespace My
                 System.Threading.Thread.Sleep(1500)
             End If
 
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "bmo_offline.s3db") Then
-                System.IO.File.Copy(appPath + "bmo_offline.s3db", modGlobals.DBloc + "\bmo_offline.s3db")
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "welsalix_offline.s3db") Then
+                System.IO.File.Copy(appPath + "welsalix_offline.s3db", modGlobals.DBloc + "\welsalix_offline.s3db")
                 System.Threading.Thread.Sleep(1500)
             End If
 
@@ -156,7 +156,7 @@ Namespace My
                 Next
 
                 Dim existingDB As String = ""
-                dbName = "bmo_offline"
+                dbName = "welsalix_offline"
                 cmd.CommandText = "SELECT [name] FROM sys.databases where [name] = '" & dbName & "'"
                 existingDB = DirectCast(cmd.ExecuteScalar(), String)
 
@@ -241,12 +241,12 @@ Namespace My
 
             dbName = "bmo3x_2.sdf"
             If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) Then
-                System.IO.File.Copy(appPath + "bmo3x.sdf", modGlobals.DBloc + dbName)
+                System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + dbName)
             End If
 
             dbName = "bmo3x_3.sdf"
             If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) Then
-                System.IO.File.Copy(appPath + "bmo3x.sdf", modGlobals.DBloc + dbName)
+                System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + dbName)
             End If
 
             dbName = "aipos.sdf"
@@ -335,25 +335,25 @@ Namespace My
             If (System.IO.File.Exists(generalSettingFileloc)) Then
                 Dim cls As New ixlavel.BmoTripleDes
                 Dim BMOAdmin3xString As String = cls.ReadFile(generalSettingFileloc, "")
-                BMOAdmin3x.loaddicBMOSetting(BMOAdmin3xString)
+                WELSALIXAdmin3x.loaddicBMOSetting(BMOAdmin3xString)
             End If
 
             Dim sqlServerloc_lz As String = ""
 
-            BMOAdmin3x.varSystemDatabaseType = "clientserver"
-            If BMOAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") Then
-                modGlobals.sqlServerloc = "Data Source=" & BMOAdmin3x.varServerIP & ";Initial Catalog=bmo_offline;User Id=" & BMOAdmin3x.varServerUser & ";Password=" & BMOAdmin3x.varServerPwd & ";"
-                sqlServerloc_lz = "Data Source=" & BMOAdmin3x.varServerIP & ";Initial Catalog=bmo_lz_db;User Id=" & BMOAdmin3x.varServerUser & ";Password=" & BMOAdmin3x.varServerPwd & ";"
+            WELSALIXAdmin3x.varSystemDatabaseType = "clientserver"
+            If WELSALIXAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") Then
+                modGlobals.sqlServerloc = "Data Source=" & WELSALIXAdmin3x.varServerIP & ";Initial Catalog=welsalix_offline;User Id=" & WELSALIXAdmin3x.varServerUser & ";Password=" & WELSALIXAdmin3x.varServerPwd & ";"
+                sqlServerloc_lz = "Data Source=" & WELSALIXAdmin3x.varServerIP & ";Initial Catalog=bmo_lz_db;User Id=" & WELSALIXAdmin3x.varServerUser & ";Password=" & WELSALIXAdmin3x.varServerPwd & ";"
             Else
-                modGlobals.sqlServerloc = "Data Source=" & BMOAdmin3x.varServerIP & "," & BMOAdmin3x.varServerPort & ";User Id=" & BMOAdmin3x.varServerUser & ";Password=" & BMOAdmin3x.varServerPwd & ";"
-                sqlServerloc_lz = "Data Source=" & BMOAdmin3x.varServerIP & "," & BMOAdmin3x.varServerPort & ";Initial Catalog=bmo_lz_db;User Id=" & BMOAdmin3x.varServerUser & ";Password=" & BMOAdmin3x.varServerPwd & ";"
+                modGlobals.sqlServerloc = "Data Source=" & WELSALIXAdmin3x.varServerIP & "," & WELSALIXAdmin3x.varServerPort & ";User Id=" & WELSALIXAdmin3x.varServerUser & ";Password=" & WELSALIXAdmin3x.varServerPwd & ";"
+                sqlServerloc_lz = "Data Source=" & WELSALIXAdmin3x.varServerIP & "," & WELSALIXAdmin3x.varServerPort & ";Initial Catalog=bmo_lz_db;User Id=" & WELSALIXAdmin3x.varServerUser & ";Password=" & WELSALIXAdmin3x.varServerPwd & ";"
             End If
             modGlobals.sqlceloc = modGlobals.sqlServerloc
             modGlobals.db_conn = New ixlavel.dbComm(modGlobals.sqlceloc, modGlobals.sqlServerloc)
             modGlobals.db_connlz = New ixlavel.dbComm(sqlServerloc_lz, sqlServerloc_lz)
-            modGlobals.BMOAdmin3x_local = New clsAdmin3x_local(modGlobals.generalBranchExpiryFile)
-            modGlobals.sqlce_cls = New ixlavel.clsSQLceUpdate(modGlobals.sqlceloc, modGlobals.db_conn, modGlobals.BMOAdmin3x, modGlobals.varDatabaseVersion, sqlServerloc)
-            modGlobals.DB = New lzDB(modGlobals.SettingLoc, modGlobals.BMOAdmin3x.varServerIP, modGlobals.BMOAdmin3x.varServerPort, modGlobals.BMOAdmin3x.varServerUser, modGlobals.BMOAdmin3x.varServerPwd, modGlobals.BMOAdmin3x.varServerDBName, modGlobals.db_connlz)
+            modGlobals.WELSALIXAdmin3x_local = New clsAdmin3x_local(modGlobals.generalBranchExpiryFile)
+            modGlobals.sqlce_cls = New ixlavel.clsSQLceUpdate(modGlobals.sqlceloc, modGlobals.db_conn, modGlobals.WELSALIXAdmin3x, modGlobals.varDatabaseVersion, sqlServerloc)
+            modGlobals.DB = New lzDB(modGlobals.SettingLoc, modGlobals.WELSALIXAdmin3x.varServerIP, modGlobals.WELSALIXAdmin3x.varServerPort, modGlobals.WELSALIXAdmin3x.varServerUser, modGlobals.WELSALIXAdmin3x.varServerPwd, modGlobals.WELSALIXAdmin3x.varServerDBName, modGlobals.db_connlz)
             If modGlobals.sqlce_cls.getDatabaseVersion_db(modGlobals.varDatabaseVersion) = True And modGlobals.varDatabaseConnectSuccessful = True Then
                 Dim frmSQLceUpdate As New frmUpdateDatabase(modGlobals.sqlce_cls, modGlobals.sqlceloc, modGlobals.sqlServerloc, "Primary Datatabase Update")
                 frmSQLceUpdate.ShowDialog()
