@@ -47,6 +47,9 @@ Namespace DevExpress.XtraBars.Navigation
                 p.Visible = (p Is _selected)
                 If p.Visible Then p.BringToFront()
             Next
+            For Each c As Control In Controls
+                If c IsNot _header AndAlso Not TypeOf c Is NavigationPageBase Then c.BringToFront()
+            Next
             _showing = False
             PerformLayout()
         End Sub

@@ -5,16 +5,31 @@ Namespace DevExpress.XtraTab
         Inherits TabControl
         Implements System.ComponentModel.ISupportInitialize
 
+        Private _pendingPage As XtraTabPage
+
         Public Event SelectedPageChanged As TabPageChangedEventHandler
 
+        ''' <summary>A page not yet added (the designer sets this before adding the pages) is selected once it is added.</summary>
         Public Property SelectedTabPage As XtraTabPage
             Get
                 Return TryCast(SelectedTab, XtraTabPage)
             End Get
             Set(value As XtraTabPage)
-                SelectedTab = value
+                If value IsNot Nothing AndAlso Not TabPages.Contains(value) Then
+                    _pendingPage = value
+                Else
+                    SelectedTab = value
+                End If
             End Set
         End Property
+
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            If e.Control Is _pendingPage Then
+                _pendingPage = Nothing
+                SelectedTab = CType(e.Control, TabPage)
+            End If
+        End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
