@@ -62,22 +62,35 @@ Namespace DevExpress.XtraSplashScreen
                 If throwExceptionIfAlreadyOpened Then Throw New InvalidOperationException("The splash form has already been opened.")
                 Return
             End If
-            Dim frm As Form = DirectCast(Activator.CreateInstance(formType), Form)
-            s_default.m_form = frm
-            s_default.m_parent = parentForm
-            frm.ShowInTaskbar = False
+            ' The wait form runs its own message loop on its own thread (as the original does), so it keeps
+            ' painting while the caller's thread does the long job.
+            Dim ready As New Threading.ManualResetEvent(False)
+            Dim startPos As Drawing.Point? = Nothing
             If parentForm IsNot Nothing AndAlso Not parentForm.IsDisposed AndAlso parentForm.Visible Then
-                frm.StartPosition = FormStartPosition.Manual
-                frm.Location = New Drawing.Point(parentForm.Left + (parentForm.Width - frm.Width) \ 2, parentForm.Top + (parentForm.Height - frm.Height) \ 2)
+                startPos = New Drawing.Point(parentForm.Left + parentForm.Width \ 2, parentForm.Top + parentForm.Height \ 2)
                 If parentState = ParentFormState.Locked Then
                     parentForm.Enabled = False
                     s_default.m_lockedParent = True
                 End If
-                frm.Show(parentForm)
-            Else
-                frm.Show()
             End If
-            frm.Refresh()
+            s_default.m_parent = parentForm
+            Dim th As New Threading.Thread(
+                Sub()
+                    Dim frm As Form = DirectCast(Activator.CreateInstance(formType), Form)
+                    frm.ShowInTaskbar = False
+                    If startPos.HasValue Then
+                        frm.StartPosition = FormStartPosition.Manual
+                        frm.Location = New Drawing.Point(startPos.Value.X - frm.Width \ 2, startPos.Value.Y - frm.Height \ 2)
+                    End If
+                    AddHandler frm.Shown, Sub() ready.Set()
+                    s_default.m_form = frm
+                    Application.Run(frm)
+                    ready.Set()
+                End Sub)
+            th.IsBackground = True
+            th.SetApartmentState(Threading.ApartmentState.STA)
+            th.Start()
+            ready.WaitOne(5000)
         End Sub
 
         Public Shared Sub CloseForm()
@@ -92,18 +105,17 @@ Namespace DevExpress.XtraSplashScreen
                 If throwExceptionIfAlreadyClosed Then Throw New InvalidOperationException("The splash form has already been closed.")
                 Return
             End If
-            If frm.InvokeRequired Then
-                frm.Invoke(New Action(Sub() CloseForm(throwExceptionIfAlreadyClosed)))
-                Return
-            End If
             s_default.m_form = Nothing
             If s_default.m_lockedParent AndAlso s_default.m_parent IsNot Nothing AndAlso Not s_default.m_parent.IsDisposed Then
                 s_default.m_parent.Enabled = True
             End If
             s_default.m_lockedParent = False
             s_default.m_parent = Nothing
-            frm.Close()
-            frm.Dispose()
+            Try
+                If frm.IsHandleCreated Then frm.Invoke(New Action(AddressOf frm.Close)) Else frm.Close()
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
         End Sub
 
         Public Sub SetWaitFormCaption(ByVal caption As String)
@@ -118,14 +130,16 @@ Namespace DevExpress.XtraSplashScreen
         Private Sub SendToForm(ByVal method As String, ByVal text As String)
             Dim frm As Form = m_form
             If frm Is Nothing OrElse frm.IsDisposed Then Return
-            If frm.InvokeRequired Then
-                frm.BeginInvoke(New Action(Sub() SendToForm(method, text)))
-                Return
-            End If
             Dim mi As MethodInfo = frm.GetType().GetMethod(method, BindingFlags.Public Or BindingFlags.Instance, Nothing, New Type() {GetType(String)}, Nothing)
             If mi Is Nothing Then Return
-            mi.Invoke(frm, New Object() {text})
-            frm.Refresh()
+            Try
+                frm.Invoke(New Action(Sub()
+                                          mi.Invoke(frm, New Object() {text})
+                                          frm.Refresh()
+                                      End Sub))
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
         End Sub
 
         Private Shared Function UiControl(ByVal parentForm As Form) As Control
