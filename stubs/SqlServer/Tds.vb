@@ -153,6 +153,9 @@ Public Class TdsWriter
         W.Write(CByte(&H26)) : W.Write(CByte(4)) : W.Write(CByte(4)) : W.Write(value)
     End Sub
 
+    ''' <summary>NOT NULL columns go out with the fixed-length types, as SQL Server sends them (SqlClient reads no length byte then).</summary>
+    Private Shared ReadOnly FixedTypes As New Dictionary(Of String, Byte) From {{"int", &H38}, {"bigint", &H7F}, {"bit", &H32}, {"float", &H3E}, {"money", &H3C}, {"datetime", &H3D}}
+
     Public Sub ColMetadata(ByVal cols As List(Of TdsColumn))
         W.Write(CByte(&H81)) : W.Write(CUShort(cols.Count))
         For Each c In cols
@@ -162,6 +165,8 @@ Public Class TdsWriter
             If c.IsHidden Then flags = flags Or &H2000
             If c.IsKey Then flags = flags Or &H4000
             W.Write(CUShort(flags))
+            Dim fixedType As Byte = 0
+            If Not c.Nullable AndAlso FixedTypes.TryGetValue(c.SqlType, fixedType) Then W.Write(fixedType) : BVarChar(c.Name) : Continue For
             Select Case c.SqlType
                 Case "int" : W.Write(CByte(&H26)) : W.Write(CByte(4))
                 Case "bigint" : W.Write(CByte(&H26)) : W.Write(CByte(8))
@@ -210,6 +215,13 @@ Public Class TdsWriter
 
     Private Sub WriteValue(ByVal c As TdsColumn, ByVal v As Object)
         Dim isNull = v Is Nothing OrElse TypeOf v Is DBNull
+        If Not c.Nullable AndAlso FixedTypes.ContainsKey(c.SqlType) Then
+            Dim t As New TdsWriter
+            t.WriteValue(New TdsColumn With {.SqlType = c.SqlType}, If(Not isNull, v, If(c.SqlType = "datetime", CObj(New Date(1900, 1, 1)), CObj(0))))
+            Dim b = t.ToArray()
+            W.Write(b, 1, b.Length - 1)   ' the value without its length byte
+            Return
+        End If
         Select Case c.SqlType
             Case "int" : If isNull Then W.Write(CByte(0)) Else W.Write(CByte(4)) : W.Write(CInt(v))
             Case "bigint" : If isNull Then W.Write(CByte(0)) Else W.Write(CByte(8)) : W.Write(CLng(v))
