@@ -8,14 +8,14 @@ Imports DevExpress.Utils.Win
 Namespace DevExpress.Utils.Win
 
     Public Enum PopupToolWindowAnchor
-        Manual = 0
+        TopRight = 0
         TopLeft = 1
         Top = 2
-        TopRight = 3
+        Bottom = 3
         Left = 4
         Right = 5
         Center = 6
-        Bottom = 7
+        Manual = 7
     End Enum
 
     Public Enum PopupToolWindowAnimation
@@ -29,7 +29,7 @@ End Namespace
 Namespace DevExpress.Utils
 
     Public Class FlyoutPanelOptions
-        Public Property AnchorType As PopupToolWindowAnchor = PopupToolWindowAnchor.Top
+        Public Property AnchorType As PopupToolWindowAnchor = PopupToolWindowAnchor.TopRight
         Public Property AnimationType As PopupToolWindowAnimation = PopupToolWindowAnimation.Slide
         Public Property CloseOnOuterClick As Boolean = True
         Public Property HorzIndent As Integer
@@ -61,24 +61,26 @@ Namespace DevExpress.Utils
         Public Sub ShowPopup()
             Dim host As Control = If(OwnerControl, Parent)
             If host Is Nothing Then Return
+            ' Corners and the centre keep the panel's size; Top/Bottom/Left/Right stretch it along that edge.
             Dim x As Integer, y As Integer
+            Dim cs As Size = host.ClientSize
             Select Case Options.AnchorType
                 Case PopupToolWindowAnchor.Manual
                     x = Options.Location.X : y = Options.Location.Y
                 Case PopupToolWindowAnchor.TopLeft
                     x = Options.HorzIndent : y = Options.VertIndent
                 Case PopupToolWindowAnchor.TopRight
-                    x = host.ClientSize.Width - Width - Options.HorzIndent : y = Options.VertIndent
-                Case PopupToolWindowAnchor.Left
-                    x = Options.HorzIndent : y = (host.ClientSize.Height - Height) \ 2
-                Case PopupToolWindowAnchor.Right
-                    x = host.ClientSize.Width - Width - Options.HorzIndent : y = (host.ClientSize.Height - Height) \ 2
-                Case PopupToolWindowAnchor.Center
-                    x = (host.ClientSize.Width - Width) \ 2 : y = (host.ClientSize.Height - Height) \ 2
+                    x = cs.Width - Width - Options.HorzIndent : y = Options.VertIndent
+                Case PopupToolWindowAnchor.Top
+                    Width = cs.Width : x = 0 : y = 0
                 Case PopupToolWindowAnchor.Bottom
-                    x = (host.ClientSize.Width - Width) \ 2 : y = host.ClientSize.Height - Height - Options.VertIndent
+                    Width = cs.Width : x = 0 : y = cs.Height - Height
+                Case PopupToolWindowAnchor.Left
+                    Height = cs.Height : x = 0 : y = 0
+                Case PopupToolWindowAnchor.Right
+                    Height = cs.Height : x = cs.Width - Width : y = 0
                 Case Else
-                    x = (host.ClientSize.Width - Width) \ 2 : y = Options.VertIndent
+                    x = (cs.Width - Width) \ 2 : y = (cs.Height - Height) \ 2
             End Select
             ShowAt(host, New Point(Math.Max(0, x), Math.Max(0, y)))
         End Sub

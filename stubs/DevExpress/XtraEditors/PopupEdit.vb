@@ -101,6 +101,13 @@ Namespace DevExpress.XtraEditors
             End If
         End Sub
 
+        ''' <summary>A click on a box that cannot be typed in opens the drop-down.</summary>
+        Protected Overrides Sub OnClick(ByVal e As EventArgs)
+            MyBase.OnClick(e)
+            Dim ri As RepositoryItemButtonEdit = TryCast(MyBase.Properties, RepositoryItemButtonEdit)
+            If ri IsNot Nothing AndAlso ri.TextEditStyle <> TextEditStyles.Standard AndAlso Not IsPopupOpen Then ShowPopup()
+        End Sub
+
         Protected Overrides Sub OnEditorKeyDown(ByVal e As KeyEventArgs)
             If e.KeyCode = Keys.F4 OrElse (e.Alt AndAlso e.KeyCode = Keys.Down) Then
                 ShowPopup()
@@ -249,9 +256,13 @@ Namespace DevExpress.XtraEditors
             End Set
         End Property
 
+        ''' <summary>Typed text read with the mask, edit or display format first, then as any date.</summary>
         Protected Overrides Function ParseText(ByVal text As String) As Object
             If String.IsNullOrWhiteSpace(text) Then Return Nothing
             Dim d As DateTime
+            For Each fmt As String In New String() {Properties.Mask.EditMask, Properties.EditFormat.FormatString, Properties.DisplayFormat.FormatString}
+                If fmt IsNot Nothing AndAlso fmt.Length > 1 AndAlso DateTime.TryParseExact(text.Trim(), fmt, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, d) Then Return d
+            Next
             If DateTime.TryParse(text, d) Then Return d
             Return EditValue
         End Function
