@@ -1,5 +1,6 @@
-' Stands in for DevExpress XtraScheduler.SchedulerControl: the plainest calendar, a list of the appointments of the visible
-' interval (the chosen day, week or month), raising the display, menu, edit and selection events the form handles.
+' Stands in for DevExpress XtraScheduler.SchedulerControl: the plainest calendar, a list of the time slots of the visible interval
+' (hours of the chosen day, or the days of its week or month), each followed by its appointments. Selecting a slot or an
+' appointment selects its interval; dragging an appointment onto a slot moves it there (with Shift: ends it there).
 Imports DevExpress.XtraScheduler.Drawing
 
 Namespace DevExpress.XtraScheduler
@@ -70,6 +71,10 @@ Namespace DevExpress.XtraScheduler
             AddHandler _list.MouseUp, AddressOf List_MouseUp
             AddHandler _list.SelectedIndexChanged, AddressOf List_SelectedIndexChanged
             AddHandler _list.ItemActivate, Sub(s, e) ShowEditForm(SelectedAppointment)
+            _list.AllowDrop = True
+            AddHandler _list.ItemDrag, Sub(s, e) If TypeOf CType(e.Item, ListViewItem).Tag Is AppointmentViewInfo Then _list.DoDragDrop(e.Item, DragDropEffects.Move)
+            AddHandler _list.DragOver, Sub(s, e) e.Effect = If(e.Data.GetDataPresent(GetType(ListViewItem)), DragDropEffects.Move, DragDropEffects.None)
+            AddHandler _list.DragDrop, AddressOf List_DragDrop
         End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
@@ -191,46 +196,106 @@ Namespace DevExpress.XtraScheduler
             FillList()
         End Sub
 
-        ''' <summary>A line per appointment that overlaps the visible interval, in time order (by resource when grouped).</summary>
+        ''' <summary>The slots of the visible interval: hours for the day view, days otherwise.</summary>
+        Private Function Slots(shown As TimeInterval) As List(Of TimeInterval)
+            Dim list As New List(Of TimeInterval)
+            Dim stepSize As TimeSpan = If(_viewType = SchedulerViewType.Day, TimeSpan.FromHours(1), TimeSpan.FromDays(1))
+            Dim t As DateTime = shown.Start
+            While t < shown.End
+                list.Add(New TimeInterval(t, t + stepSize))
+                t += stepSize
+            End While
+            Return list
+        End Function
+
+        ''' <summary>A grey line per slot, then a line per appointment starting in it (by resource when grouped), with the
+        ''' text and colour the form gives it.</summary>
         Private Sub FillList()
             _pending = False
             Dim shown As TimeInterval = VisibleInterval()
             _header.Text = _viewType.ToString() & ":  " & shown.Start.ToString("D") & If(shown.End > shown.Start.AddDays(1), "  -  " & shown.End.AddDays(-1).ToString("D"), "")
+            Dim apts As New List(Of Appointment)
+            If _storage IsNot Nothing Then apts = _storage.Appointments.Items().Where(Function(a) a.Start < shown.End AndAlso a.End >= shown.Start).ToList()
             _list.BeginUpdate()
             _list.Items.Clear()
-            If _storage IsNot Nothing Then
-                Dim apts = _storage.Appointments.Items().Where(Function(a) a.Start < shown.End AndAlso a.End >= shown.Start)
+            For Each slot As TimeInterval In Slots(shown)
+                Dim slotItem As New ListViewItem(slot.Start.ToString(If(_viewType = SchedulerViewType.Day, "HH:mm", "dddd dd/MM"))) With {.Tag = slot, .BackColor = SystemColors.ControlLight}
+                slotItem.SubItems.AddRange(New String() {"", "", ""})
+                _list.Items.Add(slotItem)
+                Dim inSlot = apts.Where(Function(a) (a.Start >= slot.Start AndAlso a.Start < slot.End) OrElse (a.Start < shown.Start AndAlso slot.Start = shown.Start))
                 Dim ordered = If(_groupType = SchedulerGroupType.Resource,
-                                 apts.OrderBy(Function(a) If(a.ResourceId, "").ToString()).ThenBy(Function(a) a.Start),
-                                 apts.OrderBy(Function(a) a.Start))
+                                 inSlot.OrderBy(Function(a) If(a.ResourceId, "").ToString()).ThenBy(Function(a) a.Start),
+                                 inSlot.OrderBy(Function(a) a.Start))
                 For Each apt As Appointment In ordered
                     Dim info As New AppointmentViewInfo(apt)
                     Dim textArgs As New AppointmentDisplayTextEventArgs(info, apt.Subject, apt.Description)
                     RaiseEvent InitAppointmentDisplayText(Me, textArgs)
                     info.Description = textArgs.Description
                     RaiseEvent AppointmentViewInfoCustomizing(Me, New AppointmentViewInfoCustomizingEventArgs(info))
-                    Dim item As New ListViewItem(apt.Start.ToString("ddd dd/MM HH:mm") & " - " & apt.End.ToString(If(apt.End.Date = apt.Start.Date, "HH:mm", "dd/MM HH:mm"))) With {.Tag = info}
+                    Dim item As New ListViewItem("      " & apt.Start.ToString("HH:mm") & " - " & apt.End.ToString(If(apt.End.Date = apt.Start.Date, "HH:mm", "dd/MM HH:mm"))) With {.Tag = info}
                     item.SubItems.Add(textArgs.Text)
                     item.SubItems.Add(If(info.Description, "").Replace(vbCrLf, " / ").Trim(" "c, "/"c))
                     item.SubItems.Add(_storage.Resources.CaptionOf(apt.ResourceId))
                     If Not info.Appearance.BackColor.IsEmpty AndAlso info.Appearance.BackColor.A > 0 Then item.BackColor = info.Appearance.BackColor
                     _list.Items.Add(item)
                 Next
-            End If
+            Next
             _list.EndUpdate()
         End Sub
 
         Private ReadOnly Property SelectedAppointment As Appointment
             Get
-                If _list.SelectedItems.Count = 0 Then Return Nothing
+                If _list.SelectedItems.Count = 0 OrElse Not TypeOf _list.SelectedItems(0).Tag Is AppointmentViewInfo Then Return Nothing
                 Return CType(_list.SelectedItems(0).Tag, AppointmentViewInfo).Appointment
             End Get
         End Property
 
+        ''' <summary>The slot a line belongs to: the slot itself, or the last slot above an appointment line.</summary>
+        Private Function SlotOf(item As ListViewItem) As TimeInterval
+            For i As Integer = item.Index To 0 Step -1
+                If TypeOf _list.Items(i).Tag Is TimeInterval Then Return CType(_list.Items(i).Tag, TimeInterval)
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Dropping an appointment on a slot moves its start there (same time of day for day slots) keeping its length,
+        ''' or with Shift ends it at the slot's end; the form's AppointmentDrop / AppointmentResized decide and save.</summary>
+        Private Sub List_DragDrop(sender As Object, e As DragEventArgs)
+            Dim dragged As ListViewItem = CType(e.Data.GetData(GetType(ListViewItem)), ListViewItem)
+            Dim target As ListViewItem = _list.GetItemAt(_list.PointToClient(New Point(e.X, e.Y)).X, _list.PointToClient(New Point(e.X, e.Y)).Y)
+            If dragged Is Nothing OrElse target Is Nothing Then Return
+            Dim slot As TimeInterval = SlotOf(target)
+            Dim source As Appointment = CType(dragged.Tag, AppointmentViewInfo).Appointment
+            If slot Is Nothing Then Return
+            Dim edited As New Appointment() With {.Subject = source.Subject, .Description = source.Description, .Id = source.Id, .ResourceId = source.ResourceId}
+            Dim resize As Boolean = (Control.ModifierKeys And Keys.Shift) = Keys.Shift
+            If resize Then
+                edited.Start = source.Start
+                edited.End = If(slot.End > source.Start, slot.End, source.End)
+            Else
+                edited.Start = If(_viewType = SchedulerViewType.Day, slot.Start.AddMinutes(source.Start.Minute), slot.Start.Date + source.Start.TimeOfDay)
+                edited.End = edited.Start + (source.End - source.Start)
+            End If
+            Dim args As New AppointmentDragEventArgs(source, edited)
+            If resize Then
+                Dim rargs As New AppointmentResizeEventArgs(source, edited)
+                RaiseEvent AppointmentResized(Me, rargs)
+                args.Allow = rargs.Allow
+            Else
+                RaiseEvent AppointmentDrop(Me, args)
+            End If
+            If args.Allow AndAlso source.Record IsNot Nothing Then
+                source.Record(_storage.Appointments.Mappings.Start) = edited.Start
+                source.Record(_storage.Appointments.Mappings.End) = edited.End
+                source.Record.EndEdit()
+            End If
+            DataChanged()
+        End Sub
+
         Private Sub List_SelectedIndexChanged(sender As Object, e As EventArgs)
+            If _list.SelectedItems.Count = 0 Then Return
             Dim apt As Appointment = SelectedAppointment
-            If apt Is Nothing Then Return
-            _selection = New TimeInterval(apt.Start, apt.End)
+            _selection = If(apt Is Nothing, CType(_list.SelectedItems(0).Tag, TimeInterval), New TimeInterval(apt.Start, apt.End))
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
         End Sub
 
@@ -245,8 +310,8 @@ Namespace DevExpress.XtraScheduler
             If e.Button <> MouseButtons.Right Then Return
             Dim item As ListViewItem = _list.GetItemAt(e.X, e.Y)
             Dim menu As SchedulerPopupMenu
-            If item IsNot Nothing Then
-                item.Selected = True
+            If item IsNot Nothing Then item.Selected = True
+            If item IsNot Nothing AndAlso TypeOf item.Tag Is AppointmentViewInfo Then
                 Dim apt As Appointment = CType(item.Tag, AppointmentViewInfo).Appointment
                 Dim allow As New AppointmentOperationEventArgs(apt)
                 RaiseEvent AllowAppointmentDelete(Me, allow)
@@ -298,6 +363,7 @@ Namespace DevExpress.XtraScheduler
         Friend Function HitInfo(pt As Point) As SchedulerHitInfo
             Dim item As ListViewItem = _list.GetItemAt(pt.X - _list.Left, pt.Y - _list.Top)
             If item Is Nothing Then Return New SchedulerHitInfo(SchedulerHitTest.None, Nothing)
+            If TypeOf item.Tag Is TimeInterval Then Return New SchedulerHitInfo(SchedulerHitTest.Cell, Nothing)
             Return New SchedulerHitInfo(SchedulerHitTest.AppointmentContent, CType(item.Tag, AppointmentViewInfo))
         End Function
     End Class
