@@ -27,10 +27,8 @@ Partial Public Class clsSQLceUpdate
         cmd.Connection.Open()
         Try
             db_counter += 1
-            If getTableColumns().ContainsKey(tname) Then
-                createTableFrom(cmd, tname)
-                created = True
-            End If
+            ' A table of tablesWith may already have been built with its partner in this run.
+            created = ensureTable(cmd, tname, db_counter)
             checkTablesWith(cmd, tname, db_counter)
 
             If created And tableName = sqltable.a_ver Then
@@ -55,7 +53,10 @@ Partial Public Class clsSQLceUpdate
             MsgBox(ex.Message)
         End Try
         cmd.Connection.Close()
-        indexTablesWith(tname, newDB, scDB, newDBCE, scDBCE, newDBMY, scDBMY)
+        ' A copy to another catalog runs CREATEINDEX for every member itself.
+        If newDB = False And newDBCE = False And newDBMY = False Then
+            indexTablesWith(tname)
+        End If
 
         ' updateSyncDBList works through db, so only the program's own catalog gets the steps.
         If created And tableName = sqltable.syncdb And newDB = False And newDBCE = False And newDBMY = False Then
@@ -83,7 +84,7 @@ Partial Public Class clsSQLceUpdate
             MsgBox(ex.Message)
         End Try
         cmd.Connection.Close()
-        indexTablesWith(tname, False, Nothing, False, Nothing, False, Nothing)
+        indexTablesWith(tname)
     End Sub
 
     ''' <summary>
@@ -155,40 +156,66 @@ Partial Public Class clsSQLceUpdate
             Exit Sub
         End If
         For Each other As String In tablesWith(tname)
-            If getTableColumns().ContainsKey(other) = False Then
-                Continue For
-            End If
             db_counter += 1
-            cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @table_name"
-            cmd.Parameters.AddWithValue("@table_name", other)
-            Dim found As Integer = CInt(cmd.ExecuteScalar())
-            cmd.Parameters.Clear()
-            If found = 0 Then
-                createTableFrom(cmd, other)
-            Else
-                addMissingColumns(cmd, other, db_counter)
-            End If
+            ensureTable(cmd, other, db_counter)
         Next
     End Sub
 
     ''' <summary>
-    ''' Runs CREATEINDEX, on the same connection choice, for the tables of tablesWith that are
-    ''' members of sqltable themselves.
+    ''' Builds the table when the catalog lacks it (True), else adds the columns it lacks (False).
     ''' </summary>
-    Private Sub indexTablesWith(ByVal tname As String, newDB As Boolean, ByVal scDB As SqlClient.SqlCommand, newDBCE As Boolean, ByVal scDBCE As SqlCeCommand, newDBMY As Boolean, ByVal scDBMY As MySqlCommand)
+    Private Function ensureTable(ByVal cmd As Object, ByVal tname As String, ByRef db_counter As Integer) As Boolean
+        If getTableColumns().ContainsKey(tname) = False Then
+            Return False
+        End If
+        cmd.CommandText = "SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @table_name"
+        cmd.Parameters.AddWithValue("@table_name", tname)
+        Dim found As Integer = CInt(cmd.ExecuteScalar())
+        cmd.Parameters.Clear()
+        If found = 0 Then
+            createTableFrom(cmd, tname)
+            Return True
+        End If
+        addMissingColumns(cmd, tname, db_counter)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs CREATEINDEX for the tables of tablesWith that are members of sqltable themselves. Their
+    ''' index names go into sqlceIndexes before and after, so that neither this call nor a later
+    ''' check of that member builds an index twice.
+    ''' </summary>
+    Private Sub indexTablesWith(ByVal tname As String)
         If tablesWith.ContainsKey(tname) = False Then
             Exit Sub
         End If
         Dim member As sqltable
-        For Each other As String In tablesWith(tname)
-            If [Enum].TryParse(other, True, member) Then
-                Try
-                    CREATEINDEX(member, newDB, scDB, newDBCE, scDBCE, newDBMY, scDBMY)
-                Catch ex As Exception
-                    MsgBox(ex.Message)
-                End Try
+        Try
+            For Each other As String In tablesWith(tname)
+                If [Enum].TryParse(other, True, member) Then
+                    cacheIndexesOf(other)
+                    CREATEINDEX(member)
+                    cacheIndexesOf(other)
+                End If
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub cacheIndexesOf(ByVal tname As String)
+        Dim cmd As SqlClient.SqlCommand = db.getCmd
+        cmd.Connection.Open()
+        cmd.CommandText = "select name from sys.INDEXES where name is not null and object_id = OBJECT_ID(@table_name);"
+        cmd.Parameters.AddWithValue("@table_name", tname)
+        Dim reader As SqlClient.SqlDataReader = cmd.ExecuteReader()
+        While reader.Read()
+            If sqlceIndexes.ContainsKey(reader("name").ToString.ToLower) = False Then
+                sqlceIndexes.Add(reader("name").ToString.ToLower, "1")
             End If
-        Next
+        End While
+        reader.Close()
+        cmd.Connection.Close()
     End Sub
 
     ''' <summary>
