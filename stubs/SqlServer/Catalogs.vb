@@ -96,8 +96,9 @@ Public Module Catalogs
         Next
     End Sub
 
-    ''' <summary>SQL logins: a known login must give its password; a new name is taken on as a login at its first connection.</summary>
-    Public Sub CheckLogin(ByVal user As String, ByVal password As String)
+    ''' <summary>SQL logins: a known login must give its password; a new name is taken on as a login at its first connection.
+    ''' Returns the login's default database.</summary>
+    Public Function CheckLogin(ByVal user As String, ByVal password As String) As String
         If user = "" Then Throw New TsqlException(18456, "Login failed for user ''.", 14)
         Using m = Open("master", Nothing)
             Dim pw = m.Scalar("SELECT password FROM __logins WHERE name = @0", user)
@@ -106,8 +107,10 @@ Public Module Catalogs
             ElseIf CStr(pw) <> password Then
                 Throw New TsqlException(18456, "Login failed for user '" & user & "'.", 14)
             End If
+            Dim db = m.Scalar("SELECT default_db FROM __logins WHERE name = @0", user)
+            Return If(Tsql.IsNull(db), "master", CStr(db))
         End Using
-    End Sub
+    End Function
 
     ''' <summary>The server-level statements: CREATE/ALTER/DROP DATABASE, CREATE LOGIN, BACKUP, RESTORE.</summary>
     Public Function Admin(ByVal tr As Translator, ByVal s As TSqlStatement, ByVal params As Dictionary(Of String, Object), ByVal session As Session) As Boolean
@@ -198,6 +201,8 @@ Public Module Catalogs
         If m.Success Then Return New TsqlException(208, "Invalid object name '" & m.Groups(1).Value & "'.")
         m = Regex.Match(msg, "no such column: (?:\S+\.)?(\S+)")
         If m.Success Then Return New TsqlException(207, "Invalid column name '" & m.Groups(1).Value & "'.")
+        m = Regex.Match(msg, "ambiguous column name: (?:\S+\.)?(\S+)")
+        If m.Success Then Return New TsqlException(209, "Ambiguous column name '" & m.Groups(1).Value & "'.")
         m = Regex.Match(msg, "UNIQUE constraint failed: (\w+)\.")
         If m.Success Then Return New TsqlException(2627, "Violation of PRIMARY KEY constraint 'PK_" & m.Groups(1).Value & "'. Cannot insert duplicate key in object 'dbo." & m.Groups(1).Value & "'.", 14)
         m = Regex.Match(msg, "NOT NULL constraint failed: (\w+)\.(\w+)")

@@ -101,8 +101,8 @@ Public Class Session
             pw(i) = CByte((((x And 15) << 4) Or (x >> 4)) Xor &HA5)
         Next
         Try
-            Catalogs.CheckLogin(user, Encoding.Unicode.GetString(pw))
-            If db = "" Then db = "master"
+            Dim defaultDb = Catalogs.CheckLogin(user, Encoding.Unicode.GetString(pw))
+            If db = "" Then db = defaultDb
             UseDb(db, False)
             mLoginDb = mDb
         Catch ex As TsqlException
