@@ -213,11 +213,18 @@ Namespace DevExpress.XtraVerticalGrid
         ''' <summary>One grid line per shown category row and per cell of a shown editor row; children only under expanded rows.</summary>
         Protected Sub BuildView()
             _pending = False
+            Grid.EndEdit()
+            Dim top As Integer = Math.Max(0, Grid.FirstDisplayedScrollingRowIndex)
+            Dim current As Object = If(Grid.CurrentRow Is Nothing, Nothing, Grid.CurrentRow.Tag)
             _filling = True
             Grid.Rows.Clear()
             AddLines(Rows, 0)
+            For Each line As DataGridViewRow In Grid.Rows
+                If current IsNot Nothing AndAlso line.Tag Is current Then Grid.CurrentCell = line.Cells(0)
+            Next
             _filling = False
             RefreshValues()
+            If _topRow < 0 AndAlso top < Grid.Rows.Count Then _topRow = top
             ApplyTopRow()
         End Sub
 
