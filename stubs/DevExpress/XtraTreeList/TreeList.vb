@@ -49,8 +49,8 @@ Namespace DevExpress.XtraTreeList
             AddHandler _view.AfterSelect, AddressOf View_AfterSelect
             AddHandler _view.NodeMouseClick, Sub(s, e) If e.Button = MouseButtons.Right Then _view.SelectedNode = e.Node
             AddHandler _view.MouseClick, Sub(s, e) OnMouseClick(New MouseEventArgs(e.Button, e.Clicks, e.X + _view.Left, e.Y + _view.Top, e.Delta))
-            AddHandler _view.BeforeLabelEdit, Sub(s, e) e.CancelEdit = Not OptionsBehavior.Editable
-            AddHandler _view.AfterLabelEdit, AddressOf View_AfterLabelEdit
+            AddHandler _view.NodeMouseDoubleClick, Sub(s, e) If e.Button = MouseButtons.Left Then BeginEditNode(e.Node)
+            AddHandler _view.KeyDown, Sub(s, e) If e.KeyCode = Keys.F2 AndAlso _view.SelectedNode IsNot Nothing Then BeginEditNode(_view.SelectedNode)
             AddHandler _find.TextChanged, Sub(s, e) RefreshView()
             AddHandler _view.AfterExpand, Sub(s, e) If Not _focusing Then DrawIndicators()
             AddHandler _view.AfterCollapse, Sub(s, e) If Not _focusing Then DrawIndicators()
@@ -288,23 +288,36 @@ Namespace DevExpress.XtraTreeList
             RaiseEvent FocusedNodeChanged(Me, New FocusedNodeChangedEventArgs(node))
         End Sub
 
-        ''' <summary>Editing the node's text edits the value of its first shown column.</summary>
-        Private Sub View_AfterLabelEdit(sender As Object, e As NodeLabelEditEventArgs)
-            e.CancelEdit = True
-            If e.Label Is Nothing Then Return
-            Dim node As TreeListNode = CType(e.Node.Tag, TreeListNode)
+        ''' <summary>When the tree is editable, a double click or F2 edits the node's first shown column in a box over the node;
+        ''' Enter or leaving the box keeps the text and raises CellValueChanged, Escape drops it.</summary>
+        Private Sub BeginEditNode(tn As TreeNode)
             Dim col As TreeListColumn = Columns.Where(Function(c) c.Visible).OrderBy(Function(c) c.VisibleIndex).FirstOrDefault()
-            If col Is Nothing Then Return
-            node.SetValue(col, e.Label)
-            BeginInvoke(New MethodInvoker(Sub()
-                                              RefreshView()
-                                              RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(node, col, e.Label))
-                                          End Sub))
+            If Not OptionsBehavior.Editable OrElse col Is Nothing Then Return
+            Dim node As TreeListNode = CType(tn.Tag, TreeListNode)
+            Dim box As New TextBox() With {.Text = node.GetDisplayText(col), .Bounds = New Rectangle(tn.Bounds.X, tn.Bounds.Y, Math.Max(150, tn.Bounds.Width), tn.Bounds.Height + 4)}
+            Dim done As Boolean = False
+            Dim finish As Action(Of Boolean) = Sub(keep As Boolean)
+                                                   If done Then Return
+                                                   done = True
+                                                   _view.Controls.Remove(box)
+                                                   If keep AndAlso box.Text <> node.GetDisplayText(col) Then
+                                                       node.SetValue(col, box.Text)
+                                                       RefreshView()
+                                                       RaiseEvent CellValueChanged(Me, New CellValueChangedEventArgs(node, col, box.Text))
+                                                   End If
+                                               End Sub
+            AddHandler box.KeyDown, Sub(s, e)
+                                        If e.KeyCode = Keys.Enter Then finish(True)
+                                        If e.KeyCode = Keys.Escape Then finish(False)
+                                    End Sub
+            AddHandler box.LostFocus, Sub(s, e) finish(True)
+            _view.Controls.Add(box)
+            box.Focus()
+            box.SelectAll()
         End Sub
 
         Protected Overrides Sub OnLoad(e As EventArgs)
             MyBase.OnLoad(e)
-            _view.LabelEdit = True
             RefreshView()
         End Sub
     End Class
