@@ -58,7 +58,8 @@ Partial Public Class clsSQLceUpdate
             indexTablesWith(tname)
         End If
 
-        ' updateSyncDBList works through db, so only the program's own catalog gets the steps.
+        ' A new syncdb has no step yet, so updateSyncDBList adds every step of insertSyncDB. It works
+        ' through db, so only the program's own catalog gets them.
         If created And tableName = sqltable.syncdb And newDB = False And newDBCE = False And newDBMY = False Then
             Try
                 updateSyncDBList(db_counter, "uploadEmployeeWorkdayPattern", insertSyncDB)
@@ -248,8 +249,9 @@ Partial Public Class clsSQLceUpdate
     ''' <summary>
     ''' The main catalog, one line a table: "table|column type|column type|…", written from the
     ''' columns the program's INSERT, UPDATE and SELECT statements, typed parameters and CREATEINDEX
-    ''' use. A column without a type is nvarchar(255). Members of sqltable the code never queries
-    ''' (catalog, easy_reload, temp_login, …) have no line and createTable builds nothing for them.
+    ''' use. A column without a type is nvarchar(255). Members of sqltable that no statement of the
+    ''' code queries (catalog, easy_reload, leave_apply, sqlce, Printer, …) have no line, and
+    ''' createTable builds nothing for them.
     ''' </summary>
     Private Shared ReadOnly tableColumns As String() = {
         "a_barcode_setting|barcode_set_name|barcodeid int|barcodeuuid nvarchar(40)|companyid int|dateinsert datetime|days_expiry|decimal|" &
@@ -468,13 +470,14 @@ Partial Public Class clsSQLceUpdate
             "companyemail|companyfax|companyid int|companymailadd|companymailadd2|companymailcity|companymailcountry|companymailpostcode|" &
             "companymailstate|companyname|companyordermail|companyphone|companypostcode|companystate|companytype|companyuuid nvarchar(40)|" &
             "companywebadd|custom_label_group|cutoffdate datetime|dashboard|datecreation datetime|datedelete datetime|dateupdate datetime|" &
-            "deduct_qty_cs|deduct_qty_inv|deleteby int|demoaccount|do_based_on|ecomm|emailalertsmtp|emp_no|enabled_hrm_key|expirydate datetime|" &
-            "generate_payroll_script|gst_no|hrdf|insertby int|introducer_id int|inv_based_on|last_login datetime|last_login_from|" &
-            "last_startup_ip|letterhead|mail_usage_dateupdate datetime|mailbox_address|mailbox_host|mailbox_password|mailbox_service|" &
-            "mailbox_service_port|mailbox_smtp_limit|mailbox_username|max_email_per_day|mobilescan|module_id int|next_child_company_code|" &
-            "offline int|parent_company_id int|payment_page|payment_status|pos_tcp|pos_terminal|round_up|sales_person_with_membership|" &
-            "secondary_top_menu|show_diagram|smtppassword|smtpserver|smtpusername|status nvarchar(50)|stock_alert|system_start_date datetime|" &
-            "tax_no_ref|tax_type nvarchar(50)|total_daily_mail_usage float|updateby int|upload_folder_name|upload_storage|url_header|vat_no",
+            "deduct_qty_cs int|deduct_qty_inv int|deleteby int|demoaccount|do_based_on|ecomm|emailalertsmtp|emp_no|enabled_hrm_key|" &
+            "expirydate datetime|generate_payroll_script|gst_no|hrdf|insertby int|introducer_id int|inv_based_on|last_login datetime|" &
+            "last_login_from|last_startup_ip|letterhead|mail_usage_dateupdate datetime|mailbox_address|mailbox_host|mailbox_password|" &
+            "mailbox_service|mailbox_service_port|mailbox_smtp_limit|mailbox_username|max_email_per_day|mobilescan int|module_id int|" &
+            "next_child_company_code|offline int|parent_company_id int|payment_page|payment_status|pos_tcp|pos_terminal|round_up|" &
+            "sales_person_with_membership|secondary_top_menu|show_diagram|smtppassword|smtpserver|smtpusername|status nvarchar(50)|stock_alert|" &
+            "system_start_date datetime|tax_no_ref|tax_type nvarchar(50)|total_daily_mail_usage float|updateby int|upload_folder_name|" &
+            "upload_storage|url_header|vat_no",
         "company_branch|adminid int|branch_name|branch_reg_no nvarchar(40)|branchid int|branchuuid nvarchar(40)|company_addr1|" &
             "company_addr2|company_addr_city|company_addr_country|company_addr_datecreated datetime|company_addr_fax|" &
             "company_addr_header nvarchar(1)|company_addr_phone|company_addr_postcode|company_addr_state|companyid int|credit float|" &
@@ -638,10 +641,10 @@ Partial Public Class clsSQLceUpdate
             "events_date datetime|events_heading|events_icon|events_id int|events_publish|events_reminder_date datetime|events_status|" &
             "events_time|events_time_to|events_uuid nvarchar(40)|events_venue|events_venue_remark nvarchar(max)|from_date datetime|" &
             "group_event int|isappointment|isevent|isholiday|isreplacement|leave_approval_type_id int|leave_no_of_day float|leave_type_id int|" &
-            "max_attend|max_owner|needapproved|numeric_date int|offline int|reason_reject|related_to_id bigint|related_to_name nvarchar(200)|" &
-            "related_to_type nvarchar(50)|relief_person nvarchar(50)|reminder_email int|reminder_sms int|reserve_desc|reserve_status|" &
-            "reserve_table_no|section_id int|show_apply|show_create|show_join|source|subject|subject_id int|to_date datetime|updated_by int|" &
-            "updated_date datetime|user_id int",
+            "max_attend|max_owner int|needapproved|numeric_date int|offline int|reason_reject|related_to_id bigint|" &
+            "related_to_name nvarchar(200)|related_to_type nvarchar(50)|relief_person nvarchar(50)|reminder_email int|reminder_sms int|" &
+            "reserve_desc|reserve_status|reserve_table_no|section_id int|show_apply|show_create|show_join|source|subject|subject_id int|" &
+            "to_date datetime|updated_by int|updated_date datetime|user_id int",
         "event_apply|adminuuid nvarchar(40)|apply_id int|companyid int|created_on datetime|event_apply_uuid nvarchar(40)|events_id int|" &
             "events_uuid nvarchar(40)|offline int|remark|status nvarchar(50)|user_id int",
         "events_attendance|att_uuid nvarchar(40)|attenddate datetime|companyid int|created_by int|created_on datetime|" &
@@ -994,7 +997,7 @@ Partial Public Class clsSQLceUpdate
             "dbver|do_no|do_uuid nvarchar(40)|duedate datetime|insertby int|installment|installment_next_reminder|installment_remind_fre|" &
             "offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|pos_headeruuid nvarchar(40)|posid int|" &
             "post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|service_donedate datetime|servicedate datetime|" &
-            "status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void|void_reason|voiddate datetime|" &
+            "status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void int|void_reason|voiddate datetime|" &
             "warranty_donedate datetime|warrantydate datetime",
         "pos_day_batch|companyid int|offline int|pos_day_batch_date datetime|pos_day_batch_id int|pos_day_batch_internal|" &
             "pos_day_batch_uploaded|pos_day_batch_uuid nvarchar(40)",
@@ -1007,7 +1010,7 @@ Partial Public Class clsSQLceUpdate
             "datecreation datetime|dbver|do_no|do_uuid nvarchar(40)|duedate datetime|insertby int|installment|installment_next_reminder|" &
             "installment_remind_fre|offline int|pager_no|personid int|personuuid nvarchar(40)|pickup_donedate datetime|" &
             "pos_headeruuid nvarchar(40)|posid int|post_date datetime|posted_mall|posuuid nvarchar(40)|refund float|service_donedate datetime|" &
-            "servicedate datetime|status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void|void_reason|" &
+            "servicedate datetime|status nvarchar(50)|tableno|terminal_no|transdate datetime|transno|updatedate datetime|void int|void_reason|" &
             "voiddate datetime|warranty_donedate datetime|warrantydate datetime",
         "posdetail_dummy|balanceuuid nvarchar(40)|chk int|companyid int|datecreation datetime|discount float|distri_extra_disc float|" &
             "distri_extra_disc_pct float|distri_extra_disc_ttl float|distri_srvc_charge float|distri_srvc_pct float|distri_srvc_ttl float|" &
@@ -1027,7 +1030,7 @@ Partial Public Class clsSQLceUpdate
         "pos_attach|attach_dtl|attach_type|attachid int|attachuuid nvarchar(40)|companyid int|offline int|posuuid nvarchar(40)",
         "pos_attach_dummy|attach_dtl|attach_type|attachid int|attachuuid nvarchar(40)|companyid int|offline int|posuuid nvarchar(40)",
         "pos_ext|adminuuid nvarchar(40)|companyid int|installment|installment_next_reminder|installment_remind_fre|inv_time_from|" &
-            "inv_time_to|inventorylocation|offline int|pos_ext_id int|posuuid nvarchar(40)|prepaid_credit float|table_occupied|void_return",
+            "inv_time_to|inventorylocation|offline int|pos_ext_id int|posuuid nvarchar(40)|prepaid_credit float|table_occupied int|void_return",
         "pos_ext_dummy|adminuuid nvarchar(40)|companyid int|installment|installment_next_reminder|installment_remind_fre|inv_time_from|" &
             "inv_time_to|inventorylocation|offline int|pos_ext_id int|posuuid nvarchar(40)|prepaid_credit float|table_occupied|void_return",
         "posdetail|balanceuuid nvarchar(40)|chk int|companyid int|datecreation datetime|discount float|distri_extra_disc float|" &
@@ -1101,8 +1104,8 @@ Partial Public Class clsSQLceUpdate
         "pos_transno|receipt_no|receipt_prefix|receipt_terminal",
         "pos_template|template_default|template_name|template_uuid nvarchar(40)",
         "pos_template_items|itemuuid nvarchar(40)|template_item_uuid nvarchar(40)|template_uuid nvarchar(40)",
-        "pos_total_sales_temp|ttlitemsales|zcccharges|zinvoiceuuid nvarchar(40)|zitemuuid nvarchar(40)|zpaidamount float|zpayment_types|" &
-            "zposuuid nvarchar(40)|zremark",
+        "pos_total_sales_temp|ttlitemsales float|zcccharges|zinvoiceuuid nvarchar(40)|zitemuuid nvarchar(40)|zpaidamount float|" &
+            "zpayment_types|zposuuid nvarchar(40)|zremark",
         "postatus|companyid int|datecreation datetime|datedelete datetime|id int|insertby int|offline int|statusname nvarchar(100)|" &
             "statusuuid nvarchar(40)",
         "pos_uuid|pos_uuid nvarchar(40)|post_date datetime|sync_done int|to_sync int",
@@ -1153,12 +1156,12 @@ Partial Public Class clsSQLceUpdate
             "priceuuid nvarchar(40)|schedule_pay_date_id int",
         "shipping_method|companyid int|datecreation datetime|datedelete datetime|dateupdate datetime|description|insertby int|offline int|" &
             "shipping_id int|shipping_uuid nvarchar(40)|updateby int",
-        "sms_campaign|campaign_status|date_created datetime|events_uuid nvarchar(40)|g_survey|gateway|messages nvarchar(max)|offline int|" &
-            "phone_numbers|reg_events_uuid nvarchar(40)|schedule_date datetime|schedule_enable|sms_break_seconds|sms_campaign_title|" &
-            "sms_campaign_uuid nvarchar(40)|type nvarchar(40)",
+        "sms_campaign|campaign_status int|date_created datetime|events_uuid nvarchar(40)|g_survey|gateway|messages nvarchar(max)|" &
+            "offline int|phone_numbers|reg_events_uuid nvarchar(40)|schedule_date datetime|schedule_enable|sms_break_seconds|" &
+            "sms_campaign_title|sms_campaign_uuid nvarchar(40)|type nvarchar(40)",
         "sms_campaign_dtl|customeruuid nvarchar(40)|msg|offline int|phone_no nvarchar(20)|schedule_date datetime|schedule_enabled|" &
-            "sent_date datetime|sent_status|sms_campaign_dtl_uuid nvarchar(40)|sms_campaign_uuid nvarchar(40)|sms_id int|sms_ret_msg|sms_url|" &
-            "type nvarchar(40)",
+            "sent_date datetime|sent_status int|sms_campaign_dtl_uuid nvarchar(40)|sms_campaign_uuid nvarchar(40)|sms_id int|sms_ret_msg|" &
+            "sms_url|type nvarchar(40)",
         "sms_reply|customeruuid nvarchar(40)|message nvarchar(max)|mo_id int|received_date datetime|replyuuid nvarchar(40)|sender_mobile|" &
             "status nvarchar(50)",
         "stock_value|balance_stock_uuid nvarchar(40)|close_stock_uuid nvarchar(40)|companyid int|fiscal_date datetime|" &
