@@ -20,7 +20,7 @@ Public Class TsqlFunction
             r = mFn(args)
         Catch ex As TsqlException
             LastError = ex
-            Throw
+            Return ex   ' System.Data.SQLite turns a returned exception into an SQLite error
         End Try
         If r Is Nothing Then Return DBNull.Value
         Return r
@@ -36,6 +36,7 @@ Public Module Tsql
     Public Sub Bind(ByVal conn As SQLiteConnection, ByVal session As Session)
         Add(conn, "tsql_add", 2, Function(a) AddValues(a(0), a(1)))
         Add(conn, "tsql_num", 1, Function(a) ToNumber(a(0)))
+        Add(conn, "tsql_store", 2, Function(a) Store(CStr(a(0)), a(1)))
         Add(conn, "tsql_convert", 3, Function(a) Convert(CStr(a(0)), a(1), If(IsNull(a(2)), -1, CInt(a(2)))))
         Add(conn, "tsql_datepart", 2, Function(a) DatePart(CStr(a(0)), a(1)))
         Add(conn, "tsql_datename", 2, Function(a) DateName(CStr(a(0)), a(1)))
@@ -275,6 +276,17 @@ Public Module Tsql
             Case "varbinary", "binary", "image"
                 If TypeOf v Is String Then Return Text.Encoding.Unicode.GetBytes(CStr(v))
                 Return v
+        End Select
+        Return v
+    End Function
+
+    ''' <summary>A value as SQL Server stores it in a column of a non-text type: numbers from text ('' is 0), dates from text ('' is 1900-01-01).</summary>
+    Public Function Store(ByVal type As String, ByVal v As Object) As Object
+        If IsNull(v) OrElse TypeOf v Is Byte() Then Return v
+        Dim t = type.Split("("c)(0).Trim().ToLowerInvariant()
+        Select Case t
+            Case "int", "integer", "bigint", "smallint", "tinyint", "bit", "float", "real", "money", "smallmoney", "decimal", "numeric", "dec", "datetime", "smalldatetime", "datetime2", "date"
+                Return Convert(If(t = "decimal" OrElse t = "numeric" OrElse t = "dec", type, t), v, -1)
         End Select
         Return v
     End Function

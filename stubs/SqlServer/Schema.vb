@@ -231,6 +231,20 @@ Public Module Schema
         Return c.Scalar("SELECT " & Q(CStr(col)) & " FROM " & Q(BaseName(target.SchemaObject)) & " WHERE rowid = last_insert_rowid()")
     End Function
 
+    ''' <summary>The declared type of each column of a table (empty when there is no such table).</summary>
+    Public Function ColumnTypes(ByVal c As SQLiteConnection, ByVal table As String) As Dictionary(Of String, String)
+        Dim d As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+        Using cmd As New SQLiteCommand("SELECT name, type FROM pragma_table_info(@0)", c)
+            cmd.Parameters.AddWithValue("@0", table)
+            Using rd = cmd.ExecuteReader()
+                While rd.Read()
+                    d(rd.GetString(0)) = rd.GetString(1)
+                End While
+            End Using
+        End Using
+        Return d
+    End Function
+
     ''' <summary>Key, identity and nullability of a table's columns, for browse-mode metadata.</summary>
     Public Sub Describe(ByVal c As SQLiteConnection, ByVal table As String, ByVal keys As HashSet(Of String), ByRef identity As String, ByVal notNull As HashSet(Of String))
         Dim ident = c.Scalar("SELECT col FROM __identity WHERE tbl = @0", table)

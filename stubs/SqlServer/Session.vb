@@ -290,8 +290,8 @@ Public Class Session
     End Function
 
     Private Function Query(ByVal tr As Translator, ByVal s As TSqlStatement, ByVal params As Dictionary(Of String, Object)) As Long
-        Dim sql = tr.Emit(s).TrimEnd(";"c, " "c)
         Dim c = Conn()
+        Dim sql = tr.EmitStatement(s, Function(t) Schema.ColumnTypes(c, t)).TrimEnd(";"c, " "c)
         Catalogs.FillViews(tr.SystemViews, c)
         TsqlFunction.LastError = Nothing
         Using cmd As New SQLiteCommand(sql, c)

@@ -18,6 +18,7 @@ Public Class Translator
     Private ReadOnly mTokens As IList(Of TSqlParserToken)
     Private ReadOnly mStarts As New Dictionary(Of Integer, List(Of TSqlFragment))
     Private ReadOnly mActive As New HashSet(Of TSqlFragment)
+    Private ReadOnly mStore As New Dictionary(Of ScalarExpression, String)
     Public ReadOnly Script As TSqlScript
     ''' <summary>sys.* / INFORMATION_SCHEMA.* views the last statement reads (the session fills them first).</summary>
     Public ReadOnly SystemViews As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
@@ -89,6 +90,48 @@ Public Class Translator
         Return EmitRange(f.FirstTokenIndex, f.LastTokenIndex).Trim()
     End Function
 
+    ''' <summary>The SQLite text of an INSERT / UPDATE whose values are converted to the declared types of their
+    ''' columns on the way in, as SQL Server converts them ('' to 0, date text to a date); columns gives a table's types.</summary>
+    Public Function EmitStatement(ByVal s As TSqlStatement, ByVal columns As Func(Of String, Dictionary(Of String, String))) As String
+        Dim targets As New List(Of KeyValuePair(Of ScalarExpression, String))   ' value -> column name
+        Dim table As String = Nothing
+        If TypeOf s Is InsertStatement Then
+            Dim spec = DirectCast(s, InsertStatement).InsertSpecification
+            Dim src = TryCast(spec.InsertSource, ValuesInsertSource)
+            table = TargetName(spec.Target)
+            If src IsNot Nothing AndAlso spec.Columns.Count > 0 Then
+                For Each row In src.RowValues
+                    For i = 0 To Math.Min(row.ColumnValues.Count, spec.Columns.Count) - 1
+                        targets.Add(New KeyValuePair(Of ScalarExpression, String)(row.ColumnValues(i), spec.Columns(i).MultiPartIdentifier.Identifiers.Last().Value))
+                    Next
+                Next
+            End If
+        ElseIf TypeOf s Is UpdateStatement Then
+            Dim spec = DirectCast(s, UpdateStatement).UpdateSpecification
+            table = TargetName(spec.Target)
+            For Each a In spec.SetClauses.OfType(Of AssignmentSetClause)().Where(Function(x) x.Column IsNot Nothing AndAlso x.NewValue IsNot Nothing)
+                targets.Add(New KeyValuePair(Of ScalarExpression, String)(a.NewValue, a.Column.MultiPartIdentifier.Identifiers.Last().Value))
+            Next
+        End If
+        If table IsNot Nothing AndAlso targets.Count > 0 Then
+            Dim types = columns(table)
+            For Each kv In targets
+                Dim t As String = Nothing
+                If types.TryGetValue(kv.Value, t) AndAlso Not Schema.IsText(t) AndAlso Not TypeOf kv.Key Is NullLiteral Then
+                    mStore(kv.Key) = t
+                    If Not mStarts.ContainsKey(kv.Key.FirstTokenIndex) Then mStarts(kv.Key.FirstTokenIndex) = New List(Of TSqlFragment)
+                    mStarts(kv.Key.FirstTokenIndex).Add(kv.Key)
+                End If
+            Next
+        End If
+        Return Emit(s)
+    End Function
+
+    Private Shared Function TargetName(ByVal t As TableReference) As String
+        Dim n = TryCast(t, NamedTableReference)
+        Return If(n Is Nothing, Nothing, n.SchemaObject.BaseIdentifier.Value)
+    End Function
+
     Private Function EmitRange(ByVal first As Integer, ByVal last As Integer) As String
         Dim sb As New StringBuilder
         Dim i = first
@@ -131,6 +174,8 @@ Public Class Translator
                     If NextToken(i) <= last AndAlso mTokens(NextToken(i)).TokenType <> TSqlTokenType.From Then sb.Append(" FROM")
                 Case TSqlTokenType.EndOfFile
                 Case Else
+                    ' T-SQL reads "1AND" as two tokens; SQLite needs the space.
+                    If sb.Length > 0 AndAlso t.Text.Length > 0 AndAlso Char.IsLetterOrDigit(sb(sb.Length - 1)) AndAlso Char.IsLetterOrDigit(t.Text(0)) Then sb.Append(" "c)
                     sb.Append(t.Text)
             End Select
             i += 1
@@ -173,6 +218,14 @@ Public Class Translator
     End Function
 
     Private Function Rewrite(ByVal n As TSqlFragment) As String
+        Dim storeType As String = Nothing
+        If TypeOf n Is ScalarExpression AndAlso mStore.TryGetValue(DirectCast(n, ScalarExpression), storeType) Then
+            Return "tsql_store(" & Lit(storeType) & ", " & If(IsSpecial(n), RewriteNode(n), EmitRange(n.FirstTokenIndex, n.LastTokenIndex)) & ")"
+        End If
+        Return RewriteNode(n)
+    End Function
+
+    Private Function RewriteNode(ByVal n As TSqlFragment) As String
         If TypeOf n Is SchemaObjectName Then Return ObjectName(DirectCast(n, SchemaObjectName))
         If TypeOf n Is BinaryExpression Then
             Dim b = DirectCast(n, BinaryExpression)
