@@ -315,4 +315,142 @@ Public Class Contacts
         cmd.Connection.Close()
         Return arr
     End Function
+
+    ''' <summary>
+    ''' A new member number: from the online service when online is True, else the next local one.
+    ''' </summary>
+    Public Function getNewMemberNumber(ByVal online As Boolean) As String
+        If online Then Return getMemRefNo_online()
+        Return getMemRefNo_offline()
+    End Function
+
+    ''' <summary>
+    ''' The prepaid credit balance of the customer of a receipt, or "" when the receipt has none.
+    ''' </summary>
+    Public Function getMemberReceiptCreditBalance(ByVal posuuid As String) As String
+        Dim customeruuid As String = getCustuuid_viaposuuid(posuuid)
+        If customeruuid = "" Then Return ""
+        Return getMemberCreditBalance(customeruuid)
+    End Function
+
+    ''' <summary>
+    ''' The customer's latest receipt that is not fully paid (on account, or still open), or "".
+    ''' </summary>
+    Public Function getContactLastUnpaidReceipt(ByVal customeruuid As String) As String
+        Return getCustuuid("Select top 1 p.posuuid from pos p inner join pos_payment ppay on p.posuuid = ppay.posuuid " & _
+            "where p.customeruuid = @value and (p.void=0 or p.void is null or p.void='') " & _
+            "and ((ppay.amount > COALESCE(ppay.paidamount,0.00) and ppay.payment_type = 1) or ppay.payment_type = 7) order by p.transdate desc", customeruuid)
+    End Function
+
+    ''' <summary>
+    ''' The customer's details as HTML lines (name, phones, e-mail, address).
+    ''' </summary>
+    Public Function getContactDtl_str(ByVal customeruuid As String) As String
+        If customeruuid = "" Then Return ""
+        Dim c As struct_contact = MyBase.selectContact(customeruuid)
+        Dim phones As String = String.Join(", ", New String() {c.phone1, c.phone2, c.phone3}.Where(Function(p) p <> ""))
+        Return "Name: " & c.name & "<br/>" & _
+            "Phone: " & phones & "<br/>" & _
+            "Email: " & c.email & "<br/>" & _
+            "Address: " & getAddress(customeruuid).Replace(vbCrLf, " ")
+    End Function
+
+    Public Sub updateCustomerImgPath(ByVal customeruuid As String, ByVal picname As String)
+        Dim cmd As SqlCommand = getCmd()
+        cmd.Connection.Open()
+        cmd.CommandText = "update customer set picname = @picname, offline = 1, dateupdate = @dateupdate where customeruuid = @customeruuid"
+        cmd.Parameters.AddWithValue("@picname", If(picname, ""))
+        cmd.Parameters.AddWithValue("@dateupdate", Now.ToString("yyyy-MM-dd HH:mm:ss"))
+        cmd.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
+        cmd.ExecuteNonQuery()
+        cmd.Connection.Close()
+    End Sub
+
+    ''' <summary>
+    ''' customeruuid -> the names of the customer's groups, comma separated.
+    ''' </summary>
+    Public Function cacheCustomerGroup() As Dictionary(Of String, String)
+        Dim dic As New Dictionary(Of String, String)
+        Dim dt As New DataTable
+        Dim adp As SqlDataAdapter = getAdp("select m.customeruuid, g.groupname from customer_group_matrix m inner join customer_group g on g.groupuuid = m.groupuuid " & _
+            "where (m.offline is null or m.offline != 3) order by g.groupname")
+        adp.Fill(dt)
+        For Each r As DataRow In dt.Rows
+            Dim key As String = r("customeruuid").ToString
+            If dic.ContainsKey(key) Then
+                dic(key) &= "," & r("groupname").ToString
+            Else
+                dic.Add(key, r("groupname").ToString)
+            End If
+        Next
+        Return dic
+    End Function
+
+    ''' <summary>
+    ''' Every custom call remark, each with a count of 0 for the caller to add up.
+    ''' </summary>
+    Public Function cacheCustomRemarks() As Dictionary(Of String, Integer)
+        Dim dic As New Dictionary(Of String, Integer)
+        Dim dt As New DataTable
+        Dim adp As SqlDataAdapter = getAdp("select custom_remark from crm_call_hist_remark where (offline is null or offline != 3)")
+        adp.Fill(dt)
+        For Each r As DataRow In dt.Rows
+            If Not dic.ContainsKey(r("custom_remark").ToString) Then dic.Add(r("custom_remark").ToString, 0)
+        Next
+        Return dic
+    End Function
+
+    ''' <summary>
+    ''' A contact_info filled from a contact record, for the contact property grid.
+    ''' </summary>
+    Public Function populateContactInfoProperties(ByVal c As struct_contact) As contact_info
+        Dim info As New contact_info
+        With info
+            .customeruuid = c.customeruuid
+            .admin_id = c.admin_id
+            .name = c.name
+            .postcode = c.postcode
+            .address = c.address
+            .city = c.city
+            .state = c.state
+            .email = c.email
+            .phone1 = c.phone1
+            .phone2 = c.phone2
+            .phone3 = c.phone3
+            .fax = c.fax
+            .remark = c.remark
+            .custom_member_no = c.custom_member_no
+            .credit_limit = c.credit_limit
+            .membership_category = c.membership_category
+            .membership_category_uuid = c.membership_category_uuid
+            .membership_status = c.membership_status
+            .membership_ref_no = c.membership_ref_no
+            Dim joindate As Date
+            If Date.TryParse(c.memberjoindate, joindate) Then .memberjoindate = joindate
+            .jobPosition = c.jobPosition
+            .jobField = c.jobField
+            .jobCompany = c.jobCompany
+            .customerbrn = c.customerbrn
+            .contactSource = c.contactSource
+            .glaccuuid = c.glaccuuid
+            .gst_verified_on = c.gst_verified_on
+            .gstno = c.gstno
+            .gender = c.sex
+            .country = c.country
+            .term = c.term
+            .salutation = c.salutation
+            .contact_person = c.contact_person
+            .nationality = c.nationality
+            .race = c.race
+            .photoPath = c.picPath
+            .photoPathOri = c.picPath
+            .photo = c.photo_bytes
+            .credit_balance_reset_frequency = c.credit_balance_reset_frequency
+            .dob = c.dob
+            ' The passport setter reads a birth date out of a 12-digit identity card number; it
+            ' takes no Nothing.
+            .passport = If(c.passport, "")
+        End With
+        Return info
+    End Function
 End Class
