@@ -1101,6 +1101,7 @@ Partial Public Class clsSQLceUpdate
         "pos_progress_status|cancelnotice int|companyid int|create_date datetime|insert_by int|itemcode|itemqty float|" &
             "itemuuid nvarchar(40)|offline int|pos_prog_id int|pos_prog_uuid nvarchar(40)|posdtluuid nvarchar(40)|posuuid nvarchar(40)|" &
             "status nvarchar(50)",
+        "pos_reprint|adminid int|companyid int|offline int|posuuid nvarchar(40)|reprint_date datetime",
         "pos_transno|receipt_no|receipt_prefix|receipt_terminal",
         "pos_template|template_default|template_name|template_uuid nvarchar(40)",
         "pos_template_items|itemuuid nvarchar(40)|template_item_uuid nvarchar(40)|template_uuid nvarchar(40)",
