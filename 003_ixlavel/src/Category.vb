@@ -179,4 +179,33 @@ Public Class Category
         End While
         Return current
     End Function
+
+    ''' <summary>
+    ''' Fills a category from the "field=value" entries of a terminal request (the field names of
+    ''' the category structure). Returns "" when it is usable, else the reason it is not.
+    ''' </summary>
+    Public Function convertStringToCategory(ByVal categoryString() As String, ByRef cat As category) As String
+        Dim boxed As Object = cat
+        For Each entry As String In categoryString
+            Dim pair() As String = Split(entry, "=", 2)
+            If pair.Length < 2 Then Continue For
+            Dim fi As Reflection.FieldInfo = GetType(category).GetField(pair(0).Trim, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.IgnoreCase)
+            If fi Is Nothing Then Continue For
+            Dim value As String = pair(1).Trim
+            Try
+                If fi.FieldType Is GetType(String) Then
+                    fi.SetValue(boxed, value)
+                ElseIf fi.FieldType Is GetType(Integer) Then
+                    fi.SetValue(boxed, CInt(Val(value)))
+                Else
+                    fi.SetValue(boxed, Val(value))
+                End If
+            Catch ex As Exception
+                Return "Invalid " & pair(0).Trim & ": " & value
+            End Try
+        Next
+        cat = CType(boxed, category)
+        If cat.category = "" Then Return "Category name is empty"
+        Return ""
+    End Function
 End Class
