@@ -24,6 +24,7 @@ Namespace DevExpress.XtraTreeList
         Private _keyField As String = ""
         Private _parentField As String = ""
         Private _focusing As Boolean
+        Private _focused As TreeListNode
 
         Public Event FocusedNodeChanged As FocusedNodeChangedEventHandler
         Public Event CellValueChanged As CellValueChangedEventHandler
@@ -126,17 +127,18 @@ Namespace DevExpress.XtraTreeList
             Return Nothing
         End Function
 
+        ''' <summary>The focused node; setting it selects its line and raises FocusedNodeChanged, as a click does.</summary>
         Public Property FocusedNode As TreeListNode
             Get
-                If _view.SelectedNode Is Nothing Then Return Nothing
-                Return CType(_view.SelectedNode.Tag, TreeListNode)
+                Return _focused
             End Get
             Set(value As TreeListNode)
-                If value Is Nothing Then
-                    _view.SelectedNode = Nothing
-                ElseIf value.View IsNot Nothing Then
-                    _view.SelectedNode = value.View
-                End If
+                If value Is _focused Then Return
+                _focused = value
+                _focusing = True
+                _view.SelectedNode = If(value Is Nothing, Nothing, value.View)
+                _focusing = False
+                RaiseEvent FocusedNodeChanged(Me, New FocusedNodeChangedEventArgs(value))
             End Set
         End Property
 
@@ -228,7 +230,8 @@ Namespace DevExpress.XtraTreeList
         ''' <summary>Rebuilds the TreeView from the nodes; with find text, only matching nodes and their parents are shown.</summary>
         Friend Sub RefreshView()
             If _updating > 0 Then Return
-            Dim focused As TreeListNode = FocusedNode
+            If _focused IsNot Nothing AndAlso _focused.TreeList IsNot Me Then _focused = Nothing
+            Dim focused As TreeListNode = _focused
             _focusing = True
             _view.BeginUpdate()
             _view.Nodes.Clear()
@@ -285,6 +288,8 @@ Namespace DevExpress.XtraTreeList
         Private Sub View_AfterSelect(sender As Object, e As TreeViewEventArgs)
             If _focusing Then Return
             Dim node As TreeListNode = If(e.Node Is Nothing, Nothing, CType(e.Node.Tag, TreeListNode))
+            If node Is _focused Then Return
+            _focused = node
             RaiseEvent FocusedNodeChanged(Me, New FocusedNodeChangedEventArgs(node))
         End Sub
 

@@ -111,6 +111,7 @@ Namespace DevExpress.XtraTreeList.Nodes
         Public Sub Remove()
             Dim tl As DevExpress.XtraTreeList.TreeList = TreeList
             If Owner IsNot Nothing Then Owner.Remove(Me)
+            Owner = Nothing
             If Row IsNot Nothing Then Row.Delete()
             If tl IsNot Nothing Then tl.RefreshView()
         End Sub
@@ -136,6 +137,9 @@ Namespace DevExpress.XtraTreeList.Nodes
         End Sub
 
         Public Shadows Sub Clear()
+            For Each n As TreeListNode In Me
+                n.Owner = Nothing
+            Next
             MyBase.Clear()
             If TreeList IsNot Nothing Then TreeList.RefreshView()
         End Sub
