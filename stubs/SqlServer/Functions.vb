@@ -60,7 +60,7 @@ Public Module Tsql
 
     ''' <summary>INFORMATION_SCHEMA's DATA_TYPE of a declared column type: nvarchar(40) -> nvarchar.</summary>
     Private Function TypeName(ByVal decl As Object) As Object
-        Dim t = If(IsNull(decl), "", CStr(decl)).Split("("c)(0).Trim().ToLowerInvariant()
+        Dim t = TypeParts(If(IsNull(decl), "", CStr(decl))).Groups(1).Value
         Return If(t = "integer", "int", t)
     End Function
 
@@ -221,7 +221,7 @@ Public Module Tsql
     ''' <summary>CONVERT / CAST: target type as written (e.g. "nvarchar(50)", "dec(12,2)", "datetime"), date style or -1.</summary>
     Public Function Convert(ByVal target As String, ByVal v As Object, ByVal style As Integer) As Object
         If IsNull(v) Then Return Nothing
-        Dim m = Regex.Match(target.ToLowerInvariant(), "^(\w+)\s*(?:\(\s*(\w+)\s*(?:,\s*(\d+))?\s*\))?")
+        Dim m = TypeParts(target)
         Dim t = m.Groups(1).Value, len = m.Groups(2).Value
         Dim d As Date
         Select Case t
@@ -280,10 +280,16 @@ Public Module Tsql
         Return v
     End Function
 
+    ''' <summary>A declared type split into its name and arguments: groups 1 (name), 2 (length or precision), 3 (scale).
+    ''' Words between name and arguments (the "float" that gives decimal columns SQLite's REAL affinity) are skipped.</summary>
+    Public Function TypeParts(ByVal decl As String) As Match
+        Return Regex.Match(If(decl, "").ToLowerInvariant(), "^\s*(\w+)[\s\w]*?(?:\(\s*(-?\w+)\s*(?:,\s*(\d+))?\s*\))?\s*$")
+    End Function
+
     ''' <summary>A value as SQL Server stores it in a column of a non-text type: numbers from text ('' is 0), dates from text ('' is 1900-01-01).</summary>
     Public Function Store(ByVal type As String, ByVal v As Object) As Object
         If IsNull(v) OrElse TypeOf v Is Byte() Then Return v
-        Dim t = type.Split("("c)(0).Trim().ToLowerInvariant()
+        Dim t = TypeParts(type).Groups(1).Value
         Select Case t
             Case "int", "integer", "bigint", "smallint", "tinyint", "bit", "float", "real", "money", "smallmoney", "decimal", "numeric", "dec", "datetime", "smalldatetime", "datetime2", "date"
                 Return Convert(If(t = "decimal" OrElse t = "numeric" OrElse t = "dec", type, t), v, -1)

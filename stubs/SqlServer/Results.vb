@@ -96,7 +96,7 @@ Public Module Results
 
     ''' <summary>Sets the column from a declared SQL Server type; returns its TDS type name ("" when it is not one).</summary>
     Private Function FromDecl(ByVal decl As String, ByVal col As TdsColumn) As String
-        Dim m = Regex.Match(decl.ToLowerInvariant(), "^\s*(\w+)\s*(?:\(\s*(-?\w+)\s*(?:,\s*(\d+))?\s*\))?")
+        Dim m = Tsql.TypeParts(decl)
         Dim arg = m.Groups(2).Value
         Select Case m.Groups(1).Value
             Case "int", "integer", "smallint", "tinyint" : Return "int"

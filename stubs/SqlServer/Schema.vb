@@ -11,6 +11,7 @@ Public Module Schema
         Public Indexes As New List(Of KeyValuePair(Of String, String))
     End Class
 
+    Private ReadOnly DecimalTypes As New HashSet(Of String) From {"decimal", "numeric", "dec", "money", "smallmoney"}
     Private ReadOnly TextTypes As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase) From {"nvarchar", "varchar", "nchar", "char", "ntext", "text", "sysname", "uniqueidentifier", "xml"}
 
     Private Function Q(ByVal name As String) As String
@@ -22,7 +23,7 @@ Public Module Schema
     End Function
 
     Public Function IsText(ByVal type As String) As Boolean
-        Return TextTypes.Contains(type.Split("("c)(0).Trim())
+        Return TextTypes.Contains(Tsql.TypeParts(type).Groups(1).Value)
     End Function
 
     ''' <summary>Runs a DDL statement; False when the statement is not DDL.</summary>
@@ -136,6 +137,16 @@ Public Module Schema
         Return t.Cols.FirstOrDefault(Function(x) x.Identity)
     End Function
 
+    ''' <summary>The type as SQLite is told it: SQL Server's name, plus "float" for decimal and money so that SQLite
+    ''' keeps them as reals (5.00 / 2 is 2.5, not 2); (max) becomes (-1), which SQLite accepts.</summary>
+    Private Function StoredType(ByVal type As String) As String
+        Dim m = Tsql.TypeParts(type)
+        If Not m.Success Then Return type
+        Dim name = m.Groups(1).Value
+        Dim args = If(m.Groups(2).Success, "(" & If(m.Groups(2).Value = "max", "-1", m.Groups(2).Value) & If(m.Groups(3).Success, "," & m.Groups(3).Value, "") & ")", "")
+        Return name & If(DecimalTypes.Contains(name), " float", "") & args
+    End Function
+
     ''' <summary>An IDENTITY that is the whole primary key becomes SQLite's INTEGER PRIMARY KEY AUTOINCREMENT; any other gets a trigger.</summary>
     Private Function TableSql(ByVal name As String, ByVal t As TableInfo) As String
         Dim ident = IdentityOf(t)
@@ -144,7 +155,7 @@ Public Module Schema
         For Each c In t.Cols
             If rowid AndAlso c Is ident Then parts.Add(Q(c.Name) & " INTEGER PRIMARY KEY AUTOINCREMENT") : Continue For
             Dim isPk = t.Pk.Any(Function(x) String.Equals(x, c.Name, StringComparison.OrdinalIgnoreCase))
-            parts.Add(Q(c.Name) & " " & c.Type.Replace("(max)", "(-1)").Replace("(MAX)", "(-1)") & If(IsText(c.Type), " COLLATE NOCASE", "") &
+            parts.Add(Q(c.Name) & " " & StoredType(c.Type) & If(IsText(c.Type), " COLLATE NOCASE", "") &
                       If(c.NotNull OrElse isPk, " NOT NULL", "") & If(c.DefaultSql Is Nothing, "", " DEFAULT (" & c.DefaultSql & ")") & If(c.Unique, " UNIQUE", ""))
         Next
         If t.Pk.Count > 0 AndAlso Not rowid Then parts.Add("PRIMARY KEY (" & String.Join(", ", t.Pk.Select(AddressOf Q)) & ")")
