@@ -1269,9 +1269,9 @@ Partial Public Class clsSQLceUpdate
             "offline int|refuuid nvarchar(40)|refuuid1 nvarchar(40)|vehicle__docuuid nvarchar(40)|vehicle_doc_id int|vhcuuid nvarchar(40)",
         "vehicle_service_record|adminuuid1 nvarchar(40)|adminuuid2 nvarchar(40)|adminuuid3 nvarchar(40)|companyid int|create_date datetime|" &
             "offline int|photo nvarchar(100)|remark|update_date datetime|vehicle_serviceuuid nvarchar(40)|vehicleuuid nvarchar(40)",
-        "zkteco_attendance_log|attendance_time|attendanceuuid nvarchar(40)|companyid int|in_out_state|machine_id int|offline int|" &
-            "person_id int",
-        "zkteco_device_list|companyid int|machine_id int|model|offline int",
+        "zkteco_attendance_log|attendance_time|attendanceuuid nvarchar(40)|companyid int|in_out_state|machine_id nvarchar(50)|offline int|" &
+            "person_id nvarchar(50)",
+        "zkteco_device_list|companyid int|machine_id nvarchar(50)|model|offline int",
         "pos_payment_mem_card|companyid int|offline int|pos_payment_mem_card|pos_payment_mem_card_uuid nvarchar(40)",
         "crm_call_history_temp|call_id bigint|call_uuid nvarchar(40)|updated_on datetime",
         "expense_item|company_id int|expense_item_typeuuid nvarchar(40)|expense_itemcode|expense_itemuuid nvarchar(40)|" &
