@@ -160,7 +160,7 @@ Public Module Results
                     Return If(Tsql.IsNumber(x), CObj(CDec(x)), Nothing)
                 Case "datetime"
                     Dim d As Date
-                    Return If(Tsql.ToDate(v, d), CObj(d), Nothing)
+                    Return If(Tsql.ToDate(v, d) AndAlso d.Year >= 1753, CObj(d), Nothing)   ' datetime starts in 1753
                 Case "uniqueidentifier"
                     Dim g As Guid
                     Return If(Guid.TryParse(CStr(v), g), CObj(g), Nothing)

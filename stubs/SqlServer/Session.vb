@@ -41,15 +41,23 @@ Public Class Session
                 If data Is Nothing Then Exit Do
                 If (mTds.LastStatus And 8) <> 0 Then ResetConnection()
                 mOut = New TdsWriter
-                Select Case kind
-                    Case &H12 : PreLogin()
-                    Case &H10 : If Not Login(data) Then Exit Do
-                    Case &H1 : Batch(data)
-                    Case &H3 : Rpc(data)
-                    Case &HE : TransactionRequest(data)
-                    Case &H6 : mOut.Done(&HFD, &H20, 0)
-                    Case Else : Throw New NotSupportedException("TDS message type " & kind)
-                End Select
+                Try
+                    Select Case kind
+                        Case &H12 : PreLogin()
+                        Case &H10 : If Not Login(data) Then Exit Do
+                        Case &H1 : Batch(data)
+                        Case &H3 : Rpc(data)
+                        Case &HE : TransactionRequest(data)
+                        Case &H6 : mOut.Done(&HFD, &H20, 0)
+                        Case Else : Throw New NotSupportedException("TDS message type " & kind)
+                    End Select
+                Catch ex As Exception When Not TypeOf ex Is IOException AndAlso Not TypeOf ex Is SocketException
+                    ' A request this stand-in cannot read still gets an answer, so the client is not left waiting.
+                    Console.Error.WriteLine("session " & Spid & ": " & ex.ToString())
+                    mOut = New TdsWriter
+                    mOut.Message(True, 50000, 16, ex.Message)
+                    mOut.Done(&HFD, 2, 0)
+                End Try
                 mTds.WriteMessage(4, mOut.ToArray())
             Loop
         Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
@@ -148,6 +156,8 @@ Public Class Session
         mOut.Done(&HFD, 0, 0)
     End Sub
 
+    Private Shared ReadOnly ProcNames As String() = {"sp_executesql", "sp_prepare", "sp_execute", "sp_prepexec", "", "sp_unprepare"}
+
     ''' <summary>RPC: sp_executesql (10), sp_prepare (11), sp_execute (12), sp_prepexec (13), sp_unprepare (15).</summary>
     Private Sub Rpc(ByVal data As Byte())
         Dim r As New TdsReader(data, 0)
@@ -162,7 +172,7 @@ Public Class Session
             Dim v = r.Param(pname)
             values.Add(New KeyValuePair(Of String, Object)(pname, v))
         End While
-        If procId = 0 Then procId = Array.IndexOf({"", "", "", "", "", "", "", "", "", "", "sp_executesql", "sp_prepare", "sp_execute", "sp_prepexec", "", "sp_unprepare"}, procName.ToLowerInvariant())
+        If procId = 0 Then procId = Array.IndexOf(ProcNames, procName.ToLowerInvariant()) + 10
         Dim sql As String = Nothing, decl As String = Nothing, handle As Integer = 0, first As Integer = 0
         Select Case procId
             Case 10 : sql = CStr(values(0).Value) : If values.Count > 1 Then decl = CStr(values(1).Value) : first = 2 Else first = 1

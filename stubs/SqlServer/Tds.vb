@@ -355,8 +355,7 @@ Public Class TdsReader
                 Throw New NotSupportedException("parameter type 0x" & Hex(t))
         End Select
         Dim len = R.ReadByte()
-        If len = 0 AndAlso t <> &H28 Then Return Nothing
-        If t = &H28 AndAlso len = 0 Then Return Nothing
+        If len = 0 Then Return Nothing
         Dim v = R.ReadBytes(len)
         Select Case t
             Case &H26 : Return If(len = 1, CLng(v(0)), If(len = 2, CLng(BitConverter.ToInt16(v, 0)), If(len = 4, CLng(BitConverter.ToInt32(v, 0)), BitConverter.ToInt64(v, 0))))
