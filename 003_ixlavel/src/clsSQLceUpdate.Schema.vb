@@ -264,7 +264,7 @@ Partial Public Class clsSQLceUpdate
         "admin|accommodation_address|active nvarchar(50)|add1|add2 nvarchar(200)|add3 nvarchar(200)|address nvarchar(50)|admin_id int|" &
             "adminuuid nvarchar(40)|agent_commission float|agent_commission_target int|agreement_date datetime|agreement_ip nvarchar(50)|" &
             "allow_max_extra_disc float|allow_max_give_disc float|allow_max_give_disc_type nvarchar(100)|annualleave float|" &
-            "badge_no nvarchar(50)|bank_acc_no|bank_name|blood nvarchar(10)|branch int|business_name|canrelocate nvarchar(10)|" &
+            "badge_no nvarchar(50)|bank_acc_no|bank_name|blood nvarchar(10)|branch nvarchar(40)|business_name|canrelocate nvarchar(10)|" &
             "cantravel nvarchar(50)|city nvarchar(50)|comment nvarchar(50)|company_id int|companycar_model|companycar_provided_date datetime|" &
             "companycar_type|companycar_year|companyuuid nvarchar(40)|contract_expired_date datetime|contract_start_date datetime|" &
             "country nvarchar(50)|created_by int|created_by_commission int|created_on datetime|customeruuid nvarchar(40)|dateconfirm datetime|" &
