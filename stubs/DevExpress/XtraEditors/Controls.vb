@@ -36,14 +36,14 @@ Namespace DevExpress.XtraEditors.Controls
     End Enum
 
     Public Enum BorderStyles
-        [Default] = 0
-        NoBorder = 1
-        Simple = 2
-        Flat = 3
-        HotFlat = 4
-        UltraFlat = 5
-        Style3D = 6
-        Office2003 = 7
+        NoBorder = 0
+        Simple = 1
+        Flat = 2
+        HotFlat = 3
+        UltraFlat = 4
+        Style3D = 5
+        Office2003 = 6
+        [Default] = 7
     End Enum
 
     Public Enum PictureSizeMode
