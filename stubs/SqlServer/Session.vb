@@ -300,6 +300,9 @@ Public Class Session
     End Function
 
     Private Function Query(ByVal tr As Translator, ByVal s As TSqlStatement, ByVal params As Dictionary(Of String, Object)) As Long
+        For Each v In tr.Variables(s)
+            If params Is Nothing OrElse Not params.ContainsKey(v) Then Throw New TsqlException(137, "Must declare the scalar variable """ & v & """.", 15)
+        Next
         Dim c = Conn()
         Dim sql = tr.EmitStatement(s, Function(t) Schema.ColumnTypes(c, t)).TrimEnd(";"c, " "c)
         Catalogs.FillViews(tr.SystemViews, c)

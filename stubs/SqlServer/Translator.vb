@@ -19,6 +19,7 @@ Public Class Translator
     Private ReadOnly mStarts As New Dictionary(Of Integer, List(Of TSqlFragment))
     Private ReadOnly mActive As New HashSet(Of TSqlFragment)
     Private ReadOnly mStore As New Dictionary(Of ScalarExpression, String)
+    Private ReadOnly mNodes As List(Of TSqlFragment)
     Public ReadOnly Script As TSqlScript
     ''' <summary>sys.* / INFORMATION_SCHEMA.* views the last statement reads (the session fills them first).</summary>
     Public ReadOnly SystemViews As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
@@ -38,6 +39,7 @@ Public Class Translator
         mTokens = Script.ScriptTokenStream
         Dim c As New Collector
         Script.Accept(c)
+        mNodes = c.Nodes
         For Each n In c.Nodes
             If IsSpecial(n) Then
                 If Not mStarts.ContainsKey(n.FirstTokenIndex) Then mStarts(n.FirstTokenIndex) = New List(Of TSqlFragment)
@@ -53,6 +55,11 @@ Public Class Translator
             Nodes.Add(node)
         End Sub
     End Class
+
+    ''' <summary>The @variables a statement reads.</summary>
+    Public Function Variables(ByVal s As TSqlStatement) As IEnumerable(Of String)
+        Return mNodes.OfType(Of VariableReference)().Where(Function(v) v.FirstTokenIndex >= s.FirstTokenIndex AndAlso v.LastTokenIndex <= s.LastTokenIndex).Select(Function(v) v.Name).Distinct(StringComparer.OrdinalIgnoreCase)
+    End Function
 
     Public Function Statements() As List(Of TSqlStatement)
         Return Script.Batches.SelectMany(Function(b) b.Statements).ToList()
