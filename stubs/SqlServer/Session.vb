@@ -175,7 +175,9 @@ Public Class Session
         If procId = 0 Then procId = Array.IndexOf(ProcNames, procName.ToLowerInvariant()) + 10
         Dim sql As String = Nothing, decl As String = Nothing, handle As Integer = 0, first As Integer = 0
         Select Case procId
-            Case 10 : sql = CStr(values(0).Value) : If values.Count > 1 Then decl = CStr(values(1).Value) : first = 2 Else first = 1
+            Case 10
+                sql = CStr(values(0).Value) : first = 1
+                If values.Count > 1 Then decl = CStr(values(1).Value) : first = 2
             Case 11, 13
                 decl = CStr(values(1).Value) : sql = CStr(values(2).Value) : first = 3
                 handle = Threading.Interlocked.Increment(sNextHandle)
