@@ -220,7 +220,10 @@ Namespace DevExpress.XtraVerticalGrid
             Grid.Rows.Clear()
             AddLines(Rows, 0)
             For Each line As DataGridViewRow In Grid.Rows
-                If current IsNot Nothing AndAlso line.Tag Is current Then Grid.CurrentCell = line.Cells(0)
+                Try
+                    If current IsNot Nothing AndAlso line.Tag Is current Then Grid.CurrentCell = line.Cells(0)
+                Catch ex As InvalidOperationException
+                End Try
             Next
             _filling = False
             RefreshValues()
