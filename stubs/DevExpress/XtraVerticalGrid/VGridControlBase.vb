@@ -158,11 +158,21 @@ Namespace DevExpress.XtraVerticalGrid
             Return TryCast(r.Tag, BaseRow)
         End Function
 
-        ''' <summary>Moves the row in front of dest (before = True) or makes it the last child of dest.</summary>
+        ''' <summary>Moves the row in front of dest (before = True) or makes it the last child of dest (without dest: a top row).
+        ''' Nothing happens when either row is not in this grid or dest lies inside the moved row.</summary>
         Public Sub MoveRow(source As BaseRow, dest As BaseRow, before As Boolean)
-            If source Is Nothing OrElse dest Is Nothing OrElse source Is dest Then Return
+            If source Is Nothing OrElse source Is dest OrElse source.Grid IsNot Me Then Return
+            If dest Is Nothing Then
+                Rows.Add(source)
+                Return
+            End If
+            If dest.Grid IsNot Me Then Return
+            Dim p As BaseRow = dest
+            While p IsNot Nothing
+                If p Is source Then Return
+                p = p.ParentRow
+            End While
             If before Then
-                If dest.Owner Is Nothing Then Return
                 If source.Owner IsNot Nothing Then source.Owner.Detach(source)
                 dest.Owner.InsertRow(dest.Owner.IndexOf(dest), source)
             Else
