@@ -66,12 +66,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property admin_idColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnadmin_id
-            End Get
-        End Property
-
         Public ReadOnly Property adminuuidColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnadminuuid
@@ -120,18 +114,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property branchColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnbranch
-            End Get
-        End Property
-
-        Public ReadOnly Property business_nameColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnbusiness_name
-            End Get
-        End Property
-
         Public ReadOnly Property canrelocateColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columncanrelocate
@@ -153,12 +135,6 @@ Partial Public Class welsalix3xDataSet
         Public ReadOnly Property commentColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columncomment
-            End Get
-        End Property
-
-        Public ReadOnly Property company_idColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columncompany_id
             End Get
         End Property
 
@@ -264,18 +240,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property department_idColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columndepartment_id
-            End Get
-        End Property
-
-        Public ReadOnly Property departmentuuidColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columndepartmentuuid
-            End Get
-        End Property
-
         Public ReadOnly Property dobColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columndob
@@ -300,21 +264,9 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property editableColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columneditable
-            End Get
-        End Property
-
         Public ReadOnly Property edu_qualificationColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnedu_qualification
-            End Get
-        End Property
-
-        Public ReadOnly Property emailColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnemail
             End Get
         End Property
 
@@ -396,18 +348,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property fullnameColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnfullname
-            End Get
-        End Property
-
-        Public ReadOnly Property glaccuuidColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnglaccuuid
-            End Get
-        End Property
-
         Public ReadOnly Property google_passwordColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columngoogle_password
@@ -423,12 +363,6 @@ Partial Public Class welsalix3xDataSet
         Public ReadOnly Property gradeColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columngrade
-            End Get
-        End Property
-
-        Public ReadOnly Property grouppermissionidColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columngrouppermissionid
             End Get
         End Property
 
@@ -570,12 +504,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property last_comm_periodColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnlast_comm_period
-            End Get
-        End Property
-
         Public ReadOnly Property last_pay_raiseColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnlast_pay_raise
@@ -585,12 +513,6 @@ Partial Public Class welsalix3xDataSet
         Public ReadOnly Property last_payroll_idColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnlast_payroll_id
-            End Get
-        End Property
-
-        Public ReadOnly Property lastloginColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnlastlogin
             End Get
         End Property
 
@@ -738,30 +660,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property orgchart_units_id_1Column() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnorgchart_units_id_1
-            End Get
-        End Property
-
-        Public ReadOnly Property orgchart_units_id_2Column() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnorgchart_units_id_2
-            End Get
-        End Property
-
-        Public ReadOnly Property orgchart_units_id_3Column() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnorgchart_units_id_3
-            End Get
-        End Property
-
-        Public ReadOnly Property othernameColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnothername
-            End Get
-        End Property
-
         Public ReadOnly Property out_mail_hostColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnout_mail_host
@@ -783,12 +681,6 @@ Partial Public Class welsalix3xDataSet
         Public ReadOnly Property passportnoColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnpassportno
-            End Get
-        End Property
-
-        Public ReadOnly Property passwordColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnpassword
             End Get
         End Property
 
@@ -858,12 +750,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property privilegeColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnprivilege
-            End Get
-        End Property
-
         Public ReadOnly Property prop_comm_ini_valueColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnprop_comm_ini_value
@@ -915,18 +801,6 @@ Partial Public Class welsalix3xDataSet
         Public ReadOnly Property schoolColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnschool
-            End Get
-        End Property
-
-        Public ReadOnly Property section_idColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnsection_id
-            End Get
-        End Property
-
-        Public ReadOnly Property sectionuuidColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnsectionuuid
             End Get
         End Property
 
@@ -1080,12 +954,6 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property titleColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columntitle
-            End Get
-        End Property
-
         Public ReadOnly Property transportColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columntransport
@@ -1110,33 +978,9 @@ Partial Public Class welsalix3xDataSet
             End Get
         End Property
 
-        Public ReadOnly Property user_levelColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnuser_level
-            End Get
-        End Property
-
         Public ReadOnly Property user_notesColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnuser_notes
-            End Get
-        End Property
-
-        Public ReadOnly Property usercodeColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnusercode
-            End Get
-        End Property
-
-        Public ReadOnly Property usernameColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnusername
-            End Get
-        End Property
-
-        Public ReadOnly Property usertypeColumn() As Global.System.Data.DataColumn
-            Get
-                Return Me.columnusertype
             End Get
         End Property
 
