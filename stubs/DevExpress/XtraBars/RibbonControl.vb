@@ -91,7 +91,7 @@ Namespace DevExpress.XtraBars.Ribbon
 
         Friend Sub Build(ribbon As RibbonControl)
             Tab = New TabPage(If(String.IsNullOrEmpty(Text), Name, Text))
-            Dim flow As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
+            Dim flow As New FlowLayoutPanel() With {.Dock = DockStyle.Fill, .WrapContents = False}
             For Each g As RibbonPageGroup In Groups
                 flow.Controls.Add(g.Build())
             Next
