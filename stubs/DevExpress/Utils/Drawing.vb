@@ -60,6 +60,22 @@ Namespace DevExpress.Utils.Drawing
         Public Overridable Sub DrawObject(ByVal e As ObjectInfoArgs)
         End Sub
 
+        ''' <summary>Lays out the object: for a header, the visible inner elements (glyphs) take strips at the right
+        ''' and the caption gets the rest.</summary>
+        Public Overridable Sub CalcObjectBounds(ByVal e As ObjectInfoArgs)
+            Dim h As HeaderObjectInfoArgs = TryCast(e, HeaderObjectInfoArgs)
+            If h Is Nothing Then Return
+            Dim r As Rectangle = Rectangle.Inflate(h.Bounds, -2, -1)
+            For Each el As DrawElementInfo In h.InnerElements
+                If Not el.Visible OrElse el.ElementInfo Is Nothing Then Continue For
+                Dim w As Integer = If(el.ElementInfo.Bounds.Width > 0, el.ElementInfo.Bounds.Width, 16)
+                w = Math.Min(w, Math.Max(0, r.Width))
+                el.ElementInfo.Bounds = New Rectangle(r.Right - w, r.Top, w, r.Height)
+                r.Width -= w
+            Next
+            h.CaptionRect = r
+        End Sub
+
         Public Shared Sub DrawObject(ByVal cache As GraphicsCache, ByVal painter As ObjectPainter, ByVal e As ObjectInfoArgs)
             If painter Is Nothing OrElse e Is Nothing Then Return
             e.Cache = cache

@@ -1,5 +1,6 @@
 ' Stands in for the DevExpress GridLookUpEdit's link to its drop-down grid view: reads and fills the view's columns.
 Imports DevExpress.XtraEditors.Repository
+Imports DevExpress.XtraGrid.Columns
 
 Namespace DevExpress.XtraEditors
 
@@ -8,30 +9,22 @@ Namespace DevExpress.XtraEditors
         ''' <summary>The visible columns of the view, in VisibleIndex order.</summary>
         Public Function GetColumns(ByVal ri As RepositoryItemGridLookUpEditBase) As List(Of PopupColumn)
             Dim l As New List(Of PopupColumn)
-            Dim v As Object = ri.View
-            If v Is Nothing Then Return l
-            Dim order As New List(Of KeyValuePair(Of Integer, PopupColumn))
-            Try
-                For Each col As Object In v.Columns
-                    If Not CBool(col.Visible) Then Continue For
-                    Dim caption As String = CStr(col.Caption)
-                    Dim pc As New PopupColumn(CStr(col.FieldName), If(caption <> "", caption, CStr(col.FieldName)), CInt(col.Width))
-                    order.Add(New KeyValuePair(Of Integer, PopupColumn)(CInt(col.VisibleIndex), pc))
-                Next
-            Catch ex As Exception
-            End Try
-            order.Sort(Function(a, b) a.Key.CompareTo(b.Key))
-            For Each kv As KeyValuePair(Of Integer, PopupColumn) In order
-                l.Add(kv.Value)
+            If ri.View Is Nothing Then Return l
+            Dim shown As New List(Of GridColumn)
+            For Each col As GridColumn In ri.View.Columns
+                If col.Visible Then shown.Add(col)
+            Next
+            shown.Sort(Function(a, b) a.VisibleIndex.CompareTo(b.VisibleIndex))
+            For Each col As GridColumn In shown
+                l.Add(New PopupColumn(col.FieldName, If(String.IsNullOrEmpty(col.Caption), col.FieldName, col.Caption), col.Width))
             Next
             Return l
         End Function
 
         ''' <summary>Gives the view one column per field of the data source.</summary>
         Public Sub PopulateColumns(ByVal ri As RepositoryItemGridLookUpEditBase)
-            Dim v As Object = ri.View
-            If v Is Nothing Then Return
-            v.PopulateColumns(ri.DataSource)
+            If ri.View Is Nothing Then ri.View = New DevExpress.XtraGrid.Views.Grid.GridView()
+            ri.View.PopulateColumns(ri.DataSource)
         End Sub
 
     End Module

@@ -178,8 +178,8 @@ Namespace DevExpress.XtraEditors.Repository
 
         Public Property AutoComplete As Boolean = True
 
-        ''' <summary>The grid view shown in the drop-down.</summary>
-        Public Property View As Object
+        ''' <summary>The grid view whose columns the drop-down shows (a new view until the designer sets one).</summary>
+        Public Property View As DevExpress.XtraGrid.Views.Grid.GridView = New DevExpress.XtraGrid.Views.Grid.GridView()
 
         ''' <summary>Gives the drop-down view one column per field of the data source.</summary>
         Public Sub PopulateViewColumns()
