@@ -5,28 +5,29 @@ Imports System.Windows.Forms
 
 Namespace DevExpress.XtraEditors.Controls
 
+    ' In the original's order (designer code casts resource numbers to it).
     Public Enum ButtonPredefines
         Glyph = 0
-        Close = 1
-        Right = 2
+        Down = 1
+        Up = 2
         Left = 3
-        Up = 4
-        Down = 5
-        Ellipsis = 6
-        Combo = 7
-        SpinRight = 8
-        SpinLeft = 9
-        SpinUp = 10
-        SpinDown = 11
-        Delete = 12
-        OK = 13
-        Plus = 14
-        Minus = 15
-        Redo = 16
-        Undo = 17
-        Clear = 18
-        Search = 19
-        DropDown = 20
+        Right = 4
+        Ellipsis = 5
+        Delete = 6
+        OK = 7
+        Plus = 8
+        Minus = 9
+        Redo = 10
+        Undo = 11
+        Combo = 12
+        SpinUp = 13
+        SpinDown = 14
+        SpinLeft = 15
+        SpinRight = 16
+        Close = 17
+        DropDown = 18
+        Clear = 19
+        Search = 20
     End Enum
 
     Public Enum TextEditStyles
