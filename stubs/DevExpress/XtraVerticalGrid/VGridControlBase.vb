@@ -96,6 +96,7 @@ Namespace DevExpress.XtraVerticalGrid
             AddHandler Grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
             AddHandler Grid.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
             AddHandler Grid.DataError, Sub(s, e) e.ThrowException = False
+            AddHandler Grid.Leave, Sub(s, e) OnLostFocus(EventArgs.Empty)
         End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
