@@ -247,10 +247,6 @@ Namespace DevExpress.Utils
             MyBase.New(buttons, clicks, x, y, delta)
         End Sub
 
-        Public Shared Function GetMouseArgs(ByVal e As MouseEventArgs) As DXMouseEventArgs
-            If TypeOf e Is DXMouseEventArgs Then Return DirectCast(e, DXMouseEventArgs)
-            Return New DXMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta)
-        End Function
     End Class
 
 End Namespace

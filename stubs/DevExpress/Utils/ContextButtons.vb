@@ -63,11 +63,9 @@ Namespace DevExpress.Utils
         Inherits EventArgs
 
         Public ReadOnly Property Item As ContextItem
-        Public ReadOnly Property DataItem As Object
 
-        Public Sub New(ByVal item As ContextItem, ByVal dataItem As Object)
+        Public Sub New(ByVal item As ContextItem)
             Me.Item = item
-            Me.DataItem = dataItem
         End Sub
     End Class
 

@@ -60,16 +60,6 @@ Namespace DevExpress.Utils
             End Set
         End Property
 
-        ''' <summary>The images as a WinForms ImageList (for controls that take one).</summary>
-        Public Function ToImageList() As System.Windows.Forms.ImageList
-            Dim il As New System.Windows.Forms.ImageList()
-            il.ImageSize = ImageSize
-            For Each img As Image In Images
-                il.Images.Add(img)
-            Next
-            Return il
-        End Function
-
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 

@@ -113,11 +113,6 @@ Namespace DevExpress.Utils
             m_tip.Show(shown, control, location.X + 12, location.Y + 12, 5000)
         End Sub
 
-        Public Sub HideHint()
-            ActiveObject = Nothing
-            If m_tip IsNot Nothing Then m_tip.RemoveAll()
-        End Sub
-
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing AndAlso m_tip IsNot Nothing Then m_tip.Dispose()
             MyBase.Dispose(disposing)

@@ -195,8 +195,6 @@ Namespace DevExpress.XtraEditors
             Dim tb As TextBox = TextBox
             Dim ri As RepositoryItemTextEdit = TryCast(MyBase.Properties, RepositoryItemTextEdit)
             If ri IsNot Nothing Then
-                tb.MaxLength = If(ri.MaxLength > 0, ri.MaxLength, 32767)
-                tb.CharacterCasing = ri.CharacterCasing
                 tb.ReadOnly = ri.ReadOnly OrElse Not ri.Enabled
                 tb.BorderStyle = If(ri.BorderStyle = BorderStyles.NoBorder, System.Windows.Forms.BorderStyle.None, System.Windows.Forms.BorderStyle.FixedSingle)
             End If
@@ -765,7 +763,7 @@ Namespace DevExpress.XtraEditors
         Private Sub OnContextButton(ByVal sender As Object, ByVal e As EventArgs)
             Dim ci As ContextItem = TryCast(DirectCast(sender, Control).Tag, ContextItem)
             If ci Is Nothing Then Return
-            RaiseEvent ContextButtonClick(Me, New ContextItemClickEventArgs(ci, Me))
+            RaiseEvent ContextButtonClick(Me, New ContextItemClickEventArgs(ci))
             Properties.RaiseContextButtonClick(Me, ci)
         End Sub
 

@@ -262,16 +262,6 @@ Namespace DevExpress.XtraEditors.Controls
                 Add(c)
             Next
         End Sub
-
-        Public ReadOnly Property VisibleCount As Integer
-            Get
-                Dim n As Integer = 0
-                For Each c As LookUpColumnInfo In Me
-                    If c.Visible Then n += 1
-                Next
-                Return n
-            End Get
-        End Property
     End Class
 
     ''' <summary>The items of a combo box editor.</summary>

@@ -136,7 +136,6 @@ Namespace DevExpress.XtraEditors
         Public Property ImageIndex As Integer = -1
         Public Property Enabled As Boolean = True
         Public Property Visible As Boolean = True
-        Public Property Hint As String = ""
 
         Public Sub New(ByVal buttonType As NavigatorButtonType)
             Me.ButtonType = buttonType
@@ -231,12 +230,6 @@ Namespace DevExpress.XtraEditors.Controls
             End Set
         End Property
 
-        Public ReadOnly Property CurrentImageIndex As Integer
-            Get
-                Return m_index
-            End Get
-        End Property
-
         Public Sub SlideNext()
             If Images.Count = 0 Then Return
             If m_index + 1 < Images.Count Then
@@ -305,12 +298,6 @@ Namespace DevExpress.XtraEditors.Camera
         Public Sub New()
             SetStyle(ControlStyles.ResizeRedraw, True)
         End Sub
-
-        Public ReadOnly Property IsRunning As Boolean
-            Get
-                Return False
-            End Get
-        End Property
 
         ''' <summary>Starts the camera: there is no camera device, so nothing starts.</summary>
         Public Sub Start()

@@ -17,7 +17,6 @@ Namespace DevExpress.XtraEditors
         Private m_host As ToolStripControlHost
 
         Public Event Popup As EventHandler
-        Public Event CloseUp As EventHandler
 
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemPopupBase()
@@ -43,7 +42,6 @@ Namespace DevExpress.XtraEditors
                 m_drop = New ToolStripDropDown()
                 m_drop.AutoClose = True
                 m_drop.Padding = Padding.Empty
-                AddHandler m_drop.Closed, AddressOf OnDropClosed
                 ' Mono's finalizer of a drop-down host disposes the hosted control off the UI thread and fails;
                 ' the editor disposes both itself (Dispose below).
                 GC.SuppressFinalize(m_drop)
@@ -88,10 +86,6 @@ Namespace DevExpress.XtraEditors
 
         Public Sub ClosePopup()
             If m_drop IsNot Nothing AndAlso m_drop.Visible Then m_drop.Close()
-        End Sub
-
-        Private Sub OnDropClosed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs)
-            RaiseEvent CloseUp(Me, EventArgs.Empty)
         End Sub
 
         Public Overrides Sub PerformButtonClick(ByVal eb As EditorButton)

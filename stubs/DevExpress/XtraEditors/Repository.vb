@@ -50,7 +50,6 @@ Namespace DevExpress.XtraEditors.Repository
         Public Property Tag As Object
         Public Property BorderStyle As BorderStyles = BorderStyles.Default
         Public ReadOnly Property Appearance As New AppearanceObject()
-        Public ReadOnly Property AppearanceReadOnly As New AppearanceObject()
         Public ReadOnly Property DisplayFormat As New FormatInfo()
         Public ReadOnly Property EditFormat As New FormatInfo()
 
@@ -158,8 +157,6 @@ Namespace DevExpress.XtraEditors.Repository
 
         Public ReadOnly Property Mask As New MaskProperties()
         Public Property EditValueChangedFiringMode As EditValueChangedFiringMode = EditValueChangedFiringMode.Default
-        Public Property MaxLength As Integer
-        Public Property CharacterCasing As CharacterCasing = CharacterCasing.Normal
 
         Public Property EditMask As String
             Get
@@ -341,7 +338,6 @@ Namespace DevExpress.XtraEditors.Repository
 
         Public Property PopupFormSize As Size = Size.Empty
         Public Property PopupFormMinSize As Size = Size.Empty
-        Public Property ShowPopupShadow As Boolean = True
 
         Protected Overrides Function CreateDefaultButton() As EditorButton
             Return New EditorButton(ButtonPredefines.Combo)
@@ -476,7 +472,7 @@ Namespace DevExpress.XtraEditors.Repository
 
         ''' <summary>Fires ContextButtonClick for a click on one of the context buttons.</summary>
         Public Sub RaiseContextButtonClick(ByVal sender As Object, ByVal item As ContextItem)
-            RaiseEvent ContextButtonClick(sender, New ContextItemClickEventArgs(item, sender))
+            RaiseEvent ContextButtonClick(sender, New ContextItemClickEventArgs(item))
         End Sub
     End Class
 

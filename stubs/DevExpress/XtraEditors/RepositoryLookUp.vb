@@ -204,17 +204,8 @@ Namespace DevExpress.XtraEditors.Repository
         Public Property DisplayMember As String = ""
         Public Property ValueMember As String = ""
         Public Property IncrementalSearch As Boolean
-        Public Property SeparatorChar As Char = ","c
         Public ReadOnly Property Items As New CheckedListBoxItemCollection()
 
-        ''' <summary>The checked values joined with the separator.</summary>
-        Public Function GetCheckedValues() As String
-            Dim parts As New List(Of String)
-            For Each it As CheckedListBoxItem In Items
-                If it.CheckState = CheckState.Checked AndAlso it.Value IsNot Nothing Then parts.Add(it.Value.ToString())
-            Next
-            Return String.Join(SeparatorChar & " ", parts)
-        End Function
     End Class
 
 End Namespace
