@@ -289,6 +289,7 @@ Namespace DevExpress.XtraEditors
         End Sub
 
         Private Sub m_text_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles m_text.LostFocus
+            UpdateDisplay()
             OnLostFocus(e)
         End Sub
 

@@ -224,7 +224,13 @@ Namespace DevExpress.XtraEditors
             Dim text As String = m_text.Text
             m_filter = ""
             If text = LookUp.GetDisplayText(EditValue) Then Return True
-            If text = "" Then Return SetEditValue(Nothing)
+            If text = "" Then
+                If EditValue Is Nothing OrElse IsDBNull(EditValue) Then
+                    UpdateDisplay()
+                    Return True
+                End If
+                Return SetEditValue(Nothing)
+            End If
             Dim key As Object = LookUp.GetKeyValueByDisplayText(text)
             If key IsNot Nothing Then Return SetEditValue(key)
             If LookUp.RaiseProcessNewValue(Me, text) Then
@@ -258,7 +264,9 @@ Namespace DevExpress.XtraEditors
         Protected Overrides Sub UpdateDisplay()
             If m_text IsNot Nothing AndAlso m_text.Focused AndAlso m_filter <> "" Then Return
             If m_text IsNot Nothing Then
-                Dim t As String = LookUp.GetDisplayText(EditValue)
+                ' The NullText is only shown while the box is not being edited.
+                Dim isNull As Boolean = EditValue Is Nothing OrElse IsDBNull(EditValue)
+                Dim t As String = If(isNull AndAlso m_text.Focused, "", LookUp.GetDisplayText(EditValue))
                 If m_text.Text <> t Then
                     SetTextSilently(t)
                 End If
