@@ -199,6 +199,8 @@ Namespace DevExpress.XtraEditors
                 tb.BorderStyle = If(ri.BorderStyle = BorderStyles.NoBorder, System.Windows.Forms.BorderStyle.None, System.Windows.Forms.BorderStyle.FixedSingle)
             End If
             MyBase.Properties.Appearance.ApplyTo(tb)
+            ' AutoHeight: a one-line editor is as tall as its text box needs for the font.
+            If MyBase.Properties.AutoHeight AndAlso Not tb.Multiline AndAlso Dock = DockStyle.None Then Height = tb.PreferredHeight
             MyBase.ApplyProperties()
         End Sub
 
