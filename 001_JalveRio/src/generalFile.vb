@@ -17,11 +17,13 @@ Module generalFile
     Public Function checkInternet() As Boolean
         Dim pinger As New System.Net.NetworkInformation.Ping()
         Try
-            Dim reply As System.Net.NetworkInformation.PingReply = pinger.Send("203.0.113.10")
+            ' The host pinged is the web service's own (the web link setting), not a fixed address.
+            Dim pingHost As String = New Uri(modGlobals.WELSALIXAdmin3x.varBMOLink).Host
+            Dim reply As System.Net.NetworkInformation.PingReply = pinger.Send(pingHost)
             If reply.Status = System.Net.NetworkInformation.IPStatus.Success Then
                 Return True
             Else
-                reply = pinger.Send("203.0.113.10")
+                reply = pinger.Send(pingHost)
                 If reply.Status = System.Net.NetworkInformation.IPStatus.Success Then
                     Return True
                 End If

@@ -110,28 +110,28 @@ Namespace My
 
             Dim appPath As String = AppDomain.CurrentDomain.BaseDirectory
 
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "WELSALIX3x.sdf") Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "WELSALIX3x.sdf") And System.IO.File.Exists(appPath + "WELSALIX3x.sdf") Then
                 System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + "\WELSALIX3x.sdf")
                 modGlobals.newCreateEmptyDB = True
                 System.Threading.Thread.Sleep(1500)
             End If
 
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "lzdb.sdf") Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "lzdb.sdf") And System.IO.File.Exists(appPath + "lzdb.sdf") Then
                 System.IO.File.Copy(appPath + "lzdb.sdf", modGlobals.DBloc + "\lzdb.sdf")
                 System.Threading.Thread.Sleep(1500)
             End If
 
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "welsalix_offline.s3db") Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "welsalix_offline.s3db") And System.IO.File.Exists(appPath + "welsalix_offline.s3db") Then
                 System.IO.File.Copy(appPath + "welsalix_offline.s3db", modGlobals.DBloc + "\welsalix_offline.s3db")
                 System.Threading.Thread.Sleep(1500)
             End If
 
-            If Not System.IO.File.Exists(modGlobals.SettingLoc + "\" + "sqlite3.exe") Then
+            If Not System.IO.File.Exists(modGlobals.SettingLoc + "\" + "sqlite3.exe") And System.IO.File.Exists(appPath + "sqlite3.exe") Then
                 System.IO.File.Copy(appPath + "sqlite3.exe", modGlobals.SettingLoc + "\sqlite3.exe")
                 System.Threading.Thread.Sleep(1500)
             End If
 
-            If Not System.IO.File.Exists(modGlobals.SettingLoc + "\" + "ffmpeg.exe") Then
+            If Not System.IO.File.Exists(modGlobals.SettingLoc + "\" + "ffmpeg.exe") And System.IO.File.Exists(appPath + "ffmpeg.exe") Then
                 System.IO.File.Copy(appPath + "ffmpeg.exe", modGlobals.SettingLoc + "\ffmpeg.exe")
                 System.Threading.Thread.Sleep(1500)
             End If
@@ -240,17 +240,17 @@ Namespace My
             End If
 
             dbName = "bmo3x_2.sdf"
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) And System.IO.File.Exists(appPath + "WELSALIX3x.sdf") Then
                 System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + dbName)
             End If
 
             dbName = "bmo3x_3.sdf"
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) And System.IO.File.Exists(appPath + "WELSALIX3x.sdf") Then
                 System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + dbName)
             End If
 
             dbName = "aipos.sdf"
-            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) Then
+            If Not System.IO.File.Exists(modGlobals.DBloc + "\" + dbName) And System.IO.File.Exists(appPath + "aipos.sdf") Then
                 System.IO.File.Copy(appPath + "aipos.sdf", modGlobals.DBloc + dbName)
             End If
 
@@ -294,7 +294,7 @@ Namespace My
                 frmSetting3x.createLocalDBUsername()
             End If
 
-            If Not System.IO.File.Exists(SettingLoc + "gswin32c.exe") Then
+            If Not System.IO.File.Exists(SettingLoc + "gswin32c.exe") And System.IO.File.Exists(appPath + "gswin32c.exe") Then
                 System.IO.File.Copy(appPath + "gswin32c.exe", SettingLoc + "gswin32c.exe")
                 System.IO.File.Copy(appPath + "pdftohtml.exe", SettingLoc + "pdftohtml.exe")
             End If
@@ -318,7 +318,7 @@ Namespace My
             End If
 
             Dim arrMLModelsFile As List(Of String) = New List(Of String)
-            arrMLModelsFile.AddRange(System.IO.Directory.GetFiles(appPath + "ml2\MLModels", "*.zip"))
+            If System.IO.Directory.Exists(appPath + "ml2\MLModels") Then arrMLModelsFile.AddRange(System.IO.Directory.GetFiles(appPath + "ml2\MLModels", "*.zip"))
             Dim arrMLModelsFile1 As String() = arrMLModelsFile.ToArray
 
             If arrMLModelsFile1.Length > 0 Then
