@@ -26,7 +26,7 @@ Public Class Isms
 
 
     Dim db As dbComm
-    Dim WELSALIX3x As BmoOnline
+    Dim bmo3x As WelsalixOnline
 
     ''' <summary>
     ''' Returns received_date of the newest stored reply. It returns DateTime.MinValue when the
@@ -211,7 +211,7 @@ Public Class Isms
     ''' Stores credentials for the methods that take none: sending, reply history and receipts.
     ''' varARKey is used only by the reload endpoints.
     ''' </summary>
-    Public Sub New(ByVal bmo3x_ As BmoOnline, ByVal currentAdminID_str As String, ByVal companyid_str As String, _
+    Public Sub New(ByVal bmo3x_ As WelsalixOnline, ByVal currentAdminID_str As String, ByVal companyid_str As String, _
                    ByVal varAPIKey As String, ByVal branchid_str As String, ByVal varCurrency_str As String, _
                    ByVal sqlceloc_str As String, ByVal sqlServerloc_str As String, _
                    ByVal iSMSusername As String, ByVal iSMSpassword As String, _
@@ -228,9 +228,9 @@ Public Class Isms
         varSMSheader = SMSHeader
 
         db = New dbComm(sqlceloc_str, sqlServerloc_str)
-        WELSALIX3x = bmo3x_
+        bmo3x = bmo3x_
 
-        contacts_cls = New ixlavel.Contacts(WELSALIX3x, companyid_str, varAPIKey, branchid, varCurrency, sqlceloc_str, sqlServerloc_str)
+        contacts_cls = New ixlavel.Contacts(bmo3x, companyid_str, varAPIKey, branchid, varCurrency, sqlceloc_str, sqlServerloc_str)
 
     End Sub
 
@@ -1277,8 +1277,8 @@ Public Class Isms
                         Dim msgval As String
                         Dim sms_break_secondsval As Integer
 
-                        usernameval = HttpUtility.UrlEncode(WELSALIX3x.currentUsername)
-                        passwordval = HttpUtility.UrlEncode(WELSALIX3x.currentpassword)
+                        usernameval = HttpUtility.UrlEncode(bmo3x.currentUsername)
+                        passwordval = HttpUtility.UrlEncode(bmo3x.currentpassword)
                         dstnoval = HttpUtility.UrlEncode(val_bulk_phoneno)
                         msgval = HttpUtility.UrlEncode(val_bulk_msg)
                         ' Val returns a Double, and assigning it to an Integer rounds to even. 1.5
@@ -1547,8 +1547,8 @@ Public Class Isms
         Dim valmsg As String
         Dim valSMSInfo As String
 
-        valusername = HttpUtility.UrlEncode(WELSALIX3x.currentUsername)
-        valpassword = HttpUtility.UrlEncode(WELSALIX3x.currentpassword)
+        valusername = HttpUtility.UrlEncode(bmo3x.currentUsername)
+        valpassword = HttpUtility.UrlEncode(bmo3x.currentpassword)
         valphoneno = HttpUtility.UrlEncode(limited_phone_csv)
         valmsg = HttpUtility.UrlEncode(msg)
 
