@@ -86,6 +86,16 @@ Namespace DevExpress.XtraEditors.Repository
             Return DisplayFormat.GetDisplayText(value)
         End Function
 
+        ''' <summary>The texts offered by a drop-down cell editor (none for a plain editor).</summary>
+        Friend Overridable Function GetEditList() As List(Of String)
+            Return New List(Of String)
+        End Function
+
+        ''' <summary>The value for text typed or chosen in a cell editor.</summary>
+        Friend Overridable Function ParseEditText(ByVal text As String, ByVal oldValue As Object) As Object
+            Return text
+        End Function
+
         ''' <summary>A stand-alone editor control that uses these settings.</summary>
         Public Overridable Function CreateEditor() As BaseEdit
             Dim ed As New TextEdit()
@@ -369,15 +379,27 @@ Namespace DevExpress.XtraEditors.Repository
         End Function
 
         Public Overrides Function CreateColumn() As DataGridViewColumn
-            Dim col As New DataGridViewComboBoxColumn()
-            For Each o As Object In Items
-                If o IsNot Nothing Then col.Items.Add(o)
-            Next
-            col.DisplayStyle = DataGridViewComboBoxDisplayStyle.ComboBox
-            col.FlatStyle = FlatStyle.Flat
+            Dim col As New RepositoryItemGridColumn(Me)
             ApplyCellStyle(col.DefaultCellStyle)
             col.ReadOnly = Me.ReadOnly OrElse Not Enabled
             Return col
+        End Function
+
+        Friend Overrides Function GetEditList() As List(Of String)
+            Dim l As New List(Of String)
+            For Each o As Object In Items
+                l.Add(If(o Is Nothing, "", o.ToString()))
+            Next
+            Return l
+        End Function
+
+        ''' <summary>Chosen text gives the item it shows; typed text is kept as it is.</summary>
+        Friend Overrides Function ParseEditText(ByVal text As String, ByVal oldValue As Object) As Object
+            For Each o As Object In Items
+                If o IsNot Nothing AndAlso o.ToString() = text Then Return o
+            Next
+            If TextEditStyle <> TextEditStyles.Standard Then Return oldValue
+            Return text
         End Function
     End Class
 

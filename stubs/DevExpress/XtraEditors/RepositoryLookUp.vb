@@ -105,15 +105,37 @@ Namespace DevExpress.XtraEditors.Repository
         End Function
 
         Public Overrides Function CreateColumn() As DataGridViewColumn
-            Dim col As New DataGridViewComboBoxColumn()
-            col.DataSource = GetRows()
-            If m_value <> "" Then col.ValueMember = m_value
-            If DisplayField <> "" Then col.DisplayMember = DisplayField
-            col.DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing
-            col.FlatStyle = FlatStyle.Flat
+            Dim col As New RepositoryItemGridColumn(Me)
             ApplyCellStyle(col.DefaultCellStyle)
             col.ReadOnly = Me.ReadOnly OrElse Not Enabled
             Return col
+        End Function
+
+        Friend Overrides Function GetEditList() As List(Of String)
+            Dim l As New List(Of String)
+            For Each row As Object In GetRows()
+                Dim d As Object = ListSource.GetFieldValue(row, DisplayField)
+                l.Add(If(d Is Nothing OrElse IsDBNull(d), "", DisplayFormat.GetDisplayText(d)))
+            Next
+            Return l
+        End Function
+
+        ''' <summary>The key of the row the text names; other text is a new value (ProcessNewValue / AcceptEditorTextAsNewValue)
+        ''' or leaves the old value.</summary>
+        Friend Overrides Function ParseEditText(ByVal text As String, ByVal oldValue As Object) As Object
+            If text = "" Then Return Nothing
+            If text = GetDisplayText(oldValue) Then Return oldValue
+            Dim key As Object = GetKeyValueByDisplayText(text)
+            If key IsNot Nothing Then Return key
+            ' The handlers take the sender for the editor (CType(sender, LookUpEdit).Properties).
+            Dim ed As BaseEdit = CreateEditor()
+            ed.StopFollowingProperties()
+            If RaiseProcessNewValue(ed, text) Then
+                key = GetKeyValueByDisplayText(text)
+                Return If(key, text)
+            End If
+            If AcceptsText Then Return text
+            Return oldValue
         End Function
     End Class
 
