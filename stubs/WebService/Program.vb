@@ -1,0 +1,123 @@
+' Stands in for the program's web service (the *.php calls under the web link setting): an HTTP server on 127.0.0.1
+' that answers the calls the start and the login make. The company's data (admins, permissions) is read from the
+' database the program uses; every licence, registration, activation, deactivation or expiry call is refused.
+' Usage: mono WebService.exe PORT ["SQL Server connection string of the program's catalog"]
+Imports System.Data.SqlClient
+Imports System.Net
+Imports System.Text
+Imports System.Web
+
+Module Program
+    Private connStr As String = ""
+
+    ''' <summary>The calls that would register, activate, pay for, deactivate or extend a licence: always refused.</summary>
+    Private ReadOnly licenceCalls As String() = {"offlinepos_register.php", "offlinepos_register_company.php", "offlinepos_chkpayment_reseller.php",
+        "offlinepos_deactivation.php", "offlinepos_bex.php", "offlinepos_access_v24.php"}
+
+    Sub Main(ByVal args As String())
+        Dim port As Integer = If(args.Length > 0, CInt(args(0)), 8080)
+        If args.Length > 1 Then connStr = args(1)
+        Dim listener As New HttpListener()
+        listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        listener.Start()
+        Console.WriteLine("Web service stand-in listening on http://127.0.0.1:" & port & "/")
+        Do
+            Dim ctx As HttpListenerContext = listener.GetContext()
+            Threading.ThreadPool.QueueUserWorkItem(Sub() Serve(ctx))
+        Loop
+    End Sub
+
+    Private Sub Serve(ByVal ctx As HttpListenerContext)
+        Dim status As Integer = 200
+        Dim body As String
+        Dim name As String = IO.Path.GetFileName(ctx.Request.Url.AbsolutePath).ToLowerInvariant()
+        Try
+            Dim form As Specialized.NameValueCollection = HttpUtility.ParseQueryString(ctx.Request.Url.Query)
+            If ctx.Request.HasEntityBody Then
+                Using r As New IO.StreamReader(ctx.Request.InputStream, Encoding.ASCII)
+                    form.Add(HttpUtility.ParseQueryString(r.ReadToEnd()))
+                End Using
+            End If
+            If licenceCalls.Contains(name) Then
+                status = 403
+                body = "refused"
+            Else
+                Select Case name
+                    Case "get_internet.php"
+                        body = "success"
+                    Case "set_pos_terminal.php"
+                        ' The terminal is told the address its request came from.
+                        body = "remote_addr=" & ctx.Request.RemoteEndPoint.Address.ToString()
+                    Case "get_admin.php"
+                        body = If(form("key") = "", "Authentication failed", Admins())
+                    Case "get_permission.php"
+                        body = If(form("key") = "", "Authentication failed", Permissions())
+                    Case "set_permission.php"
+                        ' The permissions live in the same database the stand-in reads, so they are already stored.
+                        body = If(form("key") = "", "Authentication failed", "success")
+                    Case Else
+                        status = 404
+                        body = "not served by the stand-in"
+                End Select
+            End If
+        Catch ex As Exception
+            status = 500
+            body = ex.Message
+        End Try
+        Console.WriteLine(status & " " & ctx.Request.HttpMethod & " " & ctx.Request.Url.AbsolutePath)
+        Try
+            Dim bytes As Byte() = Encoding.UTF8.GetBytes(body)
+            ctx.Response.StatusCode = status
+            ctx.Response.ContentType = "text/plain; charset=utf-8"
+            ctx.Response.ContentLength64 = bytes.Length
+            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+            ctx.Response.OutputStream.Close()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The active admins, one a line with their fields joined by "~~" in the order WelsalixOnline.ImportAdmin
+    ''' stores them: 0 user code, 1 password, 5 branches, 7 admin id, 19 group permission id, 21 user type.
+    ''' </summary>
+    Private Function Admins() As String
+        Dim sb As New StringBuilder()
+        Using c As New SqlConnection(connStr)
+            c.Open()
+            Dim cmd As New SqlCommand("select coalesce(usercode, '') as usercode, coalesce(password, '') as password, coalesce(branch, '') as branch, " &
+                                      "coalesce(admin_id, 0) as admin_id, coalesce(grouppermissionid, 0) as grouppermissionid, coalesce(usertype, '') as usertype " &
+                                      "from admin where active = 'ACTIVE' and coalesce(usercode, '') <> ''", c)
+            Using rd As SqlDataReader = cmd.ExecuteReader()
+                While rd.Read()
+                    Dim f(22) As String
+                    For i As Integer = 0 To 22
+                        f(i) = ""
+                    Next
+                    f(0) = rd("usercode").ToString()
+                    f(1) = rd("password").ToString()
+                    f(5) = rd("branch").ToString()
+                    f(7) = rd("admin_id").ToString()
+                    f(19) = rd("grouppermissionid").ToString()
+                    f(21) = rd("usertype").ToString()
+                    sb.Append(String.Join("~~", f)).Append(vbLf)
+                End While
+            End Using
+        End Using
+        Return sb.ToString()
+    End Function
+
+    ''' <summary>The group permissions as syncPermission reads them: records joined by "(^|^)", fields group~~function~~~~allow.</summary>
+    Private Function Permissions() As String
+        Dim recs As New List(Of String)
+        Using c As New SqlConnection(connStr)
+            c.Open()
+            Dim cmd As New SqlCommand("select grouppermissionid, functionid, coalesce(function_allow, 0) as function_allow from grouppermission_function where (offline is null or offline <> '3')", c)
+            Using rd As SqlDataReader = cmd.ExecuteReader()
+                While rd.Read()
+                    recs.Add(rd("grouppermissionid").ToString() & "~~" & rd("functionid").ToString() & "~~~~" & rd("function_allow").ToString())
+                End While
+            End Using
+        End Using
+        Return String.Join("(^|^)", recs)
+    End Function
+End Module
