@@ -27,6 +27,7 @@ Namespace DevExpress.XtraEditors.Repository
             End Get
             Set(ByVal value As Object)
                 m_dataSource = value
+                ResetKeyIndex()
                 OnPropertiesChanged()
             End Set
         End Property
@@ -47,6 +48,7 @@ Namespace DevExpress.XtraEditors.Repository
             End Get
             Set(ByVal value As String)
                 m_value = If(value, "")
+                ResetKeyIndex()
                 OnPropertiesChanged()
             End Set
         End Property
@@ -63,11 +65,41 @@ Namespace DevExpress.XtraEditors.Repository
             Return ListSource.GetList(m_dataSource)
         End Function
 
+        ' Key text -> first row with that key; built on demand, dropped when the source or its rows change
+        ' (display texts are looked up for every shown grid cell).
+        Private m_keyIndex As Dictionary(Of String, Object)
+        Private m_watched As System.ComponentModel.IBindingList
+
+        Private Sub ResetKeyIndex()
+            m_keyIndex = Nothing
+        End Sub
+
+        Private Sub OnListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            m_keyIndex = Nothing
+        End Sub
+
         ''' <summary>The row whose ValueMember equals the key, or Nothing.</summary>
         Public Function GetRowByKeyValue(ByVal keyValue As Object) As Object
-            Dim i As Integer = ListSource.FindRowIndex(m_dataSource, m_value, keyValue)
-            If i < 0 Then Return Nothing
-            Return GetRows()(i)
+            If keyValue Is Nothing OrElse IsDBNull(keyValue) Then Return Nothing
+            If m_keyIndex Is Nothing Then
+                Dim rows As IList = GetRows()
+                Dim bl As System.ComponentModel.IBindingList = TryCast(rows, System.ComponentModel.IBindingList)
+                If bl IsNot m_watched Then
+                    If m_watched IsNot Nothing Then RemoveHandler m_watched.ListChanged, AddressOf OnListChanged
+                    m_watched = bl
+                    If bl IsNot Nothing Then AddHandler bl.ListChanged, AddressOf OnListChanged
+                End If
+                Dim idx As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+                For Each row As Object In rows
+                    Dim k As Object = ListSource.GetFieldValue(row, m_value)
+                    If k Is Nothing OrElse IsDBNull(k) Then Continue For
+                    If Not idx.ContainsKey(k.ToString()) Then idx.Add(k.ToString(), row)
+                Next
+                m_keyIndex = idx
+            End If
+            Dim found As Object = Nothing
+            m_keyIndex.TryGetValue(keyValue.ToString(), found)
+            Return found
         End Function
 
         ''' <summary>The key of the row whose DisplayMember equals the text, or Nothing.</summary>
