@@ -89,7 +89,7 @@ Partial Public Class frmQmng3x
     ''' call reads cbSize from the structure, so cbSize must hold the structure's size first. A
     ''' nonzero return means the caption was drawn as active before the call.
     ''' </summary>
-    Private Declare Function FlashWindowEx Lib "user32.dll" (ByRef pfwi As FLASHWINFO) As Int32
+    Private Declare Function FlashWindowEx Lib "user32.dll" (ByRef pfwi As frmKioskPayments.FLASHWINFO) As Int32
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths
     Public Const FLASHW_STOP = 0 'Stop flashing. The system restores the window to its original state. 
     Public Const FLASHW_CAPTION = 1 'Flash the window caption. 

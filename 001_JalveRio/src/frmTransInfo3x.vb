@@ -59,7 +59,7 @@ Partial Public Class frmTransInfo3x
     ''' <summary>
     ''' With no initializer, selCtrl starts at the enum member whose value is zero.
     ''' </summary>
-    Private selCtrl As selCtrl_enum
+    Private selCtrl As frmPOS25x.selCtrl_enum
 
     ''' <summary>
     ''' Field initializers such as pyDtl, pReceipt and the flags run before this body, so they

@@ -1,0 +1,4 @@
+''' <summary>
+''' A setting step with no arguments, run through Invoke.
+''' </summary>
+Public Delegate Sub f()
