@@ -20,9 +20,12 @@ Public Class frmInventoryReceive3x
         Try
             Dim cmd As SqlClient.SqlCommand = getCmd()
             cmd.Connection.Open()
-            cmd.CommandText = "select COALESCE(itemcode,'') + ' ' + COALESCE(itemdesc,'') from inventoryitem where itemuuid = @itemuuid"
+            cmd.CommandText = "select itemcode, itemdesc from inventoryitem where itemuuid = @itemuuid"
             cmd.Parameters.AddWithValue("@itemuuid", sel_itemuuid)
-            lblItem.Text = Convert.ToString(cmd.ExecuteScalar)
+            Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
+            lblItem.Text = ""
+            If dr.Read() Then lblItem.Text = dr("itemcode").ToString & " " & dr("itemdesc").ToString
+            dr.Close()
             cmd.Parameters.Clear()
             cmd.Connection.Close()
             txtCost.Text = inventory3x_cls.getAverageCost(sel_itemuuid, WELSALIX3x.locuuid).ToString("0.00")
