@@ -229,7 +229,7 @@ Partial Public Class frmLogin4x
         ' Errors here are ignored so that the login screen still opens when the cloud upload or
         ' deactivation check fails.
         Try
-            Dim ver As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.StartupPath & "\WELSALIX-client.exe")
+            Dim ver As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
             Dim upgrade_version As String = SN3x.getRawModule("upgrade_version").Replace(" Expired", "")
             If upgrade_version.Length >= 1 Then
                 ' Only entries that start with "1" count as a granted version. For example "14500
@@ -284,7 +284,7 @@ Partial Public Class frmLogin4x
 
         End Try
 
-        lblversion.Text = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.StartupPath & "\WELSALIX-client.exe").FileVersion.ToString()
+        lblversion.Text = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion.ToString()
 
         ' Window kiosk mode must not cover other windows, so TopMost is dropped.
         If WELSALIXAdmin3x.varKioskMode = "window" Then
@@ -310,7 +310,7 @@ Partial Public Class frmLogin4x
                         tmpVersion1 = tmpVersion1.Substring(1)
                     End If
                 End If
-                Dim curVersion As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.StartupPath & "\WELSALIX-client.exe")
+                Dim curVersion As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
                 If Val(tmpVersion1) < Val(curVersion.FileVersion.Replace(".", "")) Then
                     Dim dtnw As DateTime = DateTime.Now
                     ' And binds tighter than Or, so this passes either when today falls strictly

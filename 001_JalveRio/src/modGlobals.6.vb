@@ -419,7 +419,7 @@ Partial Module modGlobals
 
     Public Function setVersionName(ByVal strText As String) As String
         Dim pathArr() As String = Split(Application.StartupPath, "\")
-        Dim Version As String = "v" + FileVersionInfo.GetVersionInfo(Application.StartupPath + "\BMO-client.exe").FileVersion.ToString()
+        Dim Version As String = "v" + FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion.ToString()
 
         ' Returns an empty string when strText already holds the version, so the suffix is added
         ' only once.

@@ -1,5 +1,9 @@
 Imports System.Configuration
 
+' The try launcher and the tests under tests/ run the program's start and its forms from their own assemblies.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("TryLauncher")>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("JalveRio.Tests")>
+
 Namespace My
     Partial Class MyApplication
 

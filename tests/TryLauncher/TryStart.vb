@@ -1,0 +1,137 @@
+' What an installer gives a new copy before its first start, the program's own start, and a user to try the jobs
+' behind the licence gate with. Shared by the try launcher and the tests (tests/JalveRio.Tests).
+Imports System.Data.SqlClient
+Imports System.Reflection
+
+Public Module TryStart
+
+    ''' <summary>
+    ''' The installer's step: the settings file written by the program's settings code (database server on the SQL
+    ''' Server stand-in, web link on the web stand-in), the SQL login with its catalog, the marker that the local
+    ''' database is set up (there is no LocalDB here) and the server's backup task. Settings already there are kept.
+    ''' Returns the connection string of the program's catalog (for the web service stand-in).
+    ''' </summary>
+    Public Function Install(ByVal settingDir As String, ByVal sqlPort As Integer, ByVal webPort As Integer) As String
+        If Not settingDir.EndsWith("\") And Not settingDir.EndsWith("/") Then settingDir &= "\"
+        IO.Directory.CreateDirectory(settingDir)
+        Dim adm As New ixlavel.clsAdmin3x(settingDir & "bex.inf", settingDir, settingDir & "sett.inf", settingDir & "sync.inf", "10376")
+        If adm.varServerUser = "" Then
+            adm.varServerUser = "jalverio"
+            adm.varServerPwd = Guid.NewGuid.ToString("N")
+            ' The key the web service knows this copy by.
+            adm.varAPIKey = Guid.NewGuid.ToString("N")
+            adm.varKioskMode = "window"
+            adm.varUserName_loginUse = True
+        End If
+        adm.varServerIP = "127.0.0.1"
+        adm.varServerPort = sqlPort.ToString
+
+        Using c As New SqlConnection("Data Source=127.0.0.1," & sqlPort & ";Initial Catalog=master;User ID=sa;Password=" & adm.varServerPwd & ";Pooling=False")
+            c.Open()
+            Dim cmd As New SqlCommand("select count(*) from sys.databases where name = @name", c)
+            cmd.Parameters.AddWithValue("@name", "welsalix_offline")
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                Dim create As New SqlCommand("CREATE DATABASE welsalix_offline", c)
+                create.ExecuteNonQuery()
+            End If
+            cmd = New SqlCommand("select count(*) from syslogins where name = @name", c)
+            cmd.Parameters.AddWithValue("@name", adm.varServerUser)
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                ' CREATE LOGIN takes no parameters; the name and password are the installer's own (letters and digits).
+                Dim login As New SqlCommand("CREATE LOGIN [" & adm.varServerUser & "] WITH PASSWORD=N'" & adm.varServerPwd & "', DEFAULT_DATABASE=[welsalix_offline]", c)
+                login.ExecuteNonQuery()
+            End If
+        End Using
+
+        Dim connStr As String = "Data Source=127.0.0.1," & sqlPort & ";User Id=" & adm.varServerUser & ";Password=" & adm.varServerPwd & ";"
+        adm.saveSetting_Adhoc(connStr, "")
+        ' saveSetting_Adhoc does not write the web links, which the settings file loads by name like every setting.
+        Dim des As New ixlavel.WelsalixTripleDes
+        Dim link As String = "http://127.0.0.1:" & webPort & "/"
+        des.SaveToFile(des.Encrypt(des.ReadFile(settingDir & "sett.inf", "") & ":-SvarWELSALIXLink=" & link & ":-SvarBMOLink=" & link), settingDir & "sett.inf")
+
+        IO.File.WriteAllText(settingDir & "win11cs.inf", "database on 127.0.0.1," & sqlPort)
+
+        Dim ts As New Microsoft.Win32.TaskScheduler.TaskService()
+        If ts.GetTask("JalveRio Backup") Is Nothing Then
+            Dim defn As Microsoft.Win32.TaskScheduler.TaskDefinition = ts.NewTask()
+            defn.RegistrationInfo.Description = "Nightly backup of the program's database."
+            Dim trg As New Microsoft.Win32.TaskScheduler.DailyTrigger(1)
+            trg.StartBoundary = Today.AddHours(23)
+            defn.Triggers.Add(trg)
+            defn.Actions.Add(New Microsoft.Win32.TaskScheduler.ExecAction("sqlcmd", "-S 127.0.0.1 -Q ""BACKUP DATABASE [welsalix_offline] TO DISK = N'" & settingDir & "welsalix_offline.bak'""", Nothing))
+            ts.RootFolder.RegisterTaskDefinition("JalveRio Backup", defn)
+        End If
+        Return connStr & "Initial Catalog=welsalix_offline;Pooling=False"
+    End Function
+
+    ''' <summary>
+    ''' The program's start as it runs it (My.MyApplication.OnCreateMainForm) with the settings folder given:
+    ''' folders, settings, database connection and schema, receipt numbers.
+    ''' </summary>
+    Public Sub Start(ByVal settingDir As String)
+        JalveRio.My.MySettings.Default.fileLoc = settingDir
+        JalveRio.My.MySettings.Default.DBLoc = settingDir
+        JalveRio.My.MySettings.Default.networkLoc = settingDir
+        Dim app As New JalveRio.My.MyApplication()
+        Try
+            GetType(JalveRio.My.MyApplication).GetMethod("OnCreateMainForm", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(app, Nothing)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A location of this copy's branch and an active admin user there, unless that user is already there.
+    ''' </summary>
+    Public Sub AddTryUser(ByVal usercode As String, ByVal password As String)
+        Dim cmd As SqlCommand = JalveRio.modGlobals.getCmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = "select count(*) from admin where usercode = @usercode"
+            cmd.Parameters.AddWithValue("@usercode", usercode)
+            If CInt(cmd.ExecuteScalar()) > 0 Then Exit Sub
+            cmd.Parameters.Clear()
+            Dim branchuuid As String = Guid.NewGuid.ToString()
+            cmd.CommandText = "insert into inventorylocation (locname, locuuid, branchid, branchuuid, companyid, offline) values (@locname, @locuuid, @branchid, @branchuuid, @companyid, 0)"
+            cmd.Parameters.AddWithValue("@locname", "Counter " & usercode)
+            cmd.Parameters.AddWithValue("@locuuid", Guid.NewGuid.ToString())
+            cmd.Parameters.AddWithValue("@branchid", CStr(JalveRio.modGlobals.WELSALIXAdmin3x.getBranchID & ""))
+            cmd.Parameters.AddWithValue("@branchuuid", branchuuid)
+            cmd.Parameters.AddWithValue("@companyid", Val(JalveRio.modGlobals.WELSALIXAdmin3x.getCompanyID & ""))
+            cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
+            cmd.CommandText = "select coalesce(max(admin_id), 0) + 1 from admin"
+            Dim adminId As Integer = CInt(cmd.ExecuteScalar())
+            cmd.CommandText = "insert into admin (admin_id, adminuuid, usercode, username, password, branch, active, usertype, grouppermissionid, company_id, offline) " &
+                              "values (@admin_id, @adminuuid, @usercode, @usercode, @password, @branch, 'ACTIVE', 'ADMIN', 1, @company_id, 0)"
+            cmd.Parameters.AddWithValue("@admin_id", adminId)
+            cmd.Parameters.AddWithValue("@adminuuid", Guid.NewGuid.ToString())
+            cmd.Parameters.AddWithValue("@usercode", usercode)
+            cmd.Parameters.AddWithValue("@password", password)
+            cmd.Parameters.AddWithValue("@branch", branchuuid)
+            cmd.Parameters.AddWithValue("@company_id", Val(JalveRio.modGlobals.WELSALIXAdmin3x.getCompanyID & ""))
+            cmd.ExecuteNonQuery()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Sub
+
+    ''' <summary>Logs in through frmLogin4x's own login (its location list and login button), past the licence gate.</summary>
+    Public Function Login(ByVal login As JalveRio.frmLogin4x, ByVal usercode As String, ByVal password As String) As Boolean
+        login.loadLogin()
+        login.txtUserName.Text = usercode
+        login.txtPassword.Text = password
+        For i As Integer = 0 To login.lstLoc.Items.Count - 1
+            If CStr(login.lstLoc.Items(i)) = "Counter " & usercode Then login.lstLoc.SelectedIndex = i
+        Next
+        GetType(JalveRio.frmLogin4x).GetMethod("btnLogin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(login, New Object() {login.btnLogin, EventArgs.Empty})
+        Return JalveRio.modGlobals.WELSALIX3x IsNot Nothing AndAlso CStr(JalveRio.modGlobals.WELSALIX3x.currentAdminID & "") <> ""
+    End Function
+
+    ''' <summary>The program's own instance of a form (My.Forms), by the form's class name.</summary>
+    Public Function DefaultForm(ByVal name As String) As Form
+        Dim forms As Object = GetType(JalveRio.My.MyProject).GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing, Nothing)
+        Return CType(forms.GetType().GetProperty(name).GetValue(forms, Nothing), Form)
+    End Function
+End Module
