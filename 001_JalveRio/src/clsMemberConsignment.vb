@@ -1,3 +1,4 @@
+Imports ixlavel
 Imports DevExpress.XtraVerticalGrid
 Imports DevExpress.XtraEditors.Repository
 Imports DevExpress.XtraEditors.Controls

@@ -1,3 +1,4 @@
+Imports ixlavel
 Imports System.IO
 Imports System.Text
 

@@ -1,3 +1,4 @@
+Imports ixlavel
 Imports DevExpress.Data
 Imports DevExpress.XtraEditors
 Imports DevExpress.Utils

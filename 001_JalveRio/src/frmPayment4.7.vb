@@ -1,3 +1,4 @@
+Imports ixlavel
 Imports System.Data.SqlClient
 
 

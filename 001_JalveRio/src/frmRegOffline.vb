@@ -1,3 +1,4 @@
+Imports ixlavel
 ''' <summary>
 ''' First-run registration screen. Database settings are written back into WELSALIXAdmin3x as each
 ''' box loses focus. Closing the form without a serial wipes the settings and database folders.
