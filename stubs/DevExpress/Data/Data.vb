@@ -50,13 +50,11 @@ Namespace DevExpress.Data
     End Class
 
     Public Class RowDeletingEventArgs
-        Inherits CancelEventArgs
+        Inherits RowDeletedEventArgs
         Public Sub New(ByVal rowHandle As Integer, ByVal row As Object)
-            Me.RowHandle = rowHandle
-            Me.Row = row
+            MyBase.New(rowHandle, row)
         End Sub
-        Public ReadOnly Property RowHandle As Integer
-        Public ReadOnly Property Row As Object
+        Public Property Cancel As Boolean
     End Class
 
     Public Delegate Sub RowDeletingEventHandler(ByVal sender As Object, ByVal e As RowDeletingEventArgs)

@@ -255,7 +255,10 @@ Namespace DevExpress.XtraGrid.Views.Base
             Columns = New GridColumnCollection(Me)
             ActiveFilter = New ViewFilter(Me)
             OptionsFind = New ColumnViewOptionsFind() With {.Owner = Me}
+            OptionsBehavior = New DevExpress.XtraGrid.Views.Grid.GridOptionsBehavior() With {.Owner = Me}
         End Sub
+
+        Public ReadOnly Property OptionsBehavior As DevExpress.XtraGrid.Views.Grid.GridOptionsBehavior
 
         Public ReadOnly Property Columns As GridColumnCollection
         Public ReadOnly Property ActiveFilter As ViewFilter

@@ -65,7 +65,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public Sub New()
             OptionsView = New GridOptionsView() With {.Owner = Me}
-            OptionsBehavior = New GridOptionsBehavior() With {.Owner = Me}
             OptionsSelection = New GridOptionsSelection() With {.Owner = Me}
             OptionsCustomization = New GridOptionsCustomization() With {.Owner = Me}
         End Sub
@@ -76,7 +75,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Public ReadOnly Property OptionsView As GridOptionsView
-        Public ReadOnly Property OptionsBehavior As GridOptionsBehavior
         Public ReadOnly Property OptionsSelection As GridOptionsSelection
         Public ReadOnly Property OptionsCustomization As GridOptionsCustomization
         Public ReadOnly Property OptionsFilter As New GridOptionsFilter()
