@@ -85,7 +85,7 @@ Partial Module modGlobals
                 Dim localVersion = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.StartupPath & "\WELSALIX-client.exe")
                 ' The timestamp uses the 24-hour clock, so five past two in the afternoon is sent
                 ' as 14:05:00 after the date part.
-                WELSALIX3x.uploadPosTerminalInfo(varSN, localVersion.FileVersion.ToString, sqlceLoc_raw, Now.ToString("yyyy-MM-dd HH:mm:ss"), "", varTerminalName, "sync", "")
+                WELSALIX3x.uploadPosTerminalInfo(WELSALIXAdmin3x.varSN, localVersion.FileVersion.ToString, sqlceLoc_raw, Now.ToString("yyyy-MM-dd HH:mm:ss"), "", WELSALIXAdmin3x.varTerminalName, "sync", "")
                 syncStep = 371
                 syncRetryLeft = 3
             End If
@@ -109,7 +109,7 @@ Partial Module modGlobals
                     ' With the setting off nothing is imported, but syncStep still moves on to
                     ' 370, so a switched-off step behaves like a finished one. The same flag also
                     ' gates step 60.
-                    If varImportAdjustments = True Then
+                    If WELSALIXAdmin3x.varImportAdjustments = True Then
                         WELSALIX3x.importAdjustment(tLabel)
                     End If
                     syncStep = 370
@@ -478,7 +478,7 @@ Partial Module modGlobals
                     tLabel = "Import Inventory Receive"
                     ' Switched off, this imports nothing, but the step still counts as done. The
                     ' upload in step 332 runs either way.
-                    If varImportInventoryReceive Then
+                    If WELSALIXAdmin3x.varImportInventoryReceive Then
                         WELSALIX3x.importInvReceiveMulti(tLabel)
                     End If
                     syncStep = 332
@@ -2980,7 +2980,7 @@ Partial Module modGlobals
                     tLabel = "Import Adjustment"
                     ' Gated by the same flag as step 371, which calls importAdjustment rather than
                     ' importAdjustmentMulti. Both write "Import Adjustment" to the history.
-                    If varImportAdjustments = True Then
+                    If WELSALIXAdmin3x.varImportAdjustments = True Then
                         WELSALIX3x.importAdjustmentMulti(tLabel)
                     End If
                     syncStep = 59
@@ -2993,7 +2993,7 @@ Partial Module modGlobals
                     tLabel = "Import Inventory Item Balance"
                     ' With the flag off, local balances are not imported, but the step still
                     ' advances. Step 177 uploads them regardless of the flag.
-                    If varImportInventoryItemBalance Then
+                    If WELSALIXAdmin3x.varImportInventoryItemBalance Then
                         WELSALIX3x.importInventoryitemBalance(tLabel)
                     End If
                     syncStep = 58
@@ -3248,7 +3248,7 @@ Partial Module modGlobals
 
                 If syncStep >= 32 Then
                     tLabel = "Sync Receipt"
-                    WELSALIX3x.syncReceipt(tLabel, varImportReceiptList, 0, "")
+                    WELSALIX3x.syncReceipt(tLabel, WELSALIXAdmin3x.varImportReceiptList, 0, "")
                     syncStep = 31
                     syncRetryLeft = 3
                 End If
@@ -3349,7 +3349,7 @@ Partial Module modGlobals
                 End If
 
 
-                If varInventoryImg = "Auto" Then
+                If WELSALIXAdmin3x.varInventoryImg = "Auto" Then
                 End If
 
 
@@ -3462,8 +3462,8 @@ Partial Module modGlobals
                     ' A new PettyCash object is built on every attempt at this step from the
                     ' current WELSALIX3x and configuration values. The two default account ids it
                     ' returns go straight into importPettyCashGL.
-                    Dim py_cash = New ixlavel.PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, varAPIKey, WELSALIX3x.branchid, varCurrency,
-                                                sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, varTerminalNo)
+                    Dim py_cash = New ixlavel.PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency,
+                                                sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, WELSALIXAdmin3x.varTerminalNo)
                     Dim cashAcc = py_cash.getDefaultPettyCashAccuuid("")
                     Dim cashOutAcc = py_cash.getDefaultPettyCashOutAccuuid("")
                     WELSALIX3x.importPettyCashGL(tLabel, cashAcc, cashOutAcc)
@@ -3479,7 +3479,7 @@ Partial Module modGlobals
                     tLabel = "Sync General Ledger"
                     ' Switched off, the general ledger is not imported, but syncStep still drops
                     ' to 9.
-                    If varImportGeneralLedger Then
+                    If WELSALIXAdmin3x.varImportGeneralLedger Then
                         WELSALIX3x.importGeneralLedgerMulti(tLabel)
                     End If
                     syncStep = 9
@@ -3600,13 +3600,13 @@ Partial Module modGlobals
         ' also runs after a sync that ended with an error.
         If retry = False Then
             If WELSALIX3x.getPermission(WELSALIX3x.perm_Voucher_online) Then
-                If varWELSALIXModule = ixlavel.clsAdmin3x.welsalixModule.BMOPOS Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOHRM Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Clinic Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_Stadium Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Query Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_BreathAnalyzer Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIXBuds Then
+                If WELSALIXAdmin3x.varWELSALIXModule = ixlavel.clsAdmin3x.welsalixModule.BMOPOS Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOHRM Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Clinic Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_Stadium Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Query Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_BreathAnalyzer Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIXBuds Then
                 Else
                     MsgBox("Voucher online, speed will be affected by broadband speed.")
 
@@ -3614,13 +3614,13 @@ Partial Module modGlobals
             End If
 
             If WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online) Then
-                If varWELSALIXModule = ixlavel.clsAdmin3x.welsalixModule.BMOPOS Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOHRM Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Clinic Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_Stadium Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Query Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_BreathAnalyzer Or
-                varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIXBuds Then
+                If WELSALIXAdmin3x.varWELSALIXModule = ixlavel.clsAdmin3x.welsalixModule.BMOPOS Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOHRM Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Clinic Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_Stadium Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIX_Query Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.BMOIMS_BreathAnalyzer Or
+                WELSALIXAdmin3x.varWELSALIXModule <> ixlavel.clsAdmin3x.welsalixModule.WELSALIXBuds Then
                 Else
                     MsgBox("Item serial online, speed will be affected by broadband speed.")
                 End If
