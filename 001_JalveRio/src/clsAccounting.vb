@@ -23,7 +23,7 @@ Public Class clsAccounting
         Public uprice As Double
         Public journaltype As String
         Public ispaid As Boolean
-        Public paidamount As Double
+        Public paidamount As Object
         Public customeruuid As String
         Public vendoruuid As String
         Public itemuuid As String
@@ -90,9 +90,9 @@ Public Class clsAccounting
         Try
             cmd.Connection.Open()
             cmd.CommandText = "INSERT INTO generalledger (companyid, gluuid, refuuid, refno, refno2, refdate, dr, cr, balance, glaccuuid, description, custom_type, qty, uprice, journaltype, ispaid, paidamount," &
-                " customeruuid, vendoruuid, itemuuid, cashbook, reconuuid, reconcile, close_status, parent_glid, parent_gluuid, specialid, insertby, inserton, updateby, updateon, offline) VALUES (" &
+                " customeruuid, vendoruuid, itemuuid, cashbook, reconuuid, reconcile, reconcileby, reconcileon, close_status, parent_glid, parent_gluuid, specialid, insertby, inserton, updateby, updateon, offline) VALUES (" &
                 "@companyid, @gluuid, @refuuid, @refno, @refno2, @refdate, @dr, @cr, @balance, @glaccuuid, @description, @custom_type, @qty, @uprice, @journaltype, @ispaid, @paidamount," &
-                " @customeruuid, @vendoruuid, @itemuuid, @cashbook, @reconuuid, @reconcile, @close_status, @parent_glid, @parent_gluuid, @specialid, @insertby, @inserton, @insertby, @inserton, 1)"
+                " @customeruuid, @vendoruuid, @itemuuid, @cashbook, @reconuuid, @reconcile, @reconcileby, @reconcileon, @close_status, @parent_glid, @parent_gluuid, @specialid, @insertby, @inserton, @insertby, @inserton, 1)"
             addLedgerParams(cmd, gl)
             cmd.Parameters.AddWithValue("@inserton", Now.ToString("yyyy-MM-dd HH:mm:ss"))
             cmd.ExecuteNonQuery()
@@ -123,7 +123,7 @@ Public Class clsAccounting
             cmd.Connection.Open()
             cmd.CommandText = "UPDATE generalledger SET refuuid = @refuuid, refno = @refno, refno2 = @refno2, refdate = @refdate, dr = @dr, cr = @cr, balance = @balance, glaccuuid = @glaccuuid," &
                 " description = @description, custom_type = @custom_type, qty = @qty, uprice = @uprice, journaltype = @journaltype, ispaid = @ispaid, paidamount = @paidamount, customeruuid = @customeruuid," &
-                " vendoruuid = @vendoruuid, itemuuid = @itemuuid, cashbook = @cashbook, reconuuid = @reconuuid, reconcile = @reconcile, close_status = @close_status, parent_glid = @parent_glid," &
+                " vendoruuid = @vendoruuid, itemuuid = @itemuuid, cashbook = @cashbook, reconuuid = @reconuuid, reconcile = @reconcile, reconcileby = @reconcileby, reconcileon = @reconcileon, close_status = @close_status, parent_glid = @parent_glid," &
                 " parent_gluuid = @parent_gluuid, specialid = @specialid, updateby = @updateby, updateon = @updateon, offline = '2' WHERE gluuid = @gluuid"
             addLedgerParams(cmd, gl)
             cmd.Parameters.AddWithValue("@updateby", If(gl.updateby, WELSALIX3x.currentAdminID.ToString))
@@ -151,14 +151,16 @@ Public Class clsAccounting
         cmd.Parameters.AddWithValue("@qty", gl.qty)
         cmd.Parameters.AddWithValue("@uprice", gl.uprice)
         cmd.Parameters.AddWithValue("@journaltype", If(gl.journaltype, ""))
-        cmd.Parameters.AddWithValue("@ispaid", If(gl.ispaid, "1", "0"))
-        cmd.Parameters.AddWithValue("@paidamount", gl.paidamount)
+        cmd.Parameters.AddWithValue("@ispaid", If(gl.ispaid, "YES", "NO"))
+        cmd.Parameters.AddWithValue("@paidamount", Val("" & gl.paidamount))
         cmd.Parameters.AddWithValue("@customeruuid", If(gl.customeruuid, ""))
         cmd.Parameters.AddWithValue("@vendoruuid", If(gl.vendoruuid, ""))
         cmd.Parameters.AddWithValue("@itemuuid", If(gl.itemuuid, ""))
         cmd.Parameters.AddWithValue("@cashbook", If(gl.cashbook, ""))
         cmd.Parameters.AddWithValue("@reconuuid", If(gl.reconuuid, ""))
         cmd.Parameters.AddWithValue("@reconcile", gl.reconcile)
+        cmd.Parameters.AddWithValue("@reconcileby", Val("" & gl.reconcileby))
+        cmd.Parameters.AddWithValue("@reconcileon", If(gl.reconcileon = Nothing, CObj(DBNull.Value), gl.reconcileon.ToString("yyyy-MM-dd HH:mm:ss")))
         cmd.Parameters.AddWithValue("@close_status", If(gl.close_status, "0"))
         cmd.Parameters.AddWithValue("@parent_glid", If(gl.parent_glid, ""))
         cmd.Parameters.AddWithValue("@parent_gluuid", If(gl.parent_gluuid, ""))
@@ -195,7 +197,9 @@ Public Class clsAccounting
             gl.qty = Val(rw("qty").ToString)
             gl.uprice = Val(rw("uprice").ToString)
             gl.journaltype = rw("journaltype").ToString
-            gl.ispaid = (rw("ispaid").ToString = "1")
+            gl.ispaid = (rw("ispaid").ToString <> "NO")
+            gl.reconcileby = rw("reconcileby").ToString
+            If Not IsDBNull(rw("reconcileon")) Then gl.reconcileon = rw("reconcileon")
             gl.paidamount = Val(rw("paidamount").ToString)
             gl.customeruuid = rw("customeruuid").ToString
             gl.vendoruuid = rw("vendoruuid").ToString

@@ -16,12 +16,12 @@ Public Class clsSQLAccounting
         Dim dt As New DataTable
         Dim sql As String = "SELECT p.posid AS DOCKEY, p.transno AS DocNo, p.transno AS DOCNOEX, p.transdate AS DOCDATE, p.transdate AS POSTDATE, p.transdate AS TAXDATE," &
             " COALESCE(g.GLacc, '') AS CODE, COALESCE(c.comname, p.custname, 'Cash') AS COMPANYNAME, COALESCE(c.add1, '') AS Address1, COALESCE(c.add2, '') AS Address2," &
-            " COALESCE(c.add3, '') AS Address3, COALESCE(c.add4, '') AS Address4, COALESCE(c.phone, '') AS PHONE1, COALESCE(c.fax, '') AS FAX1, COALESCE(c.contact_person, '') AS ATTENTION," &
+            " COALESCE(c.add3, '') AS Address3, COALESCE(c.add4, '') AS Address4, COALESCE(c.office_no, '') AS PHONE1, COALESCE(c.fax_no, '') AS FAX1, COALESCE(c.contact_person, '') AS ATTENTION," &
             " '' AS AREA, '' AS AGENT, '' AS PROJECT, 'C.O.D.' AS TERMS, 'Sales' AS DESCRIPTION, COALESCE(p.currency, '') AS CurrencyCode," &
             " (SELECT SUM(d.subtotal) FROM posdetail d WHERE d.posuuid = p.posuuid) AS DOCAMT, 0 AS D_AMOUNT," &
             " '' AS VALIDITY, '' AS DELIVERYTERM, '' AS CC, p.transno AS DOCREF1, '' AS DOCREF2, '' AS DOCREF3, '' AS DOCREF4, '' AS BRANCHNAME," &
             " COALESCE(c.add1, '') AS DADDRESS1, COALESCE(c.add2, '') AS DADDRESS2, COALESCE(c.add3, '') AS DADDRESS3, COALESCE(c.add4, '') AS DADDRESS4," &
-            " COALESCE(c.contact_person, '') AS DATTENTION, COALESCE(c.phone, '') AS DPHONE1, COALESCE(c.fax, '') AS DFAX1, '' AS SHIPPER, '' AS NOTE," &
+            " COALESCE(c.contact_person, '') AS DATTENTION, COALESCE(c.office_no, '') AS DPHONE1, COALESCE(c.fax_no, '') AS DFAX1, '' AS SHIPPER, '' AS NOTE," &
             " 'F' AS CANCELLED, 'F' AS CHANGED, 'T' AS TRANSFERABLE, 0 AS PRINTCOUNT, 0 AS UPDATECOUNT, -1 AS DOCNOSETKEY, '' AS NEXTDOCNO, '' AS ATTACHMENTS," &
             " p.customeruuid, p.posuuid" &
             " FROM pos p LEFT JOIN customer c ON c.customeruuid = p.customeruuid LEFT JOIN glacc g ON g.glaccuuid = c.glaccuuid" &
@@ -109,14 +109,14 @@ Public Class clsSQLAccounting
     ''' Writes the customers created or changed in the period, under their ledger account code.
     ''' </summary>
     Public Sub exportContacts(ByVal folder As String, ByVal dateFr As Date, ByVal dateTo As Date)
-        Dim dt As DataTable = periodTable("SELECT COALESCE(g.GLacc, '') AS code, c.comname, c.add1, c.add2, c.add3, c.add4, c.phone, c.fax, c.email, c.contact_person FROM customer c" &
+        Dim dt As DataTable = periodTable("SELECT COALESCE(g.GLacc, '') AS code, c.comname, c.add1, c.add2, c.add3, c.add4, c.office_no, c.fax_no, c.email, c.contact_person FROM customer c" &
                                           " LEFT JOIN glacc g ON g.glaccuuid = c.glaccuuid WHERE (c.offline IS NULL OR c.offline != '3')" &
                                           " AND COALESCE(c.dateupdate, c.datecreation) >= @dateFr AND COALESCE(c.dateupdate, c.datecreation) <= @dateTo ORDER BY c.comname", dateFr, dateTo)
         Dim sb As New StringBuilder
         sb.AppendLine(joinFields({"CODE", "COMPANYNAME", "ADDRESS1", "ADDRESS2", "ADDRESS3", "ADDRESS4", "PHONE1", "FAX1", "EMAIL", "ATTENTION"}))
         For Each rw As DataRow In dt.Rows
             sb.AppendLine(joinFields({rw("code").ToString, rw("comname").ToString, rw("add1").ToString, rw("add2").ToString, rw("add3").ToString, rw("add4").ToString,
-                                      rw("phone").ToString, rw("fax").ToString, rw("email").ToString, rw("contact_person").ToString}))
+                                      rw("office_no").ToString, rw("fax_no").ToString, rw("email").ToString, rw("contact_person").ToString}))
         Next
         Try
             writeExport(folder, "AR_CUSTOMER", dateFr, dateTo, sb, True)
