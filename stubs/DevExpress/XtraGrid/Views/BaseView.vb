@@ -196,6 +196,11 @@ Namespace DevExpress.XtraGrid.Views.Base
             End Set
         End Property
 
+        ''' <summary>Ties a detail view to its grid without listing it among the grid's views.</summary>
+        Friend Sub SetGrid(ByVal grid As DevExpress.XtraGrid.GridControl)
+            m_grid = grid
+        End Sub
+
         Public MustOverride ReadOnly Property RowCount As Integer
         Public MustOverride Function GetRow(ByVal rowHandle As Integer) As Object
         Public MustOverride Sub RefreshData()
@@ -517,6 +522,7 @@ Namespace DevExpress.XtraGrid.Views.Base
                 End Try
             End If
             If v Is Nothing OrElse IsDBNull(v) Then Return ""
+            If TypeOf v Is Date AndAlso (col Is Nothing OrElse col.DisplayFormat.FormatString = "") Then Return CDate(v).ToString("d")
             If col IsNot Nothing Then Return col.DisplayFormat.GetDisplayText(v)
             Return v.ToString()
         End Function

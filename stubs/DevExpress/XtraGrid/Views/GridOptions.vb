@@ -47,7 +47,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
     Public Class GridOptionsView
         Inherits ViewOptionsBase
-        Private m_autoFilter, m_footer, m_caption, m_autoWidth, m_autoHeight, m_evenRow As Boolean
+        Private m_autoFilter, m_footer, m_caption, m_autoHeight, m_evenRow As Boolean
+        Private m_autoWidth As Boolean = True
         Private m_indicator As Boolean = True
         Private m_headers As Boolean = True
         Private m_newRow As NewItemRowPosition = NewItemRowPosition.None

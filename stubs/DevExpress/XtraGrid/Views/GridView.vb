@@ -229,7 +229,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             g.RowHeadersVisible = OptionsView.ShowIndicator
             g.RowHeadersWidth = If(m_indicatorWidth > 4, m_indicatorWidth, 20)
             g.ColumnHeadersVisible = OptionsView.ShowColumnHeaders
-            g.AutoSizeColumnsMode = If(OptionsView.ColumnAutoWidth, DataGridViewAutoSizeColumnsMode.Fill, DataGridViewAutoSizeColumnsMode.None)
             g.AutoSizeRowsMode = If(OptionsView.RowAutoHeight, DataGridViewAutoSizeRowsMode.AllCells, DataGridViewAutoSizeRowsMode.None)
             g.DefaultCellStyle.WrapMode = If(OptionsView.RowAutoHeight, DataGridViewTriState.True, DataGridViewTriState.False)
             If m_rowHeight > 0 Then g.RowTemplate.Height = m_rowHeight
@@ -254,6 +253,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 For Each c As GridColumn In Columns
                     ApplyColumn(c)
                 Next
+                FitColumns()
                 LayoutFilterRow()
             End If
         End Sub
@@ -275,6 +275,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If m_dgv Is Nothing OrElse m_suspendCols OrElse col.DgvColumn Is Nothing Then Return
             ApplyColumn(col)
             ApplyOrder()
+            FitColumns()
             LayoutFilterRow()
             m_footer.Invalidate()
         End Sub
@@ -282,6 +283,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         ''' <summary>Makes the DataGridView's columns again from the view's columns (editors, order, settings).</summary>
         Private Sub RebuildColumns()
             If m_dgv Is Nothing OrElse m_suspendCols Then Return
+            Dim keep As Integer = FocusedRowHandle
             m_syncing = True
             Try
                 m_dgv.Columns.Clear()
@@ -289,8 +291,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     c.DgvColumn = Nothing
                 Next
                 If UseCheckBoxes Then
-                    Dim sel As New DataGridViewCheckBoxColumn() With {.Name = SelectorName, .HeaderText = "", .Frozen = True, .ReadOnly = True,
-                        .Width = Math.Max(OptionsSelection.CheckBoxSelectorColumnWidth, 20), .SortMode = DataGridViewColumnSortMode.NotSortable,
+                    Dim sel As New DataGridViewCheckBoxColumn() With {.Name = SelectorName, .HeaderText = "", .ReadOnly = True,
+                        .Width = Math.Max(OptionsSelection.CheckBoxSelectorColumnWidth, 20), .AutoSizeMode = DataGridViewAutoSizeColumnMode.None, .SortMode = DataGridViewColumnSortMode.NotSortable,
                         .Resizable = DataGridViewTriState.False}
                     m_dgv.Columns.Add(sel)
                 End If
@@ -315,7 +317,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
                             dc = New DataGridViewTextBoxColumn()
                         End If
                     End If
-                    If pd IsNot Nothing Then dc.DataPropertyName = pd.Name
+                    If pd IsNot Nothing Then
+                        dc.DataPropertyName = pd.Name
+                        Dim tc As TypeCode = Type.GetTypeCode(If(Nullable.GetUnderlyingType(pd.PropertyType), pd.PropertyType))
+                        If tc >= TypeCode.SByte AndAlso tc <= TypeCode.Decimal AndAlso TypeOf dc Is DataGridViewTextBoxColumn Then dc.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    End If
                     dc.Name = If(c.Name <> "", c.Name, "col" & c.FieldName)
                     dc.Tag = c
                     c.DgvColumn = dc
@@ -327,8 +333,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Finally
                 m_syncing = False
             End Try
+            FitColumns()
             RebuildFilterRow()
             m_footer.Invalidate()
+            If IsValidRowHandle(keep) Then FocusCell(keep, Nothing)
         End Sub
 
         Private Sub ApplyColumn(ByVal c As GridColumn)
@@ -338,11 +346,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Try
                 dc.HeaderText = c.GetTextCaption()
                 dc.Visible = c.Visible
-                If m_dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill Then
-                    dc.FillWeight = Math.Max(1, c.WidthSetting)
-                Else
-                    dc.Width = Math.Max(5, c.WidthSetting)
-                End If
+                If Not OptionsView.ColumnAutoWidth Then dc.Width = Math.Max(5, c.WidthSetting)
                 dc.ReadOnly = Not (IsEditable AndAlso c.IsEditable) OrElse dc.DataPropertyName = "" AndAlso c.UnboundType = UnboundColumnType.Bound
                 dc.SortMode = If(OptionsCustomization.AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
                 c.AppearanceCell.ApplyTo(dc.DefaultCellStyle)
@@ -370,7 +374,28 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     idx += 1
                 Next
                 For Each c As GridColumn In vis
-                    If c.DgvColumn IsNot Nothing Then c.DgvColumn.Frozen = fixedLeft.Count > 0 AndAlso c.DgvColumn.DisplayIndex < idx - (vis.Count - fixedLeft.Count) AndAlso fixedLeft.Contains(c)
+                    If c.DgvColumn IsNot Nothing Then c.DgvColumn.Frozen = fixedLeft.Contains(c)
+                Next
+            Finally
+                m_syncing = False
+            End Try
+        End Sub
+
+        ''' <summary>ColumnAutoWidth: the visible columns share the grid's width in proportion to their Width.</summary>
+        Private Sub FitColumns()
+            If m_dgv Is Nothing OrElse Not OptionsView.ColumnAutoWidth Then Return
+            Dim vis As List(Of GridColumn) = Columns.VisibleOrder().Where(Function(c) c.DgvColumn IsNot Nothing).ToList()
+            If vis.Count = 0 Then Return
+            Dim avail As Integer = m_dgv.ClientSize.Width - 2
+            If m_dgv.RowHeadersVisible Then avail -= m_dgv.RowHeadersWidth
+            If m_dgv.Columns.Contains(SelectorName) Then avail -= m_dgv.Columns(SelectorName).Width
+            If m_dgv.Controls.OfType(Of VScrollBar)().Any(Function(v) v.Visible) Then avail -= SystemInformation.VerticalScrollBarWidth
+            If avail < vis.Count * 20 Then Return
+            Dim total As Integer = vis.Sum(Function(c) Math.Max(1, c.WidthSetting))
+            m_syncing = True
+            Try
+                For Each c As GridColumn In vis
+                    c.DgvColumn.Width = Math.Max(20, CInt(Math.Floor(avail * Math.Max(1, c.WidthSetting) / total)))
                 Next
             Finally
                 m_syncing = False
@@ -754,9 +779,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
             RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(action, rowHandle))
         End Sub
 
+        ''' <summary>What is under a point given in GridControl coordinates (as the view's mouse events give them).</summary>
         Public Function CalcHitInfo(ByVal pt As Point) As GridHitInfo
             Dim hi As New GridHitInfo()
             If m_dgv Is Nothing Then Return hi
+            If GridControl IsNot Nothing Then pt = m_dgv.PointToClient(GridControl.PointToScreen(pt))
             Dim t As DataGridView.HitTestInfo = m_dgv.HitTest(pt.X, pt.Y)
             Select Case t.Type
                 Case DataGridViewHitTestType.Cell
@@ -862,7 +889,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private Sub FilterBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim tb As TextBox = DirectCast(sender, TextBox)
             Dim c As GridColumn = DirectCast(tb.Tag, GridColumn)
-            c.FilterInfo = New ColumnFilterInfo(AutoFilterCriteria(c, tb.Text))
+            Dim crit As String = AutoFilterCriteria(c, tb.Text)
+            If crit <> c.FilterInfo.FilterString Then c.FilterInfo = New ColumnFilterInfo(crit)
         End Sub
 
         Private Sub m_findBox_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_findBox.TextChanged
@@ -965,6 +993,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Dim level As GridLevelNode = FindLevel(rel.RelationName)
                 Dim tmpl As GridView = If(level IsNot Nothing, TryCast(level.LevelTemplate, GridView), Nothing)
                 Dim d As New GridView() With {.m_master = Me, .LevelName = rel.RelationName, .Name = If(tmpl IsNot Nothing, tmpl.Name, rel.RelationName)}
+                d.SetGrid(GridControl)
                 If tmpl IsNot Nothing Then d.CopyFrom(tmpl)
                 d.SetData(drv.CreateChildView(rel), "")
                 m_details(key) = d
@@ -1423,11 +1452,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Private Sub m_dgv_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.SizeChanged
+            FitColumns()
             LayoutFilterRow()
             m_footer.Invalidate()
         End Sub
 
         Private Sub m_dgv_DataBindingComplete(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs) Handles m_dgv.DataBindingComplete
+            FitColumns()
             LayoutFilterRow()
             m_footer.Invalidate()
             If e.ListChangedType = ListChangedType.Reset AndAlso IsValidRowHandle(m_focused) AndAlso m_dgv.CurrentCell IsNot Nothing AndAlso m_dgv.CurrentCell.RowIndex <> m_focused AndAlso m_dgv.Focused = False Then
@@ -1454,8 +1485,13 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Private Sub m_dgv_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles m_dgv.MouseDown
-            RaiseMouseDown(e)
-            GridControl?.ForwardMouse(m_dgv, e, 0)
+            If GridControl Is Nothing Then
+                RaiseMouseDown(e)
+                Return
+            End If
+            Dim p As Point = GridControl.PointToClient(m_dgv.PointToScreen(e.Location))
+            RaiseMouseDown(New MouseEventArgs(e.Button, e.Clicks, p.X, p.Y, e.Delta))
+            GridControl.ForwardMouse(m_dgv, e, 0)
         End Sub
 
         Private Sub m_dgv_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles m_dgv.MouseUp
