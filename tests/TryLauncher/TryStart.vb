@@ -7,7 +7,7 @@ Public Module TryStart
 
     ''' <summary>
     ''' The installer's step: the settings file written by the program's settings code (database server on the SQL
-    ''' Server stand-in, web link on the web stand-in), the SQL login with its catalog, the marker that the local
+    ''' Server stand-in, web link on the web stand-in), the SQL login, the marker that the local
     ''' database is set up (there is no LocalDB here) and the server's backup task. Settings already there are kept.
     ''' Returns the connection string of the program's catalog (for the web service stand-in).
     ''' </summary>
@@ -26,24 +26,11 @@ Public Module TryStart
         adm.varServerIP = "127.0.0.1"
         adm.varServerPort = sqlPort.ToString
 
-        Using c As New SqlConnection("Data Source=127.0.0.1," & sqlPort & ";Initial Catalog=master;User ID=sa;Password=" & adm.varServerPwd & ";Pooling=False")
-            c.Open()
-            Dim cmd As New SqlCommand("select count(*) from sys.databases where name = @name", c)
-            cmd.Parameters.AddWithValue("@name", "welsalix_offline")
-            If CInt(cmd.ExecuteScalar()) = 0 Then
-                Dim create As New SqlCommand("CREATE DATABASE welsalix_offline", c)
-                create.ExecuteNonQuery()
-            End If
-            cmd = New SqlCommand("select count(*) from syslogins where name = @name", c)
-            cmd.Parameters.AddWithValue("@name", adm.varServerUser)
-            If CInt(cmd.ExecuteScalar()) = 0 Then
-                ' CREATE LOGIN takes no parameters; the name and password are the installer's own (letters and digits).
-                Dim login As New SqlCommand("CREATE LOGIN [" & adm.varServerUser & "] WITH PASSWORD=N'" & adm.varServerPwd & "', DEFAULT_DATABASE=[welsalix_offline]", c)
-                login.ExecuteNonQuery()
-            End If
-        End Using
-
         Dim connStr As String = "Data Source=127.0.0.1," & sqlPort & ";User Id=" & adm.varServerUser & ";Password=" & adm.varServerPwd & ";"
+        ' The stand-in takes a new user name on as a SQL login at its first connection; the catalog is the login's default.
+        Using c As New SqlConnection(connStr & "Pooling=False")
+            c.Open()
+        End Using
         adm.saveSetting_Adhoc(connStr, "")
         ' saveSetting_Adhoc does not write the web links, which the settings file loads by name like every setting.
         Dim des As New ixlavel.WelsalixTripleDes
@@ -59,10 +46,10 @@ Public Module TryStart
             Dim trg As New Microsoft.Win32.TaskScheduler.DailyTrigger(1)
             trg.StartBoundary = Today.AddHours(23)
             defn.Triggers.Add(trg)
-            defn.Actions.Add(New Microsoft.Win32.TaskScheduler.ExecAction("sqlcmd", "-S 127.0.0.1 -Q ""BACKUP DATABASE [welsalix_offline] TO DISK = N'" & settingDir & "welsalix_offline.bak'""", Nothing))
+            defn.Actions.Add(New Microsoft.Win32.TaskScheduler.ExecAction("sqlcmd", "-S 127.0.0.1 -U " & adm.varServerUser & " -Q ""DECLARE @db sysname = DB_NAME(); BACKUP DATABASE @db TO DISK = N'" & settingDir & "database.bak'""", Nothing))
             ts.RootFolder.RegisterTaskDefinition("JalveRio Backup", defn)
         End If
-        Return connStr & "Initial Catalog=welsalix_offline;Pooling=False"
+        Return connStr & "Pooling=False"
     End Function
 
     ''' <summary>
