@@ -1,13 +1,15 @@
 Partial Public Class frmRunner
 
     ''' <summary>
-    ''' The sync steps read from syncdb (aoa); aob runs them on the sync thread.
+    ''' The sync steps read from syncdb (aoa); aob runs them on the sync thread, for the runner form
+    ''' that was open when this object was made on the form's thread.
     ''' </summary>
     Friend Class dq
         Public aoa As DataTable
+        Private runner As frmRunner = If(Application.OpenForms.OfType(Of frmRunner)().FirstOrDefault(), frmRunner)
 
         Public Sub aob()
-            frmRunner.syncTaskContact(aoa)
+            runner.syncTaskContact(aoa)
         End Sub
     End Class
 
