@@ -78,6 +78,8 @@ Namespace DevExpress.XtraSplashScreen
                 Sub()
                     Dim frm As Form = DirectCast(Activator.CreateInstance(formType), Form)
                     frm.ShowInTaskbar = False
+                    ' A designed form is named after its class; code looks the wait form up by that name.
+                    If String.IsNullOrEmpty(frm.Name) Then frm.Name = formType.Name
                     If startPos.HasValue Then
                         frm.StartPosition = FormStartPosition.Manual
                         frm.Location = New Drawing.Point(startPos.Value.X - frm.Width \ 2, startPos.Value.Y - frm.Height \ 2)
