@@ -321,21 +321,21 @@ Public Class clsAccounting
     End Function
 
     ''' <summary>
-    ''' The account with this glaccuuid; Nothing when there is none.
+    ''' The account with this glaccuuid; when there is none, an accCode whose GLacc is Nothing.
     ''' </summary>
     Public Function getGLAcc_via_glaccuuid(ByVal glaccuuid As String) As accCode
         Dim arr As ArrayList = readAccCodes(" AND g.glaccuuid = @glaccuuid", "@glaccuuid", glaccuuid)
         If arr.Count > 0 Then Return arr(0)
-        Return Nothing
+        Return New accCode
     End Function
 
     ''' <summary>
-    ''' The account with this account code; Nothing when there is none.
+    ''' The account with this account code; when there is none, an accCode whose GLacc is Nothing.
     ''' </summary>
     Public Function getGLAcc(ByVal GLacc As String) As accCode
         Dim arr As ArrayList = readAccCodes(" AND g.GLacc = @GLacc", "@GLacc", GLacc)
         If arr.Count > 0 Then Return arr(0)
-        Return Nothing
+        Return New accCode
     End Function
 
     Private Function scalarText(ByVal sql As String, ByVal paramName As String, ByVal paramValue As String) As String
