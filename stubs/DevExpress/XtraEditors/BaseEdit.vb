@@ -146,6 +146,18 @@ Namespace DevExpress.XtraEditors
             Return True
         End Function
 
+        ''' <summary>The hosted control that takes the keyboard (Nothing: the editor itself).</summary>
+        Protected Overridable Function InnerFocusControl() As Control
+            Return Nothing
+        End Function
+
+        ''' <summary>Focus goes to the hosted text box / check box.</summary>
+        Public Shadows Function Focus() As Boolean
+            Dim c As Control = InnerFocusControl()
+            If c IsNot Nothing AndAlso c.CanFocus Then Return c.Focus()
+            Return MyBase.Focus()
+        End Function
+
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
             MyBase.OnHandleCreated(e)
             ApplyProperties()
@@ -167,7 +179,13 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             MyBase.New()
+            ' Tab and Shift+Tab stop in the text box only (the editor itself would hand the focus straight back).
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
+
+        Protected Overrides Function InnerFocusControl() As Control
+            Return m_text
+        End Function
 
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemTextEdit()
@@ -586,7 +604,12 @@ Namespace DevExpress.XtraEditors
 
         Public Sub New()
             MyBase.New()
+            SetStyle(ControlStyles.Selectable, False)
         End Sub
+
+        Protected Overrides Function InnerFocusControl() As Control
+            Return m_check
+        End Function
 
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemCheckEdit()
