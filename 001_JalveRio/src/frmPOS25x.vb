@@ -110,12 +110,12 @@ Partial Public Class frmPOS25x
     ''' templates therefore takes one call per template, and the outcome is read from the result
     ''' object's Verified flag.
     ''' </summary>
-    Private Verificator As Verification.Verification
+    Private Verificator As DPFP.Verification.Verification
     ''' <summary>
     ''' Capture reports samples through the DPFP.Capture.EventHandler this form implements. Nothing
     ''' arrives until StartCapture is called, and StopCapture releases the reader.
     ''' </summary>
-    Private Capturer As Capture.Capture
+    Private Capturer As DPFP.Capture.Capture
     ''' <summary>
     ''' This starts as Nothing. Calling a member such as Trim or Length on it before assignment
     ''' throws NullReferenceException.
