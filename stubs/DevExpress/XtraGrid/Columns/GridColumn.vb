@@ -46,6 +46,7 @@ Namespace DevExpress.XtraGrid.Columns
                 Return m_allowEdit
             End Get
             Set(ByVal value As Boolean)
+                If m_allowEdit = value Then Return
                 m_allowEdit = value
                 Owner?.Changed()
             End Set
@@ -55,6 +56,7 @@ Namespace DevExpress.XtraGrid.Columns
                 Return m_readOnly
             End Get
             Set(ByVal value As Boolean)
+                If m_readOnly = value Then Return
                 m_readOnly = value
                 Owner?.Changed()
             End Set
@@ -132,6 +134,7 @@ Namespace DevExpress.XtraGrid.Columns
                 Return m_caption
             End Get
             Set(ByVal value As String)
+                If m_caption = If(value, "") Then Return
                 m_caption = If(value, "")
                 Changed()
             End Set
@@ -148,6 +151,7 @@ Namespace DevExpress.XtraGrid.Columns
                 Return m_width
             End Get
             Set(ByVal value As Integer)
+                If m_width = value AndAlso (DgvColumn Is Nothing OrElse DgvColumn.Width = value) Then Return
                 m_width = value
                 Changed()
             End Set
@@ -230,6 +234,7 @@ Namespace DevExpress.XtraGrid.Columns
                 Return m_fixed
             End Get
             Set(ByVal value As FixedStyle)
+                If m_fixed = value Then Return
                 m_fixed = value
                 Changed()
             End Set

@@ -1168,6 +1168,21 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Return rowIndex
         End Function
 
+        ''' <summary>The editor of one cell: the column's, or the one a CustomRowCellEdit handler gives that cell.</summary>
+        Private Function CellEditor(ByVal rowHandle As Integer, ByVal c As GridColumn) As RepositoryItem
+            Dim args As New CustomRowCellEditEventArgs(rowHandle, c, c.ColumnEdit, If(rowHandle >= 0, GetRowCellValue(rowHandle, c), Nothing))
+            RaiseEvent CustomRowCellEdit(Me, args)
+            Return args.RepositoryItem
+        End Function
+
+        ''' <summary>Where the button of a button editor sits in a cell (the whole cell when the editor hides its text).</summary>
+        Private Shared Function ButtonRect(ByVal ri As RepositoryItemButtonEdit, ByVal cell As Rectangle) As Rectangle
+            If ri.Buttons.Count = 0 Then Return Rectangle.Empty
+            If ri.TextEditStyle = TextEditStyles.HideTextEditor Then Return Rectangle.Inflate(cell, -1, -1)
+            Dim w As Integer = If(ri.Buttons(0).Width > 0, ri.Buttons(0).Width, 20)
+            Return New Rectangle(cell.Right - w - 1, cell.Top + 1, w, cell.Height - 3)
+        End Function
+
         Private Sub m_dgv_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles m_dgv.CellValueNeeded
             If e.RowIndex < 0 OrElse e.RowIndex >= RowCount Then Return
             If m_dgv.Columns(e.ColumnIndex).Name = SelectorName Then
@@ -1219,30 +1234,44 @@ Namespace DevExpress.XtraGrid.Views.Grid
             ElseIf e.RowIndex >= 0 AndAlso e.RowIndex < RowCount AndAlso e.ColumnIndex >= 0 Then
                 Dim c As GridColumn = ColumnAt(e.ColumnIndex)
                 If c Is Nothing Then Return
-                Dim shown As String = Convert.ToString(e.FormattedValue)
-                Dim app As New AppearanceObject()
-                app.Font = e.CellStyle.Font
-                app.Options.UseFont = False
-                Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, e.RowIndex, c, GetRowCellValue(e.RowIndex, c), shown)
-                RaiseEvent CustomDrawCell(Me, args)
-                e.Handled = args.Handled
-                If args.Handled Then Return
-                Dim changed As Boolean = args.DisplayText <> shown AndAlso TypeOf e.FormattedValue Is String
-                If Not changed AndAlso Not app.Options.UseBackColor AndAlso Not app.Options.UseForeColor AndAlso Not app.Options.UseFont Then Return
-                Dim selected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
-                If app.Options.UseBackColor Then e.CellStyle.BackColor = app.BackColor
-                If app.Options.UseForeColor Then e.CellStyle.ForeColor = app.ForeColor
-                If Not TypeOf e.FormattedValue Is String Then Return
-                e.PaintBackground(e.ClipBounds, selected)
-                Dim fc As Color = If(selected AndAlso Not app.Options.UseForeColor, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor)
-                Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix
-                Select Case e.CellStyle.Alignment
-                    Case DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.BottomRight : flags = flags Or TextFormatFlags.Right
-                    Case DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.TopCenter, DataGridViewContentAlignment.BottomCenter : flags = flags Or TextFormatFlags.HorizontalCenter
-                End Select
-                TextRenderer.DrawText(e.Graphics, args.DisplayText, If(app.Options.UseFont, app.Font, e.CellStyle.Font), Rectangle.Inflate(e.CellBounds, -2, 0), fc, flags)
+                PaintCell(e, c, cache)
+                If e.Handled OrElse TypeOf m_dgv.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then Return
+                Dim be As RepositoryItemButtonEdit = TryCast(CellEditor(e.RowIndex, c), RepositoryItemButtonEdit)
+                If be Is Nothing OrElse be.Buttons.Count = 0 Then Return
+                e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
                 e.Handled = True
+                Dim br As Rectangle = ButtonRect(be, e.CellBounds)
+                ControlPaint.DrawButton(e.Graphics, br, ButtonState.Normal)
+                TextRenderer.DrawText(e.Graphics, be.Buttons(0).GetFaceText(), e.CellStyle.Font, br, SystemColors.ControlText,
+                                      TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine)
             End If
+        End Sub
+
+        ''' <summary>A data cell: CustomDrawCell may draw it, or change its text and colours.</summary>
+        Private Sub PaintCell(ByVal e As DataGridViewCellPaintingEventArgs, ByVal c As GridColumn, ByVal cache As GraphicsCache)
+            Dim shown As String = Convert.ToString(e.FormattedValue)
+            Dim app As New AppearanceObject()
+            app.Font = e.CellStyle.Font
+            app.Options.UseFont = False
+            Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, e.RowIndex, c, GetRowCellValue(e.RowIndex, c), shown)
+            RaiseEvent CustomDrawCell(Me, args)
+            e.Handled = args.Handled
+            If args.Handled Then Return
+            Dim changed As Boolean = args.DisplayText <> shown AndAlso TypeOf e.FormattedValue Is String
+            If Not changed AndAlso Not app.Options.UseBackColor AndAlso Not app.Options.UseForeColor AndAlso Not app.Options.UseFont Then Return
+            Dim selected As Boolean = (e.State And DataGridViewElementStates.Selected) <> 0
+            If app.Options.UseBackColor Then e.CellStyle.BackColor = app.BackColor
+            If app.Options.UseForeColor Then e.CellStyle.ForeColor = app.ForeColor
+            If Not TypeOf e.FormattedValue Is String Then Return
+            e.PaintBackground(e.ClipBounds, selected)
+            Dim fc As Color = If(selected AndAlso Not app.Options.UseForeColor, e.CellStyle.SelectionForeColor, e.CellStyle.ForeColor)
+            Dim flags As TextFormatFlags = TextFormatFlags.VerticalCenter Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix
+            Select Case e.CellStyle.Alignment
+                Case DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.BottomRight : flags = flags Or TextFormatFlags.Right
+                Case DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.TopCenter, DataGridViewContentAlignment.BottomCenter : flags = flags Or TextFormatFlags.HorizontalCenter
+            End Select
+            TextRenderer.DrawText(e.Graphics, args.DisplayText, If(app.Options.UseFont, app.Font, e.CellStyle.Font), Rectangle.Inflate(e.CellBounds, -2, 0), fc, flags)
+            e.Handled = True
         End Sub
 
         Private Sub m_dgv_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles m_dgv.CellMouseClick
@@ -1254,6 +1283,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             If e.ColumnIndex < 0 AndAlso h >= 0 AndAlso ChildRelations().Count > 0 Then
                 If GetMasterRowExpanded(h) Then CollapseMasterRow(h) Else ExpandMasterRow(h, 0)
+            End If
+            Dim cc As GridColumn = ColumnAt(e.ColumnIndex)
+            If cc IsNot Nothing AndAlso h >= 0 AndAlso Not TypeOf m_dgv.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
+                Dim be As RepositoryItemButtonEdit = TryCast(CellEditor(h, cc), RepositoryItemButtonEdit)
+                Dim cellRect As Rectangle = m_dgv.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, False)
+                If be IsNot Nothing AndAlso ButtonRect(be, New Rectangle(0, 0, cellRect.Width, cellRect.Height)).Contains(e.Location) Then
+                    If m_dgv.IsCurrentCellInEditMode Then m_dgv.EndEdit()
+                    Dim ed As BaseEdit = be.CreateEditor()
+                    ed.SetValueSilently(GetRowCellValue(h, cc))
+                    be.RaiseButtonClick(ed, be.Buttons(0))
+                End If
             End If
             Dim p As Point = m_dgv.PointToClient(Control.MousePosition)
             Dim dx As New DXMouseEventArgs(e.Button, e.Clicks, p.X, p.Y, 0)
