@@ -6,6 +6,29 @@ Public Class xwKey
     Public Enum keyBrdType
         num_pad = 0
         hybrid_light = 1
+        ' The other names the forms use: numeric layouts show the number pad, text layouts the
+        ' letters; None shows no keys.
+        None = 2
+        NUM = num_pad
+        Numeric = num_pad
+        Numerical = num_pad
+        NUMPAD = num_pad
+        numPadLeft = num_pad
+        calc = num_pad
+        MYR = num_pad
+        xwNum4 = num_pad
+        basic = num_pad
+        abcType = hybrid_light
+        Alphabet = hybrid_light
+        alphaNum = hybrid_light
+        ENG = hybrid_light
+        QWERTY = hybrid_light
+        qwertyPad = hybrid_light
+        standardAlphaNumeric = hybrid_light
+        TEXT = hybrid_light
+        xwEng = hybrid_light
+        normal = hybrid_light
+        Flexible = hybrid_light
     End Enum
     Private keyString As String
     Dim keyList As New ArrayList
