@@ -62,6 +62,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private m_rowHeight As Integer = -1
         Private m_viewCaption As String = ""
         Private m_master As GridView
+        Private m_onFilterRow As Boolean
 
         Public Sub New()
             OptionsView = New GridOptionsView() With {.Owner = Me}
@@ -419,6 +420,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
             Set(ByVal value As GridColumn)
                 m_focusedColumn = value
+                If m_onFilterRow Then
+                    FocusFilterBox()
+                    Return
+                End If
                 FocusCell(FocusedRowHandle, value)
             End Set
         End Property
@@ -509,6 +514,14 @@ Namespace DevExpress.XtraGrid.Views.Grid
             CheckFocusChanged()
         End Sub
 
+        ''' <summary>A row of the view; the new-item row handle gives the row being added in the new-item row.</summary>
+        Public Overrides Function GetRow(ByVal rowHandle As Integer) As Object
+            If rowHandle = GridControl.NewItemRowHandle AndAlso m_dgv IsNot Nothing AndAlso m_dgv.NewRowIndex >= 0 AndAlso m_dgv.NewRowIndex < RowCount Then
+                Return MyBase.GetRow(m_dgv.NewRowIndex)
+            End If
+            Return MyBase.GetRow(rowHandle)
+        End Function
+
         Public Function GetFocusedRow() As Object
             Return GetRow(FocusedRowHandle)
         End Function
@@ -593,7 +606,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
         End Property
 
+        ''' <summary>Puts the caret in the auto-filter cell of the focused column.</summary>
+        Private Sub FocusFilterBox()
+            Dim tb As TextBox = Nothing
+            If m_focusedColumn IsNot Nothing AndAlso m_filterBoxes.TryGetValue(m_focusedColumn, tb) AndAlso tb.Visible Then tb.Focus()
+        End Sub
+
         Public Sub ShowEditor()
+            If m_onFilterRow Then
+                FocusFilterBox()
+                Return
+            End If
             If m_dgv IsNot Nothing AndAlso m_dgv.CurrentCell IsNot Nothing Then m_dgv.BeginEdit(True)
         End Sub
 
@@ -626,6 +649,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public Property FocusedRowHandle As Integer
             Get
+                If m_onFilterRow Then Return GridControl.AutoFilterRowHandle
                 If m_dgv IsNot Nothing AndAlso m_dgv.CurrentCell IsNot Nothing Then
                     Dim r As Integer = m_dgv.CurrentCell.RowIndex
                     If r = m_dgv.NewRowIndex Then Return GridControl.NewItemRowHandle
@@ -636,6 +660,11 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Return GridControl.InvalidRowHandle
             End Get
             Set(ByVal value As Integer)
+                m_onFilterRow = value = GridControl.AutoFilterRowHandle
+                If m_onFilterRow Then
+                    FocusFilterBox()
+                    Return
+                End If
                 If value = GridControl.NewItemRowHandle AndAlso m_dgv IsNot Nothing AndAlso m_dgv.NewRowIndex >= 0 Then value = m_dgv.NewRowIndex
                 If Not IsValidRowHandle(value) AndAlso Not (m_dgv IsNot Nothing AndAlso value = m_dgv.NewRowIndex AndAlso value >= 0) Then Return
                 m_focused = value
@@ -723,7 +752,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Function
 
         Private Sub SetSelected(ByVal rowHandle As Integer, ByVal selected As Boolean)
-            If Not IsValidRowHandle(rowHandle) Then Return
+            If Not IsValidRowHandle(rowHandle) OrElse Not OptionsSelection.MultiSelect Then Return
             If UseCheckBoxes Then
                 If selected Then m_checked.Add(RowKey(rowHandle)) Else m_checked.Remove(RowKey(rowHandle))
                 If m_dgv IsNot Nothing AndAlso rowHandle < m_dgv.RowCount Then m_dgv.InvalidateRow(rowHandle)
@@ -1170,7 +1199,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         ''' <summary>The editor of one cell: the column's, or the one a CustomRowCellEdit handler gives that cell.</summary>
         Private Function CellEditor(ByVal rowHandle As Integer, ByVal c As GridColumn) As RepositoryItem
-            Dim args As New CustomRowCellEditEventArgs(rowHandle, c, c.ColumnEdit, If(rowHandle >= 0, GetRowCellValue(rowHandle, c), Nothing))
+            Dim args As New CustomRowCellEditEventArgs(rowHandle, c, c.ColumnEdit, GetRowCellValue(rowHandle, c))
             RaiseEvent CustomRowCellEdit(Me, args)
             Return args.RepositoryItem
         End Function
@@ -1236,7 +1265,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 If c Is Nothing Then Return
                 PaintCell(e, c, cache)
                 If e.Handled OrElse TypeOf m_dgv.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then Return
-                Dim be As RepositoryItemButtonEdit = TryCast(CellEditor(e.RowIndex, c), RepositoryItemButtonEdit)
+                Dim be As RepositoryItemButtonEdit = TryCast(CellEditor(HandleAt(e.RowIndex), c), RepositoryItemButtonEdit)
                 If be Is Nothing OrElse be.Buttons.Count = 0 Then Return
                 e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
                 e.Handled = True
@@ -1276,6 +1305,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub m_dgv_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles m_dgv.CellMouseClick
             If e.RowIndex < 0 Then Return
+            m_onFilterRow = False
             Dim h As Integer = HandleAt(e.RowIndex)
             If e.ColumnIndex >= 0 AndAlso m_dgv.Columns(e.ColumnIndex).Name = SelectorName Then
                 If h >= 0 Then InvertRowSelection(h)
@@ -1348,6 +1378,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Private Sub m_dgv_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.CurrentCellChanged
+            If m_dgv.CurrentCell IsNot Nothing Then m_onFilterRow = False
             CheckFocusChanged()
         End Sub
 
