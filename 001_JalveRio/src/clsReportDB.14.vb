@@ -516,7 +516,7 @@ Partial Public Class clsReportDB
             ol_geadr("accdesc") = ""
             ol_geadr("ydr") = general_admin_expenses_total.ToString()
 
-            For io = 0 To Val(cboMonthNo) - 1
+            For io As Integer = 0 To Val(cboMonthNo) - 1
                 ol_geadr(io.ToString()) = geadss(io)
             Next
 
@@ -571,7 +571,7 @@ Partial Public Class clsReportDB
             ol_seldisr("accdesc") = ""
             ol_seldisr("ydr") = sales_total.ToString()
 
-            For io = 0 To Val(cboMonthNo) - 1
+            For io As Integer = 0 To Val(cboMonthNo) - 1
                 ol_seldisr(io.ToString()) = adss(io)
             Next
 

@@ -152,7 +152,7 @@ Partial Public Class clsReportPrinter3x
                 barcodeImg = Nothing
                 pdf_barcodeImg = Nothing
                 barcodeImg = CType(bdf, Zen.Barcode.BarcodeDraw).Draw(transno, 30)
-                pdf_barcodeImg = PdfSharp.Drawing.XImage.FromGdiPlusImage(CType(barcodeImg, Image))
+                pdf_barcodeImg = toXImage(CType(barcodeImg, Image))
                 rcptHeadRow("barcode_image") = barcodeImg
             End If
         Catch ex As Exception

@@ -116,7 +116,7 @@ Partial Public Class clsReportPrinter3x
                 barcodeImg = Nothing
                 barcodeImg = bdf.Draw(transaction_id, 30)
                 pdf_barcodeImg = Nothing
-                pdf_barcodeImg = XImage.FromGdiPlusImage(barcodeImg)
+                pdf_barcodeImg = toXImage(barcodeImg)
             End If
         Catch ex As Exception
             barcodeImg = Nothing

@@ -113,7 +113,7 @@ Partial Public Class clsReportPrinter3x
                 barcodeImg = Nothing
                 barcodeImg = bdf.Draw(transno, 30)
                 pdf_barcodeImg = Nothing
-                pdf_barcodeImg = XImage.FromGdiPlusImage(barcodeImg)
+                pdf_barcodeImg = toXImage(barcodeImg)
             End If
         Catch exx As Exception
             barcodeImg = Nothing
@@ -131,7 +131,7 @@ Partial Public Class clsReportPrinter3x
         If WELSALIXAdmin3x.varUseLogoKitchen = True Or WELSALIXAdmin3x.varUseLogoKitchenFooter = True Then
 
             Dim strLogoPrinterFilePath As String = ""
-            If IO.File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") = True Then
+            If System.IO.File.Exists(My.Settings.fileLoc & "\receiptLogoNew.jpg") = True Then
                 strLogoPrinterFilePath = My.Settings.fileLoc & "\receiptLogoNew.jpg"
             End If
             If strLogoPrinterFilePath <> "" Then

@@ -149,6 +149,12 @@ Partial Public Class clsReportPrinter3x
         ''' all existing members unchanged.
         ''' </summary>
         report_city_square
+        daily_report_capitaland
+        daily_report_sgwang_plaza
+        report_quill_city
+        report_the_seletar_mall
+        sumByPaymentTypeWithDriverCommission
+        transaction
     End Enum
 #End Region
 End Class

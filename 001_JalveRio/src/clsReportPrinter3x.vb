@@ -74,7 +74,7 @@ Partial Public Class clsReportPrinter3x
                 Next
                 printFont = New Font(printFont.FontFamily.Name, v_fontsize, v_new_font_style)
                 ' The PDF font takes only the new size; its style stays Regular.
-                pdf_font = New XFont(pdf_font.FontFamily.Name, v_fontsize, XFontStyle.Regular, pdf_options)
+                pdf_font = New XFont(pdf_font.FontFamily.Name, v_fontsize, XFontStyleEx.Regular, pdf_options)
             Catch ex As Exception
 
             End Try
@@ -127,7 +127,7 @@ Partial Public Class clsReportPrinter3x
                 tfilename = My.Settings.fileLoc + "\receiptLogoA4.jpg"
                 ' A missing or unreadable file is swallowed, and the tag is still consumed.
                 myPicture = System.Drawing.Image.FromFile(tfilename)
-                myPicture_pdf = PdfSharp.Drawing.XImage.FromGdiPlusImage(myPicture)
+                myPicture_pdf = toXImage(myPicture)
                 If Not myPicture Is Nothing Then
                     nextY = nextY + 10
                     myPicture = resizePhoto(myPicture, e.PageBounds.Width - 40)
@@ -156,7 +156,7 @@ Partial Public Class clsReportPrinter3x
                 Dim tfilename As String
                 tfilename = My.Settings.fileLoc + "\reportLogoA4.jpg"
                 myPicture = System.Drawing.Image.FromFile(tfilename)
-                myPicture_pdf = PdfSharp.Drawing.XImage.FromGdiPlusImage(myPicture)
+                myPicture_pdf = toXImage(myPicture)
                 If Not myPicture Is Nothing Then
                     nextY = nextY + 10
                     myPicture = resizePhoto(myPicture, e.PageBounds.Width - 40)
@@ -188,7 +188,7 @@ Partial Public Class clsReportPrinter3x
             Dim myPicture_pdf As PdfSharp.Drawing.XImage = Nothing
             Try
                 myPicture = bdf.Draw(cmb_txt, 20)
-                myPicture_pdf = PdfSharp.Drawing.XImage.FromGdiPlusImage(myPicture)
+                myPicture_pdf = toXImage(myPicture)
                 If Not myPicture Is Nothing Then
                     ' Barcodes target the page width less 70 and get no padding.
                     myPicture = resizePhoto(myPicture, e.PageBounds.Width - 70)
@@ -484,7 +484,7 @@ Partial Public Class clsReportPrinter3x
                 Dim imgFile As String = sPart.Substring(sPart.IndexOf("imgpathstart~~") + 14, sPart.IndexOf("imgpathend~~") - 18)
                 Try
                     t_img = resizePhoto(System.Drawing.Image.FromFile(imgFile), stringSizeMaxX)
-                    t_img_pdf = PdfSharp.Drawing.XImage.FromGdiPlusImage(t_img)
+                    t_img_pdf = toXImage(t_img)
                 Catch ex As Exception
                 End Try
                 Dim t_str As String = sPart.Substring(sPart.IndexOf("~~imgpathstart~~"), sPart.IndexOf("~~imgpathend~~")) & "~~imgpathend~~"
@@ -500,7 +500,7 @@ Partial Public Class clsReportPrinter3x
                     ' A failure shows a message box, and the cell is drawn as text only.
                     t_img = bdf.Draw(cmb_txt, 30)
                     t_img_pdf = Nothing
-                    t_img_pdf = PdfSharp.Drawing.XImage.FromGdiPlusImage(t_img)
+                    t_img_pdf = toXImage(t_img)
                 Catch ex As Exception
                     t_img = Nothing
                     t_img_pdf = Nothing
