@@ -23,7 +23,7 @@ Partial Public Class clsAdmin3x_local
     ''' </summary>
     Public Function loaddicBMOSetting(ByVal settingvalue As String) As Boolean
         ' Emptied before parsing, so no entry from an earlier load survives into this one.
-        dicBMOSetting.Clear()
+        dicWELSALIXSetting.Clear()
         Dim insTrans() As String
         ' Example: "sn=A1:-Sreceipt copy=2" splits into "sn=A1" and "receipt copy=2". The
         ' separator is matched literally, so a value containing ":-S" is cut in two and its tail
@@ -626,37 +626,37 @@ Partial Public Class clsAdmin3x_local
                 Case "varDollarBtn50"
                     varDollarBtn50 = Val(ary(1).ToString.Trim)
 
-                Case "varBMOModule"
+                Case "varWELSALIXModule"
                     ' Only the names of these fourteen welsalixModule members are recognised. Any other
-                    ' text, including empty text, leaves varBMOModule unchanged.
+                    ' text, including empty text, leaves varWELSALIXModule unchanged.
                     If ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.POS) Then
-                        varBMOModule = welsalixModule.POS
+                        varWELSALIXModule = welsalixModule.POS
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.HRM) Then
-                        varBMOModule = welsalixModule.HRM
+                        varWELSALIXModule = welsalixModule.HRM
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.INV) Then
-                        varBMOModule = welsalixModule.INV
+                        varWELSALIXModule = welsalixModule.INV
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.ISK) Then
-                        varBMOModule = welsalixModule.ISK
+                        varWELSALIXModule = welsalixModule.ISK
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CLK) Then
-                        varBMOModule = welsalixModule.CLK
+                        varWELSALIXModule = welsalixModule.CLK
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.QUE_MNG) Then
-                        varBMOModule = welsalixModule.QUE_MNG
+                        varWELSALIXModule = welsalixModule.QUE_MNG
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.QUE_DIS) Then
-                        varBMOModule = welsalixModule.QUE_DIS
+                        varWELSALIXModule = welsalixModule.QUE_DIS
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CTI) Then
-                        varBMOModule = welsalixModule.CTI
+                        varWELSALIXModule = welsalixModule.CTI
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.ACC) Then
-                        varBMOModule = welsalixModule.ACC
+                        varWELSALIXModule = welsalixModule.ACC
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.BAR) Then
-                        varBMOModule = welsalixModule.BAR
+                        varWELSALIXModule = welsalixModule.BAR
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.KIT) Then
-                        varBMOModule = welsalixModule.KIT
+                        varWELSALIXModule = welsalixModule.KIT
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.WORKSHOP) Then
-                        varBMOModule = welsalixModule.WORKSHOP
+                        varWELSALIXModule = welsalixModule.WORKSHOP
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CRM) Then
-                        varBMOModule = welsalixModule.CRM
+                        varWELSALIXModule = welsalixModule.CRM
                     ElseIf ary(1).ToString.Trim = System.Enum.GetName(GetType(welsalixModule), welsalixModule.CRONJOB) Then
-                        varBMOModule = welsalixModule.CRONJOB
+                        varWELSALIXModule = welsalixModule.CRONJOB
                     End If
 
                 Case "varReceipt80mm"

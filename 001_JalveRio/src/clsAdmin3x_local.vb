@@ -307,7 +307,7 @@ Partial Public Class clsAdmin3x_local
     Public varDollarBtn50 As Integer
 
     'Module Available
-    Public varBMOModule As welsalixModule
+    Public varWELSALIXModule As welsalixModule
 
     Public varCategorizeItem As Boolean
     Public varPrintPaymentHist As Boolean

@@ -477,7 +477,7 @@ Public Class frm2ndDisplay3x
             If WELSALIXAdmin3x.varItemBgColor IsNot "" Then
                 ' The setting is converted to an integer ARGB value. The same color is used for
                 ' every row state, so selected and focused rows look no different from other rows.
-                Dim color As Drawing.Color = Drawing.Color.FromArgb(WELSALIXAdmin3x.varItemBgColor)
+                Dim color As System.Drawing.Color = System.Drawing.Color.FromArgb(WELSALIXAdmin3x.varItemBgColor)
                 gv2ndItem.Appearance.Empty.BackColor = color
                 gv2ndItem.Appearance.OddRow.BackColor = color
                 gv2ndItem.Appearance.EvenRow.BackColor = color
@@ -491,7 +491,7 @@ Public Class frm2ndDisplay3x
             End If
 
             If WELSALIXAdmin3x.varItemTextColor IsNot "" Then
-                Dim color As Drawing.Color = Drawing.Color.FromArgb(WELSALIXAdmin3x.varItemTextColor)
+                Dim color As System.Drawing.Color = System.Drawing.Color.FromArgb(WELSALIXAdmin3x.varItemTextColor)
                 gv2ndItem.Appearance.SelectedRow.ForeColor = color
                 gv2ndItem.Appearance.FocusedRow.ForeColor = color
                 gv2ndItem.Appearance.FocusedCell.ForeColor = color

@@ -41,10 +41,10 @@ Public Class frmCurrency
             ' Copy the new default into the running globals and persist it, so amounts show in
             ' this currency without a restart.
             If DefaultCurrency = "1" Then 'if set as Default, Display immediately.
-                varCurrency = txtCurrencyCode.Text
-                varCurrencyString = txtCurrencyTitle.Text
-                varDecimalAllowed = CInt(DecimalAllowed)
-                saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+                WELSALIXAdmin3x.varCurrency = txtCurrencyCode.Text
+                WELSALIXAdmin3x.varCurrencyString = txtCurrencyTitle.Text
+                WELSALIXAdmin3x.varDecimalAllowed = CInt(DecimalAllowed)
+                WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
             End If
             txtCurrencyTitle.Text = ""
             txtCurrencyCode.Text = ""
@@ -58,10 +58,10 @@ Public Class frmCurrency
             txtCurrencyCode.ReadOnly = True
             txtCurrencyRate.ReadOnly = True
             If DefaultCurrency = "1" Then 'if set as Default, Display immediately.
-                varCurrency = txtCurrencyCode.Text
-                varCurrencyString = txtCurrencyTitle.Text
-                varDecimalAllowed = CInt(DecimalAllowed)
-                saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
+                WELSALIXAdmin3x.varCurrency = txtCurrencyCode.Text
+                WELSALIXAdmin3x.varCurrencyString = txtCurrencyTitle.Text
+                WELSALIXAdmin3x.varDecimalAllowed = CInt(DecimalAllowed)
+                WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, "", False)
             End If
             txtCurrencyTitle.Text = ""
             txtCurrencyCode.Text = ""
@@ -85,7 +85,7 @@ Public Class frmCurrency
         ' Rows with offline '3' are the ones the delete button removes. Null is kept so rows that
         ' never had the column set still show.
         conn.CommandText = "select * from currencies where companyid = @companyid and (offline != '3' or offline is null);"
-        conn.Parameters.AddWithValue("@companyid", Convert.ToString(getCompanyID()))
+        conn.Parameters.AddWithValue("@companyid", Convert.ToString(WELSALIXAdmin3x.getCompanyID()))
         Dim row_Renamed As SqlDataReader = conn.ExecuteReader
         ' Columns are rebuilt on every call. Clearing first stops repeated loads from adding
         ' duplicate columns.
@@ -150,7 +150,7 @@ Public Class frmCurrency
     End Sub
 
     Private Sub frmCurrency_Load(sender As Object, e As EventArgs) Handles Me.Load
-        TopMost = varTopMost
+        TopMost = WELSALIXAdmin3x.varTopMost
         clear()
         populateCurrencyDataGrid()
     End Sub
@@ -229,7 +229,7 @@ Public Class frmCurrency
         ccom.Parameters.AddWithValue("@decimal_allowed", DecimalAllowed)
         ccom.Parameters.AddWithValue("@currencies_uuid", currencies_uuid)
         ccom.Parameters.AddWithValue("@currencies_id", currencies_id)
-        ccom.Parameters.AddWithValue("@companyid", Convert.ToString(getCompanyID()))
+        ccom.Parameters.AddWithValue("@companyid", Convert.ToString(WELSALIXAdmin3x.getCompanyID()))
 
         ccom.ExecuteNonQuery()
         ccom.Connection.Close()
@@ -254,7 +254,7 @@ Public Class frmCurrency
         ' id is empty, so Val gives 0 and currencies_id is always sent as "0".
         ccom.Parameters.AddWithValue("@currencies_id", CStr(Val(id)))
         ccom.Parameters.AddWithValue("@currencies_uuid", currencies_uuid)
-        ccom.Parameters.AddWithValue("@companyid", Convert.ToString(getCompanyID()))
+        ccom.Parameters.AddWithValue("@companyid", Convert.ToString(WELSALIXAdmin3x.getCompanyID()))
         ccom.Parameters.AddWithValue("@title", title)
         ccom.Parameters.AddWithValue("@code", code)
         ccom.Parameters.AddWithValue("@rate", rate)

@@ -9,10 +9,10 @@ Partial Public Class frmReceipt3x
     Inherits System.Windows.Forms.Form
 
     Private Sub cboReportDay_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboReportDay.SelectedIndexChanged
-        Dim varHr As String = varDayStartHour.ToString("00")
-        Dim varmin As String = varDayStartMin.ToString("00")
+        Dim varHr As String = WELSALIXAdmin3x.varDayStartHour.ToString("00")
+        Dim varmin As String = WELSALIXAdmin3x.varDayStartMin.ToString("00")
 
-        If varDayStartAMPM = "PM" Then
+        If WELSALIXAdmin3x.varDayStartAMPM = "PM" Then
             varHr = (Val(varHr) + 12).ToString
         End If
         Dim toD As Date = Date.Today
@@ -96,7 +96,7 @@ Partial Public Class frmReceipt3x
         valueString(2) = "values(@companyid, '" & Guid.NewGuid.ToString & "', 'Item', 'Item Code|Sales|Qty|Before Disc|Disc|Cost|Profit', 'Item Code|Sales|Qty|Before Discount|Discount|Cost|Profit', '1|1|1|1|1|1|1', '||||||', '0', '1');"
 
         Dim sql_cmd As SqlCommand = getCmd()
-        sql_cmd.Parameters.AddWithValue("@companyid", If(companyid, ""))
+        sql_cmd.Parameters.AddWithValue("@companyid", If(WELSALIX3x.companyid, ""))
         Dim sqlRdr As SqlDataReader
         Dim sql As String
         '>>@ remove 3x config first
@@ -130,7 +130,7 @@ Partial Public Class frmReceipt3x
 
         ' Each columns entry must sit at the same index as its valueString, because intIndex pairs
         ' them.
-        For Each str In columns
+        For Each str As String In columns
             If str_text.Contains("," + str + ",") = False Then
                 Dim sql_cmd3 As String
                 sql_cmd3 = sqlString & valueString(intIndex)
@@ -338,13 +338,13 @@ Partial Public Class frmReceipt3x
         If gvReceipt.RowCount > 0 Then
             ' A user without edit permission is asked through frmPassword3x to verify
             ' perm_Perform_Discount.
-            If getPermission(perm_allow_edit_receipt_no) = False Then
-                frmPassword3x.permission_to_verify = perm_Perform_Discount
+            If WELSALIX3x.getPermission(WELSALIX3x.perm_allow_edit_receipt_no) = False Then
+                frmPassword3x.permission_to_verify = WELSALIX3x.perm_Perform_Discount
                 frmPassword3x.ShowDialog()
             End If
             ' Editing is allowed when either the stored permission or the password check grants
             ' it.
-            If frmPassword3x.permission_authenticated = False And getPermission(perm_allow_edit_receipt_no) = False Then
+            If frmPassword3x.permission_authenticated = False And WELSALIX3x.getPermission(WELSALIX3x.perm_allow_edit_receipt_no) = False Then
                 MsgBox("You do not have permission to edit receipt", , "")
             Else
                 ' Only the first selected row is opened.

@@ -46,7 +46,7 @@ Public Class frmReceiptStatus
                     If Not WELSALIXAdmin3x.varKitchenSplitEachCategoryWindowState.Contains(categoryStr) Then
                         newSetting = ""
                         old = WELSALIXAdmin3x.varKitchenSplitEachCategoryWindowState.Split("~")
-                        For Each str In old
+                        For Each str As String In old
                             old1 = str.Split(",")
                             If old1(0) = loadedCategory Then
                                 If newSetting = "" Then
@@ -99,7 +99,7 @@ Public Class frmReceiptStatus
             Dim old() As String = Nothing
             Dim old1() As String
             old = WELSALIXAdmin3x.varKitchenSplitEachCategoryWindowState.Split("~")
-            For Each str In old
+            For Each str As String In old
                 old1 = str.Split(",")
                 If old1(0) = loadedCategory Then
                     Me.Left = CInt(old1(1))
@@ -141,7 +141,7 @@ Public Class frmReceiptStatus
             Else
                 Dim catList As String = ""
                 Dim item() As String = WELSALIXAdmin3x.varKitchenQueueCategory.Split(",")
-                For Each str In item
+                For Each str As String In item
                     If catList = "" Then
                         catList = "'" & str & "'"
                     Else

@@ -469,7 +469,7 @@ Public Class frmReportSetting
         'load shiftPeriod
         If WELSALIXAdmin3x.varShiftPeriod <> "" Then
             Dim StrArray() As String = Split(WELSALIXAdmin3x.varShiftPeriod, ",")
-            For Each str In StrArray
+            For Each str As String In StrArray
                 ' Each entry splits into name, from and to, one per column. A name containing "|",
                 ' "," or " to " splits into different cells than the ones saved.
                 Dim result() As String = str.Split(New String() {"|", " to "}, StringSplitOptions.None)

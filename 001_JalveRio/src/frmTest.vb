@@ -67,7 +67,7 @@ Public Class frmTest
             .properties.NullText = ""
 
             .Properties.AcceptEditorTextAsNewValue = DevExpress.Utils.DefaultBoolean.True
-            .Properties.PopupFormSize = New Drawing.Size(500, 250)
+            .Properties.PopupFormSize = New System.Drawing.Size(500, 250)
         End With
 
         GridView2.RefreshData()
@@ -113,7 +113,7 @@ Public Class frmTest
             .properties.NullText = ""
 
             .Properties.AcceptEditorTextAsNewValue = DevExpress.Utils.DefaultBoolean.True
-            .Properties.PopupFormSize = New Drawing.Size(550, 250)
+            .Properties.PopupFormSize = New System.Drawing.Size(550, 250)
         End With
 
         For Each column As GridColumn In leDefReceiptPettyGL.Properties.View.Columns
