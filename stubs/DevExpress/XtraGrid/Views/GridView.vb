@@ -232,9 +232,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             g.ColumnHeadersVisible = OptionsView.ShowColumnHeaders
             g.AutoSizeRowsMode = If(OptionsView.RowAutoHeight, DataGridViewAutoSizeRowsMode.AllCells, DataGridViewAutoSizeRowsMode.None)
             g.DefaultCellStyle.WrapMode = If(OptionsView.RowAutoHeight, DataGridViewTriState.True, DataGridViewTriState.False)
-            If m_rowHeight > 0 Then g.RowTemplate.Height = m_rowHeight
             g.AllowUserToOrderColumns = OptionsCustomization.AllowColumnMoving
             Appearance.Row.ApplyTo(g.DefaultCellStyle)
+            g.RowTemplate.Height = If(m_rowHeight > 0, m_rowHeight, If(g.DefaultCellStyle.Font, g.Font).Height + 7)
+            g.ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
             Appearance.SelectedRow.ApplyTo(g.DefaultCellStyle)
             If Appearance.FocusedRow.Options.UseBackColor Then g.DefaultCellStyle.SelectionBackColor = Appearance.FocusedRow.BackColor
             If Appearance.FocusedRow.Options.UseForeColor Then g.DefaultCellStyle.SelectionForeColor = Appearance.FocusedRow.ForeColor
@@ -486,6 +487,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Public Overrides Sub RefreshData()
             If m_source IsNot Nothing Then LoadList()
+            OnOptionsChanged()
             Invalidate()
         End Sub
 
