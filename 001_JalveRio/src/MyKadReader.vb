@@ -3,6 +3,9 @@ Imports ixlavel.WelsalixOnline
 
 Class MyKadReader
 
+    ''' <summary>True while a card is being read.</summary>
+    Private readingMyCard As Boolean
+
     ''' <summary>
     ''' Returns True only when every field was read. Each failure path shows a message, clears
     ''' readingMyCard and returns False.

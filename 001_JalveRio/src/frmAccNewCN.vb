@@ -1663,7 +1663,7 @@ Public Class frmAccNewCN
 
         ' newCN binds a fresh empty data set, so the saved lines are no longer shown after this
         ' point.
-        Call newCN()
+        Call Me.newCN()
 
 
     End Sub

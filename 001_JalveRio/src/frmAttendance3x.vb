@@ -169,15 +169,15 @@ Partial Public Class frmAttendance3x
                         ' Display text decides the time type. Anything other than "Start Work" or
                         ' "Lunch", including no selection, is recorded as EndWork.
                         If cboCheckStatus.Text = "Start Work" Then
-                            attendance3x_cls.checkIn(adminuuid, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.StartWork, 0, attendance3x_cls.attn_type_uuid)
+                            attendance3x_cls.checkIn(adminuuid, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.StartWork, 0, attendance3x_cls.attn_type_uuid)
                             SetPrompt(attnType_str & " successful.")
                             topMsg.Label1.Text = attnType_str & " successful."
                         ElseIf cboCheckStatus.Text = "Lunch" Then
-                            attendance3x_cls.checkIn(adminuuid, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.Lunch, 0, attendance3x_cls.attn_type_uuid)
+                            attendance3x_cls.checkIn(adminuuid, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.Lunch, 0, attendance3x_cls.attn_type_uuid)
                             SetPrompt("Lunch record successful.")
                             topMsg.Label1.Text = "Lunch record successful."
                         Else
-                            attendance3x_cls.checkIn(adminuuid, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
+                            attendance3x_cls.checkIn(adminuuid, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
                             SetPrompt("Check out successful.")
                             topMsg.Label1.Text = "Check out successful."
                         End If
@@ -395,15 +395,15 @@ Partial Public Class frmAttendance3x
             ' no cancel is clicked
             If attendance3x_cls.attn_type_uuid <> "" Then
                 If cboCheckStatus.Text = "Start Work" Then
-                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.StartWork, 0, attendance3x_cls.attn_type_uuid)
+                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.StartWork, 0, attendance3x_cls.attn_type_uuid)
                     SetPrompt(attnType_str & " successful.")
                     topMsg.Label1.Text = attnType_str & " successful."
                 ElseIf cboCheckStatus.Text = "Lunch" Then
-                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.Lunch, 0, attendance3x_cls.attn_type_uuid)
+                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.Lunch, 0, attendance3x_cls.attn_type_uuid)
                     SetPrompt("Lunch record successful.")
                     topMsg.Label1.Text = "Lunch record successful."
                 Else
-                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
+                    attendance3x_cls.checkIn(fp_verified_adminuuid_str, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
                     SetPrompt("Check out successful.")
                     topMsg.Label1.Text = "Check out successful."
                 End If
@@ -749,7 +749,7 @@ Partial Public Class frmAttendance3x
             ' no cancel is clicked
             If attendance3x_cls.attn_type_uuid <> "" Then
                 ' Whatever cboCheckStatus shows, this path calls checkOut with EndWork.
-                attendance3x_cls.checkOut(adminuuid_str, attendance_time, , clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
+                attendance3x_cls.checkOut(adminuuid_str, attendance_time, "", clsAttendance3x.appendOverwrite.ap, clsAttendance3x.time_type.EndWork, 0, attendance3x_cls.attn_type_uuid)
                 topMsg.Label1.Text = attnType_str & " successful."
             Else
                 SetPrompt("Cancelled.")

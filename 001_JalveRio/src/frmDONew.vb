@@ -159,7 +159,7 @@ Public Class frmDONew
         MsgBox("New D.O. saved")
 
         ' Resets the screen, so selected_DO no longer points at the order just saved.
-        newDO()
+        Me.newDO()
 
 
     End Sub

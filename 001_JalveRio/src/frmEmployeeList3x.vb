@@ -1017,7 +1017,7 @@ Public Class frmEmployeeList3x
 
     Private Sub tsGroupPermission_Click(sender As Object, e As EventArgs) Handles tsGroupPermission.Click
         ''check if permission listing is opened
-        For Each f As Form In Application.OpenForms
+        For Each f As Form In System.Windows.Forms.Application.OpenForms
             If TypeOf f Is frmViewPermission3x Then
                 f.Activate()
                 Exit Sub

@@ -32,4 +32,11 @@ Namespace DPFP.Capture
         End Sub
     End Class
 
+    ''' <summary>Turns a sample into the picture of the finger. No reader is attached, so a sample carries no picture.</summary>
+    Public Class SampleConversion
+        Public Sub ConvertToPicture(ByVal sample As Global.DPFP.Sample, ByRef picture As System.Drawing.Bitmap)
+            picture = Nothing
+        End Sub
+    End Class
+
 End Namespace
