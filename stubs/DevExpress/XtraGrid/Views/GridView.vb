@@ -713,8 +713,25 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim prev As Integer = m_lastFocused
             m_lastFocused = h
             If IsValidRowHandle(h) Then m_focused = h
+            If m_rowDirty Then RowLeft(prev)
             RaiseEvent FocusedRowChanged(Me, New FocusedRowChangedEventArgs(prev, h))
             ShowFocusedDetail()
+        End Sub
+
+        ''' <summary>The edited row was left without the DataGridView validating it: ValidateRow, then RowUpdated.</summary>
+        Private Sub RowLeft(ByVal rowHandle As Integer)
+            m_rowDirty = False
+            Dim item As Object = GetRow(rowHandle)
+            If item Is Nothing Then Return
+            Dim args As New ValidateRowEventArgs(rowHandle, item)
+            RaiseEvent ValidateRow(Me, args)
+            If Not args.Valid Then
+                MessageBox.Show(args.ErrorText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End If
+            Dim drv As DataRowView = TryCast(item, DataRowView)
+            If drv IsNot Nothing AndAlso drv.IsEdit Then drv.EndEdit()
+            RaiseEvent RowUpdated(Me, New RowObjectEventArgs(rowHandle, item))
         End Sub
 
         Public Sub MakeRowVisible(ByVal rowHandle As Integer)
