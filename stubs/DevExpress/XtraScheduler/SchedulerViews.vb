@@ -257,7 +257,8 @@ Namespace DevExpress.XtraScheduler
         Public ReadOnly Property CalendarAppearance As New CalendarAppearance
 
         Public Sub New()
-            MaxSelectionCount = 1
+            ' A whole point size: at the default 8.25 points Mono's month calendar leaves its day grid blank.
+            Font = New Font(Control.DefaultFont.FontFamily, 8.0F)
             AddHandler DateChanged, Sub(s, e) If Not _setting Then RaiseEvent DateTimeChanged(Me, EventArgs.Empty)
         End Sub
 
