@@ -8,7 +8,7 @@ Public Class frmReportDevList
 
     Private Sub frmContactPrepaidHistory_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The global setting overrides the designer's TopMost = True.
-        Me.TopMost = varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
         loadSyncHistory()
     End Sub
 
@@ -93,7 +93,7 @@ Public Class frmReportDevList
 
                 If (xtraReportTag = "Receipt Details") Then
                     ' The prefix is set before ShowDialog so the receipt dialog opens with it.
-                    frmMatchedReceipts3x.transnoQ = varPrefix
+                    frmMatchedReceipts3x.transnoQ = WELSALIXAdmin3x.varPrefix
                     frmMatchedReceipts3x.ShowDialog()
                     ' An empty selection means the receipt dialog was left without a pick, so no
                     ' data is loaded and no preview opens.

@@ -276,7 +276,7 @@ Partial Public Class frmReportOption
         cbShiftPeriod.Visible = False
     End Sub
 
-    Private Sub showTop(ByVal members As String())
+    Private Sub showTop(ByVal ParamArray members As String())
         gbTopLast.Visible = True
 
         cboTop.Items.Clear()
@@ -348,7 +348,7 @@ Partial Public Class frmReportOption
         lstTerminal.Visible = False
     End Sub
 
-    Public Sub showPaymentType(Optional ByVal payment_type As String() = Nothing)
+    Public Sub showPaymentType(ByVal ParamArray payment_type As String())
         Dim sqlstr As String = ""
         Dim dt As New DataTable
 

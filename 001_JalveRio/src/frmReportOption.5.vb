@@ -290,6 +290,156 @@ Partial Public Class frmReportOption
         devExpressReceiptReport
         devExpressReceiptList
         devExpressOtherReports
+        adminCreditAdjustmentReport
+        Allowance_Entertainment_With_Detail
+        Allowance_OC_With_Details
+        call_detail_record
+        call_history
+        calldetails_cus
+        calldetails_emp
+        case_task
+        Category_Sales
+        contact_history
+        contact_individual
+        contact_whole_list
+        credit_history_by_contact
+        credit_list
+        Custom_Receipt_Details_Incl_Tax
+        customer_credit_note
+        Customers_Visited
+        customerSalesReport
+        customerTopSpenders
+        Customised_Summary_Report
+        Daily_Item_Sales
+        Daily_Sales_Report_Summary
+        dailyServiceTaskListByStatus
+        GST_by_Receipt
+        GST_by_Receipt_Details
+        GST_by_Receipt_With_Payment_Details
+        GST_by_Receipt_with_Total
+        Hourly_Item_Sales
+        imei
+        Incomplete_Payment_Receipt
+        Item_Details_Sales_By_Tax_Code
+        Item_Sales
+        Item_Sales_80mm
+        Item_Sales_80mm_with_Set
+        Item_Sales_By_Remarks
+        Item_Sales_Detail_with_Remarks2
+        Item_Sales_Details_With_Cost_And_Profit
+        Item_Sales_Details_With_Remarks
+        Item_Sales_Include_Voided
+        Item_Sales_Report_By_Qty
+        Item_Sales_with_Description
+        Item_Sales_with_Profit_and_Cost
+        Item_Sales_with_Stock_Onhand
+        Item_Sales_with_Total_Sales_Description
+        Item_Sales_with_Total_Sales_with_Open_by
+        itemSales
+        itemSalesRep
+        itemSerialReport
+        locker_transaction
+        Monthly_Customer_Redemption_History_Summary_Report
+        Monthly_Prepaid_Credit_History_Summary_Report
+        Monthly_Sales_Summary
+        monthlyServiceTaskListByStatus
+        NETS_Payment_Daily_Summary
+        officialreceipt
+        Opened_by_Commission
+        Payment_Type_day_by_day
+        Petty_Cash_Report
+        POByTaxCodeReport
+        PODetailReport
+        POSReportbyMaker
+        POSReportbyModel
+        q_served
+        Receipt_by_Partial_Payment_Types_with_Details
+        Receipt_by_Payment_Types_with_Service_Charges_only
+        Receipt_by_Payment_Types_with_Tax_only
+        Receipt_with_Tax_Summary
+        Receipt_with_Tax_Summary_with_Voucher_Coupon
+        RecurrenceByStatus
+        rpt_look_back_locker_transaction
+        Sales_By_Customer_With_Contact
+        Sales_By_Tax_Type
+        sales_customer
+        sales_individual
+        sales_item_individual
+        SalesByVehicleMaker
+        Selected_Payment_Type_Report
+        Service_by_Commission
+        Service_By_With_All_Items_And_Admin
+        serviceTaskList
+        statement
+        statement_of_account
+        Summary
+        Total_Bank_Charges
+        VehicleList
+        vehiclelistbylastsale
+        VehicleNotSrv
+        Voided_by_Receipt_Date
+        voidreceipts
+        WELSALIX_OptoCashToDate
+        WELSALIX_OptoItemCollected
+        WELSALIX_OptoItemOrdered
+        WELSALIX_OptoItemUncollected
+        WELSALIX_OptoOrderList
+        ' Names the callers use for reports declared above under another spelling: same value.
+        all_item_sales_report = item_sales_report
+        Breakfast_Lunch_Dinner_Sales = breakfast_lunch_and_dinner_sales
+        Breakfast_Lunch_Dinner_Sales_With_Items = breakfast_lunch_and_dinner_sales_with_items
+        Credit_Cards_By_Day = credit_card_sales_by_day
+        Credit_Cards_By_Month = credit_card_sales_by_month
+        CreditReportByTerminalAndCustomerGroup = daily_credit_report_by_terminal_and_customer_group
+        customerWithNoSales = customer_no_sales
+        Daily_Summary_1 = daily_summary
+        Daily_Summary_with_tax_code = daily_summary_with_taxcode
+        Hourly_Report_80mm_V3 = hourly_report_80mm
+        Item_Options = item_option
+        Item_Sales_Report_By_Member_Category = item_sales_by_member_category
+        Item_Sales_with_Total_Sales = item_sales_report_with_total_sales
+        Item_Sales_with_Total_Sales_Sales_Taxes = item_sales_report_with_total_sales_salestax
+        Items_by_Category = item_sales_by_category
+        Items_by_Category_80mm = item_sales_by_category_80
+        Items_by_Category_by_Opened_by = item_sales_by_category_by_opened_by
+        Items_by_Category_with_Barcode = item_sales_by_category_with_barcode
+        Opened_By_Detail_with_Item_Description = opened_by_detail_with_item_desc
+        Payment_Type = payment_type_day
+        Payment_Type_day_by_day_with_Profit = payment_type_day_with_profit
+        Payment_Type_with_Collected_Values = payment_type_with_collected
+        Payment_Type_with_Sales_80mm = payment_type_with_sales_80
+        Payment_Type_with_Tax = payment_type_with_sales
+        POInvoiceSummary = po_invoice_summary
+        Receipt_by_All_Payment_Types_with_Details = receipt_all_payment_type_details
+        Receipt_by_Customer = receipt_customer
+        Receipt_by_Customer_with_Commission = receipt_customer_with_commission
+        Receipt_by_Customer_with_IC_and_Custom_Member_No = receipt_customer_with_ic_and_custom_member_no
+        Receipt_by_Payment_Type_with_Date = receipt_payment_type_with_date
+        Receipt_by_Payment_Types_with_Bank_Charge = receipt_payment_type_bank_charges
+        Receipt_Detail_with_Commission_and_Tax = receipt_detail_with_commission_with_tax
+        Receipt_Details_Exclusive = receipt_detail_exclusive
+        Receipt_Details_Inclusive = receipt_detail_inclusive
+        Receipt_Details_with_Remark = receipt_detail_with_remark
+        Receipt_Details_with_Transaction_Remark = receipt_detail_with_trans_remark
+        Receipt_with_Payment_Details = receipt_payment_details
+        ReportCustomerPrepaidCreditCharge = devExpressCustomerPrepaidCredit
+        ReportDocument = devExpressOtherReports
+        ReportGeneralLedger = devExpressGeneralLedger
+        ReportIngredients = devExpressIngredientsReport
+        ReportInventoryTransaction = devExpressInventoryItemTransactions
+        ReportInvoiceDataSet = devExpressInvoiceList
+        ReportInvoiceDetailList = devExpressInvoiceDetailList
+        ReportItemPriceList = devExpressItemPriceList
+        ReportPOSItemDeleteItem = devExpressPOSItemDeleteRecord
+        ReportPOSPayHistory = devExpressPOSPaymentHistory
+        ReportQHistory = devExpressQueueNoHistReport
+        ReportReceiptList = devExpressReceiptList
+        ReportTransList = devExpressReceiptReport
+        Sales_By_Customer = all_sales_by_customer
+        Sales_By_Points = salesbypoints
+        Service_by_Commission_With_Tax = service_by_comm_with_tax
+        Service_By_Detail_With_Receipt_Number = service_by_detail_with_receipt_no
+        Service_by_Profit_Commission = service_by_profit_comm
     End Enum
 
 
