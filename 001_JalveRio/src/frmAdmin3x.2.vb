@@ -208,7 +208,7 @@ Partial Public Class frmAdmin3x
         cmd3.Connection.Open()
 
         objCmd1.CommandText = "select * from admin where company_id = @company_id and adminuuid = @adminuuid;"
-        objCmd1.Parameters.AddWithValue("@company_id", getCompanyID())
+        objCmd1.Parameters.AddWithValue("@company_id", WELSALIXAdmin3x.getCompanyID())
         objCmd1.Parameters.AddWithValue("@adminuuid", adminuuid)
         Dim dbRead1 As SqlClient.SqlDataReader = objCmd1.ExecuteReader
         dbRead1.Read()
@@ -290,7 +290,7 @@ Partial Public Class frmAdmin3x
 
         'For Bank Information 1
         cmd2.CommandText = "select * from employee_bank_info where company_id = @company_id and adminuuid = @adminuuid;"
-        cmd2.Parameters.AddWithValue("@company_id", getCompanyID())
+        cmd2.Parameters.AddWithValue("@company_id", WELSALIXAdmin3x.getCompanyID())
         cmd2.Parameters.AddWithValue("@adminuuid", adminuuid)
         Dim dbRead2 As SqlClient.SqlDataReader = cmd2.ExecuteReader
 
@@ -346,7 +346,7 @@ Partial Public Class frmAdmin3x
 
         'For Medical History
         cmd3.CommandText = "SELECT * FROM medical_check_up WHERE company_id = @company_id AND customer_id = @customer_id"
-        cmd3.Parameters.AddWithValue("@company_id", getCompanyID())
+        cmd3.Parameters.AddWithValue("@company_id", WELSALIXAdmin3x.getCompanyID())
         cmd3.Parameters.AddWithValue("@customer_id", admin_id)
         Dim dbRead3 As SqlClient.SqlDataReader = cmd3.ExecuteReader
         While dbRead3.Read()
@@ -391,7 +391,7 @@ Partial Public Class frmAdmin3x
         Dim cmd4 As SqlClient.SqlCommand = getCmd()
         cmd4.Connection.Open()
         cmd4.CommandText = "SELECT * FROM customer_detail WHERE companyid = @companyid AND customeruuid = @customeruuid"
-        cmd4.Parameters.AddWithValue("@companyid", getCompanyID())
+        cmd4.Parameters.AddWithValue("@companyid", WELSALIXAdmin3x.getCompanyID())
         cmd4.Parameters.AddWithValue("@customeruuid", admin_id)
 
         Dim dbread4 As SqlClient.SqlDataReader = cmd4.ExecuteReader

@@ -634,7 +634,7 @@ Partial Public Class frmPOS25x
     End Sub
 
 
-    Private Sub showOSK(ByVal t As xwKeyBoard.xwKey.keyBrdType)
+    Private Sub showOSK(Optional ByVal t As xwKeyBoard.xwKey.keyBrdType = xwKeyBoard.xwKey.keyBrdType.QWERTY)
         ' When a "Crumbs" panel exists, it goes at the top and the keyboard fills the space below
         ' it with a 40-pixel margin. For example, a Panel2 of 800x600 with a 50-high panel gives a
         ' keyboard at y = 50 that is 760 wide and 510 high.

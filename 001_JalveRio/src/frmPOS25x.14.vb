@@ -170,7 +170,7 @@ Partial Public Class frmPOS25x
 
 
                 Dim fitmOri As Integer = itemGrpPosL.Item1
-                For l = 0 To itemGrpArr.Count - 1
+                For l As Integer = 0 To itemGrpArr.Count - 1
 
                     Dim nxtItemGrpExist As Boolean = False
 

@@ -78,16 +78,16 @@ Partial Public Class frmPOS25x
         Select Case selCtrl
             ' Numeric fields get the number pad layout and the rest get the default keyboard.
             Case selCtrl_enum.numTableNo : showOSK()
-            Case selCtrl_enum.txtPax : showOSK(numPad)
+            Case selCtrl_enum.txtPax : showOSK(xwKeyBoard.xwKey.keyBrdType.numPad)
             Case selCtrl_enum.cboServiceBy : showOSK()
             Case selCtrl_enum.txtReceiptNo : showOSK() 'no need, barcode
             Case selCtrl_enum.txtMfgCode2 : showOSK() 'no need, barcode
             Case selCtrl_enum.cboContacts : showOSK()
-            Case selCtrl_enum.txtExtraDisc : showOSK(numPad)
+            Case selCtrl_enum.txtExtraDisc : showOSK(xwKeyBoard.xwKey.keyBrdType.numPad)
             Case selCtrl_enum.txtSrvc : showOSK()
-            Case selCtrl_enum.txtTax : showOSK(numPad)
+            Case selCtrl_enum.txtTax : showOSK(xwKeyBoard.xwKey.keyBrdType.numPad)
             Case selCtrl_enum.txtBalance : showOSK()
-            Case selCtrl_enum.txtTendered : showOSK(numPad)
+            Case selCtrl_enum.txtTendered : showOSK(xwKeyBoard.xwKey.keyBrdType.numPad)
             Case selCtrl_enum.cboItemName_suggest_devE : showOSK()
         End Select
     End Sub

@@ -117,7 +117,7 @@ Partial Public Class frmPOS25x
         Dim set_ As New clsLayoutSetting(modGlobals.SettingLoc)
         ' A new clsLayoutSetting is made on each save, reading modGlobals.SettingLoc at that
         ' moment.
-        set_.saveLayout(gvPOS, layoutMod.getSavedLayoutTyape)
+        set_.saveLayout(gvPOS, clsLayoutSetting.GridName.POSMain)
     End Sub
     Private Sub gvPOS_ColumnWidthChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.ColumnEventArgs) Handles gvPOS.ColumnWidthChanged
         ' Same guard as the position handler. A width drag raises this event and saves the full
@@ -125,7 +125,7 @@ Partial Public Class frmPOS25x
         If loadingPosLayout = True Then Exit Sub
 
         Dim set_ As New clsLayoutSetting(modGlobals.SettingLoc)
-        set_.saveLayout(gvPOS, layoutMod.getSavedLayoutTyape)
+        set_.saveLayout(gvPOS, clsLayoutSetting.GridName.POSMain)
     End Sub
 
     Private Sub ReceiptsToolStripMenuItem_DropDownOpening(sender As Object, e As EventArgs) Handles ReceiptsToolStripMenuItem.DropDownOpening
