@@ -1613,7 +1613,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             GridControl?.ForwardKeyPress(e)
         End Sub
 
-        Private Sub m_dgv_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.LostFocus
+        ''' <summary>The view loses focus when focus leaves the grid, not when it moves into a cell editor.</summary>
+        Private Sub m_dgv_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.Leave
             RaiseLostFocus(e)
         End Sub
 
