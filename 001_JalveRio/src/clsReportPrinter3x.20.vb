@@ -766,7 +766,7 @@ Partial Public Class clsReportPrinter3x
         ' The VB array bound is count, so there are count + 1 slots. Only lines without setid "1"
         ' fill them, in order through z. Slots left unfilled keep default fields and are skipped
         ' by the tax summary loop.
-        Dim count As Integer = getItemCountInPOSDetail(posuuid, cache)
+        Dim count As Integer = tax_cls.getItemCountInPOSDetail(posuuid, cache)
         Dim arr_iList(count) As ixlavel.clsTax.itemdetail
         Dim z As Integer = 0
 

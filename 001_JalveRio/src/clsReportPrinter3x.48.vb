@@ -480,7 +480,7 @@ Partial Public Class clsReportPrinter3x
     ''' </summary>
     Private Function extractToken(ByVal respText As String) As String
         Dim sArr As String() = respText.Split(","c)
-        For Each str In sArr
+        For Each str As String In sArr
             If str.Contains("access_token") Then
                 Dim sArr2 As String() = str.Split(":"c)
                 Dim tokenStr As String = sArr2(1)

@@ -22,9 +22,6 @@ Partial Public Class clsReportPrinter3x
     Private pdf_document As PdfDocument
     Private prt_font As System.Drawing.Font
     Private prt_header As List(Of String)
-    Private prt_body As List(Of String)
-    Private prt_footer As List(Of String)
-    Private prt_bodyIndex As Integer
     Private prt_pageNo As Integer
     Private prt_margin As paperMargin
 
@@ -62,12 +59,11 @@ Partial Public Class clsReportPrinter3x
     ' page footer (from "~~pagefooter_start~~" to "~~pagefooter_end~~" or the end) and the body.
     Private Sub printDoc_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles printDoc.BeginPrint
         prt_header = New List(Of String)
-        prt_body = New List(Of String)
-        prt_footer = New List(Of String)
+        Dim prt_body As New List(Of String)
+        Dim prt_footer As New List(Of String)
         prt_margin = New paperMargin
         prt_margin.leftMargin = 10
         prt_margin.rightMargin = 10
-        prt_bodyIndex = 0
         prt_pageNo = 0
         If fontsize <= 0 Then fontsize = If(WELSALIXAdmin3x.varPrinterFontSize > 0, WELSALIXAdmin3x.varPrinterFontSize, 8)
         prt_font = New System.Drawing.Font("Arial", fontsize, FontStyle.Regular)
@@ -90,6 +86,10 @@ Partial Public Class clsReportPrinter3x
                 target.Add(ln)
             End If
         Next
+
+        ' The body is read through peekableReader page by page; the footer goes under it on every page.
+        peekableReader = New clsPeakableStream(String.Join(vbCrLf, prt_body))
+        g_pagefooterToPrint = String.Join(vbCrLf, prt_footer)
 
         setPdfFontResolver()
         pdf_font = New XFont(prt_font.FontFamily.Name, fontsize, XFontStyleEx.Regular, pdf_options)
@@ -117,16 +117,16 @@ Partial Public Class clsReportPrinter3x
         Next
 
         ' The footer goes under the body on every page, so the body stops where the footer still fits.
+        Dim prt_footer() As String = If(g_pagefooterToPrint = "", New String() {}, Split(g_pagefooterToPrint, vbCrLf))
         Dim footerHeight As Integer = 0
         For Each ln As String In prt_footer
             If Not ln.StartsWith("~~") Then footerHeight += e.Graphics.MeasureString(If(ln = "", " ", ln), printFont).Height
         Next
         Dim pageBottom As Integer = e.PageBounds.Height - 20 - footerHeight
         Dim drawn As Integer = 0
-        While prt_bodyIndex < prt_body.Count
+        While peekableReader.PeekLine <> ""
             If nextY >= pageBottom And drawn > 0 Then Exit While
-            drawDef(mx, nextY, prt_body(prt_bodyIndex).Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, e, printFont, straightline_col, prt_margin)
-            prt_bodyIndex += 1
+            drawDef(mx, nextY, peekableReader.ReadLine.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, e, printFont, straightline_col, prt_margin)
             drawn += 1
         End While
 
@@ -135,7 +135,7 @@ Partial Public Class clsReportPrinter3x
         Next
 
         pdf_gfx.Dispose()
-        e.HasMorePages = prt_bodyIndex < prt_body.Count
+        e.HasMorePages = peekableReader.PeekLine <> ""
     End Sub
 
     ' With PDF reports on, every print or preview leaves its pages in SettingLoc\temp_pdf_file.pdf.
