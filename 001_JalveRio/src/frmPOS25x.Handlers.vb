@@ -375,7 +375,7 @@ Partial Public Class frmPOS25x
     End Sub
 
     ''' <summary>Prints the receipt in the 80 mm layout through the preview form, as the receipt list does.</summary>
-    Public Sub printReceipt80mm(ByVal posuuid As String, ByVal dummy As Boolean)
+    Public Shared Sub printReceipt80mm(ByVal posuuid As String, ByVal dummy As Boolean)
         If posuuid = "" Then MsgBox("Please open a receipt first.") : Exit Sub
         Dim rc As New clsReportPrinter3x.receiptContent
         rc.Logo = True : rc.Header = True : rc.TransInfo = True : rc.ItemDetails = True : rc.PaymentInfo = True : rc.Footer = True
@@ -388,7 +388,7 @@ Partial Public Class frmPOS25x
         printLayout(rp, layout, WELSALIXAdmin3x.varReceiptPrinterSetting, posuuid)
     End Sub
 
-    Public Sub printReceiptA4(ByVal posuuid As String, ByVal dummy As Boolean)
+    Public Shared Sub printReceiptA4(ByVal posuuid As String, ByVal dummy As Boolean)
         If posuuid = "" Then MsgBox("Please open a receipt first.") : Exit Sub
         Dim rp As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterA4Setting)
         Dim layout As String = rp.prepareReceiptA4layout(posuuid, dummy)
@@ -399,7 +399,7 @@ Partial Public Class frmPOS25x
         printLayout(rp, layout, WELSALIXAdmin3x.varReceiptPrinterA4Setting, posuuid)
     End Sub
 
-    Private Sub printCustomLayout(ByVal posuuid As String, ByVal reportFile As String, ByVal printerName As String)
+    Private Shared Sub printCustomLayout(ByVal posuuid As String, ByVal reportFile As String, ByVal printerName As String)
         Dim rd As New clsReportDB
         Dim rpt As XtraReport = XtraReport.FromFile(reportFile, True)
         rd.setReportDataSource(rpt, " and p.posuuid = '" & Replace(posuuid, "'", "''") & "'", "", Nothing, "")
@@ -407,7 +407,7 @@ Partial Public Class frmPOS25x
         reportPrintTool1.Print(printerName)
     End Sub
 
-    Private Sub printLayout(ByVal rp As clsReportPrinter3x, ByVal layout As String, ByVal printerSetting As Printing.PrinterSettings, ByVal posuuid As String)
+    Private Shared Sub printLayout(ByVal rp As clsReportPrinter3x, ByVal layout As String, ByVal printerSetting As Printing.PrinterSettings, ByVal posuuid As String)
         rp.g_dataToPrint = layout
         frmReportPreview.printerSetting = printerSetting
         frmReportPreview.g_dataToPrint = rp.g_dataToPrint

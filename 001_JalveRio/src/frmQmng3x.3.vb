@@ -181,7 +181,7 @@ Partial Public Class frmQmng3x
                 ' A click records the status, refreshes, then rebuilds the buttons.
                 AddHandler .Click, Sub(sender, e)
 
-                                       Call cls.HistoryClick(sender, e, dr("qstatusid"), dr("qstatus"))
+                                       Call HistoryClick(sender, e, dr("qstatusid"), dr("qstatus"))
                                        Call btnRefresh.PerformClick()
                                        Call loadStatusBtn()
 
