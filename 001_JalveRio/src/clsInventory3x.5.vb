@@ -154,7 +154,7 @@ Partial Public Class clsInventory3x
     ''' </summary>
     Function getSetName(ByVal setuuid As String) As String
         Dim setName As String
-        Dim getcmd As SqlCommand = getCmd()
+        Dim getcmd As SqlCommand = modGlobals.getCmd()
         getcmd.Connection.Open()
         getcmd.CommandText = "Select COALESCE(setname,'') From item_set where companyid=" & companyid & " and itemsetuuid=@setuuid"
         getcmd.Parameters.AddWithValue("@setuuid", If(setuuid, ""))
@@ -165,7 +165,7 @@ Partial Public Class clsInventory3x
 
     Function getSetItemuuid(ByVal setuuid As String) As String
         Dim setitemuuid As String
-        Dim getcmd As SqlCommand = getCmd()
+        Dim getcmd As SqlCommand = modGlobals.getCmd()
         getcmd.Connection.Open()
         getcmd.CommandText = "Select COALESCE(itemuuid,'') From item_set where companyid=" & companyid & " and itemsetuuid=@setuuid"
         getcmd.Parameters.AddWithValue("@setuuid", If(setuuid, ""))
@@ -182,7 +182,7 @@ Partial Public Class clsInventory3x
     Public Function isSetTransacted(ByVal ItemSetUUID As String, ByVal itemuuid As String) As Boolean
         Dim itmve_offline As Integer
         Dim ret As Boolean = False
-        Dim getcmd As SqlCommand = getCmd()
+        Dim getcmd As SqlCommand = modGlobals.getCmd()
         getcmd.Connection.Open()
         Dim sql As String = ""
         sql = "select Coalesce(offline,0) as offline from item_set where itemsetuuid = @itemsetuuid;"
@@ -223,7 +223,7 @@ Partial Public Class clsInventory3x
 
     Function getSetPrice(ByVal setuuid As String) As String
         Dim setprice As String
-        Dim getcmd As SqlCommand = getCmd()
+        Dim getcmd As SqlCommand = modGlobals.getCmd()
         getcmd.Connection.Open()
         ' Both priceuuid and itemuuid must match the set's row. Sets with offline '3' are skipped,
         ' while a null offline still counts. With no match the result is Nothing.
@@ -247,7 +247,7 @@ Partial Public Class clsInventory3x
         Dim isClean As Boolean
         Dim sql As String
         Dim itmve_offline As Integer
-        Dim getcmd As SqlCommand = getCmd()
+        Dim getcmd As SqlCommand = modGlobals.getCmd()
         getcmd.Connection.Open()
         sql = "Select COALESCE(offline,0) From inventoryitem i where i.itemuuid=@itemuuid and i.companyid='" & companyid & "'"
         getcmd.CommandText = sql

@@ -353,7 +353,7 @@ Partial Public Class clsPOS
         resettxtfield(False)
         updatePettyCashDisplay()
         ' Runs on its own thread and is not waited on.
-        Thread1 = New System.Threading.Thread(AddressOf thr_ConsieneSQL)
+        Thread1 = New System.Threading.Thread(Sub() thr_ConsieneSQL(posuuid))
         Thread1.Start()
 
         ' Kept so the receipt can still be reached after the form is cleared.

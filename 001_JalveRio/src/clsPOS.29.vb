@@ -16,23 +16,23 @@ Imports ReportingCloud.API.Criteria
 Imports System.Deployment.Application
 
 Partial Public Class clsPOS
-    Dim populatingSet As Boolean = False
+    Public populatingSet As Boolean = False
     Dim populatingType As Boolean = False
     Dim populatingGroup As Boolean = False
-    Dim populatingEmployee As Boolean = False
-    Dim populatingTableName As Boolean = False
-    Dim populatingPOS As Boolean = False
-    Dim populatingPOSFromLayout As Boolean = False
-    Dim populatingPOSFromReceipt As Boolean = False
-    Dim firstSync As Boolean = False
+    Public populatingEmployee As Boolean = False
+    Public populatingTableName As Boolean = False
+    Public populatingPOS As Boolean = False
+    Public populatingPOSFromLayout As Boolean = False
+    Public populatingPOSFromReceipt As Boolean = False
+    Public firstSync As Boolean = False
     Dim outOfStock As Boolean = False
-    Dim onChangeFlyQtyValue As Double = 0
-    Dim onChangeFlyQtyValuePrice As String = ""
-    Dim forceQty As Boolean = False
+    Public onChangeFlyQtyValue As Double = 0
+    Public onChangeFlyQtyValuePrice As String = ""
+    Public forceQty As Boolean = False
     Dim updateReceipt As Integer = 0
     Dim itemKeyBindings As New Dictionary(Of String, String)
     Dim setKeyBindings As New Dictionary(Of String, String)
-    Dim autoSyncStart As Boolean = False
+    Public autoSyncStart As Boolean = False
 
     ''' <summary>
     ''' Read once when the instance is created; later changes to the admin settings are not seen
@@ -42,16 +42,16 @@ Partial Public Class clsPOS
     Dim autoSyncOriMin As String = WELSALIXAdmin3x.varAutoSyncMin
     Dim autoSyncOriAMPM As String = WELSALIXAdmin3x.varAutoSyncAMPM
 
-    Dim tenderedCalcAction As String = ""
-    Dim cvoucheroffline As New DataTable
-    Dim bulkPayment As Boolean = False
-    Dim paymentTypeBulk As Integer = 0
-    Dim paymentTypeBulkName As String = ""
-    Dim bulk_paygroupuuid As String = ""
-    Dim thirdPartyVoucher As New DataTable
-    Dim ccBankCharges As New DataTable
-    Dim otherExtraCharges As Double = 0
-    Dim autoLogoutAndClose As Boolean = False
+    Public tenderedCalcAction As String = ""
+    Public cvoucheroffline As New DataTable
+    Public bulkPayment As Boolean = False
+    Public paymentTypeBulk As Integer = 0
+    Public paymentTypeBulkName As String = ""
+    Public bulk_paygroupuuid As String = ""
+    Public thirdPartyVoucher As New DataTable
+    Public ccBankCharges As New DataTable
+    Public otherExtraCharges As Double = 0
+    Public autoLogoutAndClose As Boolean = False
 
     '1=cash, 2=cheque, 3=credit card, 4=debit card, 5= redeem
     Public paymentTypes As New List(Of KeyValuePair(Of String, Integer))
@@ -61,12 +61,12 @@ Partial Public Class clsPOS
     Dim tax_cls As New ixlavel.clsTax(db_conn, WELSALIXAdmin3x.varDecimalAllowed)
 
 
-    Dim PDFExported As Boolean = False
+    Public PDFExported As Boolean = False
     Dim todaysReceiptCount As Integer = 0
-    Dim bgStartUpComplete As Boolean = False
-    Dim bgStartUpPettyCashTotal As Double = 0
-    Dim bgStartUpProcess As String = ""
-    Dim fgStartUpComplate As Boolean = False
+    Public bgStartUpComplete As Boolean = False
+    Public bgStartUpPettyCashTotal As Double = 0
+    Public bgStartUpProcess As String = ""
+    Public fgStartUpComplate As Boolean = False
     Public dic_prepaid_item As String = ""
     Public dic_redemption_item As String = ""
     Dim dic_pos_discount_count As Integer = 0
@@ -74,31 +74,31 @@ Partial Public Class clsPOS
     Dim dic_overall_Tax_type As String = ""
     Dim dic_overall_srvc_enabled As Boolean = False
     Dim dic_overall_srvc_txt As String = ""
-    Dim selectedLocation As String = ""
-    Dim selectedTimeSlot As String = ""
+    Public selectedLocation As String = ""
+    Public selectedTimeSlot As String = ""
     Public close2ndTransWindow As Boolean = False
     Public firstRun As Boolean = False
     Public lastUnreadAlert As Integer = 0
 
-    Dim ledComm As Boolean = False
-    Dim ledHoldComm As Boolean = False
-    Dim ledQueue As New List(Of String)
-    Dim ledQueueDisplay1stRow As New List(Of String)
-    Dim ledQueueDisplay2ndRow As New List(Of String)
+    Public ledComm As Boolean = False
+    Public ledHoldComm As Boolean = False
+    Public ledQueue As New List(Of String)
+    Public ledQueueDisplay1stRow As New List(Of String)
+    Public ledQueueDisplay2ndRow As New List(Of String)
     ''' <summary>
     ''' The setting times ten, for example 3 gives 30.
     ''' </summary>
-    Dim ledQueueDisplayRefresh As Integer = WELSALIXAdmin3x.varQmngRefreshT * 10
-    Dim ledQueueManager As New List(Of String)
-    Dim ledCommQueue As Boolean = False
-    Dim reportData As String = ""
-    Dim txt2InsPublic As String = ""
-    Dim receiptSnapshotLoc As String = ""
-    Dim receiptSnapshotName As String = ""
-    Dim isScanner As Boolean = False
-    Dim receiptNoUpdateLock As Boolean = False
-    Dim defaultOtherPaymentType As String = ""
-    Dim haveMissingDataStartup As Boolean = False
+    Public ledQueueDisplayRefresh As Integer = WELSALIXAdmin3x.varQmngRefreshT * 10
+    Public ledQueueManager As New List(Of String)
+    Public ledCommQueue As Boolean = False
+    Public reportData As String = ""
+    Public txt2InsPublic As String = ""
+    Public receiptSnapshotLoc As String = ""
+    Public receiptSnapshotName As String = ""
+    Public isScanner As Boolean = False
+    Public receiptNoUpdateLock As Boolean = False
+    Public defaultOtherPaymentType As String = ""
+    Public haveMissingDataStartup As Boolean = False
 
     Public Sub New()
         ' Display order follows insertion order, and codes are not contiguous: 7 is absent,

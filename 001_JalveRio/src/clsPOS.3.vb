@@ -124,7 +124,7 @@ Partial Public Class clsPOS
         frm2ndDisplay3x.picScfreenImg.Controls.Add(bc)
         frm2ndDisplay3x.picScfreenImg.BringToFront()
 
-        Dim tt As New Thread(AddressOf t)
+        Dim tt As New Thread(Sub() uploadReceiptPDF(receiptNo, posuuid2, pdfpath2))
         tt.Start()
         Return Nothing
     End Function

@@ -645,9 +645,9 @@ Partial Public Class clsPOS
             Try
                 ' A print failure is only recorded as an alert; the order stays saved and the
                 ' method still returns True.
-                Me.print_posuuid(posuuid, disp:=False, copies:=countr, receiptless:=WELSALIXAdmin3x.varReceiptless, QRcode:=False, type:="order", splitPay:=splitPay)
+                Me.print_posuuid(posuuid, False, countr, False, False, "order", splitPay, "")
             Catch ex As Exception
-                alert_dll.insertAlert(, , , "Unable to print receipt, please check printer driver.", ixlavel.clsAlert3x.alertType.PrinterError, WELSALIX3x.currentAdminUUID, , , False)
+                alert_dll.insertAlert("", "", "", "Unable to print receipt, please check printer driver.", ixlavel.clsAlert3x.alertType.PrinterError, WELSALIX3x.currentAdminUUID, "", 1, False)
             End Try
 
         End If

@@ -60,9 +60,9 @@ Partial Public Class clsPOS
         ' invItem_dll receives the same dictionary object, not a copy. If the field here is
         ' reassigned later, invItem_dll keeps the old object unless this assignment is repeated.
         ' The same applies to the other invItem_dll assignments below.
-        invItem_dll.dic_itemuuid_priceuuid_payment_type = dic_itemuuid_priceuuid_payment_type
+        invItem_dll.set_dic_itemuuid_priceuuid_payment_type(dic_itemuuid_priceuuid_payment_type)
         dic_itemuuid_group_option = inventory3x_cls.cache_itemuuid_group_option()
-        invItem_dll.dic_itemuuid_group_option = dic_itemuuid_group_option
+        invItem_dll.set_dic_itemuuid_group_option(dic_itemuuid_group_option)
         inventory3x_cls.cache_catuuid()
         invItem_dll.dic_catuuid_btn = sysDS.Tables("dic_catuuid_btn")
         dic_payment_type_other_pettycash = inventory3x_cls.cache_payment_type_other_pettycash()
@@ -203,7 +203,7 @@ Partial Public Class clsPOS
         getPOSfrm().dtpNewReceiptDate.Value = DateTime.Now
         getPOSfrm().tmrPickUpTime.Enabled = True
 
-        frmPOS25x.layoutPOS()
+        frmPOS25x.layoutPOS(False)
 
         '2016-10-17
         Dim layoutsetting As New clsLayoutSetting(SettingLoc)

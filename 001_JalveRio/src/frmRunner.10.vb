@@ -187,9 +187,9 @@ Partial Public Class frmRunner
             ' The caches are copied in before any item tag or order is built. invItem_dll receives
             ' the same dictionaries that pos_cls holds.
             pos_cls.dic_itemuuid_priceuuid_payment_type = inventory3x_cls.cache_itemuuid_priceuuid_payment_type
-            invItem_dll.dic_itemuuid_priceuuid_payment_type = pos_cls.dic_itemuuid_priceuuid_payment_type
+            invItem_dll.set_dic_itemuuid_priceuuid_payment_type(pos_cls.dic_itemuuid_priceuuid_payment_type)
             pos_cls.dic_itemuuid_group_option = inventory3x_cls.cache_itemuuid_group_option
-            invItem_dll.dic_itemuuid_group_option = pos_cls.dic_itemuuid_group_option
+            invItem_dll.set_dic_itemuuid_group_option(pos_cls.dic_itemuuid_group_option)
             pos_cls.dic_itemuuid_locker_days = inventory3x_cls.cache_itemuuid_locker_days
             pos_cls.dic_auto_pettycash_out = inventory3x_cls.cache_auto_pettycash_out
 

@@ -63,9 +63,8 @@ Partial Public Class frmRunner
         dt.Load(rdr)
         Command.Connection.Close()
         WELSALIXAdmin3x.varImportReceiptList = False
-        ' The worker receives the table loaded above; the connection is already closed at this
-        ' point.
-        dbsync_receipt = New Thread(Sub() syncReceipt(dt))
+        ' The connection is already closed at this point; the worker uploads the receipts.
+        dbsync_receipt = New Thread(Sub() syncReceipt())
         dbsync_receipt.Start()
 
         tSync.Start()

@@ -143,7 +143,7 @@ Partial Public Class frmRunner
             ' next run tries again.
             If send_res = 1 Then
                 ' Passes the subject, the same value the check above compares notice_text against.
-                alert_dll.insertAlert("", "", "", email_content.subject, alertType, WELSALIX3x.currentAdminUUID)
+                alert_dll.insertAlert("", "", "", email_content.subject, alertType, WELSALIX3x.currentAdminUUID, "", 1, False)
             End If
         End If
 
@@ -277,7 +277,7 @@ Partial Public Class frmRunner
             Dim smtp_password_real As String = WELSALIXAdmin3x.varSMTPPassword
             Dim send_res As Integer = email_cls.sendEmail(smtp_host_real, smtp_username_real, smtp_password_real, smtp_port_real, smtp_ssl_real, email_content)
             If send_res = 1 Then
-                alert_dll.insertAlert("", "", "", email_content.subject, alertType, WELSALIX3x.currentAdminUUID)
+                alert_dll.insertAlert("", "", "", email_content.subject, alertType, WELSALIX3x.currentAdminUUID, "", 1, False)
             End If
         End While
         dr.Close()
