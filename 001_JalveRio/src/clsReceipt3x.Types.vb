@@ -4,7 +4,7 @@ Partial Public Class clsReceipt3x
     ''' How a receipt was paid, as the payment form fills it and saveReceipt stores it in
     ''' pos_payment. Strings start as Nothing and amounts as 0.
     ''' </summary>
-    Public Class recptPayment
+    Public Structure recptPayment
         Public payment_type As String
         Public payment_type_name As String
         Public cc_no As String
@@ -24,7 +24,7 @@ Partial Public Class clsReceipt3x
         Public other_amount As Double
         Public ipay88_refno As String
         Public ipay88_transid As String
-    End Class
+    End Structure
 
     ''' <summary>
     ''' Collects the on-hand changes of an updated receipt and writes them to the on-hand cache on

@@ -62,6 +62,7 @@ Partial Public Class clsTcpAPI3x
                 Case proto.getReceiptNOList.ToString : result = getReceiptNOList(fld(0), fld(1), fld(2), fld(3))
                 Case proto.getReceiptDetailviaPosUUID.ToString : result = getReceiptDetailviaPosUUID(fld(0))
                 Case proto.updateHeader.ToString : result = updateHeader(body)
+                Case proto.makeNewOrder.ToString : result = makeNewOrder(body)
                 Case proto.makePayment.ToString, proto.submitPayment.ToString : result = pos_btnCashClick(body)
                 Case proto.printitem.ToString
                     printKitchenItem(fld(0))
@@ -77,6 +78,28 @@ Partial Public Class clsTcpAPI3x
             result = ""
         End Try
         Return command & "(^|^)" & result & "<EOF>"
+    End Function
+
+    ''' <summary>
+    ''' Saves a new unpaid order for the customer named first in the header (body: header, "(^h^)",
+    ''' item records as makePayment takes them) and returns "posuuid~~receipt number".
+    ''' </summary>
+    Private Function makeNewOrder(ByVal msg As String) As String
+        Dim msgArr() As String = Split(msg, "(^h^)")
+        If msgArr.Length < 2 Then Return ""
+        Dim custuuid As String = Split(msgArr(0), "~~")(0)
+        Dim itemArr() As String = splitToItemArr(msgArr(1))
+        Dim itemTags(itemArr.Count - 1) As item_tag
+        For idx As Integer = 0 To itemArr.Count - 1
+            itemTags(idx) = invItem_dll.getItemTag(Split(itemArr(idx), "~~")(0), False, "", False, "")
+        Next
+        Dim itemDS As DataSet = itemarr_to_dataset(itemArr, itemTags)
+        Dim payment As clsReceipt3x.recptPayment = Nothing
+        payment.payment_type = "1"
+        payment.payment_type_name = "Cash"
+        Dim receiptno As String = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
+        Dim posuuid As String = runningReceipt3x.saveReceipt(receiptno, itemDS, itemTags, 0, "", "", "", custuuid, payment, 0, 0, 0, "", Nothing, Nothing, Nothing, "", 0, WELSALIXAdmin3x.varAutoPosStatusOrder)
+        Return posuuid & "~~" & receiptno
     End Function
 
     ''' <summary>
