@@ -1,7 +1,7 @@
 Partial Public Class frmAdmin3x
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmAdmin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmAdmin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TopMost = WELSALIXAdmin3x.varTopMost
         ClearFields()
         If adminuuid <> "" Then
