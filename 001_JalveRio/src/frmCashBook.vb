@@ -1077,7 +1077,7 @@ Public Class frmCashBook
 
         Dim rptDB As New clsReportDB
 
-        strSQL = rptDB.getDataTableSQL("Item Price List")
+        strSQL = rptDB.getDataTableSQL("Item Price List", "", "")
 
         Dim genDB As New genDS(DB)
         genDB.loadTableSQL(sysDS, genDS.databaseType.welsalix, strSQL, "Item Price List")
@@ -1139,10 +1139,10 @@ Public Class frmCashBook
 
         End With
 
-        strSQL = rptDB.getDataTableSQL("Item Option List")
+        strSQL = rptDB.getDataTableSQL("Item Option List", "", "")
         genDB.loadTableSQL(sysDS, genDS.databaseType.welsalix, strSQL, "ItemOptionList")
 
-        strSQL = rptDB.getDataTableSQL("Item Serial List")
+        strSQL = rptDB.getDataTableSQL("Item Serial List", "", "")
         genDB.loadTableSQL(sysDS, genDS.databaseType.welsalix, strSQL, "ItemSerialList")
 
 
@@ -1387,7 +1387,7 @@ Public Class frmCashBook
             Dim genDB As New genDS(DB)
 
             Dim strSQL As String
-            strSQL = rptDB.getDataTableSQL("Tax Code List")
+            strSQL = rptDB.getDataTableSQL("Tax Code List", "", "")
             genDB.loadTableSQL(sysDS, genDS.databaseType.welsalix, strSQL, "TaxCodeList")
 
             ' The tax code cell stores taxcodeuuid but displays taxcode.

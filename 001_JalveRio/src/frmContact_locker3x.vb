@@ -304,11 +304,11 @@ Public Class frmContact_locker3x
                         contactPhone = contact_dll.getPhoneNumber(contactDTR("comname"))
                         Dim apiStr As String = ""
                         If WELSALIXAdmin3x.varuseISMS Then apiStr = "isms.com.my" Else If WELSALIXAdmin3x.varuseXpressWaiterApp Then apiStr = "XW Gateway"
-                        campaignid = ismscls.insertCampaign(msgHeader, contactPhone, msg, msgType, apiStr)
+                        campaignid = ismscls.insertCampaign(msgHeader, contactPhone, msg, msgType, apiStr, "", "", False, DateTime.MinValue, 0, "")
 
                         Dim errStr As String = ""
 
-                        sendingSMS = New System.Threading.Thread(Sub() ismscls.SendSMS(campaignid, contactPhone, contactDTR("customeruuid"), msg, msgHeader, msgType, , , , WELSALIXAdmin3x.variSMSUserAgreement))
+                        sendingSMS = New System.Threading.Thread(Sub() ismscls.SendSMS(campaignid, contactPhone, contactDTR("customeruuid"), msg, msgHeader, msgType, False, DateTime.MinValue, 0, WELSALIXAdmin3x.variSMSUserAgreement))
                         sendingSMS.Start()
                     End If
                 End If
