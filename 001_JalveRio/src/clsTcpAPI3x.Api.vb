@@ -7,7 +7,8 @@ Partial Public Class clsTcpAPI3x
     ''' reads as command, "(^|^)", body, "&lt;EOF&gt;"; a header may carry a tag before "@". Body
     ''' fields are split on "~~" in the order of the handler's parameters (queue messages keep
     ''' their "(^v^)" fields). The reply is command, "(^|^)", the handler's text and "&lt;EOF&gt;",
-    ''' the form getDataTable reads; a command this side does not serve gets an empty body.
+    ''' the form getDataTable reads. Queue requests go to queueMsg; a command this side does not
+    ''' serve gets an empty body.
     ''' </summary>
     Public Function apiMsg(ByVal msg As String) As String
         Dim raw As String = If(msg, "")
@@ -72,7 +73,7 @@ Partial Public Class clsTcpAPI3x
                 Case proto.setQueueInsertForCall.ToString : result = setQueueInsert(body, True)
                 Case proto.getReport.ToString : result = getReportFromRDL(fld(0), fld(1))
                 Case Else
-                    result = ""
+                    result = If(queueMsg(command, body), "")
             End Select
         Catch ex As Exception
             result = ""
