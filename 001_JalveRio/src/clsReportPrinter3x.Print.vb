@@ -106,6 +106,19 @@ Partial Public Class clsReportPrinter3x
         Dim printFont As System.Drawing.Font = prt_font
         prt_pageNo += 1
 
+        ' Mono's printer graphics (libgdiplus) clips text drawn in a layout rectangle, so on Mono a
+        ' printed page is drawn on a 200 dpi picture that then goes to the printer whole.
+        Dim pe As PrintPageEventArgs = e
+        Dim pageBmp As Bitmap = Nothing
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not printDoc.PrintController.IsPreview Then
+            pageBmp = New Bitmap(e.PageBounds.Width * 2, e.PageBounds.Height * 2)
+            pageBmp.SetResolution(100, 100)
+            Dim g As Graphics = Graphics.FromImage(pageBmp)
+            g.Clear(Color.White)
+            g.ScaleTransform(2, 2)
+            pe = New PrintPageEventArgs(g, e.MarginBounds, e.PageBounds, e.PageSettings)
+        End If
+
         Dim page As PdfPage = pdf_document.AddPage()
         page.Width = XUnit.FromPoint(e.PageBounds.Width * pdf_scale)
         page.Height = XUnit.FromPoint(e.PageBounds.Height * pdf_scale)
@@ -113,28 +126,33 @@ Partial Public Class clsReportPrinter3x
         pdf_tf = New XTextFormatter(pdf_gfx)
 
         For Each ln As String In prt_header
-            drawDef(mx, nextY, ln.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, e, printFont, straightline_col, prt_margin)
+            drawDef(mx, nextY, ln.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, pe, printFont, straightline_col, prt_margin)
         Next
 
         ' The footer goes under the body on every page, so the body stops where the footer still fits.
         Dim prt_footer() As String = If(g_pagefooterToPrint = "", New String() {}, Split(g_pagefooterToPrint, vbCrLf))
         Dim footerHeight As Integer = 0
         For Each ln As String In prt_footer
-            If Not ln.StartsWith("~~") Then footerHeight += e.Graphics.MeasureString(If(ln = "", " ", ln), printFont).Height
+            If Not ln.StartsWith("~~") Then footerHeight += pe.Graphics.MeasureString(If(ln = "", " ", ln), printFont).Height
         Next
         Dim pageBottom As Integer = e.PageBounds.Height - 20 - footerHeight
         Dim drawn As Integer = 0
         While peekableReader.PeekLine <> ""
             If nextY >= pageBottom And drawn > 0 Then Exit While
-            drawDef(mx, nextY, peekableReader.ReadLine.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, e, printFont, straightline_col, prt_margin)
+            drawDef(mx, nextY, peekableReader.ReadLine.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, pe, printFont, straightline_col, prt_margin)
             drawn += 1
         End While
 
         For Each ln As String In prt_footer
-            drawDef(mx, nextY, ln.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, e, printFont, straightline_col, prt_margin)
+            drawDef(mx, nextY, ln.Replace("~~page count~~", prt_pageNo.ToString), columnssize, alignDef, pe, printFont, straightline_col, prt_margin)
         Next
 
         pdf_gfx.Dispose()
+        If pageBmp IsNot Nothing Then
+            pe.Graphics.Dispose()
+            e.Graphics.DrawImage(pageBmp, e.PageBounds)
+            pageBmp.Dispose()
+        End If
         e.HasMorePages = peekableReader.PeekLine <> ""
     End Sub
 
