@@ -109,6 +109,8 @@ Partial Public Class clsPOS
         Dim offlineVoucherDetail As Double = calcOfflineVoucher(cvoucheroffline, frmPOS25x.posReceipt.grandTotal)
         Dim thirdPartyVoucherDetail As Double = calc3rdPartyVoucher(thirdPartyVoucher, frmPOS25x.posReceipt.grandTotal)
         Dim autoPettyCashOut As New Stack(Of String)
+        Dim updating As Boolean = posuuid <> ""
+        Dim creditUsed As Boolean = nrecptPayments.payment_type = "9" Or POStbl.Select("itemuuid = '" & Replace(dic_prepaid_item, "'", "''") & "'").Length > 0
 
         If getPOSfrm.btnPosStatus.Tag Is Nothing OrElse getPOSfrm.btnPosStatus.Tag = "" OrElse getPOSfrm.btnPosStatus.Tag = "None" OrElse getPOSfrm.btnPosStatus.Tag = "Pending" Then
             getPOSfrm.btnPosStatus.Tag = If(WELSALIXAdmin3x.varAutoPosStatusCash <> "", WELSALIXAdmin3x.varAutoPosStatusCash, "None")
@@ -127,10 +129,6 @@ Partial Public Class clsPOS
                                           getPOSfrm.dtpAlert1.Value, getPOSfrm.dtpAlert2.Value, getPOSfrm.dtpAlert3.Value, headerSelected, frmPOS25x.posReceipt.transRemark,
                                           offlineVoucherDetail, bankChargesValue, thirdPartyVoucherDetail, autoPettyCashOut, frmPOS25x.rcpPayment.tourismTax, tourismTaxType,
                                           tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, Val(frmPOS25x.btnPager.Text), change)
-                If Not cust = "" Then
-                    If nrecptPayments.payment_type = "9" Then pos_cls.reverseDeductCustomerCreditBalance(posuuid, cust)
-                    pos_cls.reverseDeductCustomerRedeemBalance(posuuid, cust)
-                End If
             Else
                 frmPOS25x.posReceipt.receiptno = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
                 posuuid = runningReceipt3x.saveReceipt(frmPOS25x.posReceipt.receiptno, POSds, ItemArrStr, tendered, "", "",
@@ -161,9 +159,10 @@ Partial Public Class clsPOS
                 cntObj.updateCreditBalance(refundRedeemPoint * -1, cust, "Deduct", "Refund Credit - " & frmPOS25x.posReceipt.receiptno)
             End If
             If Not cust = "" Then
-                If nrecptPayments.payment_type = "9" Or POStbl.Select("itemuuid = '" & Replace(dic_prepaid_item, "'", "''") & "'").Length > 0 Then
-                    pos_cls.deductCustomerCreditBalance(posuuid, cust, POStbl)
-                End If
+                ' An updated receipt's earlier deduction is reversed first, so only this version counts.
+                If updating And creditUsed Then pos_cls.reverseDeductCustomerCreditBalance(posuuid, cust)
+                If creditUsed Then pos_cls.deductCustomerCreditBalance(posuuid, cust, POStbl)
+                If updating Then pos_cls.reverseDeductCustomerRedeemBalance(posuuid, cust)
                 pos_cls.deductCustomerRedeemBalance(cust, posuuid, POStbl)
                 pos_cls.recordAffiliateTrans(cust, posuuid, POStbl, paxStr)
             End If
@@ -242,7 +241,7 @@ Partial Public Class clsPOS
         ccBankCharges.Rows.Clear()
         otherExtraCharges = 0
         clear(showTransform)
-        getPOSfrm.txtReceiptNo.Text = ""
+        getPOSfrm.txtReceiptNo.Text = WELSALIXAdmin3x.varPrefix & runningReceiptNo
         If skipClearTable = False Then
             frmPOS25x.rcpPayment.tableNo = 0
             frmPOS25x.tsLblTable.Text = ""
