@@ -481,12 +481,12 @@ Partial Public Class frmPayment3x
 
                 receiptUUID = runningReceipt3x.saveReceipt(receiptNo, Nothing, Nothing, Math.Abs(Val(txtDebt.Text)), "", "", "", contactUUID, payment, 0, 0, 0, "", Nothing, Nothing, Nothing, "", 0, "", False, Nothing, Nothing, Nothing, "", "")
 
-                pos_cls.insertpettycash(Math.Abs(Val(txtDebt.Text)), receiptUUID, receiptNo, contactUUID)
+                pos_cls.insertpettycash(Math.Abs(Val(txtDebt.Text)), receiptUUID, receiptNo, contactUUID, False)
             Else
                 receiptUUID = runningReceipt3x.saveReceipt(receiptNo, Nothing, Nothing, Val(Me.txtPayDebt.Text), "", "", "", contactUUID, payment, 0, 0, 0, "", Nothing, Nothing, Nothing, "", 0, "", False, Nothing, Nothing, Nothing, "", "")
                 ' Petty cash gets the amount rounded to 2 decimals, while the receipt gets the
                 ' amount as typed.
-                pos_cls.insertpettycash(Val(paidAmt), receiptUUID, receiptNo, contactUUID)
+                pos_cls.insertpettycash(Val(paidAmt), receiptUUID, receiptNo, contactUUID, False)
             End If
             ' The debt receipt becomes lastPOSuuid.
             lastPOSuuid = receiptUUID

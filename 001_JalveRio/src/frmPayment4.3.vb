@@ -19,7 +19,7 @@ Partial Public Class frmPayment4
 
         ' The second display is only touched in dual-screen mode; there its QR image and panel are
         ' cleared so the customer no longer sees the code.
-        If varDualScreen Then
+        If WELSALIXAdmin3x.varDualScreen Then
             frm2ndDisplay3x.pbAlipay.ImageLocation = ""
             frm2ndDisplay3x.tlpAlipay.Visible = False
         End If
