@@ -39,10 +39,6 @@ Partial Public Class frmTransInfo4x
             If lbl IsNot Nothing Then lbl.Text = pair(1)
         Next
         chkSaveTransContactIfNotExists.Checked = WELSALIXAdmin3x.varSaveTransContactIfNotExists
-        ' Payment buttons are for a sale not paid yet, i.e. when the form only shows the figures.
-        btnCash.Enabled = checkingOnly : btnExact.Enabled = checkingOnly : btnOrder.Enabled = checkingOnly
-        btnOther.Enabled = checkingOnly : btnNewTendered.Enabled = checkingOnly
-        txtTendered.Enabled = checkingOnly
         lblTimerLeft.Text = ""
         If WELSALIXAdmin3x.varTransInfoCloseTimer > 0 And Not checkingOnly Then timerClose.Interval = 1000 : timerClose.Start()
         loadingForm = False
@@ -251,6 +247,8 @@ Partial Public Class frmTransInfo4x
     End Sub
 
     Private Sub btnPaymentHist_Click(sender As Object, e As EventArgs) Handles btnPaymentHist.Click
+        frmPaymentHistory.posuuid = posuuid
+        frmPaymentHistory.receiptNo = pReceipt.receiptno
         frmPaymentHistory.ShowDialog()
     End Sub
 
