@@ -11,11 +11,11 @@ Public Class InventoryItem
     ''' The key is itemuuid concatenated with priceuuid. A key's presence marks the price as
     ''' recurring.
     ''' </summary>
-    Dim dic_itemuuid_priceuuid_payment_type As Dictionary(Of String, Integer)
+    Public dic_itemuuid_priceuuid_payment_type As Dictionary(Of String, Integer)
     ''' <summary>
     ''' Maps an itemuuid to its optional group count. An absent key counts as 0.
     ''' </summary>
-    Dim dic_itemuuid_group_option As Dictionary(Of String, Integer)
+    Public dic_itemuuid_group_option As Dictionary(Of String, Integer)
     Public dic_unituuid_unitname As Dictionary(Of String, String)
     Public dic_taxcodeuuid_taxcode As Dictionary(Of String, String)
     Public dic_catuuid_btn As DataTable

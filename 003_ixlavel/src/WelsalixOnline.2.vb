@@ -88,7 +88,7 @@ Partial Public Class WelsalixOnline
         Return varWELSALIXLink
     End Function
 
-    Dim dicAdminAll As New Dictionary(Of String, Object)
+    Public dicAdminAll As New Dictionary(Of String, Object)
 
     ''' <summary>
     ''' Permission codes are opaque strings of different lengths, such as "12" and "20130531401".
