@@ -162,7 +162,7 @@ Partial Public Class clsReportPrinter3x
         Try
             If varGeneratePDFReport = True And pdf_document.PageCount > 0 Then
                 pdf_document.Save(SettingLoc & "temp_pdf_file.pdf")
-                pos_cls.PDFExported = True
+                If pos_cls IsNot Nothing Then pos_cls.PDFExported = True
             End If
         Catch ex As Exception
             MsgBox("PDF export error: " & ex.Message)
