@@ -2,7 +2,6 @@
 ' (with an auto-filter row, find box, caption and footer around it) and raises the grid events from the DataGridView's.
 Imports System.ComponentModel
 Imports System.Drawing
-Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Reflection
 Imports DevExpress.Data
@@ -1163,45 +1162,57 @@ Namespace DevExpress.XtraGrid.Views.Grid
             File.WriteAllText(filePath, sb.ToString(), System.Text.Encoding.UTF8)
         End Sub
 
-        ''' <summary>Shows the rows as a printable table in WinForms' print preview dialog.</summary>
+        ''' <summary>Lays the shown rows and visible columns out as table pages (A4, landscape when wide) and hands
+        ''' them to the printing stand-in: its preview window, a PDF beside it, and Print to the machine's printer.</summary>
         Public Sub ShowPrintPreview()
             Dim cols As List(Of GridColumn) = ExportColumns()
+            Dim title As String = If(m_viewCaption <> "", m_viewCaption, If(Name <> "", Name, "Grid"))
+            Dim total As Integer = Math.Max(1, cols.Sum(Function(c) Math.Max(20, c.Width)))
+            Dim landscape As Boolean = total > 700
+            Dim pw As Double = If(landscape, 842, 595), ph As Double = If(landscape, 595, 842)
+            Const margin As Double = 36, lineH As Double = 14, fontSize As Double = 8
+            Dim sc As Double = (pw - 2 * margin) / total
+            Dim pages As New List(Of DevExpress.XtraPrinting.PrintedPage)
+            Dim page As DevExpress.XtraPrinting.PrintedPage = Nothing
+            Dim y As Double = 0
+            Dim addRow As Action(Of Func(Of GridColumn, String), Boolean) =
+                Sub(txt, bold)
+                    Dim x As Double = margin
+                    For Each c As GridColumn In cols
+                        Dim w As Double = Math.Max(20, c.Width) * sc
+                        Dim tc As TypeCode = Type.GetTypeCode(If(FieldType(c.FieldName), GetType(String)))
+                        page.Items.Add(New DevExpress.XtraPrinting.PageItem() With {.X = x + 1, .Y = y, .W = w - 2, .H = lineH, .Text = txt(c),
+                            .FontSize = fontSize, .Bold = bold, .Align = If(tc >= TypeCode.SByte AndAlso tc <= TypeCode.Decimal, 2, 0)})
+                        x += w
+                    Next
+                    y += lineH
+                End Sub
             Dim h As Integer = 0
-            Using doc As New PrintDocument(), dlg As New PrintPreviewDialog()
-                doc.DocumentName = If(m_viewCaption <> "", m_viewCaption, Name)
-                AddHandler doc.BeginPrint, Sub(s, e) h = 0
-                AddHandler doc.PrintPage,
-                    Sub(s As Object, e As PrintPageEventArgs)
-                        Dim f As Font = Control.DefaultFont
-                        Dim bf As New Font(f, FontStyle.Bold)
-                        Dim total As Integer = Math.Max(1, cols.Sum(Function(c) c.Width))
-                        Dim sc As Double = e.MarginBounds.Width / total
-                        Dim y As Single = e.MarginBounds.Top
-                        Dim lh As Single = f.GetHeight(e.Graphics) + 4
-                        Dim drawRow As Action(Of Func(Of GridColumn, String), Font) =
-                            Sub(txt, ft)
-                                Dim x As Single = e.MarginBounds.Left
-                                For Each c As GridColumn In cols
-                                    Dim w As Single = CSng(c.Width * sc)
-                                    e.Graphics.DrawString(txt(c), ft, Brushes.Black, New RectangleF(x, y, w - 2, lh))
-                                    x += w
-                                Next
-                                y += lh
-                            End Sub
-                        drawRow(Function(c) c.GetTextCaption(), bf)
-                        e.Graphics.DrawLine(Pens.Black, e.MarginBounds.Left, y, e.MarginBounds.Right, y)
-                        While h < RowCount AndAlso y + lh <= e.MarginBounds.Bottom
-                            Dim hh As Integer = h
-                            drawRow(Function(c) GetRowCellDisplayText(hh, c), f)
-                            h += 1
-                        End While
-                        e.HasMorePages = h < RowCount
-                    End Sub
-                dlg.Document = doc
-                dlg.Width = 900
-                dlg.Height = 700
-                dlg.ShowDialog()
-            End Using
+            Do
+                page = New DevExpress.XtraPrinting.PrintedPage(pw, ph)
+                pages.Add(page)
+                y = margin
+                page.Items.Add(New DevExpress.XtraPrinting.PageItem() With {.X = margin, .Y = y, .W = pw - 2 * margin, .H = 18, .Text = title, .FontSize = 11, .Bold = True})
+                y += 22
+                addRow(Function(c) c.GetTextCaption(), True)
+                page.Items.Add(New DevExpress.XtraPrinting.PageItem() With {.Kind = "line", .X = margin, .Y = y, .W = pw - 2 * margin, .H = 0})
+                y += 2
+                While h < RowCount AndAlso y + lineH <= ph - margin
+                    Dim hh As Integer = h
+                    addRow(Function(c) GetRowCellDisplayText(hh, c), False)
+                    h += 1
+                End While
+            Loop While h < RowCount
+            Try
+                Dim pdf As String = Path.Combine(Path.GetTempPath(), String.Join("_", title.Split(Path.GetInvalidFileNameChars())) & ".pdf")
+                DevExpress.XtraPrinting.PdfPageWriter.Write(pages, pdf, title)
+                Using f As New DevExpress.XtraPrinting.Preview.PrintPreviewFormEx()
+                    f.ShowPages(pages, pdf, Sub() DevExpress.XtraPrinting.GdiPagePainter.PrintPages(pages, "", title))
+                    f.ShowDialog()
+                End Using
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Print Preview", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
         End Sub
 
         ' ================= DataGridView events =================
