@@ -53,8 +53,15 @@ Namespace DevExpress.XtraTreeList
             AddHandler _view.NodeMouseDoubleClick, Sub(s, e) If e.Button = MouseButtons.Left Then BeginEditNode(e.Node)
             AddHandler _view.KeyDown, Sub(s, e) If e.KeyCode = Keys.F2 AndAlso _view.SelectedNode IsNot Nothing Then BeginEditNode(_view.SelectedNode)
             AddHandler _find.TextChanged, Sub(s, e) RefreshView()
-            AddHandler _view.AfterExpand, Sub(s, e) If Not _focusing Then DrawIndicators()
-            AddHandler _view.AfterCollapse, Sub(s, e) If Not _focusing Then DrawIndicators()
+            AddHandler _view.AfterExpand, Sub(s, e) NodeToggled(e.Node, True)
+            AddHandler _view.AfterCollapse, Sub(s, e) NodeToggled(e.Node, False)
+        End Sub
+
+        ''' <summary>The user opened or closed a node: it stays so when the tree is shown again.</summary>
+        Private Sub NodeToggled(tn As TreeNode, expanded As Boolean)
+            If _focusing Then Return
+            CType(tn.Tag, TreeListNode).Expanded = expanded
+            DrawIndicators()
         End Sub
 
         Friend Sub ShowFindPanel(show As Boolean)
@@ -135,8 +142,14 @@ Namespace DevExpress.XtraTreeList
             Set(value As TreeListNode)
                 If value Is _focused Then Return
                 _focused = value
+                Dim parent As TreeListNode = If(value Is Nothing, Nothing, value.ParentNode)
+                While parent IsNot Nothing
+                    parent.Expanded = True
+                    parent = parent.ParentNode
+                End While
                 _focusing = True
                 _view.SelectedNode = If(value Is Nothing, Nothing, value.View)
+                DrawIndicators()
                 _focusing = False
                 RaiseEvent FocusedNodeChanged(Me, New FocusedNodeChangedEventArgs(value))
             End Set
