@@ -16,7 +16,6 @@ Namespace DevExpress.XtraGrid
         Public Property SummaryType As SummaryItemType = SummaryItemType.None
         Public Property FieldName As String = ""
         Public Property DisplayFormat As String = ""
-        Public Property Tag As Object
 
         ''' <summary>The summary over the rows the view shows now.</summary>
         Public ReadOnly Property SummaryValue As Object
@@ -107,7 +106,7 @@ Namespace DevExpress.XtraGrid
                 Add(n)
             Next
         End Sub
-        Public Function FindByRelation(ByVal relationName As String) As GridLevelNode
+        Friend Function FindByRelation(ByVal relationName As String) As GridLevelNode
             For Each n As GridLevelNode In Me
                 If String.Equals(n.RelationName, relationName, StringComparison.OrdinalIgnoreCase) Then Return n
             Next
@@ -255,12 +254,6 @@ Namespace DevExpress.XtraGrid
         End Property
 
         Public ReadOnly Property DefaultView As BaseView
-            Get
-                Return MainView
-            End Get
-        End Property
-
-        Public ReadOnly Property FocusedView As BaseView
             Get
                 Return MainView
             End Get

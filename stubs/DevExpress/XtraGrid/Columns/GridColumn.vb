@@ -112,7 +112,6 @@ Namespace DevExpress.XtraGrid.Columns
         Public Property GroupIndex As Integer = -1
         Public Property ShowButtonMode As ShowButtonModeEnum = ShowButtonModeEnum.Default
         Public Property MaxWidth As Integer
-        Public Property MinWidth As Integer = 20
 
         Public ReadOnly Property View As ColumnView
             Get
@@ -302,14 +301,7 @@ Namespace DevExpress.XtraGrid.Columns
             Return Nothing
         End Function
 
-        Public Function ColumnByName(ByVal name As String) As GridColumn
-            For Each c As GridColumn In Me
-                If String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase) Then Return c
-            Next
-            Return Nothing
-        End Function
-
-        Public Function AddField(ByVal fieldName As String) As GridColumn
+        Friend Function AddField(ByVal fieldName As String) As GridColumn
             Dim c As New GridColumn() With {.FieldName = fieldName, .Name = "col" & fieldName}
             Add(c)
             Return c

@@ -57,11 +57,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             Next
             m_view.ApplyFilter()
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_view.Columns.Where(Function(c) c.FilterInfo.FilterString <> "").Count()
-            End Get
-        End Property
     End Class
 
     Public Class ColumnEventArgs
@@ -132,11 +127,6 @@ Namespace DevExpress.XtraGrid.Views.Base
             Me.Appearance = appearance
         End Sub
         Public ReadOnly Property Cache As GraphicsCache
-        Public ReadOnly Property Graphics As Graphics
-            Get
-                Return Cache?.Graphics
-            End Get
-        End Property
         Public ReadOnly Property Bounds As Rectangle
         Public ReadOnly Property Appearance As AppearanceObject
         Public Property Handled As Boolean
@@ -178,7 +168,6 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Public Property Name As String = ""
         Public Property LevelName As String = ""
-        Public Property Tag As Object
 
         Public Event Click As EventHandler
         Public Event DoubleClick As EventHandler

@@ -50,7 +50,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private m_autoFilter, m_footer, m_caption, m_autoHeight, m_evenRow As Boolean
         Private m_autoWidth As Boolean = True
         Private m_indicator As Boolean = True
-        Private m_headers As Boolean = True
         Private m_newRow As NewItemRowPosition = NewItemRowPosition.None
         Public Property ShowGroupPanel As Boolean = True
         Public Property EnableAppearanceOddRow As Boolean
@@ -111,14 +110,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End Get
             Set(ByVal value As Boolean)
                 SetValue(m_indicator, value)
-            End Set
-        End Property
-        Public Property ShowColumnHeaders As Boolean
-            Get
-                Return m_headers
-            End Get
-            Set(ByVal value As Boolean)
-                SetValue(m_headers, value)
             End Set
         End Property
         Public Property NewItemRowPosition As NewItemRowPosition
@@ -330,7 +321,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
     End Class
 
     ''' <summary>Paints a column header: background, caption, and the inner elements (sort glyph …) it carries.</summary>
-    Public Class HeaderPainter
+    Friend Class HeaderPainter
         Inherits ObjectPainter
         Public Overrides Sub DrawObject(ByVal e As ObjectInfoArgs)
             Dim h As HeaderObjectInfoArgs = TryCast(e, HeaderObjectInfoArgs)
@@ -440,16 +431,6 @@ Namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         Public Property HitTest As GridHitTest = GridHitTest.None
         Public Property RowHandle As Integer = DevExpress.XtraGrid.GridControl.InvalidRowHandle
         Public Property Column As GridColumn
-        Public ReadOnly Property InRow As Boolean
-            Get
-                Return HitTest = GridHitTest.Row OrElse HitTest = GridHitTest.RowCell OrElse HitTest = GridHitTest.RowIndicator
-            End Get
-        End Property
-        Public ReadOnly Property InRowCell As Boolean
-            Get
-                Return HitTest = GridHitTest.RowCell
-            End Get
-        End Property
     End Class
 
 End Namespace

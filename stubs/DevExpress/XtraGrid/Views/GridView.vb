@@ -69,11 +69,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             OptionsCustomization = New GridOptionsCustomization() With {.Owner = Me}
         End Sub
 
-        Public Sub New(ByVal grid As GridControl)
-            Me.New()
-            GridControl = grid
-        End Sub
-
         Public ReadOnly Property OptionsView As GridOptionsView
         Public ReadOnly Property OptionsSelection As GridOptionsSelection
         Public ReadOnly Property OptionsCustomization As GridOptionsCustomization
@@ -109,7 +104,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Event RowCellStyle(ByVal sender As Object, ByVal e As RowCellStyleEventArgs)
         Public Event ShowFilterPopupCheckedListBox(ByVal sender As Object, ByVal e As FilterPopupCheckedListBoxEventArgs)
         Public Event MasterRowExpanded(ByVal sender As Object, ByVal e As CustomMasterRowEventArgs)
-        Public Event MasterRowCollapsed(ByVal sender As Object, ByVal e As CustomMasterRowEventArgs)
         Public Event StartSorting As EventHandler
         Public Event EndSorting As EventHandler
         Public Event StartGrouping As EventHandler
@@ -228,7 +222,6 @@ Namespace DevExpress.XtraGrid.Views.Grid
             g.MultiSelect = OptionsSelection.MultiSelect AndAlso Not UseCheckBoxes
             g.RowHeadersVisible = OptionsView.ShowIndicator
             g.RowHeadersWidth = If(m_indicatorWidth > 4, m_indicatorWidth, 20)
-            g.ColumnHeadersVisible = OptionsView.ShowColumnHeaders
             g.AutoSizeRowsMode = If(OptionsView.RowAutoHeight, DataGridViewAutoSizeRowsMode.AllCells, DataGridViewAutoSizeRowsMode.None)
             g.DefaultCellStyle.WrapMode = If(OptionsView.RowAutoHeight, DataGridViewTriState.True, DataGridViewTriState.False)
             g.AllowUserToOrderColumns = OptionsCustomization.AllowColumnMoving
@@ -1062,11 +1055,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
             If Not gone Then Return
             ShowFocusedDetail()
-            RaiseEvent MasterRowCollapsed(Me, New CustomMasterRowEventArgs(rowHandle, Math.Max(relationIndex, 0)))
             If m_dgv IsNot Nothing AndAlso rowHandle >= 0 AndAlso rowHandle < m_dgv.RowCount Then m_dgv.InvalidateRow(rowHandle)
         End Sub
 
-        Public Function GetMasterRowExpanded(ByVal rowHandle As Integer) As Boolean
+        Friend Function GetMasterRowExpanded(ByVal rowHandle As Integer) As Boolean
             Dim keyRow As Object = RowKey(rowHandle)
             Return keyRow IsNot Nothing AndAlso m_details.Keys.Any(Function(k) k.Item1 Is keyRow)
         End Function
