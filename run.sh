@@ -4,7 +4,10 @@
 #   on free ports of 127.0.0.1, gives the install folder what an installer would (tests/TryLauncher install:
 #   settings file, SQL login, local-database marker, backup task), then runs the program under Mono
 #   (under Xvfb when there is no DISPLAY). The install folder is the program's own c:\bmo\ (/bmo under MONO_IOMAP).
-# Usage: ./run.sh            Stand-in logs: /bmo/logs/
+# Usage: ./run.sh            the program, to its login screen
+#        ./run.sh FORM       the try launcher instead: the same start, then FORM (frmPOS25x, MDIAccounting,
+#                            frmAttendanceClock3x ...) opened past the licence gate as the try user "try" (password "try")
+# Stand-in logs: /bmo/logs/
 set -euo pipefail
 ROOT="$(cd "$(dirname "$0")" && pwd)"
 cd "$ROOT"
@@ -65,8 +68,10 @@ PIDS+=($!)
 wait_listening "$DATA/logs/webservice.log" "${PIDS[-1]}" "web service stand-in"
 head -1 "$DATA/logs/webservice.log"
 
+RUN=(mono "$EXE")
+[ $# -gt 0 ] && RUN=(mono "$TRY" "$1" "$INSTALL")
 if [ -n "${DISPLAY:-}" ]; then
-  mono "$EXE"
+  "${RUN[@]}"
 else
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$EXE"
+  xvfb-run -a -s "-screen 0 1280x1024x24" "${RUN[@]}"
 fi
