@@ -22,7 +22,7 @@ Partial Public Class frmContactList
     Friend WithEvents chkEnableVehicle As System.Windows.Forms.CheckBox
 
     ''' <summary>
-    ''' With an empty customeruuid the full list is loaded by threadFillContact on another thread
+    ''' With an empty customeruuid the full list is loaded by fillContactToGV on another thread
     ''' and this function returns Nothing. With a customeruuid it returns that contact's row at
     ''' once.
     ''' </summary>
@@ -262,7 +262,7 @@ Partial Public Class frmContactList
         End If
 
         ' Contacts with no branch set stay visible along with those of the current branch.
-        If ElriZo3x.varDisplayCurrentBranchCust = True Then where_clause += " and (c.branchuuid is null or c.branchuuid = '' or c.branchuuid = '" & WELSALIX3x.currentBranchUUID & "') "
+        If WELSALIXAdmin3x.varDisplayCurrentBranchCust = True Then where_clause += " and (c.branchuuid is null or c.branchuuid = '' or c.branchuuid = '" & WELSALIX3x.currentBranchUUID & "') "
 
         'Only Display data which assign to user who login if user's usertype is not admin
         Dim adType As String = WELSALIX3x.getUserTypeFromAdminID(WELSALIX3x.currentAdminID)
@@ -276,7 +276,7 @@ Partial Public Class frmContactList
             SplashScreenManager.ShowForm(Me, GetType(WaitForm), True, True, False)
             tLoadingContactList.Enabled = True
 
-            Dim thrd1 As New Threading.Thread(AddressOf threadFillContact)
+            Dim thrd1 As New Threading.Thread(Sub() fillContactToGV(field_to_select, join_clause, where_clause, select_clause, "", ""))
             thrd1.Start()
         Else
             rtable = fillContactToGV(field_to_select, join_clause, where_clause, select_clause, "", customeruuid)

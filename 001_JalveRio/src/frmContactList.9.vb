@@ -454,21 +454,21 @@ Partial Public Class frmContactList
         ' the user makes are written to the layout.
         If fillingContact = True Then Exit Sub
         Dim settingLayout As New clsLayoutSetting(SettingLoc)
-        settingLayout.saveLayout(gvContact, visColumn_type.contactList)
+        settingLayout.saveLayout(gvContact, clsLayoutSetting.GridName.ContactList)
     End Sub
 
     Private Sub gvContact_ColumnWidthChanged(sender As Object, e As DevExpress.XtraGrid.Views.Base.ColumnEventArgs) Handles gvContact.ColumnWidthChanged
         If fillingContact = True Then Exit Sub
 
         Dim settingLayout As New clsLayoutSetting(SettingLoc)
-        settingLayout.saveLayout(gvContact, visColumn_type.contactList)
+        settingLayout.saveLayout(gvContact, clsLayoutSetting.GridName.ContactList)
     End Sub
     Private Sub resetColumns()
         ' fillingContact is raised so the column events fired by layoutContactGV do not save again
         ' the layout that was just deleted.
         fillingContact = True
         Dim settingLayout As New clsLayoutSetting(SettingLoc)
-        settingLayout.deleteLayout(gvContact, visColumn_type.contactList)
+        settingLayout.deleteLayout(gvContact, clsLayoutSetting.GridName.ContactList)
         gcContact.SuspendLayout()
         layoutContactGV()
         gcContact.ResumeLayout()

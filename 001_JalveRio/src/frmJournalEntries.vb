@@ -5,7 +5,7 @@ Public Class frmJournalEntries
     Dim ttlNett As Double = 0
 
     Private Sub frmJournalEntries_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.TopMost = varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
 
         ' A non-empty selectedJE, set before the form loads, opens that voucher for editing.
         If selectedJE <> "" Then
@@ -292,17 +292,17 @@ Public Class frmJournalEntries
         je.description = txtJDesc.Text.Replace(Chr(13) & Chr(10), Chr(10))
         je.refno = txtLedgerRefNo.Text
         je.refdate = dtpJDate.Value
-        je.branchuuid = currentBranchUUID
+        je.branchuuid = WELSALIX3x.currentBranchUUID
         je.tax_rate = 0
         je.tax_type = ""
         je.updateon = Now
         je.inserton = Now
-        je.insertby = currentAdminID
+        je.insertby = WELSALIX3x.currentAdminID
         je.totalamount = ttlNett
 
         je = je_cls.saveJE(je)
 
-        Dim acctg As New clsAccounting(SettingLoc, varServerIP, varServerPort, varServerUser, varServerPwd, varServerDBName)
+        Dim acctg As New clsAccounting(SettingLoc, WELSALIXAdmin3x.varServerIP, WELSALIXAdmin3x.varServerPort, WELSALIXAdmin3x.varServerUser, WELSALIXAdmin3x.varServerPwd, WELSALIXAdmin3x.varServerDBName)
 
         For Each dr As DataRow In dt.Rows
             If dr.RowState <> DataRowState.Deleted Then
@@ -375,17 +375,17 @@ Public Class frmJournalEntries
         je.description = txtJDesc.Text.Replace(Chr(13) & Chr(10), Chr(10))
         je.refno = txtLedgerRefNo.Text
         je.refdate = dtpJDate.Value
-        je.branchuuid = currentBranchUUID
+        je.branchuuid = WELSALIX3x.currentBranchUUID
         je.tax_rate = 0
         je.tax_type = ""
         je.updateon = Now
         je.inserton = Now
-        je.insertby = currentAdminID
+        je.insertby = WELSALIX3x.currentAdminID
         je.totalamount = ttlNett
 
         je = je_cls.saveJE(je)
 
-        Dim acctg As New clsAccounting(SettingLoc, varServerIP, varServerPort, varServerUser, varServerPwd, varServerDBName)
+        Dim acctg As New clsAccounting(SettingLoc, WELSALIXAdmin3x.varServerIP, WELSALIXAdmin3x.varServerPort, WELSALIXAdmin3x.varServerUser, WELSALIXAdmin3x.varServerPwd, WELSALIXAdmin3x.varServerDBName)
 
         For Each dr As DataRow In dt.Rows
             If dr.RowState <> DataRowState.Deleted Then

@@ -13,41 +13,41 @@ Public Class frmPosCompulsory
     ''' only through Done.
     ''' </summary>
     Private Sub frmPosCompulsory_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        chkServiceBy.Checked = varPosCompulServiceBy
-        chkOpenedBy.Checked = varPosCompulOpenedBy
-        chkOption.Checked = varPosCompulOption
-        chkRemark.Checked = varPosCompulRemark
-        chkSerial.Checked = varPosCompulSerial
-        chkSelectContact.Checked = varPosCompulSelectContact
-        chkTableNo.Checked = varPosCompulTableNo
-        chkAppointment.Checked = varPosCompulAppointment
-        chkJobSheet.Checked = varPosCompulJobSheet
-        chkPriceNotZero.Checked = varPosCompulPriceNotZero
-        chkVehicleRegNo.Checked = varPosCompulVehicleRegNo
-        chkQtyCannotZero.Checked = varPosCompulQtyNotZero
-        chkPax.Checked = varPosCompulPax
-        chkPaxPopUp.Checked = varPosCompulPaxPopUp
-        chkPosCompulServiceByUsingOpenedBy.Checked = varPosCompulServiceByUsingOpenedBy
-        chkCashInEveryday.Checked = varPosCompulCashInEveryday
+        chkServiceBy.Checked = WELSALIXAdmin3x.varPosCompulServiceBy
+        chkOpenedBy.Checked = WELSALIXAdmin3x.varPosCompulOpenedBy
+        chkOption.Checked = WELSALIXAdmin3x.varPosCompulOption
+        chkRemark.Checked = WELSALIXAdmin3x.varPosCompulRemark
+        chkSerial.Checked = WELSALIXAdmin3x.varPosCompulSerial
+        chkSelectContact.Checked = WELSALIXAdmin3x.varPosCompulSelectContact
+        chkTableNo.Checked = WELSALIXAdmin3x.varPosCompulTableNo
+        chkAppointment.Checked = WELSALIXAdmin3x.varPosCompulAppointment
+        chkJobSheet.Checked = WELSALIXAdmin3x.varPosCompulJobSheet
+        chkPriceNotZero.Checked = WELSALIXAdmin3x.varPosCompulPriceNotZero
+        chkVehicleRegNo.Checked = WELSALIXAdmin3x.varPosCompulVehicleRegNo
+        chkQtyCannotZero.Checked = WELSALIXAdmin3x.varPosCompulQtyNotZero
+        chkPax.Checked = WELSALIXAdmin3x.varPosCompulPax
+        chkPaxPopUp.Checked = WELSALIXAdmin3x.varPosCompulPaxPopUp
+        chkPosCompulServiceByUsingOpenedBy.Checked = WELSALIXAdmin3x.varPosCompulServiceByUsingOpenedBy
+        chkCashInEveryday.Checked = WELSALIXAdmin3x.varPosCompulCashInEveryday
     End Sub
 
     Private Sub btnDone_Click(sender As Object, e As EventArgs) Handles btnDone.Click
-        varPosCompulServiceBy = chkServiceBy.Checked
-        varPosCompulOpenedBy = chkOpenedBy.Checked
-        varPosCompulOption = chkOption.Checked
-        varPosCompulRemark = chkRemark.Checked
-        varPosCompulSerial = chkSerial.Checked
-        varPosCompulSelectContact = chkSelectContact.Checked
-        varPosCompulTableNo = chkTableNo.Checked
-        varPosCompulAppointment = chkAppointment.Checked
-        varPosCompulJobSheet = chkJobSheet.Checked
-        varPosCompulPriceNotZero = chkPriceNotZero.Checked
-        varPosCompulVehicleRegNo = chkVehicleRegNo.Checked
-        varPosCompulQtyNotZero = chkQtyCannotZero.Checked
-        varPosCompulPax = chkPax.Checked
-        varPosCompulPaxPopUp = chkPaxPopUp.Checked
-        varPosCompulServiceByUsingOpenedBy = chkPosCompulServiceByUsingOpenedBy.Checked
-        varPosCompulCashInEveryday = chkCashInEveryday.Checked
+        WELSALIXAdmin3x.varPosCompulServiceBy = chkServiceBy.Checked
+        WELSALIXAdmin3x.varPosCompulOpenedBy = chkOpenedBy.Checked
+        WELSALIXAdmin3x.varPosCompulOption = chkOption.Checked
+        WELSALIXAdmin3x.varPosCompulRemark = chkRemark.Checked
+        WELSALIXAdmin3x.varPosCompulSerial = chkSerial.Checked
+        WELSALIXAdmin3x.varPosCompulSelectContact = chkSelectContact.Checked
+        WELSALIXAdmin3x.varPosCompulTableNo = chkTableNo.Checked
+        WELSALIXAdmin3x.varPosCompulAppointment = chkAppointment.Checked
+        WELSALIXAdmin3x.varPosCompulJobSheet = chkJobSheet.Checked
+        WELSALIXAdmin3x.varPosCompulPriceNotZero = chkPriceNotZero.Checked
+        WELSALIXAdmin3x.varPosCompulVehicleRegNo = chkVehicleRegNo.Checked
+        WELSALIXAdmin3x.varPosCompulQtyNotZero = chkQtyCannotZero.Checked
+        WELSALIXAdmin3x.varPosCompulPax = chkPax.Checked
+        WELSALIXAdmin3x.varPosCompulPaxPopUp = chkPaxPopUp.Checked
+        WELSALIXAdmin3x.varPosCompulServiceByUsingOpenedBy = chkPosCompulServiceByUsingOpenedBy.Checked
+        WELSALIXAdmin3x.varPosCompulCashInEveryday = chkCashInEveryday.Checked
 
         Dim strReceiptStatus As String = ""
         ' Selected status names are joined with commas in selection order, for example
@@ -59,14 +59,14 @@ Public Class frmPosCompulsory
                 strReceiptStatus = strReceiptStatus & "," & gvReceiptStatus.GetDataRow(gvReceiptStatus.GetSelectedRows(i))("receipt_status").ToString
             End If
         Next
-        varPosCompulTableNoReceiptStatus = strReceiptStatus
+        WELSALIXAdmin3x.varPosCompulTableNoReceiptStatus = strReceiptStatus
 
-        saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
+        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
         Me.Close()
     End Sub
 
     Private Sub frmPosCompulsory_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.TopMost = varTopMost
+        Me.TopMost = WELSALIXAdmin3x.varTopMost
         receiptStatusDT = New DataTable("receipt_status")
         If Welsalix3xDataSet.Tables.Contains("receipt_status") = False Then
             Welsalix3xDataSet.Tables.Add(receiptStatusDT)
@@ -114,7 +114,7 @@ Public Class frmPosCompulsory
             ' Contains is a substring test on the stored comma list, so a status whose name
             ' appears inside another stored name stays selected too. An empty stored list leaves
             ' every row unselected.
-            If Not varPosCompulTableNoReceiptStatus.Contains(status1) Then
+            If Not WELSALIXAdmin3x.varPosCompulTableNoReceiptStatus.Contains(status1) Then
                 gvReceiptStatus.UnselectRow(i)
             End If
         Next

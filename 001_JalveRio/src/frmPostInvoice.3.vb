@@ -19,10 +19,10 @@ Partial Public Class frmPostInvoice
     Private Sub postSimplifiedInvoice()
         If dgwSimplifiedMain.Rows.Count > 0 Then
             Dim vComp As Object = CreateSQLAccServer()
-            Dim username As String = varSQLAccUsername
-            Dim password As String = varSQLAccPassword
-            Dim dbpath As String = varSQLAccDBPath
-            Dim dbname As String = varSQLAccDBName
+            Dim username As String = WELSALIXAdmin3x.varSQLAccUsername
+            Dim password As String = WELSALIXAdmin3x.varSQLAccPassword
+            Dim dbpath As String = WELSALIXAdmin3x.varSQLAccDBPath
+            Dim dbname As String = WELSALIXAdmin3x.varSQLAccDBName
 
             ' Polls IsLogin once a second, at most 30 times (about 30 s). If login still fails,
             ' nothing is exported and no message is shown.
@@ -68,8 +68,8 @@ Partial Public Class frmPostInvoice
                     vPDA.FindField("DOCNO").value = "<<New>>"
                     vPDA.FindField("DOCDATE").value = dgwSimplifiedMain.Item("DOCDATE", i).Value
                     vPDA.FindField("POSTDATE").value = dgwSimplifiedMain.Item("POSTDATE", i).Value
-                    vPDA.FindField("CODE").value = varSQLAccDefaultGLDebit
-                    vPDA.FindField("COMPANYNAME").value = varSQLAccDefaultCompany
+                    vPDA.FindField("CODE").value = WELSALIXAdmin3x.varSQLAccDefaultGLDebit
+                    vPDA.FindField("COMPANYNAME").value = WELSALIXAdmin3x.varSQLAccDefaultCompany
                     vPDA.FindField("TERMS").value = dgwSimplifiedMain.Item("TERMS", i).Value
                     vPDA.FindField("DESCRIPTION").value = dgwSimplifiedMain.Item("DESCRIPTION", i).Value
                     vPDA.FindField("CANCELLED").value = dgwSimplifiedMain.Item("CANCELLED", i).Value

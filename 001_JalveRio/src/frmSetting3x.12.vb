@@ -104,9 +104,9 @@ Partial Public Class frmSetting3x
 
         Dim btnSave As New Button
 
-        Dim voucherPrefix = getConfigPara("VOU_PRE")
-        Dim voucherSuffix = getConfigPara("VOU_SUF")
-        Dim PayBy As String = getConfigPara("VOU_PAYBY")
+        Dim voucherPrefix = WELSALIX3x.getConfigPara("VOU_PRE")
+        Dim voucherSuffix = WELSALIX3x.getConfigPara("VOU_SUF")
+        Dim PayBy As String = WELSALIX3x.getConfigPara("VOU_PAYBY")
 
         lzSett.loadSetting()
 

@@ -63,19 +63,19 @@ Partial Public Class frmSetting3x
         ' Each Name here must match a Case string in the save handler exactly as written,
         ' including its letter case (for example "chkMarkPrev"). A renamed control is silently
         ' skipped on save.
-        chkNo.Name = "chkNo" : chkNo.Text = "No." : chkNo.Width = checkboxWidth : chkNo.Checked = varPosDisplayNo : chkNo.Location = New Point(10, 30)
+        chkNo.Name = "chkNo" : chkNo.Text = "No." : chkNo.Width = checkboxWidth : chkNo.Checked = WELSALIXAdmin3x.varPosDisplayNo : chkNo.Location = New Point(10, 30)
         ' Every row below is stacked under the row before it, using that row's Y plus its Height.
         ' Moving a row means rewiring the next row's reference.
-        chkMark.Name = "chkMarkPrev" : chkMark.Text = "Mark Previous Order With *" : chkMark.Width = checkboxWidth : chkMark.Checked = varPosDisplayMarkPreviousOrder : chkMark.Location = New Point(chkNo.Location.X, chkNo.Location.Y + chkNo.Height)
-        chkImage.Name = "chkImage" : chkImage.Text = "Image" : chkImage.Width = checkboxWidth : chkImage.Checked = varPosDisplayImage : chkImage.Location = New Point(chkMark.Location.X, chkMark.Location.Y + chkMark.Height)
-        chkItemName.Name = "chkItemName" : chkItemName.Text = "Item Name" : chkItemName.Width = checkboxWidth : chkItemName.Checked = varPosDisplayItemName : chkItemName.Location = New Point(chkImage.Location.X, chkImage.Location.Y + chkImage.Height)
+        chkMark.Name = "chkMarkPrev" : chkMark.Text = "Mark Previous Order With *" : chkMark.Width = checkboxWidth : chkMark.Checked = WELSALIXAdmin3x.varPosDisplayMarkPreviousOrder : chkMark.Location = New Point(chkNo.Location.X, chkNo.Location.Y + chkNo.Height)
+        chkImage.Name = "chkImage" : chkImage.Text = "Image" : chkImage.Width = checkboxWidth : chkImage.Checked = WELSALIXAdmin3x.varPosDisplayImage : chkImage.Location = New Point(chkMark.Location.X, chkMark.Location.Y + chkMark.Height)
+        chkItemName.Name = "chkItemName" : chkItemName.Text = "Item Name" : chkItemName.Width = checkboxWidth : chkItemName.Checked = WELSALIXAdmin3x.varPosDisplayItemName : chkItemName.Location = New Point(chkImage.Location.X, chkImage.Location.Y + chkImage.Height)
         ' Minimum is set before Value so that Value is range-checked against 1, not against the
         ' default 0.
         chkItemNameSize.Name = "nuItemNameFont" : chkItemNameSize.Minimum = 1
         ' Setting a NumericUpDown Value outside Minimum to Maximum (default Maximum 100) throws. A
         ' stored size of 0 or 150, or one that fails to convert, falls back to 1 here.
         Try
-            chkItemNameSize.Value = varPosFontSizeItemName
+            chkItemNameSize.Value = WELSALIXAdmin3x.varPosFontSizeItemName
         Catch ex As Exception
             chkItemNameSize.Value = 1
         End Try
@@ -83,34 +83,34 @@ Partial Public Class frmSetting3x
         ' spinner lines up with it.
         chkItemNameSize.Width = 50 : chkItemNameSize.Height = 20 : chkItemNameSize.Location = New Point(chkItemName.Location.X + numWidth, chkImage.Location.Y + chkImage.Height)
 
-        chkNickName.Name = "chkNickName" : chkNickName.Text = "Nickname" : chkNickName.Checked = varPosDisplayNickname : chkNickName.Width = checkboxWidth : chkNickName.Location = New Point(chkItemName.Location.X, chkItemName.Location.Y + chkItemName.Height)
+        chkNickName.Name = "chkNickName" : chkNickName.Text = "Nickname" : chkNickName.Checked = WELSALIXAdmin3x.varPosDisplayNickname : chkNickName.Width = checkboxWidth : chkNickName.Location = New Point(chkItemName.Location.X, chkItemName.Location.Y + chkItemName.Height)
         chkNickNameSize.Name = "nuNickName" : chkNickNameSize.Minimum = 1 : 
         Try
-            chkNickNameSize.Value = varPosFontSizeNickname
+            chkNickNameSize.Value = WELSALIXAdmin3x.varPosFontSizeNickname
         Catch ex As Exception
             chkNickNameSize.Value = 1
         End Try
         chkNickNameSize.Width = 50 : chkNickNameSize.Height = 20 : chkNickNameSize.Location = New Point(chkNickName.Location.X + numWidth, chkNickName.Location.Y)
 
-        chkItemDesc.Name = "chkItemDesc" : chkItemDesc.Text = "Item Desc" : chkItemDesc.Checked = varPosDisplayItemDesc : chkItemDesc.Width = checkboxWidth : chkItemDesc.Location = New Point(chkNickName.Location.X, chkNickName.Location.Y + chkNickName.Height)
+        chkItemDesc.Name = "chkItemDesc" : chkItemDesc.Text = "Item Desc" : chkItemDesc.Checked = WELSALIXAdmin3x.varPosDisplayItemDesc : chkItemDesc.Width = checkboxWidth : chkItemDesc.Location = New Point(chkNickName.Location.X, chkNickName.Location.Y + chkNickName.Height)
         chkItemDescSize.Name = "nuItemDesc" : chkItemDescSize.Minimum = 1 
         Try
-            chkItemDescSize.Value = varPosFontSizeItemDesc
+            chkItemDescSize.Value = WELSALIXAdmin3x.varPosFontSizeItemDesc
         Catch ex As Exception
             chkItemDescSize.Value = 1
         End Try
         chkItemDescSize.Width = 50 : chkItemDescSize.Height = 20 : chkItemDescSize.Location = New Point(chkItemDesc.Location.X + numWidth, chkItemDesc.Location.Y)
 
-        chkPrice.Name = "chkPrice" : chkPrice.Text = "Price" : chkPrice.Checked = varPosDisplayPrice : chkPrice.Width = checkboxWidth : chkPrice.Location = New Point(chkItemDesc.Location.X, chkItemDesc.Location.Y + chkItemDesc.Height)
-        chkQuantity.Name = "chkQuantity" : chkQuantity.Text = "Quantity" : chkQuantity.Checked = varPosDisplayQty : chkQuantity.Width = checkboxWidth : chkQuantity.Location = New Point(chkPrice.Location.X, chkPrice.Location.Y + chkPrice.Height)
+        chkPrice.Name = "chkPrice" : chkPrice.Text = "Price" : chkPrice.Checked = WELSALIXAdmin3x.varPosDisplayPrice : chkPrice.Width = checkboxWidth : chkPrice.Location = New Point(chkItemDesc.Location.X, chkItemDesc.Location.Y + chkItemDesc.Height)
+        chkQuantity.Name = "chkQuantity" : chkQuantity.Text = "Quantity" : chkQuantity.Checked = WELSALIXAdmin3x.varPosDisplayQty : chkQuantity.Width = checkboxWidth : chkQuantity.Location = New Point(chkPrice.Location.X, chkPrice.Location.Y + chkPrice.Height)
         ' This row is given a wider box (240) than checkboxWidth so its long caption fits. Auto
         ' Confirm below does the same.
-        chkSetDetail.Name = "chkSetDetail" : chkSetDetail.Text = "Set Details (Whole Row Invisible If Disabled)" : chkSetDetail.Checked = varPosDisplaySetDtl : chkSetDetail.Width = 240 : chkSetDetail.Location = New Point(chkQuantity.Location.X, chkQuantity.Location.Y + chkQuantity.Height)
+        chkSetDetail.Name = "chkSetDetail" : chkSetDetail.Text = "Set Details (Whole Row Invisible If Disabled)" : chkSetDetail.Checked = WELSALIXAdmin3x.varPosDisplaySetDtl : chkSetDetail.Width = 240 : chkSetDetail.Location = New Point(chkQuantity.Location.X, chkQuantity.Location.Y + chkQuantity.Height)
 
         lblGeneralRowHeight.Name = "lblGeneralRowHeight" : lblGeneralRowHeight.Text = "General Row Height" : lblGeneralRowHeight.Width = checkboxWidth : lblGeneralRowHeight.Location = New Point(chkSetDetail.Location.X, chkSetDetail.Location.Y + chkSetDetail.Height)
         nuGeneralRowHeight.Name = "nuGeneralRowHeight" : nuGeneralRowHeight.Minimum = 1 
         Try
-            nuGeneralRowHeight.Value = varPosGeneralRowHeight
+            nuGeneralRowHeight.Value = WELSALIXAdmin3x.varPosGeneralRowHeight
         Catch ex As Exception
             nuGeneralRowHeight.Value = 1
         End Try
@@ -119,41 +119,41 @@ Partial Public Class frmSetting3x
         lblChkColumnWidth.Name = "lblChkColumnWidth" : lblChkColumnWidth.Text = "Checkbox Column Width" : lblChkColumnWidth.Width = checkboxWidth : lblChkColumnWidth.Location = New Point(lblGeneralRowHeight.Location.X, lblGeneralRowHeight.Location.Y + lblGeneralRowHeight.Height)
         ' This control keeps the default range of 0 to 100 and has no fallback. A stored width
         ' outside that range raises an exception out of this method.
-        nuChkColumnWidth.Name = "nuchkColumnWidth" : nuChkColumnWidth.Value = varPosChkColWidth : nuChkColumnWidth.Width = 50 : nuChkColumnWidth.Height = 20 : nuChkColumnWidth.Location = New Point(lblChkColumnWidth.Location.X + numWidth, lblChkColumnWidth.Location.Y)
+        nuChkColumnWidth.Name = "nuchkColumnWidth" : nuChkColumnWidth.Value = WELSALIXAdmin3x.varPosChkColWidth : nuChkColumnWidth.Width = 50 : nuChkColumnWidth.Height = 20 : nuChkColumnWidth.Location = New Point(lblChkColumnWidth.Location.X + numWidth, lblChkColumnWidth.Location.Y)
 
         ' Starts the second column at the top, level with No.
-        chkAmount.Name = "chkAmount" : chkAmount.Text = "Amount" : chkAmount.Checked = varPosDisplayAmount : chkAmount.Width = checkboxWidth : chkAmount.Location = New Point(chkNo.Location.X + checkboxWidth + 100, chkNo.Location.Y)
-        chkDiscount.Name = "chkDiscount" : chkDiscount.Text = "Discount" : chkDiscount.Checked = varPosDisplayDisc : chkDiscount.Width = checkboxWidth : chkDiscount.Location = New Point(chkAmount.Location.X, chkAmount.Location.Y + chkAmount.Height)
-        chkDiscountPct.Name = "chkDiscountPct" : chkDiscountPct.Text = "Discount %" : chkDiscountPct.Checked = varPosDisplayDiscPercent : chkDiscountPct.Width = checkboxWidth : chkDiscountPct.Location = New Point(chkDiscount.Location.X, chkDiscount.Location.Y + chkDiscount.Height)
-        chkOption.Name = "chkoption" : chkOption.Text = "Option" : chkOption.Checked = varPosDisplayOption : chkOption.Width = checkboxWidth : chkOption.Location = New Point(chkDiscountPct.Location.X, chkDiscountPct.Location.Y + chkDiscountPct.Height)
+        chkAmount.Name = "chkAmount" : chkAmount.Text = "Amount" : chkAmount.Checked = WELSALIXAdmin3x.varPosDisplayAmount : chkAmount.Width = checkboxWidth : chkAmount.Location = New Point(chkNo.Location.X + checkboxWidth + 100, chkNo.Location.Y)
+        chkDiscount.Name = "chkDiscount" : chkDiscount.Text = "Discount" : chkDiscount.Checked = WELSALIXAdmin3x.varPosDisplayDisc : chkDiscount.Width = checkboxWidth : chkDiscount.Location = New Point(chkAmount.Location.X, chkAmount.Location.Y + chkAmount.Height)
+        chkDiscountPct.Name = "chkDiscountPct" : chkDiscountPct.Text = "Discount %" : chkDiscountPct.Checked = WELSALIXAdmin3x.varPosDisplayDiscPercent : chkDiscountPct.Width = checkboxWidth : chkDiscountPct.Location = New Point(chkDiscount.Location.X, chkDiscount.Location.Y + chkDiscount.Height)
+        chkOption.Name = "chkoption" : chkOption.Text = "Option" : chkOption.Checked = WELSALIXAdmin3x.varPosDisplayOption : chkOption.Width = checkboxWidth : chkOption.Location = New Point(chkDiscountPct.Location.X, chkDiscountPct.Location.Y + chkDiscountPct.Height)
         chkOptionSize.Name = "nuOptionSize" : chkOptionSize.Minimum = 1 : 
         Try
-            chkOptionSize.Value = varPosFontSizeOption
+            chkOptionSize.Value = WELSALIXAdmin3x.varPosFontSizeOption
         Catch ex As Exception
             chkOptionSize.Value = 1
         End Try
         chkOptionSize.Width = 50 : chkOptionSize.Height = 20 : chkOptionSize.Location = New Point(chkOption.Location.X + numWidth, chkOption.Location.Y)
 
-        chkSerial.Name = "chkSerial" : chkSerial.Text = "Serial" : chkSerial.Checked = varPosDisplaySerial : chkSerial.Width = checkboxWidth : chkSerial.Location = New Point(chkOption.Location.X, chkOption.Location.Y + chkOption.Height)
-        chkGoodsExchange.Name = "chkGoodsExChange" : chkGoodsExchange.Text = "Goods Exchange" : chkGoodsExchange.Checked = varPosDisplayGoodsExchange : chkGoodsExchange.Width = checkboxWidth : chkGoodsExchange.Location = New Point(chkSerial.Location.X, chkSerial.Location.Y + chkSerial.Height)
-        chkTax.Name = "chkTax" : chkTax.Text = "Tax" : chkTax.Checked = varPosDisplayTax : chkTax.Width = checkboxWidth : chkTax.Location = New Point(chkGoodsExchange.Location.X, chkGoodsExchange.Location.Y + chkGoodsExchange.Height)
+        chkSerial.Name = "chkSerial" : chkSerial.Text = "Serial" : chkSerial.Checked = WELSALIXAdmin3x.varPosDisplaySerial : chkSerial.Width = checkboxWidth : chkSerial.Location = New Point(chkOption.Location.X, chkOption.Location.Y + chkOption.Height)
+        chkGoodsExchange.Name = "chkGoodsExChange" : chkGoodsExchange.Text = "Goods Exchange" : chkGoodsExchange.Checked = WELSALIXAdmin3x.varPosDisplayGoodsExchange : chkGoodsExchange.Width = checkboxWidth : chkGoodsExchange.Location = New Point(chkSerial.Location.X, chkSerial.Location.Y + chkSerial.Height)
+        chkTax.Name = "chkTax" : chkTax.Text = "Tax" : chkTax.Checked = WELSALIXAdmin3x.varPosDisplayTax : chkTax.Width = checkboxWidth : chkTax.Location = New Point(chkGoodsExchange.Location.X, chkGoodsExchange.Location.Y + chkGoodsExchange.Height)
         chkTaxSize.Name = "nuTaxSize" : chkTaxSize.Minimum = 1 : 
         Try
-            chkTaxSize.Value = varPosFontSizeTax
+            chkTaxSize.Value = WELSALIXAdmin3x.varPosFontSizeTax
         Catch ex As Exception
             chkTaxSize.Value = 1
         End Try
         chkTaxSize.Width = 50 : chkTaxSize.Height = 20 : chkTaxSize.Location = New Point(chkTax.Location.X + numWidth, chkTax.Location.Y)
 
         ' Starts the third column, level with Amount.
-        chkServiceBy.Name = "chkServiceBy" : chkServiceBy.Text = "Service By" : chkServiceBy.Checked = varPosDisplayServiceBy : chkServiceBy.Width = checkboxWidth : chkServiceBy.Location = New Point(chkAmount.Location.X + checkboxWidth + 100, chkAmount.Location.Y)
-        chKAutoConfirm.Name = "chkAutoConfirm" : chKAutoConfirm.Text = "Auto Confirm (Close form after admin added)" : chKAutoConfirm.Checked = varPosDisplayServiceByAutoConfirm : chKAutoConfirm.Width = 240 : chKAutoConfirm.Location = New Point(chkServiceBy.Location.X, chkServiceBy.Location.Y + chkServiceBy.Height)
-        chkUnit.Name = "chkUnit" : chkUnit.Text = "Unit" : chkUnit.Checked = varPosDisplayUnit : chkUnit.Width = checkboxWidth : chkUnit.Location = New Point(chKAutoConfirm.Location.X, chKAutoConfirm.Location.Y + chKAutoConfirm.Height)
-        chkCost.Name = "chkCost" : chkCost.Text = "Cost" : chkCost.Checked = varPosDisplayCost : chkCost.Width = checkboxWidth : chkCost.Location = New Point(chkUnit.Location.X, chkUnit.Location.Y + chkUnit.Height)
-        chkTaxCode.Name = "chkTaxCode" : chkTaxCode.Text = "Tax Code" : chkTaxCode.Checked = varPosDisplayTaxCode : chkTaxCode.Width = checkboxWidth : chkTaxCode.Location = New Point(chkCost.Location.X, chkCost.Location.Y + chkCost.Height)
-        chkCompleteDate.Name = "chkCompleteDate" : chkCompleteDate.Text = "Complete Date" : chkCompleteDate.Checked = varPosDisplayCompleteDate : chkCompleteDate.Width = checkboxWidth : chkCompleteDate.Location = New Point(chkTaxCode.Location.X, chkTaxCode.Location.Y + chkTaxCode.Height)
-        chkHide.Name = "chkhide" : chkHide.Text = "Hide(From Receipt)" : chkHide.Checked = varPosDisplayHideFromReceipt : chkHide.Width = checkboxWidth : chkHide.Location = New Point(chkCompleteDate.Location.X, chkCompleteDate.Location.Y + chkCompleteDate.Height)
-        chkRemark.Name = "chkRemark" : chkRemark.Text = "Remark" : chkRemark.Checked = varPosDisplayRemark : chkRemark.Width = checkboxWidth : chkRemark.Location = New Point(chkHide.Location.X, chkHide.Location.Y + chkHide.Height)
+        chkServiceBy.Name = "chkServiceBy" : chkServiceBy.Text = "Service By" : chkServiceBy.Checked = WELSALIXAdmin3x.varPosDisplayServiceBy : chkServiceBy.Width = checkboxWidth : chkServiceBy.Location = New Point(chkAmount.Location.X + checkboxWidth + 100, chkAmount.Location.Y)
+        chKAutoConfirm.Name = "chkAutoConfirm" : chKAutoConfirm.Text = "Auto Confirm (Close form after admin added)" : chKAutoConfirm.Checked = WELSALIXAdmin3x.varPosDisplayServiceByAutoConfirm : chKAutoConfirm.Width = 240 : chKAutoConfirm.Location = New Point(chkServiceBy.Location.X, chkServiceBy.Location.Y + chkServiceBy.Height)
+        chkUnit.Name = "chkUnit" : chkUnit.Text = "Unit" : chkUnit.Checked = WELSALIXAdmin3x.varPosDisplayUnit : chkUnit.Width = checkboxWidth : chkUnit.Location = New Point(chKAutoConfirm.Location.X, chKAutoConfirm.Location.Y + chKAutoConfirm.Height)
+        chkCost.Name = "chkCost" : chkCost.Text = "Cost" : chkCost.Checked = WELSALIXAdmin3x.varPosDisplayCost : chkCost.Width = checkboxWidth : chkCost.Location = New Point(chkUnit.Location.X, chkUnit.Location.Y + chkUnit.Height)
+        chkTaxCode.Name = "chkTaxCode" : chkTaxCode.Text = "Tax Code" : chkTaxCode.Checked = WELSALIXAdmin3x.varPosDisplayTaxCode : chkTaxCode.Width = checkboxWidth : chkTaxCode.Location = New Point(chkCost.Location.X, chkCost.Location.Y + chkCost.Height)
+        chkCompleteDate.Name = "chkCompleteDate" : chkCompleteDate.Text = "Complete Date" : chkCompleteDate.Checked = WELSALIXAdmin3x.varPosDisplayCompleteDate : chkCompleteDate.Width = checkboxWidth : chkCompleteDate.Location = New Point(chkTaxCode.Location.X, chkTaxCode.Location.Y + chkTaxCode.Height)
+        chkHide.Name = "chkhide" : chkHide.Text = "Hide(From Receipt)" : chkHide.Checked = WELSALIXAdmin3x.varPosDisplayHideFromReceipt : chkHide.Width = checkboxWidth : chkHide.Location = New Point(chkCompleteDate.Location.X, chkCompleteDate.Location.Y + chkCompleteDate.Height)
+        chkRemark.Name = "chkRemark" : chkRemark.Text = "Remark" : chkRemark.Checked = WELSALIXAdmin3x.varPosDisplayRemark : chkRemark.Width = checkboxWidth : chkRemark.Location = New Point(chkHide.Location.X, chkHide.Location.Y + chkHide.Height)
         Dim SaveVisible As New Button
         ' The button is placed 20 below the last row of the third column.
         SaveVisible.Name = "btnSavePOSVisible" : SaveVisible.Text = "Save" : SaveVisible.Width = 100 : SaveVisible.Height = 40 : SaveVisible.Location = New Point(chkRemark.Location.X, chkRemark.Location.Y + chkRemark.Height + 20)
@@ -170,39 +170,39 @@ Partial Public Class frmSetting3x
                                                       ' control of one fixed type. Reusing a checkbox name
                                                       ' on a NumericUpDown would fail the cast at click
                                                       ' time.
-                                                      Case "chkNo" : varPosDisplayNo = CType(item, CheckBox).Checked
-                                                      Case "chkMarkPrev" : varPosDisplayMarkPreviousOrder = CType(item, CheckBox).Checked
-                                                      Case "chkImage" : varPosDisplayImage = CType(item, CheckBox).Checked
-                                                      Case "chkItemName" : varPosDisplayItemName = CType(item, CheckBox).Checked
+                                                      Case "chkNo" : WELSALIXAdmin3x.varPosDisplayNo = CType(item, CheckBox).Checked
+                                                      Case "chkMarkPrev" : WELSALIXAdmin3x.varPosDisplayMarkPreviousOrder = CType(item, CheckBox).Checked
+                                                      Case "chkImage" : WELSALIXAdmin3x.varPosDisplayImage = CType(item, CheckBox).Checked
+                                                      Case "chkItemName" : WELSALIXAdmin3x.varPosDisplayItemName = CType(item, CheckBox).Checked
                                                       ' NumericUpDown.Value is a Decimal, so these globals
                                                       ' receive Decimal values.
-                                                      Case "nuItemNameFont" : varPosFontSizeItemName = CType(item, NumericUpDown).Value
-                                                      Case "chkNickName" : varPosDisplayNickname = CType(item, CheckBox).Checked
-                                                      Case "nuNickName" : varPosFontSizeNickname = CType(item, NumericUpDown).Value
-                                                      Case "chkItemDesc" : varPosDisplayItemDesc = CType(item, CheckBox).Checked
-                                                      Case "nuItemDesc" : varPosFontSizeItemDesc = CType(item, NumericUpDown).Value
-                                                      Case "chkPrice" : varPosDisplayPrice = CType(item, CheckBox).Checked
-                                                      Case "chkQuantity" : varPosDisplayQty = CType(item, CheckBox).Checked
-                                                      Case "chkSetDetail" : varPosDisplaySetDtl = CType(item, CheckBox).Checked
-                                                      Case "nuGeneralRowHeight" : varPosGeneralRowHeight = CType(item, NumericUpDown).Value
-                                                      Case "chkAmount" : varPosDisplayAmount = CType(item, CheckBox).Checked
-                                                      Case "chkDiscount" : varPosDisplayDisc = CType(item, CheckBox).Checked
-                                                      Case "chkDiscountPct" : varPosDisplayDiscPercent = CType(item, CheckBox).Checked
-                                                      Case "chkoption" : varPosDisplayOption = CType(item, CheckBox).Checked
-                                                      Case "nuOptionSize" : varPosFontSizeOption = CType(item, NumericUpDown).Value
-                                                      Case "chkSerial" : varPosDisplaySerial = CType(item, CheckBox).Checked
-                                                      Case "chkGoodsExChange" : varPosDisplayGoodsExchange = CType(item, CheckBox).Checked
-                                                      Case "chkTax" : varPosDisplayTax = CType(item, CheckBox).Checked
-                                                      Case "nuTaxSize" : varPosFontSizeTax = CType(item, NumericUpDown).Value
-                                                      Case "chkServiceBy" : varPosDisplayServiceBy = CType(item, CheckBox).Checked
-                                                      Case "chkAutoConfirm" : varPosDisplayServiceByAutoConfirm = CType(item, CheckBox).Checked
-                                                      Case "chkUnit" : varPosDisplayUnit = CType(item, CheckBox).Checked
-                                                      Case "chkCost" : varPosDisplayCost = CType(item, CheckBox).Checked
-                                                      Case "chkTaxCode" : varPosDisplayTaxCode = CType(item, CheckBox).Checked
-                                                      Case "chkCompleteDate" : varPosDisplayCompleteDate = CType(item, CheckBox).Checked
-                                                      Case "chkhide" : varPosDisplayHideFromReceipt = CType(item, CheckBox).Checked
-                                                      Case "chkRemark" : varPosDisplayRemark = CType(item, CheckBox).Checked
-                                                      Case "nuchkColumnWidth" : varPosChkColWidth = CType(item, NumericUpDown).Value
+                                                      Case "nuItemNameFont" : WELSALIXAdmin3x.varPosFontSizeItemName = CType(item, NumericUpDown).Value
+                                                      Case "chkNickName" : WELSALIXAdmin3x.varPosDisplayNickname = CType(item, CheckBox).Checked
+                                                      Case "nuNickName" : WELSALIXAdmin3x.varPosFontSizeNickname = CType(item, NumericUpDown).Value
+                                                      Case "chkItemDesc" : WELSALIXAdmin3x.varPosDisplayItemDesc = CType(item, CheckBox).Checked
+                                                      Case "nuItemDesc" : WELSALIXAdmin3x.varPosFontSizeItemDesc = CType(item, NumericUpDown).Value
+                                                      Case "chkPrice" : WELSALIXAdmin3x.varPosDisplayPrice = CType(item, CheckBox).Checked
+                                                      Case "chkQuantity" : WELSALIXAdmin3x.varPosDisplayQty = CType(item, CheckBox).Checked
+                                                      Case "chkSetDetail" : WELSALIXAdmin3x.varPosDisplaySetDtl = CType(item, CheckBox).Checked
+                                                      Case "nuGeneralRowHeight" : WELSALIXAdmin3x.varPosGeneralRowHeight = CType(item, NumericUpDown).Value
+                                                      Case "chkAmount" : WELSALIXAdmin3x.varPosDisplayAmount = CType(item, CheckBox).Checked
+                                                      Case "chkDiscount" : WELSALIXAdmin3x.varPosDisplayDisc = CType(item, CheckBox).Checked
+                                                      Case "chkDiscountPct" : WELSALIXAdmin3x.varPosDisplayDiscPercent = CType(item, CheckBox).Checked
+                                                      Case "chkoption" : WELSALIXAdmin3x.varPosDisplayOption = CType(item, CheckBox).Checked
+                                                      Case "nuOptionSize" : WELSALIXAdmin3x.varPosFontSizeOption = CType(item, NumericUpDown).Value
+                                                      Case "chkSerial" : WELSALIXAdmin3x.varPosDisplaySerial = CType(item, CheckBox).Checked
+                                                      Case "chkGoodsExChange" : WELSALIXAdmin3x.varPosDisplayGoodsExchange = CType(item, CheckBox).Checked
+                                                      Case "chkTax" : WELSALIXAdmin3x.varPosDisplayTax = CType(item, CheckBox).Checked
+                                                      Case "nuTaxSize" : WELSALIXAdmin3x.varPosFontSizeTax = CType(item, NumericUpDown).Value
+                                                      Case "chkServiceBy" : WELSALIXAdmin3x.varPosDisplayServiceBy = CType(item, CheckBox).Checked
+                                                      Case "chkAutoConfirm" : WELSALIXAdmin3x.varPosDisplayServiceByAutoConfirm = CType(item, CheckBox).Checked
+                                                      Case "chkUnit" : WELSALIXAdmin3x.varPosDisplayUnit = CType(item, CheckBox).Checked
+                                                      Case "chkCost" : WELSALIXAdmin3x.varPosDisplayCost = CType(item, CheckBox).Checked
+                                                      Case "chkTaxCode" : WELSALIXAdmin3x.varPosDisplayTaxCode = CType(item, CheckBox).Checked
+                                                      Case "chkCompleteDate" : WELSALIXAdmin3x.varPosDisplayCompleteDate = CType(item, CheckBox).Checked
+                                                      Case "chkhide" : WELSALIXAdmin3x.varPosDisplayHideFromReceipt = CType(item, CheckBox).Checked
+                                                      Case "chkRemark" : WELSALIXAdmin3x.varPosDisplayRemark = CType(item, CheckBox).Checked
+                                                      Case "nuchkColumnWidth" : WELSALIXAdmin3x.varPosChkColWidth = CType(item, NumericUpDown).Value
                                                   End Select
                                               End If
                                           Next

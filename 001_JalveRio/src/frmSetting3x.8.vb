@@ -87,7 +87,7 @@ Partial Public Class frmSetting3x
             .Text = "Load Inventory Automatically"
             ' The stored value is applied before AddHandler, so showing the page does not fire the
             ' CheckedChanged handler.
-            .Checked = varLoadInvAuto
+            .Checked = WELSALIXAdmin3x.varLoadInvAuto
             .Width = 250
             .Location = New Point(rdo_auto.Location.X, rdo_auto.Location.Y + rdo_auto.Height)
             AddHandler .CheckedChanged, AddressOf chk_loadInventoryAutomatically_CheckedChanged
@@ -106,9 +106,9 @@ Partial Public Class frmSetting3x
         End With
 
         'item name control strict
-        If varItemNameControl = "strict" Then
+        If WELSALIXAdmin3x.varItemNameControl = "strict" Then
             rdo_strictCtrl.Checked = True
-        ElseIf varItemNameControl = "loose" Then
+        ElseIf WELSALIXAdmin3x.varItemNameControl = "loose" Then
             rdo_looseCtrl.Checked = True
         Else
             rdo_noCtrl.Checked = True
@@ -168,7 +168,7 @@ Partial Public Class frmSetting3x
             .Name = "chkScanPopNewItemNotExist"
             .Text = "Allow Save As New Item If MFG Code Not Found"
             .Width = 270
-            .Checked = varScanPopNewItemNotExist
+            .Checked = WELSALIXAdmin3x.varScanPopNewItemNotExist
             ' From here on, each checkbox stacks under the previous one. Reordering the With
             ' blocks without updating which control each Location refers to makes them overlap.
             .Location = New Point(gb_itemDecriptionCtrl.Location.X, gb_itemDecriptionCtrl.Location.Y + gb_itemDecriptionCtrl.Height)
@@ -181,7 +181,7 @@ Partial Public Class frmSetting3x
             .Name = "chkAutoCheckPhysicalCheck"
             .Text = "Automatically Check Physical Check For New Items"
             .Width = 270
-            .Checked = varAutoCheckPhysicalCheck
+            .Checked = WELSALIXAdmin3x.varAutoCheckPhysicalCheck
             .Location = New Point(chk_ScanPopNewItemNotExist.Location.X, chk_ScanPopNewItemNotExist.Location.Y + chk_ScanPopNewItemNotExist.Height)
             AddHandler .CheckedChanged, AddressOf chk_autoCheckPhysicalCheck_CheckedChanged
         End With
@@ -190,7 +190,7 @@ Partial Public Class frmSetting3x
             .Name = "chkEnableStockSummaryEmail"
             .Text = "Stock summary email"
             .Width = 270
-            .Checked = varEnableStockSummaryEmail
+            .Checked = WELSALIXAdmin3x.varEnableStockSummaryEmail
             .Location = New Point(chk_autoCheckPhysicalCheck.Location.X, chk_autoCheckPhysicalCheck.Location.Y + chk_autoCheckPhysicalCheck.Height)
             AddHandler .CheckedChanged, AddressOf chk_enableStockSummaryEmail_CheckedChanged
         End With
@@ -199,7 +199,7 @@ Partial Public Class frmSetting3x
             .Name = "chkEnableItemUnderSalesEmail"
             .Text = "Item under sales email"
             .Width = 270
-            .Checked = varEnableItemUnderSalesEmail
+            .Checked = WELSALIXAdmin3x.varEnableItemUnderSalesEmail
             .Location = New Point(chk_enableStockSummaryEmail.Location.X, chk_enableStockSummaryEmail.Location.Y + chk_enableStockSummaryEmail.Height)
             AddHandler .CheckedChanged, AddressOf chk_enableItemUnderSalesEmail_CheckedChanged
         End With
@@ -208,7 +208,7 @@ Partial Public Class frmSetting3x
             .Name = "chkEnableVendorReorderStockEmail"
             .Text = "Vendor reorder stock email"
             .Width = 270
-            .Checked = varEnableVendorReorderStockEmail
+            .Checked = WELSALIXAdmin3x.varEnableVendorReorderStockEmail
             .Location = New Point(chk_enableItemUnderSalesEmail.Location.X, chk_enableItemUnderSalesEmail.Location.Y + chk_enableItemUnderSalesEmail.Height)
             AddHandler .CheckedChanged, AddressOf chk_enableVendorReorderStockEmail_CheckedChanged
         End With
@@ -217,7 +217,7 @@ Partial Public Class frmSetting3x
             .Name = "chkAutoCheckRedeemable"
             .Text = "Automatically Check Redeemable For New Items"
             .Width = 270
-            .Checked = varAutoCheckRedeemable
+            .Checked = WELSALIXAdmin3x.varAutoCheckRedeemable
             .Location = New Point(chk_enableVendorReorderStockEmail.Location.X, chk_enableVendorReorderStockEmail.Location.Y + chk_enableVendorReorderStockEmail.Height)
             AddHandler .CheckedChanged, AddressOf chk_autoCheckRedeemable_CheckedChanged
         End With
@@ -266,7 +266,7 @@ Partial Public Class frmSetting3x
             ' The checkbox reuses the label width value of 150, so longer text is cut off at that
             ' width.
             .Width = lblWidth
-            .Checked = varAllowDeleteSetItems
+            .Checked = WELSALIXAdmin3x.varAllowDeleteSetItems
             .Location = New Point(20, 20)
             AddHandler .CheckedChanged, AddressOf chkAllowDeleteSetItems_CheckedChanged
         End With

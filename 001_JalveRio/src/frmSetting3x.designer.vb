@@ -3573,6 +3573,7 @@ Partial Class frmSetting3x
         Me.container.Panel2.ResumeLayout(False)
         CType(Me.container, System.ComponentModel.ISupportInitialize).EndInit()
         Me.container.ResumeLayout(False)
+        InitializeControls()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
