@@ -1333,6 +1333,14 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 If h >= 0 Then InvertRowSelection(h)
                 Return
             End If
+            If UseCheckBoxes AndAlso OptionsSelection.ResetSelectionClickOutsideCheckboxSelector AndAlso h >= 0 AndAlso e.Button = MouseButtons.Left _
+                AndAlso (Control.ModifierKeys And (Keys.Control Or Keys.Shift)) = Keys.None Then
+                ' a click outside the check boxes selects that row only
+                m_checked.Clear()
+                m_checked.Add(RowKey(h))
+                m_dgv.Invalidate()
+                RaiseSelectionChanged(CollectionChangeAction.Refresh, h)
+            End If
             If e.ColumnIndex < 0 AndAlso h >= 0 AndAlso ChildRelations().Count > 0 Then
                 If GetMasterRowExpanded(h) Then CollapseMasterRow(h) Else ExpandMasterRow(h, 0)
             End If
