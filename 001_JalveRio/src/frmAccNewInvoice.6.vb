@@ -440,6 +440,19 @@ Partial Public Class frmAccNewInvoice
     End Sub
 
     ''' <summary>
+    ''' Editing a cell of an expanded serial or option list focuses the invoice line it belongs to,
+    ''' so the buttons that read the focused row act on that line.
+    ''' </summary>
+    Private Sub dv_CustomRowCellEdit(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.CustomRowCellEditEventArgs)
+        For i As Integer = 0 To gvinvDtl.RowCount - 1
+            If gvinvDtl.GetDetailView(i, 0) Is sender Or gvinvDtl.GetDetailView(i, 1) Is sender Then
+                gvinvDtl.FocusedRowHandle = i
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Opens the option dialog for the focused invoice line and then recalculates that line.
     ''' </summary>
     Private Sub btnOption_Click(sender As Object, e As EventArgs) Handles btnOption.Click

@@ -408,7 +408,7 @@ Partial Public Class frmContactEdit4x
 
         contactrw.branchuuid = rw.Item("branchuuid").ToString
         contactrw.ibo = rw.Item("ibo").ToString
-        contactrw.photo = rw.Item("photo").ToString
+        contactrw.picPath = rw.Item("photo").ToString
         Return contactrw
     End Function
 
