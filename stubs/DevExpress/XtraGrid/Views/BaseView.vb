@@ -310,7 +310,11 @@ Namespace DevExpress.XtraGrid.Views.Base
             Dim lst As Object = Nothing
             If m_source IsNot Nothing Then
                 Try
-                    lst = ListBindingHelper.GetList(m_source, m_member)
+                    If TypeOf m_source Is DataSet AndAlso m_member = "" AndAlso DirectCast(m_source, DataSet).Tables.Count > 0 Then
+                        lst = DirectCast(m_source, DataSet).Tables(0).DefaultView
+                    Else
+                        lst = ListBindingHelper.GetList(m_source, m_member)
+                    End If
                 Catch ex As Exception
                     lst = Nothing
                 End Try
