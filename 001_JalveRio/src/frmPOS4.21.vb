@@ -269,7 +269,7 @@ Partial Public Class frmPOS4
                                     ' piece is printed as its own ticket. For example, two pieces
                                     ' at 2 copies print 4 tickets.
                                     tmpstr = Split(itemtxt2, "(^-^)")
-                                    For Each str In tmpstr
+                                    For Each str As String In tmpstr
                                         rp.g_dataToPrint = str
                                         For ie As Integer = 1 To WELSALIXAdmin3x.varItemCopy
                                             rp.print()
@@ -323,7 +323,7 @@ Partial Public Class frmPOS4
                                         Else
                                             Dim tmpstr() As String
                                             tmpstr = Split(itemtxt2, "(^-^)")
-                                            For Each str In tmpstr
+                                            For Each str As String In tmpstr
                                                 rp2.g_dataToPrint = str
                                                 For ie As Integer = 1 To WELSALIXAdmin3x.var2ndItemCopy
                                                     rp2.print()
@@ -394,7 +394,7 @@ Partial Public Class frmPOS4
                                 Else
                                     Dim tmpstr() As String
                                     tmpstr = Split(itemtxt2, "(^-^)")
-                                    For Each str In tmpstr
+                                    For Each str As String In tmpstr
                                         rp3.g_dataToPrint = str
                                         For i8 As Integer = 1 To icopy
                                             rp3.print()
@@ -458,7 +458,7 @@ Partial Public Class frmPOS4
                         Else
                             Dim tmpstr() As String
                             tmpstr = Split(itemtxt, "(^-^)")
-                            For Each str In tmpstr
+                            For Each str As String In tmpstr
                                 rp.g_dataToPrint = str
                                 For ie As Integer = 1 To WELSALIXAdmin3x.varItemCopy
                                     rp.print()

@@ -150,8 +150,8 @@ Partial Public Class frmSetting3x
         '=========================================================
         Dim da As New clsReportDB
         Dim ds, dss As DataTable
-        ds = da.getReportDataSource("Account Code")
-        dss = da.getReportDataSource("Account Code")
+        ds = da.getReportDataSource("Account Code", "")
+        dss = da.getReportDataSource("Account Code", "")
         With conPayBy
             .Properties.DataSource = Nothing
             .Properties.DataSource = dss

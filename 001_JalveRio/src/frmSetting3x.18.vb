@@ -63,7 +63,7 @@ Partial Public Class frmSetting3x
             ' Inputs sit one label width to the right, at X = 10 + 180 = 190.
             .Location = New Point(lblIP.Location.X + lblIP.Width, lblIP.Location.Y)
             .Width = textwidth
-            AddHandler .TextChanged, AddressOf TextChanged
+            AddHandler .TextChanged, AddressOf txtIP_TextChanged
         End With
 
         With lblPort

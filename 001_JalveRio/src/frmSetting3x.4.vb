@@ -338,9 +338,9 @@ Partial Public Class frmSetting3x
         str += ":-SvarDollarBtn20=" + WELSALIXAdmin3x.varDollarBtn20.ToString
         str += ":-SvarDollarBtn50=" + WELSALIXAdmin3x.varDollarBtn50.ToString
 
-        ' The module is stored by enum name, so renaming a member of clsAdmin3x_local.bmoModule
+        ' The module is stored by enum name, so renaming a member of clsAdmin3x.bmoModule
         ' changes the saved text.
-        str += ":-SvarBMOModule=" + [Enum].GetName(GetType(clsAdmin3x_local.bmoModule), WELSALIXAdmin3x.varBMOModule)
+        str += ":-SvarBMOModule=" + [Enum].GetName(GetType(clsAdmin3x.bmoModule), WELSALIXAdmin3x.varBMOModule)
 
         str += ":-SvarCategorizeItem=" + WELSALIXAdmin3x.varCategorizeItem.ToString
 

@@ -67,15 +67,15 @@ Partial Public Class frmSetting3x
 
         ' These three radio buttons share one group box, so checking one clears the others. If the
         ' stored value is none of the three strings, no button starts checked.
-        If varInventoryImg = "Auto" Then
+        If WELSALIXAdmin3x.varInventoryImg = "Auto" Then
             rdo_auto.Checked = True
             rdo_manual.Checked = False
             rdo_none.Checked = False
-        ElseIf varInventoryImg = "Manual" Then
+        ElseIf WELSALIXAdmin3x.varInventoryImg = "Manual" Then
             rdo_auto.Checked = False
             rdo_manual.Checked = True
             rdo_none.Checked = False
-        ElseIf varInventoryImg = "None" Then
+        ElseIf WELSALIXAdmin3x.varInventoryImg = "None" Then
             rdo_auto.Checked = False
             rdo_manual.Checked = False
             rdo_none.Checked = True

@@ -1,0 +1,579 @@
+' Change handlers of the settings pages that frmSetting3x builds in code: each keeps its control's value in
+' the WELSALIXAdmin3x setting the page loaded the control from.
+Partial Public Class frmSetting3x
+
+    Private Sub TextChanged_1(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.defaultPaymentTerminalPort = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub cboAutoSyncAMPM_SelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSyncAMPM = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboAutoSyncFreq_SelectedValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSyncFrequency = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboDateFormat_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderDateFormat = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboLayout_Selected(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varQmanagerLayout = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboTaxCode_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxCode = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboTaxType_IndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxType = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboTerminalClientServer_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTerminalClientServer = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboXWGatewayPort_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varXpressWaiterGatewayPort = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub cboloc_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDefLocUUID = CType(sender, ComboBox).SelectedValue
+    End Sub
+
+    Private Sub chk2ndHideRowCheckedRow_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.var2ndHideRowCheckedRow = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkAllowDeleteSetItems_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAllowDeleteSetItems = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkAutoSyncAllowDelay_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSyncAllowDelay = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkCategorizedItem_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varCategorizeItem = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkCustomerLocker_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varCustomerLocker = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDiscountInPercent_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDiscountInPercent = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlNameWithNick1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlNameWithNick = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlNameWithNick_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlNameWithNick = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlNickname_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlNickname = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlRemark_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlRemark = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlTaxAmt_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlTaxAmt = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlTransRemark_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlTransRemark = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDtlUnit_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlUnit = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenInternal_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenInternal = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenLayoutCentralizeMonitor_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenLayoutCentralizeMonitor = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenLayout_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenLayout = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenPrepaid_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenPrepaid = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenRedeem_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenRedeem = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenRemoveBorders_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenRemoveBorders = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenStock_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenStock = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenTranInfo_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenTranInfo = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreenWordWrap_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenWordWrap = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkDualScreen_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreen = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkEnableAutoSync_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSync = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkGlobalPrintReceiptHeader_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varGlobalReceiptHeader = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderAddress_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderAddress = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderCity_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderCity = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderComname_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderCompanyName = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderCountry_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderCountry = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderDeliveryDate_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderDeliveryDate = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderEmail_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderEmail = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderFax_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderFax = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderInsertBy_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderInsertBy = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderLocation_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderLocation = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderOpenedBy_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderOpenedBy = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderPax_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderPax = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderPickupDate_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderPickupDate = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderPostcode_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderPostcode = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderPrepaidCredit_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderPrepaidCredit = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderRedeemPoint_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderRedeemPoint = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderService_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderServiceDate = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderState_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderState = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderStorage_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderStorage = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTableNo_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTableNo = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTel_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTel = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTerm_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTerm = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTerminalName_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTerminalName = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTimeIn_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTimeIn = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderTimeOut_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderTimeOut = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHeaderWarrantyDate_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderWarrantyDate = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHideSetDetails_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlHideSetDetails = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkHistSumPaid_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHistSumPaid = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkInvRemark_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlInvRemark = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkMfgCode_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDtlMfgCode = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkOfflineModeAllowContactDuplicate_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varOfflineModeAllowDuplicateContact = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPettyCashBlockLimitReach_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPettyCashBlockLimitReach = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPettyCashLimitEnableEmail_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPettyCashLimitEnableEmail = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPettyCashLimitEnable_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPettyCashLimitEnable = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPosAttach_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPosAttach = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintCarDtl_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintCarDtl = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintCarSumm_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintCarSumm = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintJobDtl_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintJobDtl = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintJobSumm_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintJobSumm = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintPaymentHist_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintPaymentHist = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkPrintTaxCode_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintTaxCode = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkReceiptRunningNoByTerminal_CheckChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varReceiptRunningNoByTerminal = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkRunnerEnableUploadReceipts_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varRunnerEnableUploadReceipts = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkScanPopNewItemNotExist_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varScanPopNewItemNotExist = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkShutDownAfterAutoSync_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varShutDownAfterAutoSync = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkShutDownAfterSync_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varShutDownAfterSync = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkSrvcBy1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSrvcBy = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkSrvcCharge(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSrvcOnline = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkTaxCharge(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxOnline = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkTinyScreen_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTinyScreen = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkUseBothImage_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varUseBothImage = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_LoadInventoryAuto_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varLoadInvAuto = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_autoCheckPhysicalCheck_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoCheckPhysicalCheck = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_autoCheckRedeemable_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoCheckRedeemable = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_enableItemUnderSalesEmail_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varEnableItemUnderSalesEmail = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_enableStockSummaryEmail_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varEnableStockSummaryEmail = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_enableVendorReorderStockEmail_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varEnableVendorReorderStockEmail = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chk_loadInventoryAutomatically_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varLoadInvAuto = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkborder_checkedchanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPosBorder = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkdisablesyncbutton_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSyncBtn = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkenablemobilescan_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varEnableMobileScan = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkindividualItem_tax_value(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varIndividualItemtaxvalue = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkorderprint_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintOrder = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkpriceset_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPriceSet = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub chkprintqueueslip_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPrintQueueSlip = CType(sender, CheckBox).Checked
+    End Sub
+
+    Private Sub nuAutoSyncHour_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSyncHour = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuAutoSyncMin_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varAutoSyncMin = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuDualScreenFontSize_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.var2ndScreenFontSize = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuDualScreenStockFontSize_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenStockFontSize = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuDualScreenTransInfoClose_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenTransInfoClose = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuRunnerUploadReceiptsOld_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varRunnerUploadReceiptsOld = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuScreenImageBottomHeight_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varScreenImageBottomHeight = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuScreenImageRigthWidth_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varScreenImageWidth = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nuTerminalInfoNo_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTerminalNo = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub nudDualScreenLayoutCentralizeMoniitorSeconds_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDualScreenLayoutCentralizeMonitorSeconds = CType(sender, NumericUpDown).Value
+    End Sub
+
+    Private Sub rdoUseBckupSecureHttps_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varUseBckupSecureHttps = CType(sender, RadioButton).Checked
+    End Sub
+
+    Private Sub rdoUseNonSecureHttp_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varUseNonSecureHttp = CType(sender, RadioButton).Checked
+    End Sub
+
+    Private Sub rdoUseSecureHttps_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varUseSecureHttps = CType(sender, RadioButton).Checked
+    End Sub
+
+    Private Sub txtChargeAmt_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSrvcAmount = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtCustomLayout80change(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varReceiptCustomLayout80 = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtDDNSChange(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varDDNS = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtHeaderStorage_LostFocus(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varHeaderStorageText = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtIP_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.defaultPaymentTerminalIP = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtJobSheetNPDText_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varJobSheetNPDText = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtPettyCashLimit_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varPettyCashLimit = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtSrvcByText_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSrvcByText = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtTaxAmount_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxAmount = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtTaxLabelLong_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxLabelLong = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtTaxLabelShort_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTaxLabel = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub txtTerminalName_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varTerminalName = CType(sender, TextBox).Text
+    End Sub
+
+    Private Sub xpresswaiterport_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varXpressWaiterPort = CType(sender, ComboBox).Text
+    End Sub
+    ''' <summary>
+    ''' Stores the settings that a page's controls have already put into WELSALIXAdmin3x; the Save
+    ''' buttons of those pages call it.
+    ''' </summary>
+    Private Sub saveSettingNow()
+        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
+        Dim frm As New frmTopMsgBox
+        frm.showMsg("Data saved", 1300)
+    End Sub
+
+    Private Sub saveInventory_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveHeader_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveJobSheet_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveVehicles_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub Ipay88_save(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub SecondMonitorSave_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveSetting_Click2(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveConfig_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveClick(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub button4_bckcolor(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSave_clicked(ByVal sender As Object, ByVal e As EventArgs)
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveInventoryItem()
+        saveSettingNow()
+    End Sub
+
+    Private Sub btnSaveCustomerDisplay_Click(ByVal sender As Object, ByVal e As EventArgs)
+        saveCustomerDisplay()
+    End Sub
+
+    ' The item name control is stored as the word clsInventory3x checks: strict, loose or nocontrol.
+    Private Sub rdo_ItemStrictCtrl_selected(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, RadioButton).Checked Then WELSALIXAdmin3x.varItemNameControl = "strict"
+    End Sub
+
+    Private Sub rdo_ItemLooseCtrl_selected(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, RadioButton).Checked Then WELSALIXAdmin3x.varItemNameControl = "loose"
+    End Sub
+
+    Private Sub rdo_ItemNoCtrl_selected(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, RadioButton).Checked Then WELSALIXAdmin3x.varItemNameControl = "nocontrol"
+    End Sub
+End Class
