@@ -209,6 +209,55 @@ Partial Class frmSetting3x
         AddHandler Me.chkEnableServiceHistoryAlert.CheckedChanged, AddressOf chkEnableServiceHistoryAlert_CheckedChanged
         AddHandler Me.btnSaveContactSetting.Click, AddressOf btnSaveContactSetting_Click
         AddHandler Me.chkHideCustomerBirthday.CheckedChanged, AddressOf chkHideCustomerBirthday_CheckedChanged
+        ' the designer part's own controls, wired to their handlers, and the settings loaded as the form loads
+        AddHandler Me.Button5.Click, AddressOf Button5_Click
+        AddHandler Me.SettingList.MouseClick, AddressOf SettingList_MouseClick
+        AddHandler Me.btnAddDiscount.Click, AddressOf btnAddDiscount_Click
+        AddHandler Me.btnBackupNow.Click, AddressOf btnBackupNow_Click
+        AddHandler Me.btnBeginRecovery.Click, AddressOf btnBeginRecovery_Click
+        AddHandler Me.btnBrowseCorruptDB.Click, AddressOf btnBrowseCorruptDB_Click
+        AddHandler Me.btnBrowseDBRestore.Click, AddressOf btnBrowseDBRestore_Click
+        AddHandler Me.btnCam1.Click, AddressOf btnCam1_Click
+        AddHandler Me.btnCam1Clear.Click, AddressOf btnCam1Clear_Click
+        AddHandler Me.btnCam2.Click, AddressOf btnCam2_Click
+        AddHandler Me.btnCam2Clear.Click, AddressOf btnCam2Clear_Click
+        AddHandler Me.btnCam3.Click, AddressOf btnCam3_Click
+        AddHandler Me.btnCam3Clear.Click, AddressOf btnCam3Clear_Click
+        AddHandler Me.btnCam4.Click, AddressOf btnCam4_Click
+        AddHandler Me.btnCam4Clear.Click, AddressOf btnCam4Clear_Click
+        AddHandler Me.btnCam5.Click, AddressOf btnCam5_Click
+        AddHandler Me.btnCam5Clear.Click, AddressOf btnCam5Clear_Click
+        AddHandler Me.btnCam6.Click, AddressOf btnCam6_Click
+        AddHandler Me.btnCam6Clear.Click, AddressOf btnCam6Clear_Click
+        AddHandler Me.btnCam7.Click, AddressOf btnCam7_Click
+        AddHandler Me.btnCam7Clear.Click, AddressOf btnCam7Clear_Click
+        AddHandler Me.btnCam8.Click, AddressOf btnCam8_Click
+        AddHandler Me.btnCam8Clear.Click, AddressOf btnCam8Clear_Click
+        AddHandler Me.btnCopyData.Click, AddressOf btnCopyData_Click
+        AddHandler Me.btnCurrency.Click, AddressOf btnCurrency_Click
+        AddHandler Me.btnDBRestore.Click, AddressOf btnDBRestore_Click
+        AddHandler Me.btnDelDiscount.Click, AddressOf btnDelDiscount_Click
+        AddHandler Me.btnExtraBackup.Click, AddressOf btnExtraBackup_Click
+        AddHandler Me.btnLoc.Click, AddressOf btnLoc_Click
+        AddHandler Me.btnReceiptLogo.Click, AddressOf btnReceiptLogo_Click
+        AddHandler Me.btnRestoreBackup.Click, AddressOf btnRestoreBackup_Click
+        AddHandler Me.btnRestoreData.Click, AddressOf btnRestoreData_Click
+        AddHandler Me.btnSaveAs.Click, AddressOf btnSaveAs_Click
+        AddHandler Me.btnTest.Click, AddressOf btnTest_Click
+        AddHandler Me.btnUpdDiscount.Click, AddressOf btnUpdDiscount_Click
+        AddHandler Me.cboAutoDiscountRange.SelectedIndexChanged, AddressOf cboAutoDiscountRange_SelectedIndexChanged
+        AddHandler Me.cboPointResetAge.SelectedIndexChanged, AddressOf cboPointResetAge_SelectedIndexChanged
+        AddHandler Me.chkAutoDiscountMember.CheckedChanged, AddressOf chkAutoDiscountMember_CheckedChanged
+        AddHandler Me.chkAutoDiscountNonMember.CheckedChanged, AddressOf chkAutoDiscountNonMember_CheckedChanged
+        AddHandler Me.chkSrvcOnline.CheckedChanged, AddressOf chkSrvcOnline_CheckedChanged
+        AddHandler Me.chkTaxOnline.CheckedChanged, AddressOf chkTaxOnline_CheckedChanged
+        AddHandler Me.dgwAutoDiscount.CellClick, AddressOf dgwAutoDiscount_CellClick
+        AddHandler Me.tsBtnGuide.Click, AddressOf tsBtnGuide_Click
+        AddHandler Me.tsBtnHelp.Click, AddressOf tsBtnHelp_Click
+        AddHandler Me.tsBtnSaveSetting.Click, AddressOf tsBtnSaveSetting_Click
+        AddHandler Me.txtTaxAmount.KeyPress, AddressOf txtTaxAmount_KeyPress
+        AddHandler Me.txtTestString.TextChanged, AddressOf txtTestString_TextChanged
+        AddHandler Me.Load, Sub() loadSetting()
     End Sub
 
     ''' <summary>A page with the given controls one under another (they wrap into further columns).</summary>

@@ -2,6 +2,62 @@
 ' the WELSALIXAdmin3x setting the page loaded the control from.
 Partial Public Class frmSetting3x
 
+    ''' <summary>
+    ''' Shows the page of the setting chosen in SettingList ("Parent_Child", as
+    ''' SettingList_MouseClick builds it). A setting with no page of its own shows the form's tabs.
+    ''' </summary>
+    Private Sub selectPage(ByVal setting As String)
+        Select Case setting
+            Case "General", "System" : System_general()
+            Case "System_Company Info" : System_company()
+            Case "System_Data Migration" : data_migration()
+            Case "System_Modules" : system_modules()
+            Case "System_POS Terminal" : System_Terminal()
+            Case "Contact", "Contact_Membership" : showTabPage(tContact)
+            Case "Contact_SMS" : showTabPage(tSMS)
+            Case "Contact_Email SMTP" : SMTPSetup()
+            Case "Attendance_Attendance Setting", "Attendance_Attendance Clock" : attendance_station()
+            Case "Attendance_Admin Attendance" : admin_attendance()
+            Case "Purchase Order", "Purchase Order_P.O. Number" : poSetting()
+            Case "Account_Service Charge" : service_charge()
+            Case "Account_Sales" : invoice()
+            Case "Account_Fiscal Year" : fiscal_year()
+            Case "Inventory", "Inventory_Inventory Setting" : inventory_Inventory()
+            Case "Inventory_Item" : Inventory_Item()
+            Case "Inventory_Set" : Inventory_Set()
+            Case "Cash Sales" : cashsales()
+            Case "Payment", "Payment_Payment Setting" : paymentSetting()
+            Case "Payment_Payment Voucher" : paymentvoucher()
+            Case "Layout_POS Layout" : POSLayout()
+            Case "Sync Setting", "Runner_Sync" : SyncLayout()
+            Case "Petty Cash" : pettycash()
+            Case "JobSheet" : JobSheet()
+            Case "POS System", "POS System_Setting" : POSScreen()
+            Case "POS System_Receipt Header" : receipt_header()
+            Case "POS System_Receipt Contact" : showTabPage(tReceiptContact)
+            Case "POS System_Receipt Detail" : receipt_detail()
+            Case "Queue", "Queue_Queue Manager" : Queue_Manager()
+            Case "Devices_Customer Display (Stand Display)" : customerdisplay()
+            Case "Devices_Cash Drawer Trigger" : cashdrawertrigger()
+            Case "Devices_2nd Monitor" : secondMonitor()
+            Case "Devices_Ipay88 Terminal" : Ipay88_Terminal()
+            Case "Kiosk", "Kiosk_Customer Kiosk" : Kiosk_Customer_Kiosk()
+            Case "Kiosk_Order Kiosk" : showTabPage(tKiosk)
+            Case "XpressWaiter", "XpressWaiter_XpressWaiter App", "XpressWaiter_Order App" : showTabPage(tXWGateway)
+            Case "Printing_Printer Ports" : Printing_Printer_Ports()
+            Case "Vehicles" : Vehicles()
+            Case Else : showTabPage(Nothing)
+        End Select
+    End Sub
+
+    ''' <summary>Puts the form's tab pages back in the right panel, on the given page.</summary>
+    Private Sub showTabPage(ByVal page As TabPage)
+        container.Panel2.Controls.Clear()
+        container.Panel2.Controls.Add(TabControl1)
+        tsBtnSaveSetting.Enabled = True
+        If page IsNot Nothing Then TabControl1.SelectedTab = page
+    End Sub
+
     Private Sub TextChanged_1(ByVal sender As Object, ByVal e As EventArgs)
         WELSALIXAdmin3x.defaultPaymentTerminalPort = CType(sender, TextBox).Text
     End Sub
