@@ -632,4 +632,121 @@ Partial Public Class frmSetting3x
     Private Sub rdo_ItemNoCtrl_selected(ByVal sender As Object, ByVal e As EventArgs)
         If CType(sender, RadioButton).Checked Then WELSALIXAdmin3x.varItemNameControl = "nocontrol"
     End Sub
+    Private Sub chkServerCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, CheckBox).Checked Then
+            WELSALIXAdmin3x.defaultPaymentTerminal = "ipay88terminal"
+        Else
+            WELSALIXAdmin3x.defaultPaymentTerminal = ""
+        End If
+    End Sub
+
+    Private Sub cboChargeType_IndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varSrvcType = CType(sender, ComboBox).Text
+    End Sub
+
+    Private Sub btncashdrawerkickcommandprinter_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dlg As New PrintDialog
+        If dlg.ShowDialog = DialogResult.OK Then
+            Me.container.Controls.Find("txtCashDrawerKickCommandPrinter", True)(0).Text = dlg.PrinterSettings.PrinterName
+        End If
+    End Sub
+
+    ' The second monitor's item colours are stored as ARGB numbers in text and shown on lblItemBgColor.
+    Private Sub btnChangeColor_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dlg As New ColorDialog()
+        If dlg.ShowDialog() <> DialogResult.Cancel Then
+            Me.container.Controls.Find("lblItemBgColor", True)(0).BackColor = dlg.Color
+            WELSALIXAdmin3x.varItemBgColor = dlg.Color.ToArgb().ToString()
+        End If
+    End Sub
+
+    Private Sub btnChangeTextColor_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dlg As New ColorDialog()
+        If dlg.ShowDialog() <> DialogResult.Cancel Then
+            Me.container.Controls.Find("lblItemBgColor", True)(0).ForeColor = dlg.Color
+            WELSALIXAdmin3x.varItemTextColor = dlg.Color.ToArgb().ToString()
+        End If
+    End Sub
+
+    ' Theme colours are stored as "R,G,B" text, as System_general reads them back.
+    Private Function pickThemeColor(ByVal current As Color) As String
+        Dim colorPicker As New ColorDialog()
+        colorPicker.Color = current
+        If colorPicker.ShowDialog = DialogResult.Cancel Then Return ""
+        Return colorPicker.Color.R.ToString + "," + colorPicker.Color.G.ToString + "," + colorPicker.Color.B.ToString
+    End Function
+
+    Private Sub showThemeColors()
+        Dim b() As String = Split(WELSALIXAdmin3x.varThemeBackColor, ",")
+        Dim f() As String = Split(WELSALIXAdmin3x.varThemeForeColor, ",")
+        Dim p() As String = Split(WELSALIXAdmin3x.varThemeItemPanelBackColor, ",")
+        For Each n As String In New String() {"btnTheme_Color", "btnTheme_ForeColor"}
+            Me.container.Controls.Find(n, True)(0).BackColor = Color.FromArgb(CInt(b(0)), CInt(b(1)), CInt(b(2)))
+            Me.container.Controls.Find(n, True)(0).ForeColor = Color.FromArgb(CInt(f(0)), CInt(f(1)), CInt(f(2)))
+        Next
+        Me.container.Controls.Find("btnTheme_ItemPanelColor", True)(0).BackColor = Color.FromArgb(CInt(p(0)), CInt(p(1)), CInt(p(2)))
+    End Sub
+
+    Private Sub btnTheme_Color_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim c As String = pickThemeColor(CType(sender, Button).BackColor)
+        If c <> "" Then WELSALIXAdmin3x.varThemeBackColor = c : showThemeColors()
+    End Sub
+
+    Private Sub btnTheme_ForeColor_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim c As String = pickThemeColor(CType(sender, Button).ForeColor)
+        If c <> "" Then WELSALIXAdmin3x.varThemeForeColor = c : showThemeColors()
+    End Sub
+
+    Private Sub btnTheme_ItemPanelColor_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim c As String = pickThemeColor(CType(sender, Button).BackColor)
+        If c <> "" Then WELSALIXAdmin3x.varThemeItemPanelBackColor = c : showThemeColors()
+    End Sub
+
+    ' A reset goes back to the program's own colours and is stored at once.
+    Private Sub btnTheme_reset_Click(ByVal sender As Object, ByVal e As EventArgs)
+        WELSALIXAdmin3x.varThemeBackColor = "55,97,128"
+        WELSALIXAdmin3x.varThemeItemPanelBackColor = "55,97,128"
+        WELSALIXAdmin3x.varThemeForeColor = "255,255,255"
+        showThemeColors()
+        saveSettingNow()
+    End Sub
+    ' The numbering, accounting, cash sales and fiscal year pages save through their handler classes,
+    ' given the page's controls (found by the names the pages give them).
+    Private Function pageControl(ByVal name As String) As Control
+        Return Me.container.Controls.Find(name, True)(0)
+    End Function
+
+    ' Nothing is kept while the numbering is typed: Save reads both boxes.
+    Private Sub txtPOPrefix_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    End Sub
+
+    Private Sub txtPOSuffix_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+    End Sub
+
+    Private Sub btnSavePO_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New PurchaseOrderNumberingHandlers With {.isBranch = WELSALIX3x.getBranchConfig, .poPrefix = pageControl("txtPOPrefix").Text, .poSuffix = pageControl("txtPOSuffix").Text}
+        h.SavePoNumbering()
+    End Sub
+
+    Private Sub btnSaveInvoice_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New AccountingSettingHandlers With {.chkServiceChargeAcc = pageControl("chkServiceCharge"), .chkTaxRoundingAcc = pageControl("chkTaxRounding"), .chkDeliveryAcc = pageControl("chkDeliveryCharge"), .chkDiscountAcc = pageControl("chkDiscountAllowed"), .dtpFiscalStart = pageControl("dtpFiscalStart"), .dtpFiscalEnd = pageControl("dtpFiscalEnd")}
+        h.SaveAccounting()
+    End Sub
+
+    Private Sub btnSaveCashSales_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New CashSaleSettingHandlers With {.txtCsPrefix = pageControl("txtCSPrefix"), .txtCsSuffix = pageControl("txtCSSuffix"), .txtCsTerms = pageControl("txtCSTnc"), .gleCashSaleGlAcc = pageControl("leDefCust"), .glePosCrGl = pageControl("leDefPTCash")}
+        h.SaveCashSale()
+    End Sub
+
+    Private Function fiscalYearPage() As FiscalYearHandlers
+        Return New FiscalYearHandlers With {.txtFiscalYear = pageControl("txtTitle"), .dtpStart = pageControl("dtpFrom"), .dtpEnd = pageControl("dtpTo"), .dgvFiscalYear = pageControl("grd")}
+    End Function
+
+    Private Sub btnAdd_click(ByVal sender As Object, ByVal e As EventArgs)
+        fiscalYearPage().AddFiscalYear()
+    End Sub
+
+    Private Sub btnDel_click(ByVal sender As Object, ByVal e As EventArgs)
+        fiscalYearPage().DeleteFiscalYear()
+    End Sub
 End Class
