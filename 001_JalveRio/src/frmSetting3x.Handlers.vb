@@ -749,4 +749,65 @@ Partial Public Class frmSetting3x
     Private Sub btnDel_click(ByVal sender As Object, ByVal e As EventArgs)
         fiscalYearPage().DeleteFiscalYear()
     End Sub
+
+    ' The database presets fill the general page's server boxes and settings (through em).
+    Private Function serverBoxes() As em
+        Return New em With {.txtServerLocal_IP = pageControl("txtServerAddress"), .txtServerLocal_DB = pageControl("txtServerDBName"), .txtServerLocal_Port = pageControl("txtServerPort"), .txtServerLocal_User = pageControl("txtServerUser"), .txtServerLocal_Pw = pageControl("txtServerPwd")}
+    End Function
+
+    Private Sub btnLocalDB_Click(ByVal sender As Object, ByVal e As EventArgs)
+        serverBoxes().btnOnlineServerLocal_Click(sender, e)
+    End Sub
+
+    Private Sub btnMySQLDB_Click(ByVal sender As Object, ByVal e As EventArgs)
+        serverBoxes().btnOnlineServerCloud_Click(sender, e)
+    End Sub
+
+    ' The SMTP page: a saved server fills the boxes, a preset gives the provider's server.
+    Private Sub getSMTP(ByVal sender As Object, ByVal e As EventArgs)
+        Dim drv As DataRowView = TryCast(CType(sender, ComboBox).SelectedItem, DataRowView)
+        If drv Is Nothing Then Exit Sub
+        pageControl("txtSmtpHost").Text = drv("smtphost").ToString
+        pageControl("txtSmtpPort").Text = drv("smtpport").ToString
+        pageControl("txtSmtpUsername").Text = drv("username").ToString
+        pageControl("txtSmtpPassword").Text = drv("password").ToString
+        CType(pageControl("chkuseSSL"), CheckBox).Checked = (drv("ssl").ToString = "1" Or drv("ssl").ToString = "True")
+    End Sub
+
+    Private Sub smtphelper(ByVal sender As Object, ByVal e As EventArgs)
+        Dim host As String = ""
+        Select Case CType(sender, ComboBox).Text
+            Case "Gmail" : host = "smtp.gmail.com"
+            Case "Yahoo" : host = "smtp.mail.yahoo.com"
+            Case "Outlook.com" : host = "smtp-mail.outlook.com"
+            Case Else : Exit Sub
+        End Select
+        pageControl("txtSmtpHost").Text = host
+        pageControl("txtSmtpPort").Text = "587"
+        CType(pageControl("chkuseSSL"), CheckBox).Checked = True
+    End Sub
+
+    ' The POS layout page: a preset is loaded through Setting_POSLayout, the page's layout is shown on
+    ' an open sales screen, stored, or put back to the stored one.
+    Private Sub cbo_chooseLayout_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New Setting_POSLayout With {.cboInterfaceType = CType(sender, ComboBox), .frmSetting = Me}
+        h.btnLoadInterface_Click()
+    End Sub
+
+    Private Sub btnPreview_Click(ByVal sender As Object, ByVal e As EventArgs)
+        For Each frm As Form In Application.OpenForms
+            If TypeOf frm Is frmPOS25x Then
+                CType(frm, frmPOS25x).layout(getPOSLayout())
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub posLayoutSave_var(ByVal sender As Object, ByVal e As EventArgs)
+        setPOSLayout(getPOSLayout())
+    End Sub
+
+    Private Sub btnReset_Click(ByVal sender As Object, ByVal e As EventArgs)
+        loadInterfaceSettings(WELSALIXInterface)
+    End Sub
 End Class
