@@ -810,4 +810,10 @@ Partial Public Class frmSetting3x
     Private Sub btnReset_Click(ByVal sender As Object, ByVal e As EventArgs)
         loadInterfaceSettings(WELSALIXInterface)
     End Sub
+
+    ' The 80 mm receipt layout file is picked through en, into the kiosk page's box.
+    Private Sub btnCustomLayout80Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New en With {.txtReceiptLayout80mm = pageControl("txtCustomLayout80")}
+        h.btnBrowseThermal80mm_DoubleClick(sender, e)
+    End Sub
 End Class
