@@ -232,7 +232,7 @@ Partial Public Class frmPOS4
 
                             ' Paired with addOptionPrice_tbl(-1) below. The cart rows are
                             ' rewritten between these two calls.
-                            subtractOptionPrice_tbl()
+                            pos_cls.subtractOptionPrice_tbl()
 
                             disc = strDiscBuyRate
 
@@ -414,7 +414,7 @@ Partial Public Class frmPOS4
 
 
                     gvPOS.FocusedRowHandle = idx
-                    calcAll()
+                    pos_cls.calcAll()
 
                     If WELSALIXAdmin3x.varEnableStandDisplay Then
                         Dim amt As String = r("amount")
@@ -763,7 +763,7 @@ Partial Public Class frmPOS4
         End Try
 
         pos_cls.resettxtfield(False)
-        calcAll()
+        pos_cls.calcAll()
 
         If WELSALIXAdmin3x.varEnableStandDisplay Then
             ' Display 1 shows unit price x quantity, or the discounted unit price when a discount
@@ -808,7 +808,7 @@ Partial Public Class frmPOS4
 
 
         frm2ndDisplay3x.refresh2nddisplay()
-        refreshDisplay()
+        getPOSfrm.refreshDisplay()
 
 
         If itag.pos_parentdtluuid <> "" Then

@@ -21,7 +21,7 @@ Partial Public Class frmPOS4
         Dim POStbl As DataTable = POSds.Tables("POStbl")
         Dim POStblSet As DataTable = POSds.Tables("POStblSet")
         Dim st As Date = Now
-        Dim CompulsoryField = checkCompulsoryField_tbl(POStbl, suppressMsgBox)
+        Dim CompulsoryField = pos_cls.checkCompulsoryField_tbl(POStbl, suppressMsgBox)
         ' Missing compulsory fields block the order only when message boxes are not suppressed.
         ' With suppressMsgBox True the order goes ahead.
         If CompulsoryField = 1 And suppressMsgBox = False Then
@@ -107,7 +107,7 @@ Partial Public Class frmPOS4
             'End Tourism Tax
         Next
         Dim paytyp As New clsReceipt3x.recptPayment : paytyp = New clsReceipt3x.recptPayment
-        paytyp = insertpaymenttype()
+        paytyp = pos_cls.insertpaymenttype()
         pos_cls.formatText(False)
         subtotal_Decimal = pos_cls.createItemArr(itemArr, POSds)
 
@@ -242,7 +242,7 @@ Partial Public Class frmPOS4
         Dim tableNo As Integer = 0
 
         Dim pax As Integer = 0
-        Dim otherValue As Double = calcOfflineVoucher(cvoucheroffline, posReceipt.grandTotal)
+        Dim otherValue As Double = pos_cls.calcOfflineVoucher(cvoucheroffline, posReceipt.grandTotal)
         Dim thirdPartyValue As Double = pos_cls.calc3rdPartyVoucher(thirdPartyVoucher, posReceipt.grandTotal)
         Dim cancel_dt As Object = Nothing
         If ss.amc <> "" Then
@@ -691,7 +691,7 @@ Partial Public Class frmPOS4
             itemContent.TransInfo = True
             ' posuuid is set to the saved receipt before each kitchen or item print.
             posReceipt.posuuid = ss.amc
-            pos_btnPrintItemClick(tableNo, pax, splitPay)
+            pos_cls.pos_btnPrintItemClick(tableNo, pax, splitPay)
         End If
 
         If WELSALIXAdmin3x.varFullItemPrint And disableAllPrintJob = False Then
@@ -813,7 +813,7 @@ Partial Public Class frmPOS4
         End If
 
         'update the shopping cart to remove all items after an order is processed
-        updateShoppingCartAfterOrder(POStbl, ss.amc)
+        pos_cls.updateShoppingCartAfterOrder(POStbl, ss.amc)
 
         ' Bookkeeping runs last, after every receipt, payment and link step has been saved.
         If SN3x.getModule("accounting") = 1 Then

@@ -82,7 +82,7 @@ Partial Public Class frmPOS4
         If Not itemuuid Is Nothing Then
             If dic_itemuuid_life_time_qty.ContainsKey(itemuuid) Then
                 If custuuid <> "" Then
-                    Dim itemPurchaseCount As Double = getCustomerPurchaseHistorySum(custuuid, itemuuid) + getItemCountFromPOSByitemuuid(itemuuid) + Val(item_qty)
+                    Dim itemPurchaseCount As Double = pos_cls.getCustomerPurchaseHistorySum(custuuid, itemuuid) + pos_cls.getItemCountFromPOSByitemuuid(itemuuid) + Val(item_qty)
                     Dim itemLifetimeLimitQty As Double = dic_itemuuid_life_time_qty(itemuuid)
                     If itemPurchaseCount > itemLifetimeLimitQty Then
                         Dim box3 As New frmTopMsgBox
@@ -99,7 +99,7 @@ Partial Public Class frmPOS4
 
             If item.daily_qty > 0 Then
                 If custuuid <> "" Then
-                    Dim itemPurchaseCount As Double = getCustomerPurchaseHistorySumToday(custuuid, itemuuid) + getItemCountFromPOSByitemuuid(itemuuid) + Val(item_qty)
+                    Dim itemPurchaseCount As Double = pos_cls.getCustomerPurchaseHistorySumToday(custuuid, itemuuid) + pos_cls.getItemCountFromPOSByitemuuid(itemuuid) + Val(item_qty)
                     Dim itemLifetimeLimitQty As Double = item.daily_qty
                     If itemPurchaseCount > itemLifetimeLimitQty Then
                         Dim box3 As New frmTopMsgBox
@@ -483,7 +483,7 @@ Partial Public Class frmPOS4
             Dim countItemPurchaseHistory As Integer = 0
 
             If WELSALIXAdmin3x.varCustomerPriceHistory Then
-                countItemPurchaseHistory = getCustomerPurchaseHistoryCount(custuuid, itemuuid)
+                countItemPurchaseHistory = pos_cls.getCustomerPurchaseHistoryCount(custuuid, itemuuid)
             End If
 
             frmmultipleitem4x.POStbl_data = POStbl
@@ -525,7 +525,7 @@ Partial Public Class frmPOS4
             itemprice = dr3("price")
         End If
 
-        If physicalcheckstock(itemuuid, item.physicalcheck, itemArr2, tempitemArr, k, Val(item_qty), 0) = False Then
+        If pos_cls.physicalcheckstock(itemuuid, item.physicalcheck, itemArr2, tempitemArr, k, Val(item_qty), 0) = False Then
             If mfgcode <> "" Then
                 Call cleartxtmfg()
             End If
@@ -616,7 +616,7 @@ Partial Public Class frmPOS4
                                 dr3("remark") = prefixRemark_v
                             End If
 
-                            addOptionPrice_tbl(l)
+                            pos_cls.addOptionPrice_tbl(l)
 
                         End If
 
@@ -657,7 +657,7 @@ Partial Public Class frmPOS4
 
                         dr3("remark") = prefixRemark_v
 
-                        addOptionPrice_tbl(l)
+                        pos_cls.addOptionPrice_tbl(l)
                     End If
                 Next
 
@@ -740,7 +740,7 @@ Partial Public Class frmPOS4
 
                                 dr("remark") = prefixRemark_v
 
-                                addOptionPrice_tbl(l)
+                                pos_cls.addOptionPrice_tbl(l)
                             End If
 
                             If WELSALIXAdmin3x.varDtlGroup = clsAdmin3x.dtlGroup.yes Then
@@ -809,7 +809,7 @@ Partial Public Class frmPOS4
                 Dim optionUUid As String = ""
                 Dim optionNames As String = ""
 
-                getDefaultOption(itemuuid, optionUUid, optionNames)
+                pos_cls.getDefaultOption(itemuuid, optionUUid, optionNames)
 
                 If optionUUid = "" Then
 
@@ -855,14 +855,14 @@ Partial Public Class frmPOS4
 
                     End Try
                 Else
-                    Call subtractOptionPrice_tbl()
+                    Call pos_cls.subtractOptionPrice_tbl()
 
                     currtbl_dr("optionuuid") = optionUUid
                     currtbl_dr("option") = optionNames
 
-                    addOptionPrice_tbl(-1)
+                    pos_cls.addOptionPrice_tbl(-1)
 
-                    calcAll()
+                    pos_cls.calcAll()
 
                 End If
             End If
@@ -905,8 +905,8 @@ Partial Public Class frmPOS4
                 addItemByMfgCode_tbl(POStbl, "", serviceChargesItemuuid, "", "", "", "", False, False, False, False, False, False, "", "", False, "", False, True, 0)
             End If
         End If
-        calcAll()
-        refreshDisplay()
+        pos_cls.calcAll()
+        getPOSfrm.refreshDisplay()
 
         Return index
     End Function

@@ -38,7 +38,11 @@ Partial Public Class frmPOS4
         frm.Close()
     End Sub
 
-    ' The item window's grid expands its lines as the sale grid does.
+    ' The item window's grid numbers and expands its lines as the sale grid does.
+    Private Sub gvItem_CustomDrawRowIndicator(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowIndicatorCustomDrawEventArgs)
+        gvPOS_CustomDrawRowIndicator(sender, e)
+    End Sub
+
     Private Sub gvItem_MasterRowExpanded(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.CustomMasterRowEventArgs)
         gvPOS_MasterRowExpanded(sender, e)
     End Sub
