@@ -52,4 +52,58 @@ Partial Public Class frmPOS4
         Dim h As New cq With {.gvOption = CType(sender, DevExpress.XtraGrid.Views.Grid.GridView), .posForm = Me}
         h.gvPOSOption_RowCellClick(sender, e)
     End Sub
+
+    ' The receipt property panels (appointment, job sheet, pet, attachment) open what their boxes
+    ' hold, as on the other sales screen.
+    Private Function receiptProp(ByVal name As String) As Control
+        Return panelReceiptProp.Controls.Find(name, True)(0)
+    End Function
+
+    Private Sub btnOpenAppointment_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If Not SN3x.checkModule("appointment", False) Then Exit Sub
+        Dim txtAppt As Control = receiptProp("txtAppt")
+        If txtAppt.Tag <> "" Then
+            Dim calev As clsEvent3x.calendarEvent = event_dll.getEv(txtAppt.Tag)
+            frmEvent.populateEventCattoCbo()
+            frmEvent.populateTxtViaEv(calev)
+            frmEvent.eventuuid = txtAppt.Tag
+            frmEvent.BtnSave.Text = "Update"
+            frmEvent.ShowDialog()
+        End If
+    End Sub
+
+    Private Sub btnOpenJobSheet_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If receiptProp("txtJobSheet").Tag <> "" Then
+            frmOptoJobSheet.selectedjobuuid = receiptProp("txtJobSheet").Tag
+            frmOptoJobSheet.ShowDialog()
+        End If
+    End Sub
+
+    Private Sub btnOpenPetJobSheet_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If Not SN3x.checkModule("pet", False) Then Exit Sub
+        frmPetJobSheetOpen.ShowDialog()
+        receiptProp("txtPet").Text = frmPetJobSheetOpen.petName
+        receiptProp("txtPet").Tag = frmPetJobSheetOpen.petuuid
+        receiptProp("txtPetJobSheet").Text = frmPetJobSheetOpen.jobno
+        receiptProp("txtPetJobSheet").Tag = frmPetJobSheetOpen.pet_jobsheetuuid
+        ' The job sheet's customer becomes the sale's customer.
+        If frmPetJobSheetOpen.customeruuid <> "" Then contactInfo(frmPetJobSheetOpen.customeruuid)
+        frmPetJobSheetOpen.petName = ""
+        frmPetJobSheetOpen.petuuid = ""
+        frmPetJobSheetOpen.customeruuid = ""
+        frmPetJobSheetOpen.jobno = ""
+        frmPetJobSheetOpen.pet_jobsheetuuid = ""
+    End Sub
+
+    Private Sub btnAttach_Click(ByVal sender As Object, ByVal e As EventArgs)
+        pos_cls.pos_btnAttachClick(CType(receiptProp("dgwAttach"), DataGridView))
+    End Sub
+
+    ' Home shows the top categories again.
+    Private Sub btnHome_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If WELSALIXAdmin3x.varHideAllCategories Then Exit Sub
+        genPanel.Controls.Clear()
+        populateCategoryButton(populatingCategory, genPanel)
+        txtMfgCode2.Focus()
+    End Sub
 End Class

@@ -13,8 +13,8 @@ Partial Public Class frmSetting3x
             Case "System_Data Migration" : data_migration()
             Case "System_Modules" : system_modules()
             Case "System_POS Terminal" : System_Terminal()
-            Case "Contact", "Contact_Membership" : showTabPage(tContact)
-            Case "Contact_SMS" : showTabPage(tSMS)
+            Case "Contact", "Contact_Membership" : contact()
+            Case "Contact_SMS" : ismsSetup()
             Case "Contact_Email SMTP" : SMTPSetup()
             Case "Attendance_Attendance Setting", "Attendance_Attendance Clock" : attendance_station()
             Case "Attendance_Admin Attendance" : admin_attendance()
@@ -48,6 +48,15 @@ Partial Public Class frmSetting3x
             Case "Vehicles" : Vehicles()
             Case Else : showTabPage(Nothing)
         End Select
+    End Sub
+
+    ' The contact and SMS pages, as the contact list and the SMS forms open them.
+    Public Sub contact()
+        showTabPage(tContact)
+    End Sub
+
+    Public Sub ismsSetup()
+        showTabPage(tSMS)
     End Sub
 
     ''' <summary>Puts the form's tab pages back in the right panel, on the given page.</summary>
