@@ -106,4 +106,55 @@ Partial Public Class frmPOS4
         populateCategoryButton(populatingCategory, genPanel)
         txtMfgCode2.Focus()
     End Sub
+
+    Private Sub btnsearchVehicle_click(ByVal sender As Object, ByVal e As EventArgs)
+        If SN3x.checkModule("vehicle", False) = False Then Exit Sub
+        pos_cls.pos_btnSearchVehicleClick()
+    End Sub
+
+    Private Sub btnOpenVehicle_click(ByVal sender As Object, ByVal e As EventArgs)
+        If SN3x.checkModule("vehicle", False) = False Then Exit Sub
+        frmVehicleNew.selectedVehicleuuid = receiptProp("txtVehicleNo").Tag & ""
+        frmVehicleNew.ShowDialog()
+    End Sub
+
+    Private Sub btnClearVehicle_Click(ByVal sender As Object, ByVal e As EventArgs)
+        pos_cls.clearVehicleInfo()
+    End Sub
+
+    Private Sub set_Click(ByVal sender As Object, ByVal e As EventArgs)
+        pos_btnSetClick()
+    End Sub
+
+    Private Sub gLueItem_focus(ByVal sender As Object, ByVal e As EventArgs)
+        XwKey1.focusCtrl = sender
+    End Sub
+
+    ' The item window: its keyboard (named XwKey1 in its panel) types into the item search, the
+    ' keyboard button shows or hides it, the window opens full screen and keeps its item buttons
+    ' sized to it.
+    Private Function itemKeyboard() As xwKeyBoard.xwKey
+        Return CType(itemSpliter1.Panel1.Controls.Find("XwKey1", True)(0), xwKeyBoard.xwKey)
+    End Function
+
+    Private Sub glueLoadKeyboard(ByVal sender As Object, ByVal e As EventArgs)
+        itemKeyboard().focusCtrl = sender
+    End Sub
+
+    Private Sub btnKeyboard_item_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim keyboardpanel_item As Control = itemKeyboard().Parent
+        keyboardpanel_item.Height = If(keyboardpanel_item.Height = 0, 200, 0)
+    End Sub
+
+    Private Sub fullscreen_item(ByVal sender As Object, ByVal e As EventArgs)
+        CType(sender, Form).WindowState = FormWindowState.Maximized
+    End Sub
+
+    Private Sub itemNewFormResize(ByVal sender As Object, ByVal e As EventArgs)
+        genPanel.Height = itemSpliter1.Panel2.Height - 32
+    End Sub
+
+    Private Sub item_closed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
+        txtMfgCode2.Focus()
+    End Sub
 End Class
