@@ -157,4 +157,45 @@ Partial Public Class frmPOS4
     Private Sub item_closed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
         txtMfgCode2.Focus()
     End Sub
+
+    ' "Edit" on a category or item button's menu edits that button's category or item (the menu
+    ' was shown on the button, its source control).
+    Private Function menuButton(ByVal sender As Object) As Control
+        Return CType(CType(sender, ToolStripItem).Owner, ContextMenuStrip).SourceControl
+    End Function
+
+    Private Sub liEditCat_click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New co With {.sender = menuButton(sender)}
+        h.categoryButton_edit_click(sender, e)
+    End Sub
+
+    Private Sub EditItemPOS_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New cp With {.sender = menuButton(sender), .posForm = Me}
+        h.itemButton_edit_click(sender, e)
+    End Sub
+
+    ' Set and Clear serve two places each, told apart by the button's name: the customer dialog's
+    ' Ok takes the customer chosen in its lookup and closes it, its Clear empties the search; the
+    ' item window's Set is the set button; the attachment panel's Clear empties its search box.
+    Private Sub btnSet_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, Control).Name = "btnContactSet" Then
+            Dim frm As Form = CType(sender, Control).FindForm
+            Dim le As DevExpress.XtraEditors.GridLookUpEdit = frm.Controls("leContacts")
+            selected_customer_uuid = le.EditValue & ""
+            selected_customer_name = le.Text
+            frm.Close()
+        Else
+            pos_btnSetClick()
+        End If
+    End Sub
+
+    Private Sub btnClear_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If CType(sender, Control).Name = "btnContactClear" Then
+            Dim frm As Form = CType(sender, Control).FindForm
+            frm.Controls("txtSearchContact").Text = ""
+            CType(frm.Controls("leContacts"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = Nothing
+        Else
+            receiptProp("txt_searchAttachment").Text = ""
+        End If
+    End Sub
 End Class
