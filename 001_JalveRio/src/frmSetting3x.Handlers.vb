@@ -825,4 +825,35 @@ Partial Public Class frmSetting3x
         Dim h As New en With {.txtReceiptLayout80mm = pageControl("txtCustomLayout80")}
         h.btnBrowseThermal80mm_DoubleClick(sender, e)
     End Sub
+
+    ' The queue manager page's reports: the SMS sent history and the served report.
+    Private Sub btnReportSMSSent_Click(ByVal sender As Object, ByVal e As EventArgs)
+        btnSmsHistory_Click(sender, e)
+    End Sub
+
+    Private Sub btnReportDailyServed_Click(ByVal sender As Object, ByVal e As EventArgs)
+        btnReportEmpPerf_Click(sender, e)
+    End Sub
+
+    ' The second monitor: Reset Layout forgets the item list's saved columns; the Yes/No choice
+    ' applies to the stock rows selected in the list (through et).
+    Private Sub SecondMonitorResetLayout_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim lay As New clsLayoutSetting(SettingLoc)
+        lay.deleteLayout(Nothing, clsLayoutSetting.GridName.DualScreenItem)
+    End Sub
+
+    Private Sub cboDualScreenStock_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim h As New et With {.bly = CType(sender, ComboBox), .bml = CType(pageControl("dgwItemDualScreenStock"), DataGridView)}
+        h.ApplyStockItemDisplay()
+    End Sub
+
+    Private Sub btnterminallist_click(ByVal sender As Object, ByVal e As EventArgs)
+        frmTerminalList.ShowDialog()
+    End Sub
+
+    ' The reports page: the folder the reports are saved to locally.
+    Private Sub btnSelectReportPath_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dlg As New FolderBrowserDialog
+        If dlg.ShowDialog = DialogResult.OK Then pageControl("txtlocalReportSavePath").Text = dlg.SelectedPath
+    End Sub
 End Class
