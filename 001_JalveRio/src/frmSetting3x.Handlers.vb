@@ -856,4 +856,21 @@ Partial Public Class frmSetting3x
         Dim dlg As New FolderBrowserDialog
         If dlg.ShowDialog = DialogResult.OK Then pageControl("txtlocalReportSavePath").Text = dlg.SelectedPath
     End Sub
+
+    Partial Friend Class ReceiptPrinterHandlers
+        ''' <summary>
+        ''' Like SelectReceiptPrinter, for the A4 receipt printer: the chosen settings go to prt12.vxd,
+        ''' where getReceiptPrinterA4 reads them.
+        ''' </summary>
+        Public Sub SelectReceiptPrinterA4()
+            Dim dialog As New PrintDialog()
+            If dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                Dim stream As New System.IO.FileStream(modGlobals.SettingLoc & "\prt12.vxd", System.IO.FileMode.OpenOrCreate)
+                Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                formatter.Serialize(stream, dialog.PrinterSettings.Clone())
+                stream.Close()
+                txtReceiptPrinterA4.Text = dialog.PrinterSettings.PrinterName.ToString()
+            End If
+        End Sub
+    End Class
 End Class
