@@ -184,7 +184,7 @@ Partial Public Class frmPOS4
                     dr("disc") = dp
                     dr("percentage") = pc
                     dr("amount") = amt
-                    pos_cls.calcAll()
+                    calcAll()
                 End If
             End If
 
@@ -223,14 +223,14 @@ Partial Public Class frmPOS4
                         MsgBox("Quantity decrease not allowed.")
                         dr("qty") = oriQty
                         dr("disc") = oriDisc
-                        pos_cls.calcAll()
+                        calcAll()
                     End If
                 ElseIf qtychangable = 2 Then
                     If dr("qty") > oriQty Then
                         MsgBox("Quantity increase not allowed.")
                         dr("qty") = oriQty
                         dr("disc") = oriDisc
-                        pos_cls.calcAll()
+                        calcAll()
                     End If
                 End If
 
@@ -367,7 +367,7 @@ E:
                     dr("percentage") = percentage
                     dr("disc_ori_percent") = percentage
                     dr("amount") = amt
-                    pos_cls.calcAll()
+                    calcAll()
                 End If
             End If
 
@@ -500,7 +500,7 @@ E:
 
             ' Totals are recalculated before the service charge item is re-added, so the charge
             ' reflects the edited line.
-            pos_cls.calcAll()
+            calcAll()
             Me.addItemByMfgCode_tbl(POStbl, "", serviceChargeUUID, "", "", "", "", False, False, False, False, False, False, "", "", False, "", False, True, 0)
         End If
 

@@ -232,7 +232,7 @@ Partial Public Class frmPOS4
 
                             ' Paired with addOptionPrice_tbl(-1) below. The cart rows are
                             ' rewritten between these two calls.
-                            pos_cls.subtractOptionPrice_tbl()
+                            subtractOptionPrice_tbl()
 
                             disc = strDiscBuyRate
 
@@ -414,7 +414,7 @@ Partial Public Class frmPOS4
 
 
                     gvPOS.FocusedRowHandle = idx
-                    pos_cls.calcAll()
+                    calcAll()
 
                     If WELSALIXAdmin3x.varEnableStandDisplay Then
                         Dim amt As String = r("amount")
@@ -763,7 +763,7 @@ Partial Public Class frmPOS4
         End Try
 
         pos_cls.resettxtfield(False)
-        pos_cls.calcAll()
+        calcAll()
 
         If WELSALIXAdmin3x.varEnableStandDisplay Then
             ' Display 1 shows unit price x quantity, or the discounted unit price when a discount

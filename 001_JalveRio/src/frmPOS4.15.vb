@@ -51,7 +51,7 @@ Partial Public Class frmPOS4
     Private Function cleartxtmfg()
         txtMfgCode2.Text = ""
         ' Totals are recalculated after the code box is cleared; the function always returns True.
-        pos_cls.calcAll()
+        calcAll()
         Select Case selCtrl
             Case selCtrl_enum.txtMfgCode2
                 Me.txtMfgCode2.Focus()

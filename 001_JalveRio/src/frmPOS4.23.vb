@@ -203,7 +203,7 @@ Partial Public Class frmPOS4
 
         ' pos_btnCashClick returns the string "False" on failure. It is cleared here so "False" is
         ' never left behind as a receipt id.
-        posReceipt.posuuid = pos_cls.pos_btnCashClick(POSds, False, disableAllPrintJob, suppressMsgBox, False, "")
+        posReceipt.posuuid = pos_btnCashClick(POSds, False, disableAllPrintJob, suppressMsgBox, False, "")
         If posReceipt.posuuid = "False" Then
             posReceipt.posuuid = ""
             Return MsgBoxResult.No

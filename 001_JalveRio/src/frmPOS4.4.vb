@@ -227,7 +227,7 @@ Partial Public Class frmPOS4
         If pos_cls.dic_redemption_item <> "" And Not pos_cls.populatingPOS Then
             pos_cls.removeItemFromPOSByitemuuid(pos_cls.dic_redemption_item)
         End If
-        pos_cls.calcAll()
+        calcAll()
 
         'Show contact information at dock panel
         Dim informationWidth As Integer = 100

@@ -525,7 +525,7 @@ Partial Public Class frmPOS4
             itemprice = dr3("price")
         End If
 
-        If pos_cls.physicalcheckstock(itemuuid, item.physicalcheck, itemArr2, tempitemArr, k, Val(item_qty), 0) = False Then
+        If physicalcheckstock(itemuuid, item.physicalcheck, itemArr2, tempitemArr, k, Val(item_qty), 0) = False Then
             If mfgcode <> "" Then
                 Call cleartxtmfg()
             End If
@@ -616,7 +616,7 @@ Partial Public Class frmPOS4
                                 dr3("remark") = prefixRemark_v
                             End If
 
-                            pos_cls.addOptionPrice_tbl(l)
+                            addOptionPrice_tbl(l)
 
                         End If
 
@@ -657,7 +657,7 @@ Partial Public Class frmPOS4
 
                         dr3("remark") = prefixRemark_v
 
-                        pos_cls.addOptionPrice_tbl(l)
+                        addOptionPrice_tbl(l)
                     End If
                 Next
 
@@ -740,7 +740,7 @@ Partial Public Class frmPOS4
 
                                 dr("remark") = prefixRemark_v
 
-                                pos_cls.addOptionPrice_tbl(l)
+                                addOptionPrice_tbl(l)
                             End If
 
                             If WELSALIXAdmin3x.varDtlGroup = clsAdmin3x.dtlGroup.yes Then
@@ -855,14 +855,14 @@ Partial Public Class frmPOS4
 
                     End Try
                 Else
-                    Call pos_cls.subtractOptionPrice_tbl()
+                    Call subtractOptionPrice_tbl()
 
                     currtbl_dr("optionuuid") = optionUUid
                     currtbl_dr("option") = optionNames
 
-                    pos_cls.addOptionPrice_tbl(-1)
+                    addOptionPrice_tbl(-1)
 
-                    pos_cls.calcAll()
+                    calcAll()
 
                 End If
             End If
@@ -905,7 +905,7 @@ Partial Public Class frmPOS4
                 addItemByMfgCode_tbl(POStbl, "", serviceChargesItemuuid, "", "", "", "", False, False, False, False, False, False, "", "", False, "", False, True, 0)
             End If
         End If
-        pos_cls.calcAll()
+        calcAll()
         getPOSfrm.refreshDisplay()
 
         Return index

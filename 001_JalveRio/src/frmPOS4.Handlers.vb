@@ -198,4 +198,26 @@ Partial Public Class frmPOS4
             receiptProp("txt_searchAttachment").Text = ""
         End If
     End Sub
+
+    ' The sale core's members that this form and the option, payment and item forms call on it:
+    ' the sale core (pos_cls) does the work.
+    Public Function calcAll()
+        Return pos_cls.calcAll()
+    End Function
+
+    Public Sub addOptionPrice_tbl(Optional ByVal rowHandle As Integer = -1)
+        pos_cls.addOptionPrice_tbl(rowHandle)
+    End Sub
+
+    Public Sub subtractOptionPrice_tbl()
+        pos_cls.subtractOptionPrice_tbl()
+    End Sub
+
+    Public Function pos_btnCashClick(ByRef POSds As DataSet, Optional ByVal dummy As Boolean = False, Optional ByVal disableAllPrintJob As Boolean = False, Optional ByVal suppressMsgBox As Boolean = False, Optional ByVal splitPay As Boolean = False, Optional ByVal alipayposuuid As String = "") As String
+        Return pos_cls.pos_btnCashClick(POSds, dummy, disableAllPrintJob, suppressMsgBox, splitPay, alipayposuuid)
+    End Function
+
+    Public Function physicalcheckstock(ByVal itemuuid As String, ByVal physicalcheck As Integer, ByVal itemArr() As String, ByVal tempitemArr() As String, ByVal k As Integer, ByVal qty As Double, ByVal oriQty As Double) As Boolean
+        Return pos_cls.physicalcheckstock(itemuuid, physicalcheck, itemArr, tempitemArr, k, qty, oriQty)
+    End Function
 End Class
