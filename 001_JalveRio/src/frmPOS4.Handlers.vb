@@ -220,4 +220,23 @@ Partial Public Class frmPOS4
     Public Function physicalcheckstock(ByVal itemuuid As String, ByVal physicalcheck As Integer, ByVal itemArr() As String, ByVal tempitemArr() As String, ByVal k As Integer, ByVal qty As Double, ByVal oriQty As Double) As Boolean
         Return pos_cls.physicalcheckstock(itemuuid, physicalcheck, itemArr, tempitemArr, k, qty, oriQty)
     End Function
+
+    ' The customer dialog: what is typed narrows the customer lookup to the names, persons in
+    ' charge and mobile numbers that contain it; List opens the lookup's list.
+    Private Sub txtSearchContact_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
+        Dim le As DevExpress.XtraEditors.GridLookUpEdit = CType(sender, Control).FindForm.Controls("leContacts")
+        If le Is Nothing Or dt_contact Is Nothing Then Exit Sub
+        Dim txt As String = ""
+        For Each ch As Char In CType(sender, TextBox).Text
+            ' Quotes are doubled and the filter's wildcard and bracket characters are matched as themselves.
+            If ch = "'"c Then txt &= "''" Else If "[]%*".IndexOf(ch) >= 0 Then txt &= "[" & ch & "]" Else txt &= ch
+        Next
+        Dim dv As New DataView(dt_contact)
+        If txt <> "" Then dv.RowFilter = "comname LIKE '%" & txt & "%' OR contact_person LIKE '%" & txt & "%' OR office_no LIKE '%" & txt & "%'"
+        le.Properties.DataSource = dv
+    End Sub
+
+    Private Sub btnList_Click(ByVal sender As Object, ByVal e As EventArgs)
+        CType(CType(sender, Control).FindForm.Controls("leContacts"), DevExpress.XtraEditors.GridLookUpEdit).ShowPopup()
+    End Sub
 End Class
