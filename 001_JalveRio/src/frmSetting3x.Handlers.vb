@@ -873,4 +873,36 @@ Partial Public Class frmSetting3x
             End If
         End Sub
     End Class
+
+    ' The kiosk page: the location list read again, and a report template picked for the focused
+    ' kiosk printer row.
+    Private Sub btnrefresh_Click(ByVal sender As Object, ByVal e As EventArgs)
+        CType(pageControl("cboloc"), ComboBox).DataSource = WELSALIX3x.loadInventoryLocation_dt(WELSALIXAdmin3x.getBranchID)
+    End Sub
+
+    Private Sub template_click(ByVal sender As Object, ByVal e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs)
+        Dim dlg As New OpenFileDialog With {.FileName = "*.repx", .Filter = "Repx (*.repx)|*.repx", .InitialDirectory = SettingLoc & "xreports"}
+        If dlg.ShowDialog() = DialogResult.OK Then
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(pageControl("Kiosk Printer"), DevExpress.XtraGrid.GridControl).MainView
+            Dim dr As DataRow = gv.GetFocusedDataRow()
+            If dr IsNot Nothing Then dr("template") = dlg.FileName
+        End If
+    End Sub
+
+    ' The printer ports page: the printer chosen in the list is put on the port typed in.
+    Private Sub btnChangePort_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim printerList As ListBox = pageControl("printerList")
+        If printerList.SelectedItem Is Nothing Then Exit Sub
+        Dim port As String = InputBox("Port for " & printerList.SelectedItem.ToString, "Change Port")
+        If port <> "" Then Change_Port(printerList.SelectedItem.ToString, port)
+    End Sub
+
+    ' The customer display page: the display type chosen (not while the page loads) sets the two
+    ' display flags as saveCustomerDisplay does.
+    Private Sub cboDisplayType_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If loading Then Exit Sub
+        Dim displaytype As String = CType(sender, ComboBox).Text
+        WELSALIXAdmin3x.varLEDDisplay = (displaytype = "LED Display")
+        WELSALIXAdmin3x.var7SegLEDDisplay = (displaytype = "7 Segment LED")
+    End Sub
 End Class
