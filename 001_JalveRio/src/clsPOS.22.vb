@@ -376,7 +376,7 @@ Partial Public Class clsPOS
     ''' Returns 1 when any compulsory field is missing, after showing one combined message, and 0
     ''' otherwise. When suppressMsgBox is set, all checks are skipped and 0 is returned.
     ''' </summary>
-    Private Function checkCompulsoryField_tbl(ByRef POStbl As DataTable, suppressMsgBox As Boolean) As Integer
+    Public Function checkCompulsoryField_tbl(ByRef POStbl As DataTable, suppressMsgBox As Boolean) As Integer
         If suppressMsgBox = True Then
             Return Nothing
         End If

@@ -374,7 +374,7 @@ Partial Public Class clsPOS
     ''' null void counts as not void. The filter on pd.itemuuid drops unmatched rows, so the left
     ''' join acts as an inner join.
     ''' </summary>
-    Private Function getCustomerPurchaseHistoryCount(ByVal customeruuid As String, ByVal itemuuid As String) As Double
+    Public Function getCustomerPurchaseHistoryCount(ByVal customeruuid As String, ByVal itemuuid As String) As Double
         getCustomerPurchaseHistoryCount = 0
         If Not customeruuid = "" Then
             Dim myCmd As SqlCommand = modGlobals.getCmd
@@ -396,7 +396,7 @@ Partial Public Class clsPOS
     ''' Sums item quantity under the same rules as the count. Coalesce returns 0 when nothing
     ''' matches, and an empty customer returns 0 without a query.
     ''' </summary>
-    Private Function getCustomerPurchaseHistorySum(ByVal customeruuid As String, ByVal itemuuid As String) As Double
+    Public Function getCustomerPurchaseHistorySum(ByVal customeruuid As String, ByVal itemuuid As String) As Double
         getCustomerPurchaseHistorySum = 0
         If Not customeruuid = "" Then
             Dim retStr1 As String = ""

@@ -8,7 +8,7 @@ Imports DevExpress.XtraGrid.Columns
 Partial Public Class clsPOS
 #Region "29/09/2020"
 
-    Private Function getCustomerPurchaseHistorySumToday(customeruuid As String, itemuuid As String) As Double
+    Public Function getCustomerPurchaseHistorySumToday(customeruuid As String, itemuuid As String) As Double
         Dim sum As Double = 0
         ' With no customer, no query runs and the result is 0.
         If customeruuid <> "" Then

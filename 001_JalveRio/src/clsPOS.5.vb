@@ -15,7 +15,7 @@ Partial Public Class clsPOS
     ''' <summary>
     ''' Marks every row as loaded with "*", and an empty table is left unchanged.
     ''' </summary>
-    Private Sub updateShoppingCartAfterOrder(ByRef POStbl As DataTable, ByVal posuuid As String)
+    Public Sub updateShoppingCartAfterOrder(ByRef POStbl As DataTable, ByVal posuuid As String)
 
         If POStbl.Rows.Count > 0 Then
             For Each POS_item As DataRow In POStbl.Rows

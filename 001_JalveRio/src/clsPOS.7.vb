@@ -18,7 +18,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 
 Partial Public Class clsPOS
 
-    Private Function insertpaymenttype() As Object
+    Public Function insertpaymenttype() As Object
         Dim newPayment = New recptPayment
         With newPayment
 

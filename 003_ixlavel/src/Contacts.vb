@@ -453,4 +453,45 @@ Public Class Contacts
         End With
         Return info
     End Function
+    ''' <summary>
+    ''' The e-mail addresses of each customer's other addresses (customer_address), joined with ";",
+    ''' by customeruuid: the alternate e-mails the contact list shows.
+    ''' </summary>
+    Public Function cacheSustomerAlternateEmails() As Dictionary(Of String, String)
+        Dim result As New Dictionary(Of String, String)
+        Dim cmd As SqlCommand = getCmd()
+        cmd.Connection.Open()
+        cmd.CommandText = "Select customeruuid, email from customer_address where companyid = @companyid and COALESCE(email,'') <> '' and (offline != '3' or offline is null)"
+        cmd.Parameters.AddWithValue("@companyid", companyid)
+        Dim reader As SqlDataReader = cmd.ExecuteReader()
+        While reader.Read()
+            Dim uuid As String = reader("customeruuid").ToString
+            If result.ContainsKey(uuid) Then
+                result(uuid) &= ";" & reader("email").ToString
+            Else
+                result.Add(uuid, reader("email").ToString)
+            End If
+        End While
+        reader.Close()
+        cmd.Connection.Close()
+        Return result
+    End Function
+
+    ''' <summary>The alternate e-mails of one customer, joined with ";".</summary>
+    Public Function getCustomerAlternateEmails(ByVal customeruuid As String) As String
+        Dim emails As New List(Of String)
+        Dim cmd As SqlCommand = getCmd()
+        cmd.Connection.Open()
+        cmd.CommandText = "Select email from customer_address where companyid = @companyid and customeruuid = @customeruuid and COALESCE(email,'') <> '' and (offline != '3' or offline is null)"
+        cmd.Parameters.AddWithValue("@companyid", companyid)
+        cmd.Parameters.AddWithValue("@customeruuid", customeruuid)
+        Dim reader As SqlDataReader = cmd.ExecuteReader()
+        While reader.Read()
+            emails.Add(reader("email").ToString)
+        End While
+        reader.Close()
+        cmd.Connection.Close()
+        Return String.Join(";", emails)
+    End Function
+
 End Class

@@ -34,6 +34,7 @@ Partial Public Class clsAdmin3x
         WELSALIXBuds
         welsalixFormLogin4x
         welsalixModulePOS3x
+        Kiosk_Ordering
     End Enum
 
     ''' <summary>
