@@ -239,4 +239,57 @@ Partial Public Class frmPOS4
     Private Sub btnList_Click(ByVal sender As Object, ByVal e As EventArgs)
         CType(CType(sender, Control).FindForm.Controls("leContacts"), DevExpress.XtraEditors.GridLookUpEdit).ShowPopup()
     End Sub
+
+    ' The receipt number dialog's custom number: Prefix changes the receipt prefix, Set makes the
+    ' typed number the running receipt number (as the settings forms set it).
+    Private Sub btnPrefix_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim prefix As String = InputBox("Receipt prefix", "Prefix", WELSALIXAdmin3x.varPrefix)
+        If prefix = "" Then Exit Sub
+        WELSALIXAdmin3x.varPrefix = prefix
+        WELSALIXAdmin3x.saveSetting_Adhoc(sqlServerloc, sqlceloc, WELSALIX3x.currentAdminUUID, False)
+    End Sub
+
+    Private Sub btnCustomNo_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim frm As Form = CType(sender, Control).FindForm
+        Dim customNo As String = frm.Controls("txtCustomNo").Text.Trim
+        If customNo = "" Then Exit Sub
+        Dim errInfo As String = ""
+        If runningReceipt3x.SetRecptNo(customNo, errInfo, False) Then
+            frm.Close()
+        Else
+            WelsalixOnline.clsTopMostMessageBox.Show("", "Error: " & errInfo, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End If
+    End Sub
+
+    ' The attachment panel's Search finds the receipts whose attachments hold the text.
+    Private Sub btnSearch_Attach(ByVal sender As Object, ByVal e As EventArgs)
+        getPOSfrm.txtTag.Text = receiptProp("txt_searchAttachment").Text
+        pos_cls.pos_btnSearchReceiptByTagClick()
+    End Sub
+
+    ' The job sheet panel's Search picks a job sheet of the sale's customer.
+    Private Sub btnSearchJobSheet_Click(ByVal sender As Object, ByVal e As EventArgs)
+        frmOptoJobSheetOpen.txtContactSearch.Text = If(btnCustomer.Tag & "" <> "", btnCustomer.Text, "")
+        frmOptoJobSheetOpen.ShowDialog()
+        If frmOptoJobSheetOpen.selectedjobuuid <> "" Then
+            Dim co As New clsOptoJobSheet
+            Dim j As clsOptoJobSheet.optoJobSheet = co.loadJS(frmOptoJobSheetOpen.selectedjobuuid)
+            receiptProp("txtJobSheet").Text = j.jobno & " - " & contact_dll.getComName(j.customeruuid)
+            receiptProp("txtJobSheet").Tag = j.jobuuid
+        End If
+    End Sub
+
+    ' Work started with the form: the sale core's cache is filled in the background.
+    Private Sub nk()
+        Try
+            pos_cls.startUpBG()
+        Catch ex As Exception
+            pos_cls.bgStartUpComplete = True
+        End Try
+    End Sub
+
+    ' The sales alert after a sale, on the form's own thread.
+    Private Sub showAlertBanner()
+        Me.Invoke(Sub() pos_cls.alertSales())
+    End Sub
 End Class
