@@ -292,4 +292,12 @@ Partial Public Class frmPOS4
     Private Sub showAlertBanner()
         Me.Invoke(Sub() pos_cls.alertSales())
     End Sub
+
+    ' The pet panel's next visit date is opened in the appointment calendar.
+    Private Sub btnOpenVisitDate_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If Not SN3x.checkModule("appointment", False) Then Return
+        frmNewCalendar.Show()
+        frmNewCalendar.Activate()
+        frmNewCalendar.scEvents.GoToDate(CType(receiptProp("dtpPetNextServDate"), DateTimePicker).Value)
+    End Sub
 End Class

@@ -601,10 +601,6 @@ Partial Public Class frmSetting3x
             modGlobals.WELSALIXAdmin3x.varOfflineModeAllowDuplicateContact = chkOfflineModeAllowDuplicateContact.Checked
         End Sub
 
-        <DebuggerStepThrough>
-        Public Sub OnSettingChanged(sender As Object, e As EventArgs)
-            Call New f(AddressOf bbk).Invoke()
-        End Sub
     End Class
 
 End Class

@@ -59,6 +59,32 @@ Partial Public Class frmSetting3x
         showTabPage(tSMS)
     End Sub
 
+    ' Pages other forms open after focusing their node: each shows what the settings tree shows
+    ' for that node.
+    Public Sub receipt_setting()
+        selectPage("POS System_Setting")
+    End Sub
+
+    Public Sub printing_printers()
+        selectPage("Printing_Printers")
+    End Sub
+
+    Public Sub ShopLayout()
+        selectPage("Layout_Shop Layout")
+    End Sub
+
+    Public Sub System_Locker()
+        selectPage("System_Locker")
+    End Sub
+
+    Public Sub recurrence_reminder()
+        selectPage("Runner_Reminder")
+    End Sub
+
+    Public Sub Queue_Number()
+        selectPage("Queue_Queue Number")
+    End Sub
+
     ''' <summary>Puts the form's tab pages back in the right panel, on the given page.</summary>
     Private Sub showTabPage(ByVal page As TabPage)
         container.Panel2.Controls.Clear()
@@ -905,4 +931,19 @@ Partial Public Class frmSetting3x
         WELSALIXAdmin3x.varLEDDisplay = (displaytype = "LED Display")
         WELSALIXAdmin3x.var7SegLEDDisplay = (displaytype = "7 Segment LED")
     End Sub
+
+    Partial Friend Class ex
+        ''' <summary>
+        ''' The kiosk page's save: the kiosk printer rows go back through their adapter, then the
+        ''' settings are stored.
+        ''' </summary>
+        Public Sub bqd()
+            bpb.InsertCommand = bpc.GetInsertCommand
+            bpb.UpdateCommand = bpc.GetUpdateCommand
+            bpb.DeleteCommand = bpc.GetDeleteCommand
+            bpb.Update(bpj)
+            modGlobals.WELSALIXAdmin3x.saveSetting_Adhoc(modGlobals.sqlServerloc, modGlobals.sqlceloc, "", False)
+            MsgBox("Setting saved", MsgBoxStyle.OkOnly)
+        End Sub
+    End Class
 End Class
