@@ -3,7 +3,7 @@
 #   builds what is missing or older than its sources, starts the SQL Server stand-in and the web service stand-in
 #   on free ports of 127.0.0.1, gives the install folder what an installer would (tests/TryLauncher install:
 #   settings file, SQL login, local-database marker, backup task), then runs the program under Mono
-#   (under Xvfb when there is no DISPLAY). The install folder is the program's own c:\bmo\ (/bmo under MONO_IOMAP).
+#   (under Xvfb when there is no DISPLAY). The install folder is the program's own default, /bmo/ (c:\bmo\ on Windows).
 # Usage: ./run.sh            the program, to its login screen
 #        ./run.sh FORM       the try launcher instead: the same start, then FORM (frmPOS25x, MDIAccounting,
 #                            frmAttendanceClock3x ...) opened past the licence gate as the try user "try" (password "try")
@@ -12,12 +12,14 @@ set -euo pipefail
 ROOT="$(cd "$(dirname "$0")" && pwd)"
 cd "$ROOT"
 export MONO_IOMAP=all
-INSTALL='c:\bmo\'
+INSTALL=/bmo/
 DATA=/bmo
-EXE=001_JalveRio/src/bin/Debug/JalveRio.exe
-SQL=stubs/SqlServer/bin/Debug/SqlServer.exe
-WEB=stubs/WebService/bin/Debug/WebService.exe
-TRY=tests/TryLauncher/bin/Debug/TryLauncher.exe
+# The build's output folder: beside the project, or under BUILD_ROOT when that is set (as for side-by-side builds).
+out() { if [ -n "${BUILD_ROOT:-}" ]; then echo "$BUILD_ROOT/$1/bin/Debug/$1.exe"; else echo "$2/bin/Debug/$1.exe"; fi; }
+EXE=$(out JalveRio 001_JalveRio/src)
+SQL=$(out SqlServer stubs/SqlServer)
+WEB=$(out WebService stubs/WebService)
+TRY=$(out TryLauncher tests/TryLauncher)
 
 # Builds a project when its program is missing or older than a source file it is built from.
 build() { # project exe source-folders...

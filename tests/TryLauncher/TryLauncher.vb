@@ -10,7 +10,7 @@ Module TryLauncher
             Return 0
         End If
         Dim formName As String = If(args.Length > 0, args(0), "frmPOS25x")
-        Dim settingDir As String = If(args.Length > 1, args(1), "c:\bmo\")
+        Dim settingDir As String = If(args.Length > 1, args(1), "/bmo/")
         Dim user As String = If(args.Length > 2, args(2), "try")
         Dim password As String = If(args.Length > 3, args(3), "try")
         Application.EnableVisualStyles()

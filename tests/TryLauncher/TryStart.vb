@@ -12,7 +12,7 @@ Public Module TryStart
     ''' Returns the connection string of the program's catalog (for the web service stand-in).
     ''' </summary>
     Public Function Install(ByVal settingDir As String, ByVal sqlPort As Integer, ByVal webPort As Integer) As String
-        If Not settingDir.EndsWith("\") And Not settingDir.EndsWith("/") Then settingDir &= "\"
+        settingDir = LocalDir(settingDir)
         IO.Directory.CreateDirectory(settingDir)
         Dim adm As New ixlavel.clsAdmin3x(settingDir & "bex.inf", settingDir, settingDir & "sett.inf", settingDir & "sync.inf", "10376")
         If adm.varServerUser = "" Then
@@ -53,10 +53,24 @@ Public Module TryStart
     End Function
 
     ''' <summary>
+    ''' The folder as this system names it, ending in its separator: a Windows folder such as c:\bmo\ becomes /bmo/
+    ''' elsewhere (Mono maps the backslashes of a path, but a drive letter would make it relative).
+    ''' </summary>
+    Public Function LocalDir(ByVal dir As String) As String
+        If IO.Path.DirectorySeparatorChar = "/"c Then
+            If dir.Length >= 2 AndAlso dir(1) = ":"c Then dir = dir.Substring(2)
+            dir = dir.Replace("\", "/")
+        End If
+        If Not dir.EndsWith(IO.Path.DirectorySeparatorChar) Then dir &= IO.Path.DirectorySeparatorChar
+        Return dir
+    End Function
+
+    ''' <summary>
     ''' The program's start as it runs it (My.MyApplication.OnCreateMainForm) with the settings folder given:
     ''' folders, settings, database connection and schema, receipt numbers.
     ''' </summary>
     Public Sub Start(ByVal settingDir As String)
+        settingDir = LocalDir(settingDir)
         JalveRio.My.MySettings.Default.fileLoc = settingDir
         JalveRio.My.MySettings.Default.DBLoc = settingDir
         JalveRio.My.MySettings.Default.networkLoc = settingDir
@@ -105,14 +119,14 @@ Public Module TryStart
     End Sub
 
     ''' <summary>Logs in through frmLogin4x's own login (its location list and login button), past the licence gate.</summary>
-    Public Function Login(ByVal login As JalveRio.frmLogin4x, ByVal usercode As String, ByVal password As String) As Boolean
-        login.loadLogin()
-        login.txtUserName.Text = usercode
-        login.txtPassword.Text = password
-        For i As Integer = 0 To login.lstLoc.Items.Count - 1
-            If CStr(login.lstLoc.Items(i)) = "Counter " & usercode Then login.lstLoc.SelectedIndex = i
+    Public Function Login(ByVal loginForm As JalveRio.frmLogin4x, ByVal usercode As String, ByVal password As String) As Boolean
+        loginForm.loadLogin()
+        loginForm.txtUserName.Text = usercode
+        loginForm.txtPassword.Text = password
+        For i As Integer = 0 To loginForm.lstLoc.Items.Count - 1
+            If CStr(loginForm.lstLoc.Items(i)) = "Counter " & usercode Then loginForm.lstLoc.SelectedIndex = i
         Next
-        GetType(JalveRio.frmLogin4x).GetMethod("btnLogin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(login, New Object() {login.btnLogin, EventArgs.Empty})
+        GetType(JalveRio.frmLogin4x).GetMethod("btnLogin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loginForm, New Object() {loginForm.btnLogin, EventArgs.Empty})
         Return JalveRio.modGlobals.WELSALIX3x IsNot Nothing AndAlso CStr(JalveRio.modGlobals.WELSALIX3x.currentAdminID & "") <> ""
     End Function
 

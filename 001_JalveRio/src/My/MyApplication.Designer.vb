@@ -35,17 +35,19 @@ Namespace My
             modGlobals.SettingLoc = My.MySettings.Default.fileLoc
             modGlobals.DBloc = My.MySettings.Default.DBLoc
             Dim networkLoc As String = My.MySettings.Default.networkLoc
+            ' The default install folder: c:\bmo\ on Windows, /bmo/ elsewhere (a drive letter means nothing there).
+            Dim defaultLoc As String = If(IO.Path.DirectorySeparatorChar = "\"c, "c:\bmo\", "/bmo/")
 
             If networkLoc = "" Then
-                networkLoc = "c:\bmo\"
+                networkLoc = defaultLoc
             End If
 
             If modGlobals.SettingLoc = "" Then
-                modGlobals.SettingLoc = "c:\bmo\"
+                modGlobals.SettingLoc = defaultLoc
             End If
 
             If modGlobals.DBloc = "" Then
-                modGlobals.DBloc = "c:\bmo\"
+                modGlobals.DBloc = defaultLoc
             End If
 
             If Not networkLoc.EndsWith("\") Then
@@ -65,7 +67,7 @@ Namespace My
             Dim checkNetworkLoc As New IO.DirectoryInfo(networkLoc)
 
             If Not checkFileLoc.Exists Then
-                modGlobals.SettingLoc = "c:\bmo\"
+                modGlobals.SettingLoc = defaultLoc
             End If
 
             If My.MySettings.Default.networkLoc = "" Then
@@ -81,11 +83,11 @@ Namespace My
             End If
 
             If Not checkDBLoc.Exists Then
-                modGlobals.DBloc = "c:\bmo\"
+                modGlobals.DBloc = defaultLoc
             End If
 
             If Not checkNetworkLoc.Exists Then
-                networkLoc = "c:\bmo\share"
+                networkLoc = defaultLoc & "share"
             End If
 
 
