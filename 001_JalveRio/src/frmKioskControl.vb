@@ -4,6 +4,7 @@ Partial Public Class frmKioskControl
     Dim ac As AsynchronousSocketListener  'for xpresswaiter or KOT object notification
     Dim os As AsynchronousSocketListener  'for orderstation to push data to Bmobile forms
     Public frm2show As String = ""
+    Dim exitCalled As Boolean = False
 
     ''' <summary>
     ''' Both listeners are told to stop through their flags, and runner.txt is removed. Any error is
@@ -29,6 +30,9 @@ Partial Public Class frmKioskControl
     ''' the whole application exits.
     ''' </summary>
     Private Sub frmKioskControl_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Application.Exit closes this form again (Mono raises FormClosing once more); the second time there is nothing to do.
+        If exitCalled Then Exit Sub
+        exitCalled = True
         pos_close = True
         Application.Exit()
     End Sub
@@ -74,7 +78,8 @@ Partial Public Class frmKioskControl
             End If
         End If
         If Not IO.Directory.Exists(SettingLoc & "\tempPDF") Then IO.Directory.CreateDirectory(SettingLoc & "\tempPDF")
-        frmSetting3x.createLocalDBUsername()
+        ' Only a LocalDB server has a login to create; the settings form is not made for nothing.
+        If WELSALIXAdmin3x.varServerIP.ToUpper.Contains("LOCALDB") Then frmSetting3x.createLocalDBUsername()
 
         lzSett = New clsLzSetting(lzSettingFile, DB)
 

@@ -23,11 +23,13 @@ Public Module TryStart
             adm.varKioskMode = "window"
             adm.varUserName_loginUse = True
         End If
+        ' The program's catalog, which its schema update creates on the server.
+        If adm.varServerDBName = "" Then adm.varServerDBName = "welsalix_offline"
         adm.varServerIP = "127.0.0.1"
         adm.varServerPort = sqlPort.ToString
 
         Dim connStr As String = "Data Source=127.0.0.1," & sqlPort & ";User Id=" & adm.varServerUser & ";Password=" & adm.varServerPwd & ";"
-        ' The stand-in takes a new user name on as a SQL login at its first connection; the catalog is the login's default.
+        ' The stand-in takes a new user name on as a SQL login at its first connection.
         Using c As New SqlConnection(connStr & "Pooling=False")
             c.Open()
         End Using
@@ -49,7 +51,7 @@ Public Module TryStart
             defn.Actions.Add(New Microsoft.Win32.TaskScheduler.ExecAction("sqlcmd", "-S 127.0.0.1 -U " & adm.varServerUser & " -Q ""DECLARE @db sysname = DB_NAME(); BACKUP DATABASE @db TO DISK = N'" & settingDir & "database.bak'""", Nothing))
             ts.RootFolder.RegisterTaskDefinition("JalveRio Backup", defn)
         End If
-        Return connStr & "Pooling=False"
+        Return connStr & "Initial Catalog=" & adm.varServerDBName & ";Pooling=False"
     End Function
 
     ''' <summary>
