@@ -319,8 +319,7 @@ Partial Module modGlobals
     End Function
     ''' <summary>
     ''' Paths are joined by plain concatenation, so setPath and dblocation must end with a
-    ''' separator: setPath "D:\pos" would give "D:\possett.inf". The stock, TNTT, Avoip and lz paths
-    ''' keep their SettingLoc values.
+    ''' separator: setPath "D:\pos" would give "D:\possett.inf".
     ''' </summary>
     Function loadGlobal(ByVal setPath As String, ByVal dblocation As String) As Boolean
         ' This is built from DBloc, not dblocation, and without the Max Buffer Size setting used
@@ -338,6 +337,10 @@ Partial Module modGlobals
         generalImgPath = setPath & "img"
         generalLayoutFile = dblocation & "layout.inf"
         generalInterfaceFileloc = setPath & "interface.inf"
+        generalStockCountFile = setPath & "stock.inf"
+        generalTnttSetting = setPath & "tntt.inf"
+        generalAvoip = setPath & "avoip.inf"
+        lzSettingFile = setPath & "lzsett.inf"
 
         ' This runs only after the path fields above are set, because the constructor receives
         ' them. The second argument is the module-level SettingLoc, not setPath.
