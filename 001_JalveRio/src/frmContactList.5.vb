@@ -100,7 +100,7 @@ Partial Public Class frmContactList
 
     End Function
 
-    Private Sub tLoadingContactList_Tick(sender As Object, e As EventArgs)
+    Private Sub tLoadingContactList_Tick(sender As Object, e As EventArgs) Handles tLoadingContactList.Tick
         ' The grid is bound only once the fill has finished. The flag is held during binding, and
         ' the timer disables itself, so each enable binds at most once.
         If fillingContact = False Then
@@ -131,11 +131,11 @@ Partial Public Class frmContactList
 
     End Function
 
-    Private Sub CommissionListToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CommissionListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CommissionListToolStripMenuItem.Click
         frmCommList3x.ShowDialog()
     End Sub
 
-    Private Sub WithdrawCommissionToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub WithdrawCommissionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WithdrawCommissionToolStripMenuItem.Click
         If expired = True Then
             MsgBox("Your online account may be expired")
         Else
@@ -143,7 +143,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub btnReset_Click(sender As Object, e As EventArgs)
+    Private Sub btnReset_Click(sender As Object, e As EventArgs) Handles btnReset.Click
         clearTextBox()
     End Sub
 
@@ -173,7 +173,7 @@ Partial Public Class frmContactList
         btnSearchCustomer.Enabled = True
     End Sub
 
-    Private Sub ContactGroupToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ContactGroupToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContactGroupToolStripMenuItem.Click
         If expired = True Then
             MsgBox("Your online account may be expired")
         Else
@@ -231,7 +231,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub ContactSourceToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub ContactSourceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ContactSourceToolStripMenuItem.Click
         If expired = True Then
             MsgBox("Your online account may be expired")
         Else
@@ -240,7 +240,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub DebtorTermsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DebtorTermsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DebtorTermsToolStripMenuItem.Click
 
         If expired = True Then
             MsgBox("Your online account may be expired")
@@ -250,7 +250,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub IndividualContactToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub IndividualContactToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles IndividualContactToolStripMenuItem.Click
 
         If gvContact.SelectedRowsCount > 0 Then
             ' Only the first selected row is used, even when several are selected.
@@ -264,7 +264,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub tsTasksList_Click(sender As Object, e As EventArgs)
+    Private Sub tsTasksList_Click(sender As Object, e As EventArgs) Handles tsTasksList.Click
         Dim customeruuid As String = ""
         Dim custcomname As String = ""
         If gvContact.SelectedRowsCount > 0 Then
@@ -282,7 +282,7 @@ Partial Public Class frmContactList
         frmServiceHistTask.ShowDialog()
     End Sub
 
-    Private Sub tsNewTask_Click(sender As Object, e As EventArgs)
+    Private Sub tsNewTask_Click(sender As Object, e As EventArgs) Handles tsNewTask.Click
         If expired = True Then
             MsgBox("Your online account may be expired")
             Exit Sub
@@ -308,7 +308,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub tsNewServiceHistory_Click(sender As Object, e As EventArgs)
+    Private Sub tsNewServiceHistory_Click(sender As Object, e As EventArgs) Handles tsNewServiceHistory.Click
 
         If expired = True Then
             MsgBox("Your online account may be expired")
@@ -333,7 +333,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub tsServiceHistoryList_Click(sender As Object, e As EventArgs)
+    Private Sub tsServiceHistoryList_Click(sender As Object, e As EventArgs) Handles tsServiceHistoryList.Click
         Dim customeruuid As String = ""
         Dim custcomname As String = ""
         If gvContact.SelectedRowsCount > 0 Then
@@ -362,7 +362,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub OpenLockerToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub OpenLockerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles OpenLockerToolStripMenuItem.Click
         ' The module check runs before the expiry check, so an unlicensed module exits without the
         ' expiry message.
         If SN3x.checkModule("locker", False) = False Then Exit Sub
@@ -390,7 +390,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub PrintLockerContentListToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PrintLockerContentListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintLockerContentListToolStripMenuItem.Click
         If gvContact.RowCount > 0 Then
             Dim printer3x As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterA4Setting)
             Dim prtL3x As String = ""
@@ -407,7 +407,7 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub PrintLockerContentForIndividualToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PrintLockerContentForIndividualToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintLockerContentForIndividualToolStripMenuItem.Click
         If gvContact.SelectedRowsCount > 0 Then
             Dim selected_cuuid As String = getSelectedContactUUID_full()
             Dim printer3x As New clsReportPrinter3x(WELSALIXAdmin3x.varReceiptPrinterA4Setting)
@@ -425,14 +425,14 @@ Partial Public Class frmContactList
         End If
     End Sub
 
-    Private Sub PrintLockerTransactionToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub PrintLockerTransactionToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PrintLockerTransactionToolStripMenuItem.Click
         ' The range runs from the first of this month to the first of next month. The year is
         ' taken from Now.AddMonths(1), so in December the end is 1 January of the following year.
         frmReportOption.loadReport(frmReportOption.reportName.locker_transaction, True, New Date(Now.Year, Now.Month, 1), New Date(Now.AddMonths(1).Year, Now.AddMonths(1).Month, 1), "")
         frmReportOption.ShowDialog()
     End Sub
 
-    Private Sub BulkSMSToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub BulkSMSToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BulkSMSToolStripMenuItem.Click
         ' The message and long-message option are reset because the same form instance is reused
         ' between calls.
         frmiSMS3x.txtMsg.Text = ""
@@ -471,7 +471,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub SettingToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub SettingToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingToolStripMenuItem.Click
         If expired = True Then
             MsgBox("Your online account may be expired")
         Else
@@ -480,7 +480,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub MembershipCategoryToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub MembershipCategoryToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles MembershipCategoryToolStripMenuItem1.Click
         If SN3x.checkModule("membership", False) = False Then Exit Sub
         If expired = True Then
             MsgBox("Your online account may be expired")
@@ -490,7 +490,7 @@ Partial Public Class frmContactList
 
     End Sub
 
-    Private Sub EmailToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub EmailToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmailToolStripMenuItem.Click
         Dim SQLcm As SqlCommand = getCmd()
         SQLcm.Connection.Open()
 
@@ -558,7 +558,7 @@ Partial Public Class frmContactList
         frmiSMSEmail_widget.reset_text = True
     End Sub
 
-    Private Sub JobListToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub JobListToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles JobListToolStripMenuItem.Click
         If SN3x.checkModule("jobsheet_opto", False) = False Then Exit Sub
 
         If gvContact.SelectedRowsCount > 0 Then

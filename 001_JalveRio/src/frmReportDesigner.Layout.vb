@@ -16,7 +16,35 @@ Partial Class frmReportDesigner
         Me.PropertyGridDockPanel1 = New DevExpress.XtraReports.UserDesigner.PropertyGridDockPanel()
         Me.PropertyGridDockPanel1_Container = New DevExpress.XtraReports.UserDesigner.DesignControlContainer()
         Me.OpenFileDlg = New System.Windows.Forms.OpenFileDialog()
+        Me.tvFieldList = New System.Windows.Forms.TreeView()
+        Me.tvReportExplorer = New System.Windows.Forms.TreeView()
+        Me.pgReport = New System.Windows.Forms.PropertyGrid()
+        Me.pnlDesignSurface = New System.Windows.Forms.Panel()
+        Me.picDesignSurface = New System.Windows.Forms.PictureBox()
         Me.SuspendLayout()
+        '
+        'tvFieldList, tvReportExplorer, pgReport: the content of the dock panels' containers
+        '
+        Me.tvFieldList.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tvFieldList.Name = "tvFieldList"
+        Me.FieldListDockPanel1_Container.Controls.Add(Me.tvFieldList)
+        Me.tvReportExplorer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tvReportExplorer.Name = "tvReportExplorer"
+        Me.ReportExplorerDockPanel1_Container.Controls.Add(Me.tvReportExplorer)
+        Me.pgReport.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pgReport.Name = "pgReport"
+        Me.PropertyGridDockPanel1_Container.Controls.Add(Me.pgReport)
+        '
+        'pnlDesignSurface: the loaded report, laid out on its pages (centre)
+        '
+        Me.picDesignSurface.Location = New System.Drawing.Point(0, 0)
+        Me.picDesignSurface.Name = "picDesignSurface"
+        Me.picDesignSurface.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
+        Me.pnlDesignSurface.AutoScroll = True
+        Me.pnlDesignSurface.BackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.pnlDesignSurface.Controls.Add(Me.picDesignSurface)
+        Me.pnlDesignSurface.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlDesignSurface.Name = "pnlDesignSurface"
         '
         'FieldListDockPanel1 / ReportExplorerDockPanel1 in panelContainer1 (left)
         '
@@ -51,11 +79,18 @@ Partial Class frmReportDesigner
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1100, 700)
+        Me.Controls.Add(Me.pnlDesignSurface)
         Me.Controls.Add(Me.PropertyGridDockPanel1)
         Me.Controls.Add(Me.panelContainer1)
         Me.Name = "frmReportDesigner"
         Me.Text = "Report Designer"
         Me.ResumeLayout(False)
     End Sub
+
+    Friend WithEvents tvFieldList As System.Windows.Forms.TreeView
+    Friend WithEvents tvReportExplorer As System.Windows.Forms.TreeView
+    Friend WithEvents pgReport As System.Windows.Forms.PropertyGrid
+    Friend WithEvents pnlDesignSurface As System.Windows.Forms.Panel
+    Friend WithEvents picDesignSurface As System.Windows.Forms.PictureBox
 
 End Class
