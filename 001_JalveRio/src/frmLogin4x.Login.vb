@@ -85,7 +85,7 @@ Partial Public Class frmLogin4x
             Dim cmd As SqlCommand = getCmd()
             cmd.Connection.Open()
             cmd.CommandText = "Select coalesce(locname, '') as locname from inventorylocation where branchid = @branchid and (datedelete is null or datepart(year, datedelete) < 2010) order by locname asc;"
-            cmd.Parameters.AddWithValue("@branchid", CStr(WELSALIXAdmin3x.getBranchID & ""))
+            cmd.Parameters.AddWithValue("@branchid", CInt(Val(WELSALIXAdmin3x.getBranchID & "")))
             Dim dr As SqlDataReader = cmd.ExecuteReader()
             While dr.Read
                 If dr("locname").ToString <> "" Then lstLoc.Items.Add(dr("locname").ToString)

@@ -99,7 +99,7 @@ Public Module TryStart
             cmd.CommandText = "insert into inventorylocation (locname, locuuid, branchid, branchuuid, companyid, offline) values (@locname, @locuuid, @branchid, @branchuuid, @companyid, 0)"
             cmd.Parameters.AddWithValue("@locname", "Counter " & usercode)
             cmd.Parameters.AddWithValue("@locuuid", Guid.NewGuid.ToString())
-            cmd.Parameters.AddWithValue("@branchid", CStr(JalveRio.modGlobals.WELSALIXAdmin3x.getBranchID & ""))
+            cmd.Parameters.AddWithValue("@branchid", CInt(Val(JalveRio.modGlobals.WELSALIXAdmin3x.getBranchID & "")))
             cmd.Parameters.AddWithValue("@branchuuid", branchuuid)
             cmd.Parameters.AddWithValue("@companyid", Val(JalveRio.modGlobals.WELSALIXAdmin3x.getCompanyID & ""))
             cmd.ExecuteNonQuery()
