@@ -301,9 +301,16 @@ Partial Public Class frmSetting3x
         Dim search = New ManagementObjectSearcher("root\CIMV2",
                                                   "SELECT * FROM Win32_Printer")
         ' Each list entry is the printer's WMI DeviceID, the same key Change_Port matches on.
-        For Each printer As ManagementObject In search.Get()
-            printerList.Items.Add(printer("DeviceID").ToString())
-        Next
+        ' Where WMI is not implemented (Mono), the installed printers' names are listed instead.
+        Try
+            For Each printer As ManagementObject In search.Get()
+                printerList.Items.Add(printer("DeviceID").ToString())
+            Next
+        Catch ex As NotImplementedException
+            For Each printerName As String In Printing.PrinterSettings.InstalledPrinters
+                printerList.Items.Add(printerName)
+            Next
+        End Try
 
         'add change printer port button 
         With btnChangePort
@@ -367,13 +374,21 @@ Partial Public Class frmSetting3x
             Next
         Catch ex As Management.ManagementException
             MessageBox.Show("An error occurred while querying for WMI data: " & ex.Message)
+        Catch ex As NotImplementedException
+            MessageBox.Show("Printer ports cannot be changed here: WMI is not available.")
         End Try
     End Sub
     Public Shared Function GetUSBDevices() As List(Of Device)
         ' Late-bound WMI access through GetObject; the member calls below resolve at run time.
         ' Only Win32_USBHub instances are listed.
-        Dim objWMIService As Object = GetObject("winmgmts:\\" & "." & "\root\cimv2", Nothing)
         Dim usblist As New List(Of Device)
+        Dim objWMIService As Object
+        Try
+            objWMIService = GetObject("winmgmts:\\" & "." & "\root\cimv2", Nothing)
+        Catch ex As Exception
+            ' No WMI here (Mono): no USB hub is listed.
+            Return usblist
+        End Try
         Dim items As Object = objWMIService.ExecQuery("Select * from Win32_USBHub")
 
         Dim item As Object
