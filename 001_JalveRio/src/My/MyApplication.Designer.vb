@@ -111,6 +111,8 @@ Namespace My
             End If
 
             Dim appPath As String = AppDomain.CurrentDomain.BaseDirectory
+            ' A host such as a test runner may give the folder without its closing separator.
+            If Not appPath.EndsWith(IO.Path.DirectorySeparatorChar) Then appPath &= IO.Path.DirectorySeparatorChar
 
             If Not System.IO.File.Exists(modGlobals.DBloc + "\" + "WELSALIX3x.sdf") And System.IO.File.Exists(appPath + "WELSALIX3x.sdf") Then
                 System.IO.File.Copy(appPath + "WELSALIX3x.sdf", modGlobals.DBloc + "\WELSALIX3x.sdf")
