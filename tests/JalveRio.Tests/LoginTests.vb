@@ -12,13 +12,19 @@ Public Class StartFixture
     Public ReadOnly SettingDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "jrtest_" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
 
     Public Sub New()
-        Dim sqlPort As Integer = FreePort()
-        StartServer("SqlServer.exe", sqlPort & " """ & SettingDir & "sqldata""")
-        Dim webPort As Integer = FreePort()
-        Dim conn As String = TryStart.Install(SettingDir, sqlPort, webPort)
-        StartServer("WebService.exe", webPort & " """ & conn & """")
-        TryStart.Start(SettingDir)
-        TryStart.AddTryUser("cashier", "secret")
+        Try
+            Dim sqlPort As Integer = FreePort()
+            StartServer("SqlServer.exe", sqlPort & " """ & SettingDir & "sqldata""")
+            Dim webPort As Integer = FreePort()
+            Dim conn As String = TryStart.Install(SettingDir, sqlPort, webPort)
+            StartServer("WebService.exe", webPort & " """ & conn & """")
+            TryStart.Start(SettingDir)
+            TryStart.AddTryUser("cashier", "secret")
+        Catch
+            ' The runner does not dispose a fixture whose constructor failed.
+            Dispose()
+            Throw
+        End Try
     End Sub
 
     Private Shared Function FreePort() As Integer
