@@ -53,6 +53,18 @@ Partial Public Class frmLogin4x
             txtPassword.Text = ""
             fp_verified_adminuuid = ""
 
+            ' The helpers of the signed-in session read company, branch and admin from WELSALIX3x, so they are
+            ' made after the check, as the runner makes them.
+            inventory3x_cls = New clsInventory3x(sqlceloc, WELSALIX3x.companyid, WELSALIX3x.locuuid, WELSALIX3x.currentAdminID, WELSALIX3x.getPermission(WELSALIX3x.perm_Item_serial_online))
+            contact_dll = New ixlavel.Contacts(WELSALIX3x, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc)
+            alert_dll = New ixlavel.clsAlert3x(db_conn, WELSALIX3x, WELSALIXAdmin3x, sqlceloc, sqlServerloc, WELSALIXAdmin3x.varAlertPushNotification)
+            pos_cls = New clsPOS
+            pettycash3x_dll = New ixlavel.PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency,
+                                                    sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, WELSALIXAdmin3x.varTerminalNo)
+            category_dll = New ixlavel.Category(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config)
+            invItem_dll = New InventoryItem(db_conn, WELSALIX3x)
+            reportprinter_dll = New ixlavel.clsReportPrinter(db_conn, WELSALIX3x, WELSALIXAdmin3x, pettycash3x_dll, contact_dll, category_dll, db_connlz)
+
             If cboLogin.Text = "Attendance Clock" Then
                 frmKioskControl.frm2show = "frmAttendanceClock3x"
                 Me.Close()

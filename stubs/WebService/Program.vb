@@ -78,15 +78,17 @@ Module Program
 
     ''' <summary>
     ''' The active admins, one a line with their fields joined by "~~" in the order WelsalixOnline.ImportAdmin
-    ''' stores them: 0 user code, 1 password, 5 branches, 7 admin id, 19 group permission id, 21 user type.
+    ''' stores them: 0 user code, 1 password, 5 branches, 7 admin id, 18 the company's branch setting, 19 group permission
+    ''' id, 21 user type.
     ''' </summary>
     Private Function Admins() As String
         Dim sb As New StringBuilder()
         Using c As New SqlConnection(connStr)
             c.Open()
-            Dim cmd As New SqlCommand("select coalesce(usercode, '') as usercode, coalesce(password, '') as password, coalesce(branch, '') as branch, " &
-                                      "coalesce(admin_id, 0) as admin_id, coalesce(grouppermissionid, 0) as grouppermissionid, coalesce(usertype, '') as usertype " &
-                                      "from admin where active = 'ACTIVE' and coalesce(usercode, '') <> ''", c)
+            Dim cmd As New SqlCommand("select coalesce(a.usercode, '') as usercode, coalesce(a.password, '') as password, coalesce(a.branch, '') as branch, " &
+                                      "coalesce(a.admin_id, 0) as admin_id, coalesce(a.grouppermissionid, 0) as grouppermissionid, coalesce(a.usertype, '') as usertype, " &
+                                      "coalesce(c.branch_config, 0) as branch_config from admin a left join companyinfo c on c.companyid = a.company_id " &
+                                      "where a.active = 'ACTIVE' and coalesce(a.usercode, '') <> ''", c)
             Using rd As SqlDataReader = cmd.ExecuteReader()
                 While rd.Read()
                     Dim f(22) As String
@@ -97,6 +99,7 @@ Module Program
                     f(1) = rd("password").ToString()
                     f(5) = rd("branch").ToString()
                     f(7) = rd("admin_id").ToString()
+                    f(18) = rd("branch_config").ToString()
                     f(19) = rd("grouppermissionid").ToString()
                     f(21) = rd("usertype").ToString()
                     sb.Append(String.Join("~~", f)).Append(vbLf)
