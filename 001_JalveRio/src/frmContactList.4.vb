@@ -276,7 +276,7 @@ Partial Public Class frmContactList
             SplashScreenManager.ShowForm(Me, GetType(WaitForm), True, True, False)
             tLoadingContactList.Enabled = True
 
-            Dim thrd1 As New Threading.Thread(Sub() fillContactToGV(field_to_select, join_clause, where_clause, select_clause, "", ""))
+            Dim thrd1 As New Threading.Thread(Sub() fillContactToGV(field_to_select, join_clause, where_clause, select_clause, group_by, ""))
             thrd1.Start()
         Else
             rtable = fillContactToGV(field_to_select, join_clause, where_clause, select_clause, "", customeruuid)
