@@ -111,7 +111,7 @@ Partial Public Class frmAdmin3x
     End Sub
 
     Private Sub dgwLeavePolicy_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgwLeavePolicy.CellClick
-        If e.RowIndex < 0 Then Exit Sub
+        If e.RowIndex < 0 Or e.RowIndex >= dgwLeavePolicy.Rows.Count Or Not dgwLeavePolicy.Columns.Contains("leavetypeuuid") Then Exit Sub
         selectedLeaveTypeuuid = dgwLeavePolicy("leavetypeuuid", e.RowIndex).Value & ""
         btnTransaction.PerformClick()
     End Sub
