@@ -80,7 +80,8 @@ Public Class LoginTests
         Assert.True(TryStart.Login(login, "cashier", "secret"))
         Assert.Equal("cashier", modGlobals.WELSALIX3x.currentUsername)
         Assert.NotEqual("", CStr(modGlobals.WELSALIX3x.currentAdminUUID & ""))
-        Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is frmPOS25x And f.Visible)
+        ' The till is open and its Load has run for the signed-in user (its title names the user).
+        Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is frmPOS25x AndAlso f.Text.Contains("(cashier)"))
         Assert.Equal("", login.txtPassword.Text)
     End Sub
 
