@@ -105,8 +105,9 @@ Public Class Session
         Dim pwOff = BitConverter.ToUInt16(data, 44), pwLen = BitConverter.ToUInt16(data, 46)
         Dim pw(pwLen * 2 - 1) As Byte
         For i = 0 To pw.Length - 1
-            Dim x = data(pwOff + i)
-            pw(i) = CByte((((x And 15) << 4) Or (x >> 4)) Xor &HA5)
+            ' The client swaps each byte's nibbles and then XORs it with A5: undone in the reverse order.
+            Dim x = data(pwOff + i) Xor &HA5
+            pw(i) = CByte(((x And 15) << 4) Or (x >> 4))
         Next
         Try
             Dim defaultDb = Catalogs.CheckLogin(user, Encoding.Unicode.GetString(pw))
