@@ -135,7 +135,7 @@ Namespace DevExpress.XtraEditors
 
         Public Overrides Property Text As String
             Get
-                Return m_props.GetDisplayText(m_value)
+                Return If(m_props.GetDisplayText(m_value), "")
             End Get
             Set(ByVal value As String)
                 EditValue = value
@@ -666,7 +666,7 @@ Namespace DevExpress.XtraEditors
 
         Public Overrides Property Text As String
             Get
-                Return Properties.Caption
+                Return If(Properties.Caption, "")
             End Get
             Set(ByVal value As String)
                 Properties.Caption = value
