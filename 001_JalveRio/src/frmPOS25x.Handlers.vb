@@ -90,8 +90,10 @@ Partial Public Class frmPOS25x
         End Try
     End Sub
 
+    ''' <summary>After the start-up load the item panel fills the item side again.</summary>
     Private Sub resize_form()
-        layout(L)
+        If genPanel Is Nothing Then Exit Sub
+        genPanel.Size = splitItems.Panel2.ClientSize
     End Sub
 
 #End Region
