@@ -58,7 +58,12 @@ Partial Public Class clsPOS
         Dim lii As New LASTINPUTINFO()
         ' GetLastInputInfo requires cbSize to be set to the structure size before the call.
         lii.cbSize = Convert.ToUInt32(Marshal.SizeOf(lii))
-        GetLastInputInfo(lii)
+        Try
+            GetLastInputInfo(lii)
+        Catch ex As DllNotFoundException
+            ' No Windows user32 here (Mono): no idle time is known.
+            Return 0
+        End Try
 
         If (System.Environment.TickCount > 0) Then
             systemUpTime = Convert.ToUInt32(System.Environment.TickCount)
