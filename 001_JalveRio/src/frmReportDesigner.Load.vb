@@ -13,7 +13,8 @@ Partial Class frmReportDesigner
         If layoutFile = "" And reportTag = "" Then Exit Sub
 
         Try
-            If layoutFile <> "" Then
+            ' A layout not saved yet (the QR designer's first time) opens as a new report.
+            If layoutFile <> "" AndAlso IO.File.Exists(layoutFile) Then
                 designReport = XtraReport.FromFile(layoutFile, True)
             Else
                 designReport = New XtraReport
