@@ -23,6 +23,16 @@ Public Module TryStart
             adm.varKioskMode = "window"
             adm.varUserName_loginUse = True
         End If
+        ' The company and branch online registration (frmRegOffline) gives a copy, and the default currency
+        ' frmCurrency saves into the settings: the plainest ones, company 1 and its branch 1, in RM (the code's fallback).
+        If CStr(adm.getCompanyID & "") = "" Then
+            adm.setCompanyID("1")
+            adm.setCompanyCode("jalverio")
+            adm.setBranchID("1")
+            adm.varCurrency = "RM"
+            adm.varCurrencyString = "RM"
+            adm.varDecimalAllowed = 2
+        End If
         ' The program's catalog, which its schema update creates on the server.
         If adm.varServerDBName = "" Then adm.varServerDBName = "welsalix_offline"
         adm.varServerIP = "127.0.0.1"
@@ -85,9 +95,48 @@ Public Module TryStart
     End Sub
 
     ''' <summary>
+    ''' The rows a new install needs once the program's first start has built its schema, unless they are there: the
+    ''' company row of the settings' company id (its cloud expiry the day of install, so the cloud is not taken as
+    ''' activated) and its default currency, inserted as frmCurrency.addCurrency does.
+    ''' </summary>
+    Public Sub AddCompany()
+        Dim adm As ixlavel.clsAdmin3x = JalveRio.modGlobals.WELSALIXAdmin3x
+        Dim cmd As SqlCommand = JalveRio.modGlobals.getCmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = "select count(*) from companyinfo where companyid = @companyid"
+            cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                cmd.CommandText = "insert into companyinfo (companyid, companyuuid, companycode, companyname, datecreation, expirydate) values (@companyid, @companyuuid, @companycode, @companycode, @today, @today)"
+                cmd.Parameters.AddWithValue("@companyuuid", Guid.NewGuid.ToString())
+                cmd.Parameters.AddWithValue("@companycode", CStr(adm.getCompanyCode & ""))
+                cmd.Parameters.AddWithValue("@today", Today)
+                cmd.ExecuteNonQuery()
+            End If
+            cmd.Parameters.Clear()
+            cmd.CommandText = "select count(*) from currencies where default_currency = '1' and companyid = @companyid"
+            cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                cmd.CommandText = "INSERT INTO currencies(currencies_id, currencies_uuid, companyid, title, code, rate, default_currency, decimal_allowed,offline) values (@currencies_id,@currencies_uuid,@companyid,@title,@code,@rate,@default_currency,@decimal_allowed,1)"
+                cmd.Parameters.AddWithValue("@currencies_id", "0")
+                cmd.Parameters.AddWithValue("@currencies_uuid", Guid.NewGuid.ToString())
+                cmd.Parameters.AddWithValue("@title", adm.varCurrencyString)
+                cmd.Parameters.AddWithValue("@code", adm.varCurrency)
+                cmd.Parameters.AddWithValue("@rate", "1")
+                cmd.Parameters.AddWithValue("@default_currency", "1")
+                cmd.Parameters.AddWithValue("@decimal_allowed", CStr(adm.varDecimalAllowed))
+                cmd.ExecuteNonQuery()
+            End If
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A location of this copy's branch and an active admin user there, unless that user is already there.
     ''' </summary>
     Public Sub AddTryUser(ByVal usercode As String, ByVal password As String)
+        AddCompany()
         Dim cmd As SqlCommand = JalveRio.modGlobals.getCmd()
         cmd.Connection.Open()
         Try
