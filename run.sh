@@ -32,7 +32,7 @@ build() { # project exe source-folders...
 build 001_JalveRio/src/JalveRio.vbproj "$EXE" 001_JalveRio 002_bmocontacts 003_ixlavel 004_xwKeyBoard stubs Directory.Build.props
 build stubs/SqlServer/SqlServer.vbproj "$SQL" stubs/SqlServer
 build stubs/WebService/WebService.vbproj "$WEB" stubs/WebService
-build tests/TryLauncher/TryLauncher.vbproj "$TRY" tests/TryLauncher "$EXE"
+build tests/TryLauncher/TryLauncher.vbproj "$TRY" tests/TryLauncher 001_JalveRio 002_bmocontacts 003_ixlavel 004_xwKeyBoard stubs Directory.Build.props
 
 free_port() {
   local p

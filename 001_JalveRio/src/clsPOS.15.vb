@@ -51,6 +51,11 @@ Partial Public Class clsPOS
         Return isExist
     End Function
 
+    ''' <summary>Mono binds the Windows call when it compiles the method that makes it, so GetIdle makes it here.</summary>
+    Private Shared Sub readLastInput(ByRef lii As LASTINPUTINFO)
+        GetLastInputInfo(lii)
+    End Sub
+
     Public Shared Function GetIdle() As UInt32
         Dim systemUpTime As Long
         Dim result As UInt32
@@ -59,9 +64,11 @@ Partial Public Class clsPOS
         ' GetLastInputInfo requires cbSize to be set to the structure size before the call.
         lii.cbSize = Convert.ToUInt32(Marshal.SizeOf(lii))
         Try
-            GetLastInputInfo(lii)
+            readLastInput(lii)
         Catch ex As DllNotFoundException
             ' No Windows user32 here (Mono): no idle time is known.
+            Return 0
+        Catch ex As EntryPointNotFoundException
             Return 0
         End Try
 

@@ -1093,7 +1093,7 @@ Partial Public Class clsSQLceUpdate
             "pos_payment_room_uuid nvarchar(40)",
         "pos_payment_kiosk|companyid int|confirmed int|confirmed_date datetime|offline int|payment_type int|" &
             "payment_type_name nvarchar(100)|posuuid nvarchar(40)|tendered float",
-        "pos_payment_type|payment_type int|payment_type_id int",
+        "pos_payment_type|payment_type nvarchar(50)|payment_type_id int",
         "pos_payment_type_hide|companyid int|hide|offline int|payment_type_id int|ptc_uuid nvarchar(40)|shortcut",
         "pos_payment_type_other|companyid int|offline int|payment_type_other nvarchar(50)|payment_type_other_id int|" &
             "payment_type_other_percent float|payment_type_other_pettycash int|payment_type_other_shortcut int|" &

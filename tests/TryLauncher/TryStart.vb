@@ -127,6 +127,15 @@ Public Module TryStart
                 cmd.Parameters.AddWithValue("@decimal_allowed", CStr(adm.varDecimalAllowed))
                 cmd.ExecuteNonQuery()
             End If
+            ' The payment types normally come with the first sync; a new copy starts with cash, the till's own default.
+            cmd.Parameters.Clear()
+            cmd.CommandText = "select count(payment_type_id) from pos_payment_type"
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                cmd.CommandText = "INSERT INTO pos_payment_type (payment_type_id, payment_type) values (@a,@b)"
+                cmd.Parameters.AddWithValue("@a", 1)
+                cmd.Parameters.AddWithValue("@b", "Cash")
+                cmd.ExecuteNonQuery()
+            End If
         Finally
             cmd.Connection.Close()
         End Try
