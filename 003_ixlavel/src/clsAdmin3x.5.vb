@@ -112,6 +112,8 @@ Partial Public Class clsAdmin3x
             Dim settingname As String = ary(0).Trim
             If settingNameField.ContainsKey(settingname) Then settingname = settingNameField(settingname)
             setSettingField(settingname, ary(1).Trim)
+            ' As the local settings do: the idle logout count follows its setting as soon as it is read.
+            If settingname = "varLogoutTimer" Then resetLogoutTimer(varLogoutTimer)
         Next
         Return True
     End Function
