@@ -69,6 +69,8 @@ Partial Public Class frmLogin4x
     Private Sub chkKeyboard_CheckedChanged(sender As Object, e As EventArgs) Handles chkKeyboard.CheckedChanged
         XwKey1.Visible = chkKeyboard.Checked
         If chkKeyboard.Checked Then
+            ' The keyboard sits right of the boxes, past the login screen's width: the form widens to show it.
+            If XwKey1.Right > Me.ClientSize.Width Then Me.ClientSize = New Size(XwKey1.Right + 12, Me.ClientSize.Height)
             XwKey1.BringToFront()
             XwKey1.focusCtrl.Focus()
         End If

@@ -1,5 +1,5 @@
 ' Stand-in for DPFP.Capture of the DigitalPersona fingerprint SDK: the reader. No fingerprint reader
-' is attached here, so a started capture waits and never reports a finger or a sample.
+' is attached here, so a started capture reports the reader disconnected and never a finger or a sample.
 Namespace DPFP.Capture
 
     Public Enum CaptureFeedback
@@ -25,6 +25,8 @@ Namespace DPFP.Capture
 
         Public Sub StartCapture()
             capturing = True
+            ' No reader is attached: the form hears that the reader is not there.
+            If EventHandler IsNot Nothing Then EventHandler.OnReaderDisconnect(Me, "")
         End Sub
 
         Public Sub StopCapture()
