@@ -559,10 +559,10 @@ Public Class clsAccounting
     End Sub
 
     ''' <summary>
-    ''' Lists the account codes (code, description) in a lookup whose value is the glaccuuid.
+    ''' Lists the account codes (code, description, account type) in a lookup whose value is the glaccuuid.
     ''' </summary>
     Public Sub populateGLAccLE(ByVal le As DevExpress.XtraEditors.GridLookUpEdit, ByVal selected As String)
-        Dim dt As DataTable = fillTable("SELECT glaccuuid, GLacc, accdesc FROM glacc WHERE (offline IS NULL OR offline != '3') ORDER BY GLacc")
+        Dim dt As DataTable = fillTable("SELECT g.glaccuuid, g.GLacc, g.accdesc, coalesce(t.acctypename, '') AS acctypename FROM glacc g LEFT JOIN acctype t ON t.acctypeid = g.acctypeid WHERE (g.offline IS NULL OR g.offline != '3') ORDER BY g.GLacc")
         bindLookUp(le, dt, "GLacc", "glaccuuid", selected)
     End Sub
 
