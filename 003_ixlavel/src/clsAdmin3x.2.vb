@@ -976,6 +976,8 @@ Partial Public Class clsAdmin3x
         settingstr &= ":-SvarUseSecureHttps=" & varUseSecureHttps.ToString
         settingstr &= ":-SvarUseBckupSecureHttps=" & varUseBckupSecureHttps.ToString
         settingstr &= ":-SvarUseNonSecureHttp=" & varUseNonSecureHttp.ToString
+        ' The web service address they apply to is kept with them, as the settings file gives it.
+        settingstr &= ":-SvarWELSALIXLink=" & varWELSALIXLink & ":-SvarBMOLink=" & varBMOLink
         ' The FTP server type and the SSH host key fingerprint sit apart from the FTP block above.
         ' The fingerprint is written raw like other text.
         settingstr &= ":-SvarFTPServerType=" & varFTPServerType.ToString
