@@ -136,6 +136,22 @@ Public Module TryStart
                 cmd.Parameters.AddWithValue("@b", "Cash")
                 cmd.ExecuteNonQuery()
             End If
+            ' The account types also come with the first sync (importAccType); a new copy starts with the types the
+            ' ledger code names by id (payable 1, receivable 3, capital 11, fixed assets 19, sales 21, bank 29 ...).
+            cmd.Parameters.Clear()
+            cmd.CommandText = "select count(*) from acctype"
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                cmd.CommandText = "INSERT INTO acctype (acctypeid, acctypename, acctypecode, companyid, acctypedesc, acctypeuuid, offline) values (@id, @name, @code, @companyid, @name, @uuid, 0)"
+                For Each t As String In {"1|AP|Account Payable", "3|AR|Account Receivable", "11|CAP|Capital", "19|FA|Fixed Assets", "21|REV|Sales", "29|BNK|Cash and Bank", "37|EXP|General Expenses", "38|COG|Cost of Goods Sold"}
+                    cmd.Parameters.Clear()
+                    cmd.Parameters.AddWithValue("@id", CInt(t.Split("|"c)(0)))
+                    cmd.Parameters.AddWithValue("@code", t.Split("|"c)(1))
+                    cmd.Parameters.AddWithValue("@name", t.Split("|"c)(2))
+                    cmd.Parameters.AddWithValue("@companyid", CInt(Val(adm.getCompanyID & "")))
+                    cmd.Parameters.AddWithValue("@uuid", Guid.NewGuid.ToString())
+                    cmd.ExecuteNonQuery()
+                Next
+            End If
         Finally
             cmd.Connection.Close()
         End Try

@@ -687,7 +687,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim ci As Integer = -1
             If col IsNot Nothing AndAlso col.DgvColumn IsNot Nothing AndAlso col.DgvColumn.Visible Then ci = col.DgvColumn.Index
             If ci < 0 Then
-                Dim first As DataGridViewColumn = m_dgv.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                ' Mono's GetFirstColumn(Visible) finds none, so the first shown column is looked up by hand.
+                Dim first As DataGridViewColumn = m_dgv.Columns.Cast(Of DataGridViewColumn)().Where(Function(dc) dc.Visible).OrderBy(Function(dc) dc.DisplayIndex).FirstOrDefault()
                 If first Is Nothing Then Return
                 ci = first.Index
             End If
