@@ -773,9 +773,9 @@ Partial Public Class clsSQLceUpdate
         "itemprice|allbranch|allcategory|average_cost float|companyid int|cost float|costtype|currency nvarchar(25)|datecreation datetime|" &
             "dateupdate datetime|discount float|discount1 float|discount2 float|discounttype nvarchar(100)|effective_fr|effective_to|" &
             "effective_weekdays|insertby int|itemid int|itemuuid nvarchar(40)|locid int|locuuid nvarchar(40)|max_level|" &
-            "membership_category_uuid|membership_fixprice float|membership_fixprice_enable|min_price float|min_qty float|offline int|" &
+            "membership_category_uuid|membership_fixprice float default 0|membership_fixprice_enable int default 0|min_price float|min_qty float|offline int|" &
             "parent_priceuuid nvarchar(40)|pay_alert|payment_type_id int|price float|price_agent|price_title nvarchar(50)|pricechangeable|" &
-            "pricecode|priceid int|priceuuid nvarchar(40)|promo_time_type|qty float|qty_change|qtyto|reorder_level|sales_agent_comm_entitle|" &
+            "pricecode|priceid int|priceuuid nvarchar(40)|promo_time_type|qty float|qty_change int default 0|qtyto|reorder_level|sales_agent_comm_entitle|" &
             "selling_unit|time_from|time_to|unit_price float|up_net float|updateby int|vendoruuid nvarchar(40)",
         "invoice|activity_id int|assign_to int|attn|attn_id int|billdate datetime|branchuuid nvarchar(40)|caseuuid nvarchar(40)|" &
             "companyid int|currency_id int|currency_rate float|currencyuuid nvarchar(40)|custaddruuid nvarchar(40)|customerbillcode|" &

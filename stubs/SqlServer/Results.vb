@@ -78,6 +78,9 @@ Public Module Results
             Dim e = TryCast(spec.SelectElements(i), SelectScalarExpression)
             If e Is Nothing Then Continue For
             Dim x = e.Expression
+            ' SUM/AVG of a column (also under COALESCE/ISNULL) is a real number even when SQLite hands back a whole 0.
+            Dim agg = If(TypeOf x Is CoalesceExpression, DirectCast(x, CoalesceExpression).Expressions(0), If(TypeOf x Is FunctionCall AndAlso DirectCast(x, FunctionCall).FunctionName.Value.ToUpperInvariant() = "ISNULL", DirectCast(x, FunctionCall).Parameters(0), x))
+            If TypeOf agg Is FunctionCall AndAlso {"SUM", "AVG"}.Contains(DirectCast(agg, FunctionCall).FunctionName.Value.ToUpperInvariant()) AndAlso DirectCast(agg, FunctionCall).Parameters.Count = 1 AndAlso TypeOf DirectCast(agg, FunctionCall).Parameters(0) Is ColumnReferenceExpression Then h(i) = "float"
             If TypeOf x Is ConvertCall Then h(i) = Translator.TypeText(DirectCast(x, ConvertCall).DataType)
             If TypeOf x Is CastCall Then h(i) = Translator.TypeText(DirectCast(x, CastCall).DataType)
             If TypeOf x Is ParameterlessCall Then h(i) = "datetime"

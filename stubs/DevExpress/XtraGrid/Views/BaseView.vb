@@ -489,6 +489,8 @@ Namespace DevExpress.XtraGrid.Views.Base
         Public Sub SetRowCellValue(ByVal rowHandle As Integer, ByVal column As Object, ByVal value As Object)
             Dim item As Object = GetRow(rowHandle)
             If item Is Nothing Then Return
+            ' The value the cell already holds changes nothing (a write while drawing would redraw without end).
+            If Convert.ToString(GetRowCellValue(rowHandle, column), Globalization.CultureInfo.InvariantCulture) = Convert.ToString(value, Globalization.CultureInfo.InvariantCulture) AndAlso value IsNot Nothing Then Return
             SetListValue(item, FieldOf(column), value)
             OnCellWritten(rowHandle)
             RaiseCellValueChanged(New CellValueChangedEventArgs(rowHandle, ColumnOf(column), value))

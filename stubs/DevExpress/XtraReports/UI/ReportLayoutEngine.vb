@@ -421,6 +421,8 @@ Namespace DevExpress.XtraReports.UI
         ' Breaks text into lines no wider than w, at spaces where it can.
         Private Shared Function Wrap(ByVal text As String, ByVal w As Double, ByVal size As Double, ByVal bold As Boolean) As List(Of String)
             Dim result As New List(Of String)
+            ' A line break the data writes as HTML (<br>, e.g. the PO's vendor address) breaks the line as a newline does.
+            text = System.Text.RegularExpressions.Regex.Replace(text, "<br\s*/?>", vbLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             For Each para As String In text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split(ChrW(10))
                 Dim line As String = ""
                 For Each word As String In para.Split(" "c)
