@@ -168,6 +168,14 @@ Partial Public Class clsReportDB
         Dim dt As New DataTable("invoice")
         getAdp(getInvoiceDetailList_SQL(whereQ, extraWhereParam)).Fill(dt)
         ds.Tables.Add(dt)
+        ' The invoice form keeps each line's serials (inventory_barcode.dtluuid) and options (doc_option.docuuid) beside the lines.
+        Dim lines As String = "Select d.invdtluuid From invoicedetail d Left Join invoice i On i.invoiceuuid = d.invoiceuuid Where (d.offline is null or d.offline != '3') " & whereQ
+        Dim dtSerial As New DataTable("serial")
+        getAdp("Select b.serial, b.serialuuid, b.dtluuid From inventory_barcode b Where b.dtluuid In (" & lines & ")").Fill(dtSerial)
+        ds.Tables.Add(dtSerial)
+        Dim dtOption As New DataTable("option")
+        getAdp("Select o.doc_op_uuid, o.docuuid, o.itemgroupuuid, o.option_name, o.option_price From doc_option o Where (o.offline is null or o.offline != '3') And o.docuuid In (" & lines & ")").Fill(dtOption)
+        ds.Tables.Add(dtOption)
         Return ds
     End Function
 
@@ -176,8 +184,13 @@ Partial Public Class clsReportDB
     Private Function getInvoiceDetailList_SQL(ByVal whereQ As String, ByVal extraWhereParam As String) As String
         If extraWhereParam <> "" AndAlso Not extraWhereParam.TrimStart.StartsWith("and", StringComparison.OrdinalIgnoreCase) Then extraWhereParam = ""
         Return "Select d.invdtluuid, d.invoiceuuid, i.invoiceno, i.invoicedate, d.itemuuid, d.itemcode, d.itemdesc, d.quantity, d.price, d.discount, d.discounttype, " &
-            "d.subtotal, d.up_net, d.tax_code, d.tax_type, d.tax_value, d.glacc as GLacc, d.unituuid, coalesce(u.unitname, '') as unitname, d.remark, d.orderno " &
+            "d.subtotal, d.up_net, d.tax_code, d.tax_type, d.tax_value, d.glacc as GLacc, d.unituuid, coalesce(u.unitname, '') as unitname, d.remark, d.orderno, " &
+            "d.itemid, d.priceuuid, d.serial_id, d.locid, d.locuuid, d.qtyunit, d.priceunit, d.discount1, d.discount2, d.cost, d.qtyprice, '' as glaccuuid, d.balanceuuid, d.insertby, " &
+            "d.invoice_title, d.headerid, d.refuuid, d.refid, d.dono, d.douuid, d.invoicedetail_parentid, d.invoicedetail_parentuuid, d.recurref, d.itemcost, d.tax_amount, d.tax_adjust, " &
+            "d.tax_gluuid, coalesce(c.comname, '') as comname, i.hidden_remark, i.totalamount, i.paidamount, '' as regno, '' as model, '' as color, i.quoteno, coalesce(it.serial_ctrl, 0) as serial_ctrl, " &
+            "coalesce(d.subtotal, 0) + case when d.tax_type in ('Percentage', 'Amount') then coalesce(d.tax_value, 0) else 0 end as total " &
             "From invoicedetail d Left Join invoice i On i.invoiceuuid = d.invoiceuuid Left Join unit u On u.unituuid = d.unituuid " &
+            "Left Join inventoryitem it On it.itemuuid = d.itemuuid Left Join customer c On c.customeruuid = i.customeruuid " &
             "Where (d.offline is null or d.offline != '3') " & whereQ & " " & extraWhereParam & " Order By d.orderno"
     End Function
 

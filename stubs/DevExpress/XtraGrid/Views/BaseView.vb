@@ -411,7 +411,8 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Public Function GetDataRow(ByVal rowHandle As Integer) As DataRow
             Dim drv As DataRowView = TryCast(GetRow(rowHandle), DataRowView)
-            If drv Is Nothing Then Return Nothing
+            ' The new-item row still being entered is no data row by its position (only by NewItemRowHandle).
+            If drv Is Nothing OrElse (rowHandle >= 0 AndAlso drv.IsNew) Then Return Nothing
             Return drv.Row
         End Function
 
