@@ -138,6 +138,8 @@ Partial Public Class clsPOS
                                                       getPOSfrm.dtpAlert1.Value, getPOSfrm.dtpAlert2.Value, getPOSfrm.dtpAlert3.Value, headerSelected, frmPOS25x.posReceipt.transRemark,
                                                       offlineVoucherDetail, bankChargesValue, thirdPartyVoucherDetail, autoPettyCashOut, frmPOS25x.rcpPayment.tourismTax, tourismTaxType,
                                                       tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, alipayposuuid, Val(frmPOS25x.btnPager.Text), change)
+                ' The new receipt keeps its number and the running number moves on to the next one.
+                runningReceipt3x.updateTransNoThread(posuuid, frmPOS25x.posReceipt.receiptno, dummy)
             End If
         Catch ex As Exception
             WelsalixOnline.clsTopMostMessageBox.Show("", "Unable to save receipt: " & ex.Message, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -241,6 +243,8 @@ Partial Public Class clsPOS
         ccBankCharges.Rows.Clear()
         otherExtraCharges = 0
         clear(showTransform)
+        ' The cleared receipt's figures show on the screen (balance, tendered and change at 0.00).
+        frmPOS25x.refreshDisplay()
         getPOSfrm.txtReceiptNo.Text = WELSALIXAdmin3x.varPrefix & runningReceiptNo
         If skipClearTable = False Then
             frmPOS25x.rcpPayment.tableNo = 0

@@ -258,7 +258,7 @@ Partial Public Class frmPOS25x
         chkExpandSet.BackColor = Color.FromArgb(153, 180, 209)
 
 
-        spSide.ResumeLayout()
+        spTime.ResumeLayout()
         ' Switching Dock off and back on forces spTime to refit before Panel1.Width is read.
         spTime.Dock = DockStyle.None
         spTime.Dock = DockStyle.Fill

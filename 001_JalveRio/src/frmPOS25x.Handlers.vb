@@ -50,7 +50,7 @@ Partial Public Class frmPOS25x
             L.tabDate = .L_tabDate : L.tabOther = .L_tabOther : L.tabAttach = .L_tabAttach
             L.tabVehicle = .L_tabVehicle : L.tabPet = .L_tabPet : L.memberInfo = .L_memberInfo
             L.webcam = .L_webcam : L.frontExtraDisc = .L_frontExtraDisc : L.frontOrder = .L_frontOrder
-            L.frontOther = .L_frontOther : L.frontExact = .L_frontExact : L.frontCash = .L_frontCash
+            L.frontOther = .L_frontOther : L.frontExact = .L_frontExact : L.frontExactTxt = .L_frontExactTxt : L.frontCash = .L_frontCash
             L.chkOrder = .L_chkOrder : L.btnOrderKioskInfo = .L_btnOrderKioskInfo
             L.btnTransRemarkTop = .L_btnTransRemarkTop : L.txtTransRemarkTop = .L_txtTransRemarkTop
             L.pager = .L_pager : L.setBtn = .L_set : L.keyboard = .L_keyboard

@@ -90,7 +90,18 @@ Namespace DevExpress.XtraBars.Navigation
         Private _pageVisible As Boolean = True
         Friend Owner As TabPane
 
-        Public Property Caption As String = ""
+        Private _caption As String = ""
+
+        ''' <summary>The header tab shows the caption also when it is set after the page was added.</summary>
+        Public Property Caption As String
+            Get
+                Return _caption
+            End Get
+            Set(value As String)
+                _caption = If(value, "")
+                If Owner IsNot Nothing Then Owner.ShowPages()
+            End Set
+        End Property
 
         Public Property PageVisible As Boolean
             Get
