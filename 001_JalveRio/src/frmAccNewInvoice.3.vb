@@ -147,7 +147,7 @@ Partial Public Class frmAccNewInvoice
                 AddHandler rp.EditValueChanged, AddressOf changeduedate
             End If
             If ri.name = "vhcuuid" Then
-                Dim rp = CType(ri, DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit)
+                Dim rp = CType(ri, DevExpress.XtraEditors.Repository.RepositoryItemGridLookUpEdit)
                 RemoveHandler rp.EditValueChanged, AddressOf selectcontact_via_vehicle
                 AddHandler rp.EditValueChanged, AddressOf selectcontact_via_vehicle
             End If

@@ -55,9 +55,19 @@ Namespace DevExpress.XtraPrinting
                         End Try
                     Case Else
                         Using f As New Font(FontName, CSng(it.FontSize), If(it.Bold, FontStyle.Bold, FontStyle.Regular), GraphicsUnit.Point)
-                            Using sf As New StringFormat(StringFormatFlags.NoWrap)
+                            ' Typographic: no padding around the text, so it takes the width the layout measured; nothing is cut off.
+                            Using sf As New StringFormat(StringFormat.GenericTypographic)
+                                sf.FormatFlags = StringFormatFlags.NoWrap Or StringFormatFlags.NoClip
                                 sf.Alignment = If(it.Align = 1, StringAlignment.Center, If(it.Align = 2, StringAlignment.Far, StringAlignment.Near))
                                 sf.Trimming = StringTrimming.None
+                                ' Where this Graphics draws the font wider than the layout measured it (printers), the text is drawn smaller to keep its place.
+                                Dim drawn As Single = g.MeasureString(it.Text, f, New PointF(0, 0), sf).Width
+                                If drawn > rect.Width + 2 * k AndAlso drawn > 0 Then
+                                    Using small As New Font(FontName, CSng(it.FontSize) * (rect.Width + 2 * k) / drawn, f.Style, GraphicsUnit.Point)
+                                        g.DrawString(it.Text, small, Brushes.Black, New RectangleF(rect.X, rect.Y, rect.Width + 2 * k, rect.Height + CSng(it.FontSize) * k), sf)
+                                    End Using
+                                    Continue For
+                                End If
                                 g.DrawString(it.Text, f, Brushes.Black, New RectangleF(rect.X, rect.Y, rect.Width + 2 * k, rect.Height + CSng(it.FontSize) * k), sf)
                             End Using
                         End Using
