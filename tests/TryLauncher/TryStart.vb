@@ -32,6 +32,13 @@ Public Module TryStart
             adm.varCurrency = "RM"
             adm.varCurrencyString = "RM"
             adm.varDecimalAllowed = 2
+            ' The sales screen's item columns and payment buttons as the program's own defaults give them
+            ' (clsAdmin3x_local); the general settings class starts them off, so a new till showed no item and kept Cash off.
+            Dim defaults As New JalveRio.clsAdmin3x_local("")
+            For Each fi As FieldInfo In GetType(ixlavel.clsAdmin3x).GetFields(BindingFlags.Instance Or BindingFlags.Public)
+                Dim d As FieldInfo = GetType(JalveRio.clsAdmin3x_local).GetField(fi.Name)
+                If (fi.Name.StartsWith("varPosDisplay") Or fi.Name.StartsWith("varButton")) AndAlso d IsNot Nothing AndAlso d.FieldType Is fi.FieldType Then fi.SetValue(adm, d.GetValue(defaults))
+            Next
         End If
         ' The program's catalog, which its schema update creates on the server.
         If adm.varServerDBName = "" Then adm.varServerDBName = "welsalix_offline"
@@ -155,6 +162,8 @@ Public Module TryStart
         Finally
             cmd.Connection.Close()
         End Try
+        ' The first receipt number, which frmRegOffline's registration asks for and sets.
+        If JalveRio.modGlobals.runningReceipt3x.getReceiptNo() = "" Then JalveRio.modGlobals.runningReceipt3x.SetRecptNo("1")
     End Sub
 
     ''' <summary>
