@@ -22,10 +22,11 @@ Partial Public Class clsReportPrinter3x
         unpaid
     End Enum
 
-    ''' <summary>Every print goes to the printer settings given here.</summary>
+    ''' <summary>Every print goes to the printer settings given here; taxes are counted as the program's other documents count them.</summary>
     Public Sub New(ByVal printer As PrinterSettings)
         printDoc = New PrintDocument
         printDoc.PrinterSettings = printer
+        tax_cls = New ixlavel.clsTax(db_conn, WELSALIXAdmin3x.varDecimalAllowed)
     End Sub
 
 End Class
