@@ -153,15 +153,16 @@ Public Class Category
     End Function
 
     ''' <summary>
-    ''' category_uuid -> uuid_all (the category and every category above it, comma separated).
+    ''' category_uuid -> uuid_all (the category and every category above it, comma separated) & "|" & its
+    ''' display name, as the callers split it.
     ''' </summary>
     Public Function cache_category_parent() As Dictionary(Of String, String)
         Dim dic As New Dictionary(Of String, String)
         Dim dt As New DataTable
-        Dim adp As SqlDataAdapter = db.getAdp("select category_uuid, COALESCE(uuid_all,'') as uuid_all from category_display where companyid = '" & db.qualifySQL(companyid) & "'")
+        Dim adp As SqlDataAdapter = db.getAdp("select category_uuid, COALESCE(uuid_all,'') as uuid_all, COALESCE(category_desc,'') as category_desc from category_display where companyid = '" & db.qualifySQL(companyid) & "'")
         adp.Fill(dt)
         For Each r As DataRow In dt.Rows
-            dic(r("category_uuid").ToString) = r("uuid_all").ToString
+            dic(r("category_uuid").ToString) = r("uuid_all").ToString & "|" & r("category_desc").ToString
         Next
         Return dic
     End Function

@@ -92,6 +92,8 @@ Namespace DevExpress.XtraVerticalGrid
             Controls.Add(Grid)
             AddHandler Grid.CellValueChanged, AddressOf Grid_CellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf Grid_DirtyStateChanged
+            ' Mono ticks a check box (its edited value) without marking the cell dirty: the tick is taken at once.
+            AddHandler Grid.CellContentClick, Sub(s, e) BeginInvoke(New MethodInvoker(AddressOf CommitCheck))
             AddHandler Grid.CellClick, AddressOf Grid_CellClick
             AddHandler Grid.CellDoubleClick, AddressOf Grid_CellDoubleClick
             AddHandler Grid.CurrentCellChanged, AddressOf Grid_CurrentCellChanged
@@ -329,6 +331,13 @@ Namespace DevExpress.XtraVerticalGrid
             End If
         End Sub
 
+        Private Sub CommitCheck()
+            Dim c As DataGridViewCheckBoxCell = TryCast(Grid.CurrentCell, DataGridViewCheckBoxCell)
+            If c Is Nothing OrElse c.ReadOnly Then Return
+            Dim v As Boolean = CBool(c.EditedFormattedValue)
+            If Not Object.Equals(c.Value, v) Then c.Value = v
+        End Sub
+
         ''' <summary>An edit of a value cell: the editor's events, CellValueChanging, the write to the data, CellValueChanged.</summary>
         Private Sub Grid_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs)
             If _filling OrElse e.RowIndex < 0 OrElse e.ColumnIndex <> 1 Then Return
@@ -340,6 +349,8 @@ Namespace DevExpress.XtraVerticalGrid
                 oldValue = ReadValue(p)
             Catch ex As Exception
             End Try
+            ' Mono reports a tick taken by CommitCheck twice; an unchanged value is no edit.
+            If TypeOf Grid.Rows(e.RowIndex).Cells(1) Is DataGridViewCheckBoxCell AndAlso Object.Equals(oldValue, newValue) Then Return
             If p.RowEdit IsNot Nothing Then
                 Dim ed As DevExpress.XtraEditors.BaseEdit = p.RowEdit.NotifyEdited(oldValue, newValue)
                 If ed IsNot Nothing AndAlso Not Object.Equals(ed.EditValue, newValue) AndAlso Object.Equals(ed.EditValue, oldValue) Then
