@@ -42,6 +42,15 @@ free_port() {
   done
 }
 mkdir -p "$DATA/logs" "$DATA/sqldata"
+
+# The machine's printer: CUPS with Debian's cups-pdf queue "PDF" as the default; printed files land in ~/PDF/.
+start_printer() {
+  pgrep -x cupsd >/dev/null || cupsd
+  for _ in $(seq 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+  lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd
+  lpadmin -d PDF
+}
+start_printer >/dev/null 2>&1 || echo "no printer: CUPS did not start (printing jobs will fail)"
 PIDS=()
 cleanup() { for p in "${PIDS[@]}"; do kill "$p" 2>/dev/null || true; done; }
 trap cleanup EXIT
