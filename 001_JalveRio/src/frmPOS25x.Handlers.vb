@@ -15,6 +15,8 @@ Partial Public Class frmPOS25x
         ' Zero means unset; the 60 x 80 defaults are used as on the other sales screen.
         If WELSALIXAdmin3x.varItemBtnHeight = 0 Then WELSALIXAdmin3x.varItemBtnHeight = 60
         If WELSALIXAdmin3x.varItemBtnWidth = 0 Then WELSALIXAdmin3x.varItemBtnWidth = 80
+        ' A font of size zero cannot be made; the program's own default size is 10.
+        If WELSALIXAdmin3x.varItemBtnFontSize = 0 Then WELSALIXAdmin3x.varItemBtnFontSize = 10
         ' Template buttons: item blue, category gray, set sky blue, type black.
         btnItemProp = New ArrayList : btnItemProp.Add(newTemplateButton(Color.FromArgb(21, 52, 80)))
         btnCatProp = New ArrayList : btnCatProp.Add(newTemplateButton(Color.Gray))
@@ -154,7 +156,15 @@ Partial Public Class frmPOS25x
     Public Sub populateCategoryButton(ByRef populatingCategory As Boolean, ByRef p As FlowLayoutPanel)
         If p Is Nothing OrElse WELSALIXAdmin3x.varHideAllCategories Then Exit Sub
         populatingCategory = True
-        populateSubCategoryBtn("", p, btnCatProp(0))
+        ' The enabled top-level categories of the start-up cache, as the other sales screen lists them (a top-level
+        ' category's parent is NULL, which the sub-category query's parent_catuuid = '' does not find).
+        Dim c As Integer = 0
+        For Each row As DataRow In sysDS.Tables("dic_catuuid_btn").Rows
+            If row("parent_catuuid").ToString <> "" Or Val(row("disable").ToString) = 1 Then Continue For
+            Dim backColor As Color = If(row("colour").ToString = "", btnCatProp(0).BackColor, Color.FromName(row("colour").ToString))
+            newSubCatButton(row("category").ToString, row("categoryuuid").ToString & "~~", c, row("categoryuuid").ToString, p, btnCatProp(0), backColor)
+            c += 1
+        Next
         populatingCategory = False
     End Sub
 

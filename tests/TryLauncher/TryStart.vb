@@ -39,6 +39,8 @@ Public Module TryStart
                 Dim d As FieldInfo = GetType(JalveRio.clsAdmin3x_local).GetField(fi.Name)
                 If (fi.Name.StartsWith("varPosDisplay") Or fi.Name.StartsWith("varButton")) AndAlso d IsNot Nothing AndAlso d.FieldType Is fi.FieldType Then fi.SetValue(adm, d.GetValue(defaults))
             Next
+            ' The most item buttons a category shows, at the POS setting form's own default (0 shows none).
+            adm.varCategoryItemLimit = 200
         End If
         ' The program's catalog, which its schema update creates on the server.
         If adm.varServerDBName = "" Then adm.varServerDBName = "welsalix_offline"
