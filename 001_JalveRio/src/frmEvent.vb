@@ -23,7 +23,7 @@ Public Class frmEvent
                 txtBody.Text = ""
                 cboCategory.SelectedIndex = If(cboCategory.Items.Count > 0, 0, -1)
                 cboCustomer.SelectedValue = ""
-                cboUser.SelectedValue = WELSALIX3x.currentAdminID
+                cboUser.SelectedValue = CInt(Val(WELSALIX3x.currentAdminID & ""))
                 dtpFrom.Value = event_datestart
                 dtpTo.Value = If(event_dateend > event_datestart, event_dateend, event_datestart.AddHours(1))
                 BtnSave.Text = "Save"
