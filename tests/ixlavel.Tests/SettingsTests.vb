@@ -21,6 +21,8 @@ Public Class SettingsTests
         adm.varReceiptFooter = "Thank you, come again"
         adm.varReceiptCopy = 2
         adm.varDualScreenRedeem = True
+        adm.varWELSALIXLink = "http://localhost:8080/"
+        adm.varLogoutTimer = clsAdmin3x.logout.min15
         adm.saveSetting_Adhoc("Data Source=127.0.0.1", "")
 
         Dim file As String = IO.Path.Combine(dir, "sett.inf")
@@ -36,6 +38,9 @@ Public Class SettingsTests
         Assert.Equal(2, CInt(loaded.varReceiptCopy))
         Assert.True(loaded.varDualScreenRedeem)
         Assert.Equal("12", CStr(loaded.getCompanyID()))
+        ' The web service address survives a save, and the idle logout count follows the saved choice.
+        Assert.Equal("http://localhost:8080/", loaded.varWELSALIXLink)
+        Assert.Equal(900, loaded.logoutTimer)
     End Sub
 
     <Fact>
