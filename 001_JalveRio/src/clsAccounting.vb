@@ -595,7 +595,7 @@ Public Class clsAccounting
     ''' Lists the vendors in a lookup (or a grid's lookup column) whose value is the vendor uuid.
     ''' </summary>
     Public Sub populateVendor(ByVal le As Object, ByVal selected As String)
-        Dim dt As DataTable = fillTable("SELECT vendor_uuid, vendorcode, paycomname, glaccuuid FROM vendor WHERE (offline IS NULL OR offline != '3') ORDER BY vendorcode")
+        Dim dt As DataTable = fillTable("SELECT vendor_uuid, vendorcode, paycomname, glaccuuid, payfname, vendortermsuuid FROM vendor WHERE (offline IS NULL OR offline != '3') ORDER BY vendorcode")
         If TypeOf le Is DevExpress.XtraEditors.GridLookUpEdit Then
             bindLookUp(le, dt, "vendorcode", "vendor_uuid", selected)
         Else
