@@ -221,7 +221,8 @@ Partial Public Class frmPOS25x
         End If
     End Function
     Private Sub frmPOS_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim key As Integer = Val(e.KeyValue)
+        ' The key without its modifiers, as KeyValue gives it on .NET (Mono's KeyValue keeps Ctrl/Shift/Alt bits).
+        Dim key As Integer = CInt(e.KeyCode)
         If pos_cls.pos_keyDown(key, genPanel, Nothing, Nothing, Nothing, Nothing, Nothing) Then e.Handled = True
         ' Key value 13 is Enter.
         If txtTableName.Focused AndAlso e.KeyValue = 13 Then
