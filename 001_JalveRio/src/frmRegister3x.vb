@@ -185,7 +185,6 @@ Public Class frmRegister3x
         If SN3x.getSerial() = "" Then
             frmLogin4x.lblReg.Text = "Please register this application, upon registration, you will have 30 days free trial."
             frmLogin4x.btnLogin.Enabled = False
-            frmLogin4x.btnLogin.Enabled = True
         ElseIf SN3x.getPaid Then
             If SN3x.getTCP Then
                 lblServer.Text = "Waiter Server : Enabled"
