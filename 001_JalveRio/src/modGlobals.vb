@@ -344,6 +344,8 @@ Partial Module modGlobals
 
         ' This runs only after the path fields above are set, because the constructor receives
         ' them. The second argument is the module-level SettingLoc, not setPath.
+        ' The settings start at the program's own defaults (clsAdmin3x_local's); a new install's file holds none.
+        clsAdmin3x.settingDefaults = New clsAdmin3x_local(generalBranchExpiryFile)
         WELSALIXAdmin3x = New clsAdmin3x(generalBranchExpiryFile, SettingLoc, generalSettingFileloc, generalLastSyncFile, varDatabaseVersion)
 
         WELSALIXInterface = New PosInterface(generalInterfaceFileloc)

@@ -70,6 +70,19 @@ Partial Public Class clsAdmin3x
         {"interface", "varInterface"}, {"dual screen layout", "varDualScreenLayout"}}
 
     ''' <summary>
+    ''' The program's own defaults of the settings (its older twin settings class, which holds one for every setting);
+    ''' set by the program before it makes its settings object. A text setting that is empty takes its default here.
+    ''' </summary>
+    Public Shared settingDefaults As Object
+
+    Private Shared Function defaultText(ByVal fieldname As String) As String
+        If settingDefaults Is Nothing Then Return ""
+        Dim d As FieldInfo = settingDefaults.GetType.GetField(fieldname)
+        If d Is Nothing OrElse d.FieldType IsNot GetType(String) Then Return ""
+        Return CStr(d.GetValue(settingDefaults) & "")
+    End Function
+
+    ''' <summary>
     ''' The file locations are kept; the general settings are loaded from their file when it exists.
     ''' </summary>
     Public Sub New(ByVal branchExpiryFile As String, ByVal settingLoc_str As String, ByVal generalSettingFile As String, _
@@ -79,12 +92,12 @@ Partial Public Class clsAdmin3x
         generalSettingFileloc = generalSettingFile
         generalLastSyncFile = lastSyncFile
         varDatabaseVersion = databaseVersion
-        ' Text settings start empty and the untyped switches start off, so that every setting can
+        ' Text settings start at their defaults (else empty) and the untyped switches start off, so that every setting can
         ' be written by saveSetting_Adhoc before it was ever set.
         For Each fi As FieldInfo In Me.GetType.GetFields(BindingFlags.Instance Or BindingFlags.Public)
             If fi.GetValue(Me) Is Nothing Then
                 If fi.FieldType Is GetType(String) Then
-                    fi.SetValue(Me, "")
+                    fi.SetValue(Me, defaultText(fi.Name))
                 ElseIf fi.FieldType Is GetType(Object) Then
                     fi.SetValue(Me, False)
                 End If
@@ -130,7 +143,10 @@ Partial Public Class clsAdmin3x
         If fi Is Nothing Then Exit Sub
         Dim t As Type = fi.FieldType
         Try
-            If t Is GetType(String) OrElse t Is GetType(Object) Then
+            If t Is GetType(String) AndAlso value = "" Then
+                ' A new install's settings file holds its text settings empty.
+                fi.SetValue(Me, defaultText(fi.Name))
+            ElseIf t Is GetType(String) OrElse t Is GetType(Object) Then
                 fi.SetValue(Me, value)
             ElseIf t.IsEnum Then
                 fi.SetValue(Me, [Enum].Parse(t, value, True))
