@@ -42,20 +42,23 @@ Public Class frmMemberConsignNew
 
         dtItem = New DataTable
         getAdp("select itemuuid, itemcode, itemdesc from inventoryitem where (datedelete is null or DATEPART(year, datedelete) < 2010) and (offline is null or offline != '3') order by itemcode").Fill(dtItem)
-        Dim itemCol As New DataGridViewComboBoxColumn
-        itemCol.Name = "itemuuid"
-        itemCol.HeaderText = "Item"
-        itemCol.DataSource = dtItem
-        itemCol.ValueMember = "itemuuid"
-        itemCol.DisplayMember = "itemcode"
-        itemCol.Width = 220
-        dgvDtl.Columns.Clear()
         dgvDtl.Rows.Clear()
-        dgvDtl.Columns.Add(itemCol)
-        dgvDtl.Columns.Add("quantity", "Quantity")
-        dgvDtl.Columns.Add("price", "Price")
-        dgvDtl.Columns.Add("remark", "Remark")
-        dgvDtl.Columns("remark").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        ' The columns are made once: the form is shown again and again, and columns made anew leave
+        ' the grid without its row for a new line.
+        If dgvDtl.Columns.Count = 0 Then
+            Dim itemCol As New DataGridViewComboBoxColumn
+            itemCol.Name = "itemuuid"
+            itemCol.HeaderText = "Item"
+            itemCol.ValueMember = "itemuuid"
+            itemCol.DisplayMember = "itemcode"
+            itemCol.Width = 220
+            dgvDtl.Columns.Add(itemCol)
+            dgvDtl.Columns.Add("quantity", "Quantity")
+            dgvDtl.Columns.Add("price", "Price")
+            dgvDtl.Columns.Add("remark", "Remark")
+            dgvDtl.Columns("remark").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+        End If
+        CType(dgvDtl.Columns("itemuuid"), DataGridViewComboBoxColumn).DataSource = dtItem
     End Sub
 
     ''' <summary>
