@@ -1076,7 +1076,7 @@ Partial Public Class clsSQLceUpdate
         "pos_payment_hist|allowance_employee_uuid nvarchar(40)|amount float|bank_name|card_type nvarchar(20)|" &
             "cc_approval_code nvarchar(100)|cc_authorization nvarchar(100)|cc_code nvarchar(100)|cc_expiration datetime|cc_fname nvarchar(100)|" &
             "cc_lname nvarchar(100)|cc_no nvarchar(100)|cc_service_amount float|cc_service_percent float|cc_trace_no nvarchar(100)|" &
-            "check_no nvarchar(100)|companyid int|discount float|insertby int|insertdate datetime|ipay88_refno|ipay88_transid|offline int|" &
+            "check_no nvarchar(100)|companyid int|discount float|insertby int|insertdate datetime DEFAULT (getdate())|ipay88_refno|ipay88_transid|offline int|" &
             "otax_amount float|otax_type nvarchar(20)|other_amount float|other_percent float|paidamount float|payment_type int|" &
             "payment_type_name nvarchar(100)|pos_payment_hist_id int|pos_payment_hist_uuid nvarchar(40)|posid int|posuuid nvarchar(40)|" &
             "privilege_card_no nvarchar(100)|remark|room_no nvarchar(100)|s_charge_amount float|s_charge_type nvarchar(15)|tendered float|" &

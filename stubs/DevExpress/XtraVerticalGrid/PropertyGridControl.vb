@@ -65,7 +65,8 @@ Namespace DevExpress.XtraVerticalGrid
         End Function
     End Class
 
-    ''' <summary>A vertical grid bound to a DataTable or DataView: the cells show and edit the fields of the first record.</summary>
+    ''' <summary>A vertical grid bound to a DataTable or DataView: the cells show and edit the fields of the first record; with no
+    ''' data source (unbound mode) each cell keeps its value in its row properties' Value.</summary>
     Public Class VGridControl
         Inherits VGridControlBase
 
@@ -108,12 +109,14 @@ Namespace DevExpress.XtraVerticalGrid
         End Function
 
         Protected Overrides Function ReadValue(props As RowProperties) As Object
+            If _dataSource Is Nothing Then Return props.Value
             Dim drv As DataRowView = Record(props)
             If drv Is Nothing Then Return Nothing
             Return drv(props.FieldName)
         End Function
 
         Protected Overrides Sub WriteValue(props As RowProperties, value As Object)
+            If _dataSource Is Nothing Then props.Value = value : Return
             Dim drv As DataRowView = Record(props)
             If drv Is Nothing Then Return
             drv(props.FieldName) = If(value Is Nothing OrElse (TypeOf value Is String AndAlso CStr(value) = "" AndAlso drv.Row.Table.Columns(props.FieldName).DataType IsNot GetType(String)), DBNull.Value, value)

@@ -12,6 +12,8 @@ Namespace DevExpress.XtraVerticalGrid.Rows
         Public Property Width As Integer
         Public Property CellWidth As Integer
         Public ReadOnly Property Format As New DevExpress.Utils.FormatInfo
+        ''' <summary>The cell's value when the grid has no data source (unbound mode).</summary>
+        Public Property Value As Object
 
         Public Property Caption As String
             Get
