@@ -146,11 +146,12 @@ Partial Public Class frmTransInfo3x
 
 #Region "Payment"
 
-    ''' <summary>After a payment the receipt is kept and the payment buttons are closed.</summary>
+    ''' <summary>After a payment the receipt is kept and the payment buttons are closed; the sale is over, so closing clears the sales screen.</summary>
     Private Sub paymentDone(ByVal newposuuid As String)
         If newposuuid <> "" And newposuuid <> "False" And newposuuid <> "True" Then pReceipt.posuuid = newposuuid
         posuuid = pReceipt.posuuid
         checkingOnly = False
+        dontClear = False
         disabledBtn()
         showFigures()
     End Sub
