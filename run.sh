@@ -12,6 +12,8 @@ set -euo pipefail
 ROOT="$(cd "$(dirname "$0")" && pwd)"
 cd "$ROOT"
 export MONO_IOMAP=all
+# The Windows fonts the forms name, matched to metric-alike ones (see fonts.conf).
+export FONTCONFIG_FILE="$ROOT/fonts.conf"
 INSTALL=/bmo/
 DATA=/bmo
 # The build's output folder: beside the project, or under BUILD_ROOT when that is set (as for side-by-side builds).
