@@ -1,7 +1,8 @@
 ' Stands in for the program's web service (the *.php calls under the web link setting): an HTTP server on 127.0.0.1
 ' that answers the calls the start and the login make. The company's data (admins, permissions) is read from the
 ' database the program uses; every licence, registration, activation, deactivation or expiry call is refused.
-' Usage: mono WebService.exe PORT ["SQL Server connection string of the program's catalog"]
+' Item pictures uploaded for an item are kept and handed back.
+' Usage: mono WebService.exe PORT ["SQL Server connection string of the program's catalog"] [FILESDIR]
 Imports System.Data.SqlClient
 Imports System.Net
 Imports System.Text
@@ -9,6 +10,8 @@ Imports System.Web
 
 Module Program
     Private connStr As String = ""
+    ''' <summary>Where the uploaded item pictures are kept (the third argument, else a folder under the temp folder).</summary>
+    Private filesDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "jalverio-web-files")
 
     ''' <summary>The calls that would register, activate, pay for, deactivate or extend a licence: always refused.</summary>
     Private ReadOnly licenceCalls As String() = {"offlinepos_register.php", "offlinepos_register_company.php", "offlinepos_chkpayment_reseller.php",
@@ -17,6 +20,7 @@ Module Program
     Sub Main(ByVal args As String())
         Dim port As Integer = If(args.Length > 0, CInt(args(0)), 8080)
         If args.Length > 1 Then connStr = args(1)
+        If args.Length > 2 Then filesDir = args(2)
         Dim listener As New HttpListener()
         listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
         listener.Start()
@@ -33,10 +37,13 @@ Module Program
         Dim name As String = IO.Path.GetFileName(ctx.Request.Url.AbsolutePath).ToLowerInvariant()
         Try
             Dim form As Specialized.NameValueCollection = HttpUtility.ParseQueryString(ctx.Request.Url.Query)
+            Dim posted As Byte() = {}
             If ctx.Request.HasEntityBody Then
-                Using r As New IO.StreamReader(ctx.Request.InputStream, Encoding.ASCII)
-                    form.Add(HttpUtility.ParseQueryString(r.ReadToEnd()))
+                Using m As New IO.MemoryStream()
+                    ctx.Request.InputStream.CopyTo(m)
+                    posted = m.ToArray()
                 End Using
+                If Not ctx.Request.ContentType Like "multipart/*" Then form.Add(HttpUtility.ParseQueryString(Encoding.ASCII.GetString(posted)))
             End If
             If licenceCalls.Contains(name) Then
                 status = 403
@@ -55,6 +62,22 @@ Module Program
                     Case "set_permission.php"
                         ' The permissions live in the same database the stand-in reads, so they are already stored.
                         body = If(form("key") = "", "Authentication failed", "success")
+                    Case "upload_file.php"
+                        ' The item's picture, the one file of the multipart form: kept under the item's uuid.
+                        Dim text As String = Encoding.GetEncoding(28591).GetString(posted)
+                        Dim start As Integer = text.IndexOf(vbCrLf & vbCrLf) + 4
+                        Dim boundary As String = vbCrLf & "--" & ctx.Request.ContentType.Split("="c)(1)
+                        IO.Directory.CreateDirectory(filesDir)
+                        IO.File.WriteAllBytes(IO.Path.Combine(filesDir, IO.Path.GetFileName(form("itemuuid"))), posted.Skip(start).Take(text.LastIndexOf(boundary) - start).ToArray())
+                        body = "success"
+                    Case "download_inv_file.php"
+                        Dim file As String = IO.Path.Combine(filesDir, IO.Path.GetFileName(form("itemuuid")))
+                        If IO.File.Exists(file) Then
+                            Reply(ctx, 200, IO.File.ReadAllBytes(file))
+                            Exit Sub
+                        End If
+                        status = 404
+                        body = "no picture for this item"
                     Case Else
                         status = 404
                         body = "not served by the stand-in"
@@ -65,8 +88,11 @@ Module Program
             body = ex.Message
         End Try
         Console.WriteLine(status & " " & ctx.Request.HttpMethod & " " & ctx.Request.Url.AbsolutePath)
+        Reply(ctx, status, Encoding.UTF8.GetBytes(body))
+    End Sub
+
+    Private Sub Reply(ByVal ctx As HttpListenerContext, ByVal status As Integer, ByVal bytes As Byte())
         Try
-            Dim bytes As Byte() = Encoding.UTF8.GetBytes(body)
             ctx.Response.StatusCode = status
             ctx.Response.ContentType = "text/plain; charset=utf-8"
             ctx.Response.ContentLength64 = bytes.Length
