@@ -75,7 +75,14 @@ Partial Public Class clsAdmin3x
     ''' </summary>
     Public Shared settingDefaults As Object
 
+    ''' <summary>Text settings the older twin holds no default for: the theme colours as the setting form's colour reset
+    ''' gives them, the receipt header's second row at the first row's default size.</summary>
+    Private Shared ReadOnly moreDefaults As New Dictionary(Of String, String) From {
+        {"varThemeBackColor", "55,97,128"}, {"varThemeItemPanelBackColor", "55,97,128"}, {"varThemeForeColor", "255,255,255"},
+        {"varHeaderSecondRowFontSize", "10"}}
+
     Private Shared Function defaultText(ByVal fieldname As String) As String
+        If moreDefaults.ContainsKey(fieldname) Then Return moreDefaults(fieldname)
         If settingDefaults Is Nothing Then Return ""
         Dim d As FieldInfo = settingDefaults.GetType.GetField(fieldname)
         If d Is Nothing OrElse d.FieldType IsNot GetType(String) Then Return ""
