@@ -127,6 +127,8 @@ Partial Public Class frmTransInfo3x
     Private Sub frmTransInfo3x_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         timerClose.Stop()
         If Not dontClear And Not checkingOnly And posuuid <> "" Then pos_cls.pos_btnClearClick(False, False)
+        ' A payment made here turned the payment buttons off; the next sale gets them back as the settings give them.
+        If paidHere Then paidHere = False : getPOSfrm.checkBtn() : btnNewTendered.Enabled = True : txtTendered.Enabled = True
         pos_cls.sendToDisplay1(WELSALIXAdmin3x.varDisplayLine1, WELSALIXAdmin3x.varDisplayLine2)
     End Sub
 
@@ -146,12 +148,15 @@ Partial Public Class frmTransInfo3x
 
 #Region "Payment"
 
+    Dim paidHere As Boolean = False
+
     ''' <summary>After a payment the receipt is kept and the payment buttons are closed; the sale is over, so closing clears the sales screen.</summary>
     Private Sub paymentDone(ByVal newposuuid As String)
         If newposuuid <> "" And newposuuid <> "False" And newposuuid <> "True" Then pReceipt.posuuid = newposuuid
         posuuid = pReceipt.posuuid
         checkingOnly = False
         dontClear = False
+        paidHere = True
         disabledBtn()
         showFigures()
     End Sub
