@@ -1,4 +1,5 @@
 Imports Xunit
+Imports System.Reflection
 Imports JalveRio
 
 ''' <summary>
@@ -83,6 +84,75 @@ Public Class LoginTests
         ' The till is open and its Load has run for the signed-in user (its title names the user).
         Assert.Contains(Application.OpenForms.Cast(Of Form)(), Function(f) TypeOf f Is frmPOS25x AndAlso f.Text.Contains("(cashier)"))
         Assert.Equal("", login.txtPassword.Text)
+    End Sub
+
+    ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
+    Private Shared Function member(ByVal o As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
+        If pr IsNot Nothing Then Return pr.GetValue(o, Nothing)
+        Return o.GetType.GetField(name, flags).GetValue(o)
+    End Function
+
+    Private Shared Function scalar(ByVal sql As String, Optional ByVal receiptNo As String = "") As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
+        cmd.Parameters.AddWithValue("@no", receiptNo)
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A cash sale in the till opened by the login: an item made through the program's inventory class is scanned by
+    ''' its code into the sale, Cash opens the payment info, Continue saves the receipt with its line and payment and
+    ''' the till starts the next receipt number.
+    ''' </summary>
+    <Fact>
+    Public Sub cashSaleInTheTillIsSavedAsAReceipt()
+        Assert.True(TryStart.Login(NewLogin(), "cashier", "secret"))
+        Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "Teh Tarik" : it.mfgcode = "T1001" : it.price = "3.50" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "pcs" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("pcs")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        Dim receiptNo As String = CType(member(pos, "txtReceiptNo"), Control).Text
+        Dim sales As Integer = CInt(scalar("select count(*) from pos"))
+        pos.txtMfgCode2.Text = "T1001"
+        CType(member(pos, "btnMfgEnter2"), Button).PerformClick()
+        Assert.Equal(1, pos.POStbl.Rows.Count)
+        Assert.Equal(3.5, CDbl(pos.POStbl.Rows(0)("amount")))
+
+        ' The payment info is a dialog: Continue on it, once it is up.
+        Dim t As New Timer With {.Interval = 500}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If TypeOf f Is frmTransInfo3x AndAlso f.Visible Then t.Stop() : CType(member(f, "btnContinue"), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        CType(member(pos, "btnFront_Cash"), Button).PerformClick()
+        t.Stop()
+
+        Assert.Equal(sales + 1, CInt(scalar("select count(*) from pos")))
+        Assert.Equal(3.5, CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transno = @no", receiptNo)))
+        Assert.Equal(3.5, CDbl(scalar("select sum(y.amount) from pos_payment y join pos p on p.posuuid = y.posuuid where p.transno = @no", receiptNo)))
+        Assert.Equal(0, pos.POStbl.Rows.Count)
+        Assert.NotEqual(receiptNo, CType(member(pos, "txtReceiptNo"), Control).Text)
     End Sub
 
     <Fact>
