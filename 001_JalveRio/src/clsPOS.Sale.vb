@@ -128,7 +128,7 @@ Partial Public Class clsPOS
                                           Val(getPOSfrm.txtPax.Text), getPOSfrm.btnPosStatus.Tag.ToString, True, Nothing, Nothing, dtmServiceDoneDate, Nothing,
                                           getPOSfrm.dtpAlert1.Value, getPOSfrm.dtpAlert2.Value, getPOSfrm.dtpAlert3.Value, headerSelected, frmPOS25x.posReceipt.transRemark,
                                           offlineVoucherDetail, bankChargesValue, thirdPartyVoucherDetail, autoPettyCashOut, frmPOS25x.rcpPayment.tourismTax, tourismTaxType,
-                                          tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, Val(frmPOS25x.btnPager.Text), change)
+                                          tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, Val(frmPOS25x.btnPager.Text), 0)
             Else
                 frmPOS25x.posReceipt.receiptno = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
                 posuuid = runningReceipt3x.saveReceipt(frmPOS25x.posReceipt.receiptno, POSds, ItemArrStr, tendered, "", "",
@@ -137,7 +137,7 @@ Partial Public Class clsPOS
                                                       Val(getPOSfrm.txtPax.Text), getPOSfrm.btnPosStatus.Tag.ToString, dummy,
                                                       getPOSfrm.dtpAlert1.Value, getPOSfrm.dtpAlert2.Value, getPOSfrm.dtpAlert3.Value, headerSelected, frmPOS25x.posReceipt.transRemark,
                                                       offlineVoucherDetail, bankChargesValue, thirdPartyVoucherDetail, autoPettyCashOut, frmPOS25x.rcpPayment.tourismTax, tourismTaxType,
-                                                      tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, alipayposuuid, Val(frmPOS25x.btnPager.Text), change)
+                                                      tourismTaxAmount, Val(frmPOS25x.tsLblTourismTax.Text), otherExtraCharges, alipayposuuid, Val(frmPOS25x.btnPager.Text), 0)
                 ' The new receipt keeps its number and the running number moves on to the next one.
                 runningReceipt3x.updateTransNoThread(posuuid, frmPOS25x.posReceipt.receiptno, dummy)
             End If

@@ -108,7 +108,7 @@ Public Class LoginTests
 
     ''' <summary>
     ''' A cash sale in the till opened by the login: an item made through the program's inventory class is scanned by
-    ''' its code into the sale, Cash opens the payment info, Continue saves the receipt with its line and payment and
+    ''' its code into the sale, 5.00 is tendered, Cash opens the payment info, Continue saves the receipt with its line and payment and
     ''' the till starts the next receipt number.
     ''' </summary>
     <Fact>
@@ -137,6 +137,8 @@ Public Class LoginTests
         Assert.Equal(1, pos.POStbl.Rows.Count)
         Assert.Equal(3.5, CDbl(pos.POStbl.Rows(0)("amount")))
 
+        ' 5.00 tendered for 3.50: 1.50 change, and the receipt is paid 3.50.
+        CType(member(pos, "txtFront_Tendered"), Control).Text = "5"
         ' The payment info is a dialog: Continue on it, once it is up.
         Dim t As New Timer With {.Interval = 500}
         AddHandler t.Tick, Sub()
@@ -150,6 +152,7 @@ Public Class LoginTests
 
         Assert.Equal(sales + 1, CInt(scalar("select count(*) from pos")))
         Assert.Equal(3.5, CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transno = @no", receiptNo)))
+        Assert.Equal(3.5, CDbl(scalar("select sum(h.paidamount) from pos_payment_hist h join pos p on p.posuuid = h.posuuid where p.transno = @no", receiptNo)))
         Assert.Equal(3.5, CDbl(scalar("select sum(y.amount) from pos_payment y join pos p on p.posuuid = y.posuuid where p.transno = @no", receiptNo)))
         Assert.Equal(0, pos.POStbl.Rows.Count)
         Assert.NotEqual(receiptNo, CType(member(pos, "txtReceiptNo"), Control).Text)

@@ -41,6 +41,9 @@ Public Module TryStart
             Next
             ' The most item buttons a category shows, at the POS setting form's own default (0 shows none).
             adm.varCategoryItemLimit = 200
+            ' The receipt footer's item count switch, which no form of the program sets and the receipt printing tests as a
+            ' yes/no: off.
+            adm.varFooterItemCount = "False"
         End If
         ' The program's catalog, which its schema update creates on the server.
         If adm.varServerDBName = "" Then adm.varServerDBName = "welsalix_offline"
