@@ -395,13 +395,20 @@ Namespace DevExpress.XtraGrid.Views.Base
         ' ---- rows ----
         Public Overrides ReadOnly Property RowCount As Integer
             Get
+                Return ListRowCount
+            End Get
+        End Property
+
+        ''' <summary>The rows of the list (data row handles 0 .. ListRowCount - 1).</summary>
+        Friend ReadOnly Property ListRowCount As Integer
+            Get
                 If m_list Is Nothing Then Return 0
                 Return m_list.Count
             End Get
         End Property
 
         Public Function IsValidRowHandle(ByVal rowHandle As Integer) As Boolean
-            Return rowHandle >= 0 AndAlso rowHandle < RowCount
+            Return rowHandle >= 0 AndAlso rowHandle < ListRowCount
         End Function
 
         Public Overrides Function GetRow(ByVal rowHandle As Integer) As Object

@@ -462,7 +462,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     d.Dispose()
                 Next
                 m_details.Clear()
-                m_focused = If(RowCount > 0, 0, GridControl.InvalidRowHandle)
+                m_focused = If(ListRowCount > 0, 0, GridControl.InvalidRowHandle)
                 Dim sorted As GridColumn = Columns.FirstOrDefault(Function(c) c.SortOrder <> ColumnSortOrder.None)
                 If sorted IsNot Nothing Then OnSortChanged(sorted)
                 If m_dgv IsNot Nothing Then
@@ -510,7 +510,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         ''' <summary>A row of the view; the new-item row handle gives the row being added in the new-item row.</summary>
         Public Overrides Function GetRow(ByVal rowHandle As Integer) As Object
-            If rowHandle = GridControl.NewItemRowHandle AndAlso m_dgv IsNot Nothing AndAlso m_dgv.NewRowIndex >= 0 AndAlso m_dgv.NewRowIndex < RowCount Then
+            If rowHandle = GridControl.NewItemRowHandle AndAlso m_dgv IsNot Nothing AndAlso m_dgv.NewRowIndex >= 0 AndAlso m_dgv.NewRowIndex < ListRowCount Then
                 Return MyBase.GetRow(m_dgv.NewRowIndex)
             End If
             Return MyBase.GetRow(rowHandle)
@@ -639,6 +639,14 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
         End Sub
 
+        ''' <summary>DevExpress counts the new-item row shown at the bottom (handle NewItemRowHandle; a row being added there is that row).</summary>
+        Public Overrides ReadOnly Property RowCount As Integer
+            Get
+                If OptionsView.NewItemRowPosition <> NewItemRowPosition.Bottom Then Return ListRowCount
+                Return ListRowCount + If(IsAddedRow(ListRowCount - 1), 0, 1)
+            End Get
+        End Property
+
         ' ================= focus and selection =================
 
         Public Property FocusedRowHandle As Integer
@@ -650,7 +658,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                     Return r
                 End If
                 If IsValidRowHandle(m_focused) Then Return m_focused
-                If RowCount > 0 Then Return 0
+                If ListRowCount > 0 Then Return 0
                 Return GridControl.InvalidRowHandle
             End Get
             Set(ByVal value As Integer)
@@ -744,7 +752,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Public Function GetSelectedRows() As Integer()
             Dim l As New List(Of Integer)
             If UseCheckBoxes Then
-                For h As Integer = 0 To RowCount - 1
+                For h As Integer = 0 To ListRowCount - 1
                     If m_checked.Contains(RowKey(h)) Then l.Add(h)
                 Next
             ElseIf OptionsSelection.MultiSelect AndAlso m_dgv IsNot Nothing AndAlso m_dgv.RowCount > 0 Then
@@ -799,7 +807,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Public Sub SelectAll()
-            For h As Integer = 0 To RowCount - 1
+            For h As Integer = 0 To ListRowCount - 1
                 SetSelected(h, True)
             Next
             RaiseSelectionChanged(CollectionChangeAction.Refresh, GridControl.InvalidRowHandle)
@@ -848,10 +856,10 @@ Namespace DevExpress.XtraGrid.Views.Grid
         ''' <summary>Sum, count, average, minimum or maximum of a field over the rows the view shows.</summary>
         Friend Function CalcSummary(ByVal type As SummaryItemType, ByVal field As String) As Object
             If type = SummaryItemType.None OrElse type = SummaryItemType.Custom Then Return Nothing
-            If type = SummaryItemType.Count Then Return RowCount
+            If type = SummaryItemType.Count Then Return ListRowCount
             Dim sum As Decimal = 0D, n As Integer = 0
             Dim minV As Object = Nothing, maxV As Object = Nothing
-            For h As Integer = 0 To RowCount - 1
+            For h As Integer = 0 To ListRowCount - 1
                 Dim v As Object = GetListValue(GetRow(h), field)
                 If v Is Nothing OrElse IsDBNull(v) Then Continue For
                 If type = SummaryItemType.Min OrElse type = SummaryItemType.Max Then
@@ -1122,7 +1130,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim q As Func(Of String, String) = Function(s) If(s.Contains(sep) OrElse s.Contains("""") OrElse s.Contains(vbLf), """" & s.Replace("""", """""") & """", s)
             Using w As New StreamWriter(filePath, False, enc)
                 w.WriteLine(String.Join(sep, cols.Select(Function(c) q(c.GetTextCaption()))))
-                For h As Integer = 0 To RowCount - 1
+                For h As Integer = 0 To ListRowCount - 1
                     Dim hh As Integer = h
                     w.WriteLine(String.Join(sep, cols.Select(Function(c) q(GetRowCellDisplayText(hh, c)))))
                 Next
@@ -1141,7 +1149,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 sb.Append("<Cell><Data ss:Type=""String"">").Append(esc(c.GetTextCaption())).Append("</Data></Cell>")
             Next
             sb.AppendLine("</Row>")
-            For h As Integer = 0 To RowCount - 1
+            For h As Integer = 0 To ListRowCount - 1
                 sb.Append("<Row>")
                 For Each c As GridColumn In cols
                     Dim v As Object = GetRowCellValue(h, c)
@@ -1190,12 +1198,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 addRow(Function(c) c.GetTextCaption(), True)
                 page.Items.Add(New DevExpress.XtraPrinting.PageItem() With {.Kind = "line", .X = margin, .Y = y, .W = pw - 2 * margin, .H = 0})
                 y += 2
-                While h < RowCount AndAlso y + lineH <= ph - margin
+                While h < ListRowCount AndAlso y + lineH <= ph - margin
                     Dim hh As Integer = h
                     addRow(Function(c) GetRowCellDisplayText(hh, c), False)
                     h += 1
                 End While
-            Loop While h < RowCount
+            Loop While h < ListRowCount
             Try
                 Dim pdf As String = Path.Combine(Path.GetTempPath(), String.Join("_", title.Split(Path.GetInvalidFileNameChars())) & ".pdf")
                 DevExpress.XtraPrinting.PdfPageWriter.Write(pages, pdf, title)
@@ -1216,8 +1224,14 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Function
 
         Private Function HandleAt(ByVal rowIndex As Integer) As Integer
-            If rowIndex >= 0 AndAlso rowIndex = m_dgv.NewRowIndex Then Return GridControl.NewItemRowHandle
+            If rowIndex >= 0 AndAlso (rowIndex = m_dgv.NewRowIndex OrElse IsAddedRow(rowIndex)) Then Return GridControl.NewItemRowHandle
             Return rowIndex
+        End Function
+
+        ''' <summary>Whether the list row is the one being added in the new-item row (not yet a data row).</summary>
+        Private Function IsAddedRow(ByVal index As Integer) As Boolean
+            Dim drv As DataRowView = If(index >= 0 AndAlso index < ListRowCount, TryCast(m_list(index), DataRowView), Nothing)
+            Return drv IsNot Nothing AndAlso drv.IsNew
         End Function
 
         ''' <summary>The editor of one cell: the column's, or the one a CustomRowCellEdit handler gives that cell.</summary>
@@ -1236,7 +1250,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Function
 
         Private Sub m_dgv_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles m_dgv.CellValueNeeded
-            If e.RowIndex < 0 OrElse e.RowIndex >= RowCount Then Return
+            If e.RowIndex < 0 OrElse e.RowIndex >= ListRowCount Then Return
             If m_dgv.Columns(e.ColumnIndex).Name = SelectorName Then
                 e.Value = m_checked.Contains(RowKey(e.RowIndex))
             Else
@@ -1247,12 +1261,12 @@ Namespace DevExpress.XtraGrid.Views.Grid
 
         Private Sub m_dgv_CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles m_dgv.CellValuePushed
             Dim c As GridColumn = ColumnAt(e.ColumnIndex)
-            If c IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < RowCount Then SetListValue(GetRow(e.RowIndex), c.FieldName, e.Value)
+            If c IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < ListRowCount Then SetListValue(GetRow(e.RowIndex), c.FieldName, e.Value)
         End Sub
 
         Private Sub m_dgv_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs) Handles m_dgv.CellFormatting
             Dim c As GridColumn = ColumnAt(e.ColumnIndex)
-            If c Is Nothing OrElse e.RowIndex < 0 OrElse e.RowIndex >= RowCount Then Return
+            If c Is Nothing OrElse e.RowIndex < 0 OrElse e.RowIndex >= ListRowCount Then Return
             Dim app As New AppearanceObject()
             RaiseEvent RowCellStyle(Me, New RowCellStyleEventArgs(e.RowIndex, c, GetRowCellValue(e.RowIndex, c), app))
             app.ApplyTo(e.CellStyle)
@@ -1267,7 +1281,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If e.RowIndex >= 0 AndAlso e.ColumnIndex < 0 Then
                 ' row indicator: the handler's DisplayText (a row number …) is drawn in it
                 Dim info As New IndicatorObjectInfoArgs() With {.Bounds = e.CellBounds, .Cache = cache, .Graphics = e.Graphics}
-                If GetMasterRowExpanded(e.RowIndex) Then info.DisplayText = "-" Else If ChildRelations().Count > 0 AndAlso e.RowIndex < RowCount Then info.DisplayText = "+"
+                If GetMasterRowExpanded(e.RowIndex) Then info.DisplayText = "-" Else If ChildRelations().Count > 0 AndAlso e.RowIndex < ListRowCount Then info.DisplayText = "+"
                 Dim args As New RowIndicatorCustomDrawEventArgs(cache, e.CellBounds, info.Appearance, HandleAt(e.RowIndex), info)
                 RaiseEvent CustomDrawRowIndicator(Me, args)
                 e.Handled = True
@@ -1283,7 +1297,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 Dim args As New ColumnHeaderCustomDrawEventArgs(cache, e.CellBounds, info.Appearance, c, info)
                 RaiseEvent CustomDrawColumnHeader(Me, args)
                 If args.Handled Then e.Handled = True
-            ElseIf e.RowIndex >= 0 AndAlso e.RowIndex < RowCount AndAlso e.ColumnIndex >= 0 Then
+            ElseIf e.RowIndex >= 0 AndAlso e.RowIndex < ListRowCount AndAlso e.ColumnIndex >= 0 Then
                 Dim c As GridColumn = ColumnAt(e.ColumnIndex)
                 If c Is Nothing Then Return
                 PaintCell(e, c, cache)
@@ -1305,7 +1319,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Dim app As New AppearanceObject()
             app.Font = e.CellStyle.Font
             app.Options.UseFont = False
-            Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, e.RowIndex, c, GetRowCellValue(e.RowIndex, c), shown)
+            Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, HandleAt(e.RowIndex), c, GetRowCellValue(e.RowIndex, c), shown)
             RaiseEvent CustomDrawCell(Me, args)
             e.Handled = args.Handled
             If args.Handled Then Return
@@ -1384,7 +1398,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private Sub m_dgv_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles m_dgv.ColumnHeaderMouseClick
             If e.ColumnIndex < 0 Then Return
             If m_dgv.Columns(e.ColumnIndex).Name = SelectorName Then
-                If SelectedRowsCount = RowCount Then ClearSelection() Else SelectAll()
+                If SelectedRowsCount = ListRowCount Then ClearSelection() Else SelectAll()
                 Return
             End If
             Dim c As GridColumn = ColumnAt(e.ColumnIndex)
@@ -1424,7 +1438,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
                 e.Cancel = True
                 Return
             End If
-            m_editOld = If(e.RowIndex < RowCount, GetRowCellValue(e.RowIndex, c), Nothing)
+            m_editOld = If(e.RowIndex < ListRowCount, GetRowCellValue(e.RowIndex, c), Nothing)
             Dim args As New CustomRowCellEditEventArgs(HandleAt(e.RowIndex), c, c.ColumnEdit, m_editOld)
             RaiseEvent CustomRowCellEdit(Me, args)
             RaiseEvent CustomRowCellEditForEditing(Me, args)
@@ -1475,7 +1489,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             If c Is Nothing Then Return
             m_rowDirty = True
             Dim h As Integer = HandleAt(e.RowIndex)
-            Dim v As Object = If(e.RowIndex < RowCount, GetRowCellValue(e.RowIndex, c), m_dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+            Dim v As Object = If(e.RowIndex < ListRowCount, GetRowCellValue(e.RowIndex, c), m_dgv.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
             If c.ColumnEdit IsNot Nothing Then
                 Try
                     c.ColumnEdit.NotifyEdited(m_editOld, v)
@@ -1487,7 +1501,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         End Sub
 
         Private Sub m_dgv_RowValidating(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs) Handles m_dgv.RowValidating
-            If Not m_rowDirty OrElse e.RowIndex < 0 OrElse e.RowIndex >= RowCount Then Return
+            If Not m_rowDirty OrElse e.RowIndex < 0 OrElse e.RowIndex >= ListRowCount Then Return
             Dim args As New ValidateRowEventArgs(e.RowIndex, GetRow(e.RowIndex))
             RaiseEvent ValidateRow(Me, args)
             If args.Valid Then Return
@@ -1504,7 +1518,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
         Private Sub m_dgv_RowValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles m_dgv.RowValidated
             If Not m_rowDirty Then Return
             m_rowDirty = False
-            If e.RowIndex >= 0 AndAlso e.RowIndex < RowCount Then RaiseEvent RowUpdated(Me, New RowObjectEventArgs(e.RowIndex, GetRow(e.RowIndex)))
+            If e.RowIndex >= 0 AndAlso e.RowIndex < ListRowCount Then RaiseEvent RowUpdated(Me, New RowObjectEventArgs(e.RowIndex, GetRow(e.RowIndex)))
         End Sub
 
         Private Sub m_dgv_UserDeletingRow(ByVal sender As Object, ByVal e As DataGridViewRowCancelEventArgs) Handles m_dgv.UserDeletingRow
