@@ -49,7 +49,12 @@ Namespace DevExpress.XtraTreeList
             Controls.Add(_find)
             AddHandler _view.AfterSelect, AddressOf View_AfterSelect
             AddHandler _view.NodeMouseClick, Sub(s, e) If e.Button = MouseButtons.Right Then _view.SelectedNode = e.Node
-            AddHandler _view.MouseClick, Sub(s, e) OnMouseClick(New MouseEventArgs(e.Button, e.Clicks, e.X + _view.Left, e.Y + _view.Top, e.Delta))
+            ' A left click focuses the node under it before the tree's click is raised, as the tree list does (Mono's view selects later).
+            AddHandler _view.MouseClick, Sub(s, e)
+                                             Dim hit As TreeNode = _view.GetNodeAt(e.Location)
+                                             If hit IsNot Nothing AndAlso e.Button = MouseButtons.Left Then _view.SelectedNode = hit
+                                             OnMouseClick(New MouseEventArgs(e.Button, e.Clicks, e.X + _view.Left, e.Y + _view.Top, e.Delta))
+                                         End Sub
             AddHandler _view.NodeMouseDoubleClick, Sub(s, e) If e.Button = MouseButtons.Left Then BeginEditNode(e.Node)
             AddHandler _view.KeyDown, Sub(s, e) If e.KeyCode = Keys.F2 AndAlso _view.SelectedNode IsNot Nothing Then BeginEditNode(_view.SelectedNode)
             AddHandler _find.TextChanged, Sub(s, e) RefreshView()
