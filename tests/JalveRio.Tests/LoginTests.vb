@@ -126,7 +126,7 @@ Public Class LoginTests
         Next
         it.name = "Teh Tarik" : it.mfgcode = "T1001" : it.price = "3.50" : it.cost = "1" : it.costtype = "Fixed Cost"
         it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
-        it.unitName = "pcs" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("pcs")
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
         it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
         modGlobals.inventory3x_cls.newItem(it)
 

@@ -164,6 +164,17 @@ Public Module TryStart
                     cmd.ExecuteNonQuery()
                 Next
             End If
+            ' The item units come with the first sync too, and no form makes one: a new copy starts with "PCS", as the
+            ' inventory class inserts a unit.
+            cmd.Parameters.Clear()
+            cmd.CommandText = "select count(*) from unit"
+            If CInt(cmd.ExecuteScalar()) = 0 Then
+                cmd.CommandText = "INSERT into unit (unitid, unituuid, unitname, companyid, offline) values ('0', @uuid, @unitname, @companyid, 1)"
+                cmd.Parameters.AddWithValue("@uuid", Guid.NewGuid.ToString())
+                cmd.Parameters.AddWithValue("@unitname", "PCS")
+                cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+                cmd.ExecuteNonQuery()
+            End If
         Finally
             cmd.Connection.Close()
         End Try
