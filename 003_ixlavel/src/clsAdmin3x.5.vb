@@ -71,7 +71,7 @@ Partial Public Class clsAdmin3x
 
     ''' <summary>
     ''' The program's own defaults of the settings (its older twin settings class, which holds one for every setting);
-    ''' set by the program before it makes its settings object. A text setting that is empty takes its default here.
+    ''' set by the program (and the installer) before it makes its settings object.
     ''' </summary>
     Public Shared settingDefaults As Object
 
@@ -150,10 +150,7 @@ Partial Public Class clsAdmin3x
         If fi Is Nothing Then Exit Sub
         Dim t As Type = fi.FieldType
         Try
-            If t Is GetType(String) AndAlso value = "" Then
-                ' A new install's settings file holds its text settings empty.
-                fi.SetValue(Me, defaultText(fi.Name))
-            ElseIf t Is GetType(String) OrElse t Is GetType(Object) Then
+            If t Is GetType(String) OrElse t Is GetType(Object) Then
                 fi.SetValue(Me, value)
             ElseIf t.IsEnum Then
                 fi.SetValue(Me, [Enum].Parse(t, value, True))

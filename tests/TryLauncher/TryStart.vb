@@ -14,6 +14,8 @@ Public Module TryStart
     Public Function Install(ByVal settingDir As String, ByVal sqlPort As Integer, ByVal webPort As Integer) As String
         settingDir = LocalDir(settingDir)
         IO.Directory.CreateDirectory(settingDir)
+        ' The settings start at the program's own defaults, as the program's start gives them (modGlobals.loadGlobal).
+        ixlavel.clsAdmin3x.settingDefaults = New JalveRio.clsAdmin3x_local("")
         Dim adm As New ixlavel.clsAdmin3x(settingDir & "bex.inf", settingDir, settingDir & "sett.inf", settingDir & "sync.inf", "10376")
         If adm.varServerUser = "" Then
             adm.varServerUser = "jalverio"
@@ -62,6 +64,9 @@ Public Module TryStart
         des.SaveToFile(des.Encrypt(des.ReadFile(settingDir & "sett.inf", "") & ":-SvarWELSALIXLink=" & link & ":-SvarBMOLink=" & link), settingDir & "sett.inf")
 
         IO.File.WriteAllText(settingDir & "win11cs.inf", "database on 127.0.0.1," & sqlPort)
+        ' The local database file an installed copy has in its database folder: SQL Server Compact does not run here, so
+        ' it is an empty placeholder (the terminal info and support forms read its size).
+        If Not IO.File.Exists(settingDir & "welsalix3x.sdf") Then IO.File.Create(settingDir & "welsalix3x.sdf").Close()
 
         Dim ts As New Microsoft.Win32.TaskScheduler.TaskService()
         If ts.GetTask("JalveRio Backup") Is Nothing Then
