@@ -59,6 +59,8 @@ Module Program
                         body = If(form("key") = "", "Authentication failed", Admins())
                     Case "get_permission.php"
                         body = If(form("key") = "", "Authentication failed", Permissions())
+                    Case "get_group_permission.php"
+                        body = If(form("key") = "", "Authentication failed", GroupPermissions())
                     Case "set_permission.php"
                         ' The permissions live in the same database the stand-in reads, so they are already stored.
                         body = If(form("key") = "", "Authentication failed", "success")
@@ -133,6 +135,37 @@ Module Program
             End Using
         End Using
         Return sb.ToString()
+    End Function
+
+    ''' <summary>The permission groups as importGroupPerm reads them: the table's rows in its insert's column order, fields
+    ''' joined by "~~", rows by "(^|^)", gzipped and in base64 as gUnZip_php opens them; nothing when there is none.</summary>
+    Private Function GroupPermissions() As String
+        Dim cols As String = "grouppermissionid, companyid, grouptitle, groupprivilege, allow_edit, description, gp_uuid, group_level, view_all_record, " &
+            "claim_mc_limit, claim_mc_limit_dependant, claim_mc_lv, claim_mc_lv_dependant, claim_npmc_limit, claim_npmc_limit_dependant, claim_npmc_lv, claim_npmc_lv_dependant, " &
+            "claim_op_limit, claim_op_limit_dependant, claim_op_lv, claim_op_lv_dependant, claim_dt_limit, claim_dt_limit_dependant, claim_dt_lv, claim_dt_lv_dependant, " &
+            "claim_sp_limit, claim_sp_limit_dependant, claim_sp_lv, claim_sp_lv_dependant, claim_mvs_limit, claim_mvs_limit_dependant, claim_mvs_lv, claim_mvs_lv_dependant, " &
+            "claim_mt_limit, claim_mt_limit_dependant, claim_mt_lv, claim_mt_lv_dependant, datecreated, dateupdate, grpPermUUID"
+        Dim recs As New List(Of String)
+        Using c As New SqlConnection(connStr)
+            c.Open()
+            Using rd As SqlDataReader = New SqlCommand("select " & cols & " from grouppermission", c).ExecuteReader()
+                While rd.Read()
+                    Dim f(rd.FieldCount - 1) As String
+                    For i As Integer = 0 To rd.FieldCount - 1
+                        f(i) = If(rd.IsDBNull(i), "", If(TypeOf rd(i) Is Date, CDate(rd(i)).ToString("yyyy-MM-dd HH:mm:ss"), rd(i).ToString()))
+                    Next
+                    recs.Add(String.Join("~~", f))
+                End While
+            End Using
+        End Using
+        If recs.Count = 0 Then Return ""
+        Using m As New IO.MemoryStream()
+            Using gz As New IO.Compression.GZipStream(m, IO.Compression.CompressionMode.Compress)
+                Dim b As Byte() = Encoding.UTF8.GetBytes(String.Join("(^|^)", recs))
+                gz.Write(b, 0, b.Length)
+            End Using
+            Return Convert.ToBase64String(m.ToArray())
+        End Using
     End Function
 
     ''' <summary>The group permissions as syncPermission reads them: records joined by "(^|^)", fields group~~function~~~~allow.</summary>
