@@ -29,8 +29,6 @@ Public Class frmNewCalendar
     Private Sub frmItemType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This replaces the TopMost value set in the designer with the shared setting.
         Me.TopMost = WELSALIXAdmin3x.varTopMost
-        ' The events helper the edit and delete buttons and frmEvent use is made once, as frmPaymentSetting makes pos_cls.
-        If event_dll Is Nothing Then event_dll = New ixlavel.clsEvent3x(db_conn, WELSALIX3x)
 
         Dim cmd As SqlClient.SqlCommand = DB.getlzcmd()
         Dim reader As SqlClient.SqlDataReader

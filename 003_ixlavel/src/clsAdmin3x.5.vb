@@ -99,15 +99,16 @@ Partial Public Class clsAdmin3x
         generalSettingFileloc = generalSettingFile
         generalLastSyncFile = lastSyncFile
         varDatabaseVersion = databaseVersion
-        ' Text settings start at their defaults (else empty) and the untyped switches start off, so that every setting can
+        ' Settings start at the program's defaults (text else empty, untyped switches else off), so that every setting can
         ' be written by saveSetting_Adhoc before it was ever set.
         For Each fi As FieldInfo In Me.GetType.GetFields(BindingFlags.Instance Or BindingFlags.Public)
-            If fi.GetValue(Me) Is Nothing Then
-                If fi.FieldType Is GetType(String) Then
-                    fi.SetValue(Me, defaultText(fi.Name))
-                ElseIf fi.FieldType Is GetType(Object) Then
-                    fi.SetValue(Me, False)
-                End If
+            Dim d As FieldInfo = If(settingDefaults Is Nothing, Nothing, settingDefaults.GetType.GetField(fi.Name))
+            If fi.FieldType Is GetType(String) Then
+                If fi.GetValue(Me) Is Nothing Then fi.SetValue(Me, defaultText(fi.Name))
+            ElseIf d IsNot Nothing AndAlso d.FieldType Is fi.FieldType Then
+                fi.SetValue(Me, d.GetValue(settingDefaults))
+            ElseIf fi.FieldType Is GetType(Object) AndAlso fi.GetValue(Me) Is Nothing Then
+                fi.SetValue(Me, False)
             End If
         Next
         If IO.File.Exists(generalSettingFileloc) Then

@@ -34,13 +34,6 @@ Public Module TryStart
             adm.varCurrency = "RM"
             adm.varCurrencyString = "RM"
             adm.varDecimalAllowed = 2
-            ' The sales screen's item columns, item buttons and payment buttons as the program's own defaults give them
-            ' (clsAdmin3x_local); the general settings class starts them off, so a new till showed no item and kept Cash off.
-            Dim defaults As New JalveRio.clsAdmin3x_local("")
-            For Each fi As FieldInfo In GetType(ixlavel.clsAdmin3x).GetFields(BindingFlags.Instance Or BindingFlags.Public)
-                Dim d As FieldInfo = GetType(JalveRio.clsAdmin3x_local).GetField(fi.Name)
-                If (fi.Name.StartsWith("varPosDisplay") Or fi.Name.StartsWith("varButton") Or fi.Name.StartsWith("varItemBtn")) AndAlso d IsNot Nothing AndAlso d.FieldType Is fi.FieldType Then fi.SetValue(adm, d.GetValue(defaults))
-            Next
             ' The most item buttons a category shows, at the POS setting form's own default (0 shows none).
             adm.varCategoryItemLimit = 200
             ' The receipt footer's item count switch, which no form of the program sets and the receipt printing tests as a
