@@ -60,12 +60,21 @@ Public Class StartFixture
 End Class
 
 ''' <summary>
+''' The one start that every test class of the program shares (xunit runs the classes of one collection one after another,
+''' as the program's forms and globals are one per process): each class is marked Collection("program").
+''' </summary>
+<CollectionDefinition("program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of StartFixture)
+End Class
+
+''' <summary>
 ''' The login of frmLogin4x through its own code, behind the licence gate: the user name and password are checked
 ''' against the company's admins, a good login opens the till, a wrong or empty password does not log in; and the
 ''' gate itself: a copy with no registration and no dongle keeps its login button disabled.
 ''' </summary>
+<Collection("program")>
 Public Class LoginTests
-    Implements IClassFixture(Of StartFixture)
 
     Public Sub New(ByVal start As StartFixture)
     End Sub
