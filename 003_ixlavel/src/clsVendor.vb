@@ -13,6 +13,8 @@ Public Class clsVendor
 
 #Region "Select"
     'strWhereQ like "and blaba=id"
+    ' The address is the synced vendor's payadd, else the street address of its contact (a vendor saved here
+    ' keeps its address in vendor_contacts only).
     Public Function selectVendor(ByVal whereq As String) As String
         Dim sql As String = ""
         sql = "Select  v.vendor_uuid, " & _
@@ -20,7 +22,7 @@ Public Class clsVendor
               "v.vendorcode, " & _
               " coalesce(max(v.payfname),'') as payfname, " & _
               "max(c.pay_contactname) as pay_contactname, " & _
-              "coalesce(max(v.payadd),'') as payadd, " & _
+              "coalesce(nullif(max(v.payadd),''), max(c.street_add), '') as payadd, " & _
               "max(c.mobile_no) as mobile_no, " & _
               "max(c.phone_no) as phone_no, " & _
               "max(c.fax) as fax, " & _
@@ -61,7 +63,9 @@ Public Class clsVendor
         cbo.DisplayMember = "country_name"
         cbo.ValueMember = "country_id"
         If value <> "" Then
-            cbo.SelectedValue = value
+            ' The stored country is the id as text and the list's country_id a number: Mono's list control
+            ' matches a value of the same type only (.NET's DataView converts it), so the id is passed as a number.
+            cbo.SelectedValue = CInt(Val(value))
         Else
             'SET DEFAULT BY COMPANY COUNTRY
             Dim cmd As SqlCommand = db.getCmd
@@ -685,7 +689,9 @@ Public Class clsVendor
         cbo.DisplayMember = "verbal"
         cbo.ValueMember = "termuuid"
         If value <> "" Then
-            cbo.SelectedValue = value
+            ' The stored country is the id as text and the list's country_id a number: Mono's list control
+            ' matches a value of the same type only (.NET's DataView converts it), so the id is passed as a number.
+            cbo.SelectedValue = CInt(Val(value))
         Else
             cbo.SelectedIndex = -1
         End If
@@ -701,7 +707,9 @@ Public Class clsVendor
         cbo.DisplayMember = "description"
         cbo.ValueMember = "glaccuuid"
         If value <> "" Then
-            cbo.SelectedValue = value
+            ' The stored country is the id as text and the list's country_id a number: Mono's list control
+            ' matches a value of the same type only (.NET's DataView converts it), so the id is passed as a number.
+            cbo.SelectedValue = CInt(Val(value))
         Else
             cbo.SelectedIndex = -1
         End If

@@ -173,6 +173,19 @@ Public Module TryStart
                 cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
                 cmd.ExecuteNonQuery()
             End If
+            ' The vendor ledger's account prefix, next code and type (Account Payable) come with the first sync too; a
+            ' new vendor's account takes them (clsVendor.saveGlAcc) and moves the next code on.
+            For Each t As String In {"PL_PRE|400-", "PL_CODE|0001", "PL_TYPE|1"}
+                cmd.Parameters.Clear()
+                cmd.CommandText = "select count(*) from configuration where configuration_key = @key and companyid = @companyid"
+                cmd.Parameters.AddWithValue("@key", t.Split("|"c)(0))
+                cmd.Parameters.AddWithValue("@value", t.Split("|"c)(1))
+                cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+                If CInt(cmd.ExecuteScalar()) = 0 Then
+                    cmd.CommandText = "INSERT INTO configuration (configuration_value, configuration_key, companyid, offline) values (@value, @key, @companyid, 1)"
+                    cmd.ExecuteNonQuery()
+                End If
+            Next
         Finally
             cmd.Connection.Close()
         End Try
