@@ -329,8 +329,9 @@ Partial Public Class frmItem4x
             cboCategory.Location = currentLoc
 
             ' The value is saved before the move and set again afterwards so the chosen category
-            ' survives the change of parent.
-            cboCategory.SelectedValue = savedSelectedValue
+            ' survives the change of parent. With no category chosen (the list closed by Escape) there is
+            ' none to set back: a list control refuses Nothing as a value.
+            If savedSelectedValue IsNot Nothing Then cboCategory.SelectedValue = savedSelectedValue
         End If
     End Sub
 End Class
