@@ -181,6 +181,49 @@ Public Module TryStart
     End Sub
 
     ''' <summary>
+    ''' The company's first permission group, which its online account brings at the first sync (importGroupPerm,
+    ''' importMenuFunction, syncPermission), unless there is one: the menu functions the program checks (the perm_ ids of
+    ''' its online helper, made as the login makes it, listed as the POS functions frmViewPermission3x shows) and group 1,
+    ''' the admins' group, granted each of them but the "disable" ones; frmViewPermission3x changes them from there.
+    ''' </summary>
+    Private Sub AddPermissionGroup()
+        Dim adm As ixlavel.clsAdmin3x = JalveRio.modGlobals.WELSALIXAdmin3x
+        Dim cmd As SqlCommand = JalveRio.modGlobals.getCmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = "select count(*) from grouppermission"
+            If CInt(cmd.ExecuteScalar()) > 0 Then Exit Sub
+            Dim tLabel As String = ""
+            Dim online As New ixlavel.WelsalixOnline(adm.getAdminID, adm.getCompanyID, adm.varAPIKey, adm.getBranchID, adm.varCurrency, JalveRio.modGlobals.sqlceloc,
+                JalveRio.modGlobals.sqlServerloc, JalveRio.modGlobals.generalAdminFileLoc, tLabel, JalveRio.modGlobals.generalImgPath, adm.varWELSALIXLink, adm.varTerminalNo)
+            cmd.CommandText = "INSERT INTO grouppermission (grouppermissionid, companyid, grouptitle, groupprivilege, allow_edit, description, gp_uuid, group_level) values (1, @companyid, 'Administrator', 'ADMIN', 1, 'Administrator', @uuid, 1)"
+            cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+            cmd.Parameters.AddWithValue("@uuid", Guid.NewGuid.ToString())
+            cmd.ExecuteNonQuery()
+            Dim ids As New HashSet(Of String)
+            For Each fi As FieldInfo In GetType(ixlavel.WelsalixOnline).GetFields().Where(Function(f) f.Name.StartsWith("perm_") AndAlso f.FieldType Is GetType(String))
+                Dim id As String = CStr(fi.GetValue(online))
+                If Val(id) = 0 OrElse Not ids.Add(id) Then Continue For
+                cmd.Parameters.Clear()
+                cmd.Parameters.AddWithValue("@n", ids.Count)
+                cmd.Parameters.AddWithValue("@functionid", CLng(id))
+                cmd.Parameters.AddWithValue("@name", fi.Name.Substring(5).Replace("_", " "))
+                cmd.CommandText = "select count(*) from admin_menu_function where functionid = @functionid"
+                If CInt(cmd.ExecuteScalar()) = 0 Then
+                    cmd.CommandText = "INSERT INTO admin_menu_function (menu_function_id, functionid, menu_id, function_name, exist_menu) values (@n, @functionid, 425, @name, 1)"
+                    cmd.ExecuteNonQuery()
+                End If
+                If fi.Name.ToLower.Contains("disable") Then Continue For
+                cmd.CommandText = "INSERT INTO grouppermission_function (companyid, grouppermissionid, functionid, function_allow, offline) values (@companyid, 1, @functionid, '1', '1')"
+                cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+                cmd.ExecuteNonQuery()
+            Next
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' A location of this copy's branch and an active admin user there, unless that user is already there.
     ''' </summary>
     Public Sub AddTryUser(ByVal usercode As String, ByVal password As String)
@@ -190,7 +233,7 @@ Public Module TryStart
         Try
             cmd.CommandText = "select count(*) from admin where usercode = @usercode"
             cmd.Parameters.AddWithValue("@usercode", usercode)
-            If CInt(cmd.ExecuteScalar()) > 0 Then Exit Sub
+            If CInt(cmd.ExecuteScalar()) > 0 Then AddPermissionGroup() : Exit Sub
             cmd.Parameters.Clear()
             Dim branchuuid As String = Guid.NewGuid.ToString()
             cmd.CommandText = "insert into inventorylocation (locname, locuuid, branchid, branchuuid, companyid, offline) values (@locname, @locuuid, @branchid, @branchuuid, @companyid, 0)"
@@ -215,6 +258,7 @@ Public Module TryStart
         Finally
             cmd.Connection.Close()
         End Try
+        AddPermissionGroup()
     End Sub
 
     ''' <summary>Logs in through frmLogin4x's own login (its location list and login button), past the licence gate.</summary>

@@ -20,7 +20,14 @@ Namespace My
             Dim aProc() As Process = System.Diagnostics.Process.GetProcesses()
             Dim totalBMOInstance As Integer = 0
             For Each aProcess As Process In aProc
-                If (aProcess.ProcessName.ToString().Contains("BMO") And Not aProcess.ProcessName.ToString().Contains("host")) Then
+                ' Mono reads a process's name when it is asked for, so a process that ended since the list was taken
+                ' has none (.NET keeps it from the list): it is not counted.
+                Dim aProcessName As String = ""
+                Try
+                    aProcessName = aProcess.ProcessName
+                Catch ex As InvalidOperationException
+                End Try
+                If (aProcessName.Contains("BMO") And Not aProcessName.Contains("host")) Then
                     totalBMOInstance = totalBMOInstance + 1
                     If totalBMOInstance = 2 Then
                         Dim msg As New frmTopMsgBox
