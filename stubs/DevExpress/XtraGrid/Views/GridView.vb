@@ -32,6 +32,37 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             Return MyBase.ProcessDialogKey(keyData)
         End Function
+        ''' <summary>
+        ''' Moving the current cell: Mono's DataGridView ends the edit of the row it added for the new-item row (and of the
+        ''' one it adds again when the cell leaves it), so rows nobody typed into became data rows. DevExpress adds no row
+        ''' until a value is entered: the rows a move adds empty, and all it adds leaving an untouched new row, are taken
+        ''' off again.
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            Dim dv As DataView = TryCast(DataSource, DataView)
+            If dv Is Nothing OrElse NewRowIndex < 0 Then Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Dim isEmpty As Func(Of DataRow, Boolean) = Function(r) dv.Table.Columns.Cast(Of DataColumn)().All(Function(c) Equals(r(c), c.DefaultValue))
+            ' Leaving a new row nothing was typed into: whatever rows the move adds are Mono's.
+            Dim untouched As Boolean = CurrentCellAddress.Y = NewRowIndex AndAlso rowIndex <> NewRowIndex AndAlso Not IsCurrentCellDirty AndAlso
+                Not IsCurrentCellInEditMode AndAlso (NewRowIndex >= dv.Count OrElse isEmpty(dv(NewRowIndex).Row))
+            Dim added As New List(Of DataRow)
+            Dim onAdd As DataRowChangeEventHandler = Sub(s, e) If e.Action = DataRowAction.Add Then added.Add(e.Row)
+            AddHandler dv.Table.RowChanged, onAdd
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                RemoveHandler dv.Table.RowChanged, onAdd
+                Dim removed As Boolean = False
+                For Each r As DataRow In added
+                    If r.RowState = DataRowState.Added AndAlso (untouched OrElse isEmpty(r)) Then
+                        r.Delete()
+                        removed = True
+                    End If
+                Next
+                ' The grid's rows follow the list again once this move is over.
+                If removed AndAlso IsHandleCreated Then BeginInvoke(New Action(Sub() CType(BindingContext(dv), CurrencyManager).Refresh()))
+            End Try
+        End Function
     End Class
 
     Public Class GridView
