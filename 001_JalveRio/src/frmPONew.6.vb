@@ -156,6 +156,8 @@ Partial Public Class frmPONew
             If gvPODtl.GetRowCellValue(r, "serial_ctrl").ToString <> "1" Then
                 Dim qty As Double = Val(gvPODtl.GetRowCellValue(r, "itemqty").ToString)
                 Dim received As Double = Val(gvPODtl.GetRowCellValue(r, "received").ToString)
+                ' The line's received column is loaded empty; what was received already is in poReceived.
+                If poReceived.ContainsKey(gvPODtl.GetRowCellValue(r, "podtluuid").ToString) Then received = poReceived(gvPODtl.GetRowCellValue(r, "podtluuid").ToString)
                 ' Receive is set to the outstanding quantity: 10 ordered with 4 received gives 6.
                 gvPODtl.SetRowCellValue(r, "receive", qty - received)
 
