@@ -1351,6 +1351,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             app.Font = e.CellStyle.Font
             app.Options.UseFont = False
             Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, HandleAt(e.RowIndex), c, GetRowCellValue(e.RowIndex, c), shown)
+            ' A grid row with no list row behind it (left over until the grid follows its list again) is no row to DevExpress.
+            If args.RowHandle >= 0 AndAlso GetRow(e.RowIndex) Is Nothing Then Return
             RaiseEvent CustomDrawCell(Me, args)
             e.Handled = args.Handled
             If args.Handled Then Return
