@@ -56,6 +56,21 @@ Friend Module InventoryTestHelp
         Return texts
     End Function
 
+    ''' <summary>
+    ''' The user "cashier" signed in unless a user already is. The login opens the till (its default instance); these
+    ''' jobs need none, so once its start-up is over it is let go, and the next login opens a till of its own again.
+    ''' </summary>
+    Public Sub signIn()
+        If modGlobals.WELSALIX3x IsNot Nothing AndAlso CStr(modGlobals.WELSALIX3x.currentAdminID & "") <> "" Then Return
+        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim forms As Object = GetType(JalveRio.My.MyProject).GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing, Nothing)
+        forms.GetType().GetProperty("frmPOS25x").SetValue(forms, Nothing, Nothing)
+    End Sub
+
     ''' <summary>An item made as the item form's Save As New Item makes it, with its code, price and on-hand.</summary>
     Public Function newItem(ByVal name As String, ByVal code As String, ByVal onhand As Integer) As String
         Dim it As New clsInventory3x.item
@@ -79,7 +94,7 @@ End Module
 Public Class VendorTests
 
     Public Sub New(ByVal start As StartFixture)
-        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        signIn()
     End Sub
 
     Friend Shared Function saveVendor(ByVal code As String, ByVal street As String, ByVal countryId As Integer) As List(Of String)
@@ -160,7 +175,7 @@ End Class
 Public Class ItemStockTests
 
     Public Sub New(ByVal start As StartFixture)
-        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        signIn()
     End Sub
 
     <Fact>
@@ -216,7 +231,7 @@ End Class
 Public Class PurchaseOrderTests
 
     Public Sub New(ByVal start As StartFixture)
-        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        signIn()
     End Sub
 
     ''' <summary>Add Item with the item list answered: the item (its selling price) picked, the list closed.</summary>
@@ -263,7 +278,7 @@ Public Class PurchaseOrderTests
             Assert.Equal(2, table.Rows.Count)
             Assert.Equal(3, f.gvPODtl.RowCount)
 
-            f.btnSave.PerformClick()
+            answeringMessages(Sub() f.btnSave.PerformClick())
         Finally
             f.Close()
         End Try
@@ -291,7 +306,7 @@ Public Class PurchaseOrderTests
             CType(member(f, "leVendorCode"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = vendoruuid
             addItem(f, rice)
             CType(f.gcPODtl.DataSource, DataTable).Rows(0)("itemqty") = 5
-            f.btnSave.PerformClick()
+            answeringMessages(Sub() f.btnSave.PerformClick())
         Finally
             f.Close()
         End Try
