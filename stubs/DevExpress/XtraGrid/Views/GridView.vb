@@ -150,7 +150,17 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Finally
                 m_syncing = False
             End Try
+            ' The footer's summaries follow the rows: a row added, removed or changed in the source repaints them.
+            If m_summaryList IsNot Nothing Then RemoveHandler m_summaryList.ListChanged, AddressOf SummaryList_ListChanged
+            m_summaryList = TryCast(m_list, IBindingList)
+            If m_summaryList IsNot Nothing Then AddHandler m_summaryList.ListChanged, AddressOf SummaryList_ListChanged
             CheckFocusChanged()
+        End Sub
+
+        Private m_summaryList As IBindingList
+
+        Private Sub SummaryList_ListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            If m_footer IsNot Nothing AndAlso m_footer.Visible Then m_footer.Invalidate()
         End Sub
 
         ''' <summary>Takes the view off its GridControl (another view becomes the main view).</summary>
