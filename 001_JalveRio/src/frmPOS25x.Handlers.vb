@@ -156,6 +156,8 @@ Partial Public Class frmPOS25x
     Public Sub populateCategoryButton(ByRef populatingCategory As Boolean, ByRef p As FlowLayoutPanel)
         If p Is Nothing OrElse WELSALIXAdmin3x.varHideAllCategories Then Exit Sub
         populatingCategory = True
+        ' The panel is filled anew (an item saved in the item form or the item list calls this again).
+        p.Controls.Clear()
         ' The enabled top-level categories of the start-up cache, as the other sales screen lists them (a top-level
         ' category's parent is NULL, which the sub-category query's parent_catuuid = '' does not find).
         Dim c As Integer = 0
