@@ -291,7 +291,7 @@ Partial Public Class clsReportPrinter3x
             Return 2
         End If
 
-        ' Widths here are on an 827-wide scale and are stretched to the page width. Each nonzero
+        ' Widths here are on an 827-wide scale (or the layout's own total when wider) and are stretched to the page width. Each nonzero
         ' column then gives up the two margins divided by the entry count, with zero entries
         ' included. Example: page 850, margins 20 and 20, four entries, value 100: 850 * 100 / 827
         ' rounds to 103, and 103 - 40 / 4 = 93.
@@ -300,6 +300,12 @@ Partial Public Class clsReportPrinter3x
             columnssize = Split(line, "|")
 
             Dim i_Total_Column_width As Integer = 827
+            ' A layout wider than 827 (the receipts' 850) is laid on its own width, so its last column stays on the page.
+            Dim i_layout_width As Integer = 0
+            For Each cs As String In columnssize
+                If Val(cs) > 0 Then i_layout_width += Val(cs)
+            Next
+            If i_layout_width > i_Total_Column_width Then i_Total_Column_width = i_layout_width
             Dim i_Total_Column_width_from_macro As Integer = e.PageBounds.Width
             Dim d_diff_total_width As Double = 0
             Dim i_real_column_counter As Integer = 0
