@@ -58,6 +58,8 @@ Namespace DevExpress.XtraVerticalGrid
         Protected ReadOnly Grid As New DataGridView()
         Private _pending As Boolean
         Private _filling As Boolean
+        ' An edit being posted (Grid_CellValueChanged): PostEditor and CloseEditor have nothing more to post.
+        Private _posting As Boolean
         Private _topRow As Integer = -1
         Private _lastFocused As BaseRow
 
@@ -199,10 +201,14 @@ Namespace DevExpress.XtraVerticalGrid
         End Function
 
         Public Sub CloseEditor()
+            If _posting Then Return
             Grid.EndEdit()
         End Sub
 
+        ''' <summary>Posts the editor's value; inside CellValueChanging/CellValueChanged the value is already posted, so nothing is
+        ''' raised again (as DevExpress, whose editor is then no longer modified).</summary>
         Public Sub PostEditor()
+            If _posting Then Return
             Grid.EndEdit()
         End Sub
 
@@ -359,12 +365,17 @@ Namespace DevExpress.XtraVerticalGrid
                 End If
             End If
             Dim args As New CellValueChangedEventArgs(p.Row, 0, newValue)
-            RaiseEvent CellValueChanging(Me, args)
+            _posting = True
             Try
-                WriteValue(p, Convert(newValue, ValueType(p)))
-            Catch ex As Exception
+                RaiseEvent CellValueChanging(Me, args)
+                Try
+                    WriteValue(p, Convert(newValue, ValueType(p)))
+                Catch ex As Exception
+                End Try
+                RaiseEvent CellValueChanged(Me, args)
+            Finally
+                _posting = False
             End Try
-            RaiseEvent CellValueChanged(Me, args)
             BeginInvoke(New MethodInvoker(AddressOf RefreshValues))
         End Sub
 
