@@ -1148,7 +1148,7 @@ Partial Public Class clsSQLceUpdate
         "remark_template|companyid int|offline int|remark_template_desc nvarchar(4000)|remark_template_id bigint|" &
             "remark_template_name nvarchar(100)|remark_template_uuid nvarchar(40)",
         "report_config|companyid int|offline int|report_config_columns|report_config_custom|report_config_name|report_config_settings|" &
-            "report_config_twidth|report_config_uuid nvarchar(40)|report_config_width float",
+            "report_config_twidth|report_config_uuid nvarchar(40)|report_config_width",
         "section|companyid int|companyuuid nvarchar(40)|department_id int|departmentuuid nvarchar(40)|offline int|" &
             "section_desc nvarchar(40)|section_id int|sectionuuid nvarchar(40)|status nvarchar(50)",
         "schedule_pay_date|a_uuid nvarchar(40)|added_by int|alert_date|b_uuid nvarchar(40)|companyid int|dateadded datetime|day int|" &
