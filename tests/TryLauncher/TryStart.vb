@@ -117,8 +117,11 @@ Public Module TryStart
             cmd.CommandText = "select count(*) from companyinfo where companyid = @companyid"
             cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
             If CInt(cmd.ExecuteScalar()) = 0 Then
-                cmd.CommandText = "insert into companyinfo (companyid, companyuuid, companycode, companyname, datecreation, expirydate) values (@companyid, @companyuuid, @companycode, @companycode, @today, @today)"
+                ' Its fiscal year is the calendar year of install (clsFiscal reads and extends it at each accounting start).
+                cmd.CommandText = "insert into companyinfo (companyid, companyuuid, companycode, companyname, datecreation, expirydate, comfiscalstart, comfiscalend) values (@companyid, @companyuuid, @companycode, @companycode, @today, @today, @fiscalstart, @fiscalend)"
                 cmd.Parameters.AddWithValue("@companyuuid", Guid.NewGuid.ToString())
+                cmd.Parameters.AddWithValue("@fiscalstart", New Date(Today.Year, 1, 1).ToString("yyyy-MM-dd"))
+                cmd.Parameters.AddWithValue("@fiscalend", New Date(Today.Year, 12, 31).ToString("yyyy-MM-dd"))
                 cmd.Parameters.AddWithValue("@companycode", CStr(adm.getCompanyCode & ""))
                 cmd.Parameters.AddWithValue("@today", Today)
                 cmd.ExecuteNonQuery()
@@ -162,6 +165,19 @@ Public Module TryStart
                     cmd.ExecuteNonQuery()
                 Next
             End If
+            ' The ledgers' account types (Ledger > Setup > Sales Ledger sets them) come with the first sync as well: a new
+            ' copy starts with the vendors' type Account Payable (PL_TYPE) and the customers' Account Receivable (SL_TYPE).
+            For Each t As String In {"PL_TYPE|1", "SL_TYPE|3"}
+                cmd.Parameters.Clear()
+                cmd.CommandText = "select count(*) from configuration where configuration_key = @key and companyid = @companyid"
+                cmd.Parameters.AddWithValue("@key", t.Split("|"c)(0))
+                cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
+                If CInt(cmd.ExecuteScalar()) = 0 Then
+                    cmd.CommandText = "INSERT INTO configuration (configuration_value, configuration_key, companyid, offline) values (@value, @key, @companyid, 1)"
+                    cmd.Parameters.AddWithValue("@value", t.Split("|"c)(1))
+                    cmd.ExecuteNonQuery()
+                End If
+            Next
             ' The item units come with the first sync too, and no form makes one: a new copy starts with "PCS", as the
             ' inventory class inserts a unit.
             cmd.Parameters.Clear()
