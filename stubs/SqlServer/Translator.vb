@@ -19,6 +19,7 @@ Public Class Translator
     Private ReadOnly mStarts As New Dictionary(Of Integer, List(Of TSqlFragment))
     Private ReadOnly mActive As New HashSet(Of TSqlFragment)
     Private ReadOnly mStore As New Dictionary(Of ScalarExpression, String)
+    Private ReadOnly mOrderBy As New Dictionary(Of TSqlFragment, ScalarExpression)   ' ORDER BY name -> the select column it names
     Private ReadOnly mNodes As List(Of TSqlFragment)
     Public ReadOnly Script As TSqlScript
     ''' <summary>sys.* / INFORMATION_SCHEMA.* views the last statement reads (the session fills them first).</summary>
@@ -45,6 +46,20 @@ Public Class Translator
                 If Not mStarts.ContainsKey(n.FirstTokenIndex) Then mStarts(n.FirstTokenIndex) = New List(Of TSqlFragment)
                 mStarts(n.FirstTokenIndex).Add(n)
             End If
+        Next
+        ' SQL Server reads an ORDER BY name as the select list's column of that name ("ORDER BY cnno" after "a.cnno"),
+        ' where SQLite takes only an AS alias and so finds the name ambiguous between the joined tables.
+        For Each q In c.Nodes.OfType(Of QuerySpecification)().Where(Function(x) x.OrderByClause IsNot Nothing)
+            For Each o In q.OrderByClause.OrderByElements
+                Dim r = TryCast(o.Expression, ColumnReferenceExpression)
+                If r Is Nothing OrElse r.MultiPartIdentifier Is Nothing OrElse r.MultiPartIdentifier.Count <> 1 Then Continue For
+                Dim name = r.MultiPartIdentifier.Identifiers(0).Value
+                Dim cols = q.SelectElements.OfType(Of SelectScalarExpression)().Where(Function(e) If(e.ColumnName IsNot Nothing, e.ColumnName.Value, If(TypeOf e.Expression Is ColumnReferenceExpression AndAlso DirectCast(e.Expression, ColumnReferenceExpression).MultiPartIdentifier IsNot Nothing, DirectCast(e.Expression, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value, "")).Equals(name, StringComparison.OrdinalIgnoreCase)).ToList()
+                If cols.Count <> 1 OrElse cols(0).ColumnName IsNot Nothing Then Continue For
+                mOrderBy(r) = cols(0).Expression
+                If Not mStarts.ContainsKey(r.FirstTokenIndex) Then mStarts(r.FirstTokenIndex) = New List(Of TSqlFragment)
+                mStarts(r.FirstTokenIndex).Add(r)
+            Next
         Next
     End Sub
 
@@ -233,6 +248,7 @@ Public Class Translator
     End Function
 
     Private Function RewriteNode(ByVal n As TSqlFragment) As String
+        If mOrderBy.ContainsKey(n) Then Return Emit(mOrderBy(n))
         If TypeOf n Is SchemaObjectName Then Return ObjectName(DirectCast(n, SchemaObjectName))
         If TypeOf n Is BinaryExpression Then
             Dim b = DirectCast(n, BinaryExpression)
