@@ -120,6 +120,8 @@ Partial Public Class frmSetting3x
         Dim tmpFiscalStart, tmpFiscalEnd As Date
         ' Reload first so the check boxes show the stored flags, not values cached from an earlier
         ' load.
+        ' lzSett (the account flags' settings file) is made by the kiosk control only; this page makes it when opened first.
+        If lzSett Is Nothing Then lzSett = New clsLzSetting(lzSettingFile, DB)
         lzSett.loadSetting()
 
         With dcheckServiceCharge
@@ -266,6 +268,8 @@ Partial Public Class frmSetting3x
         Dim DefPettyCashAccNo As String = WELSALIX3x.getConfigPara("POS_CR_GLUUID")
         Dim dleDefCust As New GridLookUpEdit, dleDefPTCash As New GridLookUpEdit
 
+        ' lzSett (the account flags' settings file) is made by the kiosk control only; this page makes it when opened first.
+        If lzSett Is Nothing Then lzSett = New clsLzSetting(lzSettingFile, DB)
         lzSett.loadSetting()
 
         With dlblCSPrefix

@@ -108,6 +108,8 @@ Partial Public Class frmSetting3x
         Dim voucherSuffix = WELSALIX3x.getConfigPara("VOU_SUF")
         Dim PayBy As String = WELSALIX3x.getConfigPara("VOU_PAYBY")
 
+        ' lzSett (the account flags' settings file) is made by the kiosk control only; this page makes it when opened first.
+        If lzSett Is Nothing Then lzSett = New clsLzSetting(lzSettingFile, DB)
         lzSett.loadSetting()
 
         With lblPrefix
