@@ -233,6 +233,7 @@ Namespace DevExpress.XtraGrid.Views.Base
 
         Protected m_source As Object
         Protected m_member As String = ""
+        Private m_autoFields As New List(Of String)   ' the fields of the columns last made from the data source
         Protected m_dv As DataView
         Protected m_list As IList
         Protected m_ownView As Boolean
@@ -346,7 +347,16 @@ Namespace DevExpress.XtraGrid.Views.Base
                 m_list = TryCast(lst, IList)
             End If
             If isNew Then UnboundValues.Clear()
-            If m_list IsNot Nothing AndAlso Columns.Count = 0 Then PopulateColumns()
+            ' Columns made from an earlier source of other fields (a data set's first table, then its DataMember), and not
+            ' changed since, are made again from the new source, as the grid binds the member the code names.
+            If m_list IsNot Nothing AndAlso isNew AndAlso m_autoFields.Count > 0 AndAlso Columns.Select(Function(c) c.FieldName).SequenceEqual(m_autoFields) Then
+                Dim names As List(Of String) = GetFields().Cast(Of PropertyDescriptor)().Select(Function(pd) pd.Name).ToList()
+                If Not m_autoFields.All(Function(f) names.Contains(f)) Then Columns.Clear()
+            End If
+            If m_list IsNot Nothing AndAlso Columns.Count = 0 Then
+                PopulateColumns()
+                m_autoFields = Columns.Select(Function(c) c.FieldName).ToList()
+            End If
             ApplyFilter(False)
             OnDataChanged(isNew)
         End Sub
