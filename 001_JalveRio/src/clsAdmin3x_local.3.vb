@@ -390,6 +390,7 @@ Partial Public Class clsAdmin3x_local
         varTitleForA4Font = 12
         varTitleFor80Font = 12
         varTitleForInvoiceFont = 12
+        varTitleForDeliveryOrderFontSize = 12
         varContactLabel = "Contact"
         varCTISSHIP = ""
         varCTISSHUsername = ""

@@ -535,6 +535,9 @@ Partial Public Class clsAdmin3x_local
     Public varTitleForA4Font As Integer
     Public varTitleFor80Font As Integer
     Public varTitleForInvoiceFont As Integer
+    ' The delivery order title's font size (5 at least on the invoice settings' delivery order page); the settings
+    ' object takes its default from here.
+    Public varTitleForDeliveryOrderFontSize As Integer
     Public varContactLabel As String
 
     Public varCTISSHIP As String
