@@ -21,6 +21,10 @@ Public Class StartFixture
             StartServer("WebService.exe", webPort & " """ & conn & """")
             TryStart.Start(SettingDir)
             TryStart.AddTryUser("cashier", "secret")
+            ' The program reads its own version from BMO-client.exe beside the running program (Application.StartupPath,
+            ' here the test runner's folder), where an installed copy has it.
+            Dim versionExe As String = IO.Path.Combine(Application.StartupPath, "BMO-client.exe")
+            If Not IO.File.Exists(versionExe) Then IO.File.Copy(GetType(frmLogin4x).Assembly.Location, versionExe)
         Catch
             ' The runner does not dispose a fixture whose constructor failed.
             Dispose()
@@ -96,14 +100,14 @@ Public Class LoginTests
     End Sub
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
-    Private Shared Function member(ByVal o As Object, ByVal name As String) As Object
+    Friend Shared Function member(ByVal o As Object, ByVal name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
         If pr IsNot Nothing Then Return pr.GetValue(o, Nothing)
         Return o.GetType.GetField(name, flags).GetValue(o)
     End Function
 
-    Private Shared Function scalar(ByVal sql As String, Optional ByVal receiptNo As String = "") As Object
+    Friend Shared Function scalar(ByVal sql As String, Optional ByVal receiptNo As String = "") As Object
         Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
         cmd.Parameters.AddWithValue("@no", receiptNo)
         cmd.Connection.Open()
