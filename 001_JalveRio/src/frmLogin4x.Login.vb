@@ -59,6 +59,7 @@ Partial Public Class frmLogin4x
             contact_dll = New ixlavel.Contacts(WELSALIX3x, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc)
             alert_dll = New ixlavel.clsAlert3x(db_conn, WELSALIX3x, WELSALIXAdmin3x, sqlceloc, sqlServerloc, WELSALIXAdmin3x.varAlertPushNotification)
             pos_cls = New clsPOS
+            attendance3x_cls = New clsAttendance3x
             event_dll = New ixlavel.clsEvent3x(db_conn, WELSALIX3x)
             pettycash3x_dll = New ixlavel.PettyCash(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency,
                                                     sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, WELSALIXAdmin3x.varTerminalNo)
