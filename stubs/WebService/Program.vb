@@ -101,6 +101,9 @@ Module Program
                         End If
                         status = 404
                         body = "no picture for this item"
+                    Case "get_item_serialuuid_via_dtluuid.php"
+                        ' The serials a receipt line sold (the till reads them when it opens a receipt): serial~~serialuuid records.
+                        body = If(form("key") = "", "Authentication failed", SerialsOfLine(form("dtluuid")))
                     Case "set_admin.php"
                         ' An admin the copy made is kept under the id it has here: that id is the answer.
                         body = If(form("key") = "", "Authentication failed", form("admin_id"))
@@ -170,6 +173,22 @@ Module Program
             End Using
         End Using
         Return sb.ToString()
+    End Function
+
+    ''' <summary>The serials of inventory_barcode given to a receipt line (its dtluuid), as "serial~~serialuuid" records joined by "(^|^)".</summary>
+    Private Function SerialsOfLine(ByVal dtluuid As String) As String
+        Dim records As New List(Of String)
+        Using c As New SqlConnection(connStr)
+            c.Open()
+            Dim cmd As New SqlCommand("select coalesce(serial, '') as serial, coalesce(serialuuid, '') as serialuuid from inventory_barcode where dtluuid = @dtluuid", c)
+            cmd.Parameters.AddWithValue("@dtluuid", If(dtluuid, ""))
+            Using rd As SqlDataReader = cmd.ExecuteReader()
+                While rd.Read()
+                    records.Add(rd("serial").ToString() & "~~" & rd("serialuuid").ToString())
+                End While
+            End Using
+        End Using
+        Return String.Join("(^|^)", records)
     End Function
 
     ''' <summary>The permission groups as importGroupPerm reads them: the table's rows in its insert's column order.</summary>
