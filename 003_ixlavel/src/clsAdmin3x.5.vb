@@ -107,6 +107,9 @@ Partial Public Class clsAdmin3x
                 If fi.GetValue(Me) Is Nothing Then fi.SetValue(Me, defaultText(fi.Name))
             ElseIf d IsNot Nothing AndAlso d.FieldType Is fi.FieldType Then
                 fi.SetValue(Me, d.GetValue(settingDefaults))
+            ElseIf fi.FieldType Is GetType(Date) Then
+                ' The reports' meal times, which the older twin holds no default for: today, a date their pickers take.
+                fi.SetValue(Me, Today)
             ElseIf fi.FieldType Is GetType(Object) AndAlso fi.GetValue(Me) Is Nothing Then
                 fi.SetValue(Me, False)
             End If
@@ -158,7 +161,8 @@ Partial Public Class clsAdmin3x
             ElseIf t Is GetType(Boolean) Then
                 fi.SetValue(Me, CBool(value))
             ElseIf t Is GetType(Date) Then
-                fi.SetValue(Me, CDate(value))
+                ' A date never set (written as 0001-01-01) keeps its default.
+                If CDate(value) <> Date.MinValue Then fi.SetValue(Me, CDate(value))
             ElseIf t Is GetType(Integer) Then
                 fi.SetValue(Me, CInt(Val(value)))
             ElseIf t Is GetType(Double) Then
