@@ -182,12 +182,13 @@ Partial Public Class frmReportOption
             Next
         End If
 
+        ' The times are set as values: a picker's text is read back in its own display format only.
         breakfastTimeFrom.Value = WELSALIXAdmin3x.varBreakfastFrom
-        breakfastTimeTo.Text = WELSALIXAdmin3x.varBreakfastTo
-        lunchTimeFrom.Text = WELSALIXAdmin3x.varLunchFrom
-        lunchTimeTo.Text = WELSALIXAdmin3x.varLunchTo
-        dinnerTimeFrom.Text = WELSALIXAdmin3x.varDinnerFrom
-        dinnerTimeTo.Text = WELSALIXAdmin3x.varDinnerTo
+        breakfastTimeTo.Value = WELSALIXAdmin3x.varBreakfastTo
+        lunchTimeFrom.Value = WELSALIXAdmin3x.varLunchFrom
+        lunchTimeTo.Value = WELSALIXAdmin3x.varLunchTo
+        dinnerTimeFrom.Value = WELSALIXAdmin3x.varDinnerFrom
+        dinnerTimeTo.Value = WELSALIXAdmin3x.varDinnerTo
 
         ' These filters are cleared on every load so no earlier choice carries over.
         invoiceuuid = ""
