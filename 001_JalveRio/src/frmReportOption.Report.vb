@@ -60,6 +60,11 @@ Partial Public Class frmReportOption
         Dim dFrom As Date = dtpDateFrom.Value
         Dim dTo As Date = dtpDateto.Value
         Dim all As ixlavel.clsReportPrinter.paid_selection = ixlavel.clsReportPrinter.paid_selection.all
+        ' The receipts' item sales totals (pos_total_sales_temp), which these reports share a receipt's discount by,
+        ' are filled for the range first, as the till's Z report does.
+        frmReportPrepare.dateFrom = dFrom
+        frmReportPrepare.dateTo = dTo
+        frmReportPrepare.preparingReport()
         Select Case reportType
             Case reportName.payment_type_day
                 Return reportprinter_dll.preparePaymentTypeSalesString(dFrom, dTo, ixlavel.clsReportPrinter.rptType_selection.payment_type)
