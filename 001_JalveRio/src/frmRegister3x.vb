@@ -293,7 +293,9 @@ Public Class frmRegister3x
 
     Private Sub btnPay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPay.Click
 
-        Dim cid As String = SN3x.encryptSimpleNumberString(WELSALIX3x.companyid)
+        ' The copy's company id, as the online helper (made at login) takes it from the settings: Pay is also on the
+        ' login screen, before any login.
+        Dim cid As String = SN3x.encryptSimpleNumberString(WELSALIXAdmin3x.getCompanyID)
 
         Dim link As String = WELSALIXAdmin3x.varWELSALIXLink & "padm/side_module_crm.php?cid=" & cid & "&sn=" & SN3x.getSerial()
 
@@ -301,7 +303,12 @@ Public Class frmRegister3x
             link = link + "&cur=usd"
         End If
 
-        System.Diagnostics.Process.Start(link)
+        Try
+            System.Diagnostics.Process.Start(link)
+        Catch ex As Exception
+            ' No program here opens a web page (Mono's Process.Start does not open links): the page is named instead.
+            MsgBox("Please open " & link & " in your web browser to pay." & vbCrLf & ex.Message)
+        End Try
 
     End Sub
 
