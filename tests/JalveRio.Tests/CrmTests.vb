@@ -49,6 +49,7 @@ Public Module CrmDrive
         Private ReadOnly t As New Timer With {.Interval = 300}
         Private ReadOnly steps As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
         Public ReadOnly Said As New List(Of String)
+        Public ReadOnly Errors As New List(Of String)
 
         Public Sub New()
             AddHandler t.Tick, AddressOf tick
@@ -97,10 +98,25 @@ Public Module CrmDrive
         Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
             If steps.Count = 0 Then Return
             Dim st As KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)) = steps(0)
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            ' Only the form on top (the active one, else the last shown): the forms under a modal dialog wait.
+            Dim top As Form = Form.ActiveForm
+            Dim open As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
+            If top Is Nothing OrElse Not top.Visible OrElse open.Contains(top) Then top = open.LastOrDefault(Function(x) x.Visible)
+            If top Is Nothing Then Return
+            For Each f As Form In New Form() {top}
                 If f.Visible AndAlso st.Key(f) Then
                     steps.RemoveAt(0)
-                    st.Value.Invoke(f)
+                    ' Run from the message loop, not inside the tick, so a dialog that the step opens gets ticks of its own.
+                    Dim target As Form = f
+                    f.BeginInvoke(New MethodInvoker(Sub()
+                                                        Try
+                                                            st.Value.Invoke(target)
+                                                        Catch ex As Exception
+                                                            Errors.Add(target.Name & ": " & ex.ToString())
+                                                            steps.Clear()
+                                                            target.Close()
+                                                        End Try
+                                                    End Sub))
                     Return
                 End If
             Next
@@ -118,7 +134,7 @@ Public Module CrmDrive
         End Sub
     End Class
 
-    Public Function newItem(ByVal name As String, ByVal code As String, ByVal price As String) As String
+    Public Sub newItem(ByVal name As String, ByVal code As String, ByVal price As String)
         Dim it As New clsInventory3x.item
         For Each fi As FieldInfo In it.GetType.GetFields()
             If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
@@ -128,8 +144,7 @@ Public Module CrmDrive
         it.unitName = "pcs" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("pcs")
         it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
         modGlobals.inventory3x_cls.newItem(it)
-        Return CStr(scalar("select itemuuid from item where itemname = @p0", name))
-    End Function
+    End Sub
 
     ''' <summary>The newest preview PDF whose name starts so (the report stand-in writes them under $TMPDIR/xreports-preview).</summary>
     Public Function newestPreview(ByVal start As String) As String
@@ -174,7 +189,7 @@ Public Class QuotationTests
     ''' <summary>Picks the item named in the item list dialog by searching its code and clicking its row.</summary>
     Private Shared Sub pickItem(ByVal f As Form, ByVal code As String)
         Dim il As frmItemList3x = CType(f, frmItemList3x)
-        il.txtItemCode.Text = code
+        il.txtMfgCode.Text = code
         click(il, "btnSearch")
         Dim gv As Object = member(il, "gvInventoryItem")
         gv.FocusedRowHandle = 0
@@ -213,16 +228,18 @@ Public Class QuotationTests
                                                                click(f, "btnSave")
                                                            End Sub).Ok() _
              .When(Function(f) TypeOf f Is frmQuotationNew, Sub(f) CType(member(f, "tsBtnPrint"), ToolStripItem).PerformClick()) _
+             .When(Function(f) f.GetType.Name.StartsWith("PrintPreview"), Sub(f) f.Hide()) _
              .When(Function(f) TypeOf f Is frmQuotationNew, Sub(f) f.Close())
             q.ShowDialog()
+            Assert.Empty(a.Errors)
             Assert.Equal(0, a.Left)
             Assert.Equal("Quotation detail is empty.", a.Said(0).Trim())
         End Using
         Assert.Equal(quotes + 1, CInt(scalar("select count(*) from quotation")))
         Dim quoteuuid As String = CStr(scalar("select quoteuuid from quotation where quotationtitle = 'Lamps for the hall'"))
         Assert.Equal(statusuuid, CStr(scalar("select statusuuid from quotation where quoteuuid = @p0", quoteuuid)))
-        Assert.Equal(2, CInt(scalar("select count(*) from quotationdetail where quoteuuid = @p0", quoteuuid)))
-        Assert.Equal(42.5, CDbl(scalar("select sum(itemprice * itemqty) from quotationdetail where quoteuuid = @p0", quoteuuid)))
+        Assert.Equal(2, CInt(scalar("select count(*) from quotationdetail where quoteuuid = @p0 and (offline <> '3' or offline is null)", quoteuuid)))
+        Assert.Equal(42.5, CDbl(scalar("select sum(itemprice * itemqty) from quotationdetail where quoteuuid = @p0 and (offline <> '3' or offline is null)", quoteuuid)))
         Dim pdf As String = newestPreview("quotation")
         Dim text As String = pdfText(pdf)
         Assert.Contains("Quote Lamp", text)
