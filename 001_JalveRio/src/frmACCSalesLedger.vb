@@ -473,10 +473,11 @@ Public Class frmACCSalesLedger
     Private Sub populateDefaultData()
         Dim SQLp As String
 
-        ' SL_TYPE is matched as the stored string. The parent list is then refilled for that type.
-        ' The parent itself is chosen only afterwards, because filling the list would drop an
-        ' earlier choice.
-        Me.cboAccountType.SelectedValue = WELSALIX3x.getConfigPara("SL_TYPE")
+        ' SL_TYPE is stored as text and matched as the Integer the type list holds (as COG_TYPE
+        ' below), so the saved type shows and is saved back. The parent list is then refilled for
+        ' that type. The parent itself is chosen only afterwards, because filling the list would
+        ' drop an earlier choice.
+        Me.cboAccountType.SelectedValue = CInt(Val(WELSALIX3x.getConfigPara("SL_TYPE")))
         acc_cls.populateParentAccountCode(cboParentAccCode, Me.cboAccountType.SelectedValue)
 
         SQLp = WELSALIX3x.getConfigPara("SL_FREEZE")
@@ -523,7 +524,7 @@ Public Class frmACCSalesLedger
         Try
             ' Any error here leaves the item type and its parent list unset, and loading
             ' continues.
-            Me.cboItemSLAccType.SelectedValue = WELSALIX3x.getConfigPara("SLITEM_TYPE")
+            Me.cboItemSLAccType.SelectedValue = CInt(Val(WELSALIX3x.getConfigPara("SLITEM_TYPE")))
             acc_cls.populateParentAccountCode(cboItemSLParentAccCode, Me.cboItemSLAccType.SelectedValue)
         Catch ex As Exception
 
@@ -550,7 +551,7 @@ Public Class frmACCSalesLedger
         Try
             ' Any error here leaves the vendor type and its parent list unset, and loading
             ' continues.
-            Me.cboVendorAccType.SelectedValue = WELSALIX3x.getConfigPara("PL_TYPE")
+            Me.cboVendorAccType.SelectedValue = CInt(Val(WELSALIX3x.getConfigPara("PL_TYPE")))
             acc_cls.populateParentAccountCode(cboVendorParentAccCode, Me.cboVendorAccType.SelectedValue)
         Catch ex As Exception
 

@@ -1,0 +1,244 @@
+Imports Xunit
+Imports System.Reflection
+Imports JalveRio
+
+''' <summary>
+''' The accounting jobs as MDIAccounting's menus open them on a new install: the fiscal year the install starts with
+''' (General Ledger), the chart of accounts' list of types, the sales ledger set-up, the settings' account page, a
+''' journal entry, credit notes and the invoice settings. Each test makes the data it needs, with names of its own.
+''' </summary>
+<Collection("program")>
+Public Class AccountingTests
+
+    Public Sub New(ByVal start As StartFixture)
+        If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentAdminID & "") = "" Then
+            Assert.True(TryStart.Login(New frmLogin4x(), "cashier", "secret"))
+        End If
+    End Sub
+
+    ''' <summary>A control or field of a form, by its name.</summary>
+    Private Shared Function member(ByVal o As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
+        If pr IsNot Nothing Then Return pr.GetValue(o, Nothing)
+        Return o.GetType.GetField(name, flags).GetValue(o)
+    End Function
+
+    Private Shared Function scalar(ByVal sql As String, ByVal value As String) As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
+        cmd.Parameters.AddWithValue("@v", value)
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
+    ''' <summary>Runs act while answering each message box it shows (OK / close); returns their texts.</summary>
+    Private Shared Function answeringMessages(ByVal act As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+                                       Dim text As String = ""
+                                       For Each fi As FieldInfo In f.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                                           If fi.FieldType Is GetType(String) Then text &= CStr(fi.GetValue(f)) & " "
+                                       Next
+                                       seen.Add(text)
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            act()
+        Finally
+            t.Stop()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function newAccount(ByVal code As String, ByVal desc As String, ByVal acctypeid As String) As String
+        Dim acc As New clsAccounting.accCode
+        acc.GLacc = code : acc.accdesc = desc : acc.acctypeid = acctypeid : acc.parent_code_uuid = "" : acc.remark = ""
+        acc.ledgerfor = "" : acc.status = "ACTIVE"
+        Dim cls As New clsAccounting(modGlobals.SettingLoc, modGlobals.WELSALIXAdmin3x.varServerIP, modGlobals.WELSALIXAdmin3x.varServerPort, modGlobals.WELSALIXAdmin3x.varServerUser, modGlobals.WELSALIXAdmin3x.varServerPwd, modGlobals.WELSALIXAdmin3x.varServerDBName)
+        Return cls.insertGLAcc(acc)
+    End Function
+
+    ''' <summary>
+    ''' H2 and the fiscal year: Ledger > General Ledger on a new install opens on the install's fiscal year (this
+    ''' calendar year), which has not ended, so the accounting start asks nothing about moving it.
+    ''' </summary>
+    <Fact>
+    Public Sub generalLedgerOpensOnTheFiscalYearOfANewInstall()
+        Dim fiscal As New clsFiscal()
+        Assert.Equal(New Date(Today.Year, 1, 1), fiscal.fiscalStart)
+        Assert.Equal(New Date(Today.Year, 12, 31), fiscal.fiscalEnd)
+        Assert.True(fiscal.fiscalEnd >= Today)
+
+        Dim gl As New frmGeneralLedger
+        gl.Show()
+        Try
+            Assert.Equal(New Date(Today.Year, 1, 1), CType(member(gl, "dtpFrom"), DateTimePicker).Value.Date)
+            Assert.Equal(New Date(Today.Year, 12, 31), CType(member(gl, "dtpTo"), DateTimePicker).Value.Date)
+        Finally
+            gl.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' H1: Chart of Account > Account List draws its types, the vendors' type (Account Payable) and the customers'
+    ''' (Account Receivable) marked, as a new install's ledger types name them.
+    ''' </summary>
+    <Fact>
+    Public Sub accountListMarksTheLedgersAccountTypes()
+        Dim f As New frmAccCode
+        f.Show()
+        Try
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvAccType"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Dim draw As MethodInfo = GetType(frmAccCode).GetMethod("gvAccType_CustomDrawCell", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim colors As New Dictionary(Of Integer, Color)
+            For h As Integer = 0 To gv.RowCount - 1
+                Dim args As New DevExpress.XtraGrid.Views.Base.RowCellCustomDrawEventArgs(Nothing, Rectangle.Empty, New DevExpress.Utils.AppearanceObject(), h, gv.Columns(0), Nothing, "")
+                draw.Invoke(f, New Object() {gv, args})
+                colors(CInt(gv.GetDataRow(h)("acctypeid"))) = args.Appearance.BackColor
+            Next
+            Assert.Equal(Color.LightCyan, colors(1))
+            Assert.Equal(Color.LightBlue, colors(3))
+            Assert.NotEqual(Color.LightBlue, colors(21))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' H7: Ledger > Setup > Sales Ledger shows the saved account types and keeps them, with the prefixes typed,
+    ''' when saved again.
+    ''' </summary>
+    <Fact>
+    Public Sub salesLedgerSetupKeepsItsAccountTypesAndPrefixes()
+        Dim f As New frmACCSalesLedger
+        f.Show()
+        Try
+            Assert.Equal(3, CInt(CType(member(f, "cboAccountType"), ComboBox).SelectedValue))
+            Assert.Equal(1, CInt(CType(member(f, "cboVendorAccType"), ComboBox).SelectedValue))
+            CType(member(f, "txtSLAccPrefix"), TextBox).Text = "3AT-"
+            CType(member(f, "txtSLAccRunningCode"), TextBox).Text = "0042"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(f, "tsBtnSave"), ToolStripButton).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("Sales ledger setting saved"))
+        Finally
+            f.Close()
+        End Try
+        Assert.Equal("3", modGlobals.WELSALIX3x.getConfigPara("SL_TYPE"))
+        Assert.Equal("1", modGlobals.WELSALIX3x.getConfigPara("PL_TYPE"))
+        Assert.Equal("3AT-", modGlobals.WELSALIX3x.getConfigPara("SL_PRE"))
+        Assert.Equal("0042", modGlobals.WELSALIX3x.getConfigPara("SL_CODE"))
+    End Sub
+
+    ''' <summary>H7: System Settings > Account > Sales builds its page with the fiscal year pickers on the company's year.</summary>
+    <Fact>
+    Public Sub settingsAccountSalesPageShowsTheFiscalYear()
+        Dim f As New frmSetting3x
+        Try
+            f.invoice()
+            Dim panel As Control = CType(member(f, "container"), SplitContainer).Panel2
+            Assert.Equal(New Date(Today.Year, 1, 1), CType(panel.Controls("dtpFiscalStart"), DateTimePicker).Value.Date)
+            Assert.Equal(New Date(Today.Year, 12, 31), CType(panel.Controls("dtpFiscalEnd"), DateTimePicker).Value.Date)
+            Assert.NotNull(panel.Controls("chkServiceCharge"))
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub insertLine(ByVal je As frmJournalEntries, ByVal glaccuuid As String, ByVal dr As String, ByVal cr As String)
+        CType(member(je, "leAccCode"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = glaccuuid
+        CType(member(je, "txtDr"), TextBox).Text = dr
+        CType(member(je, "txtCr"), TextBox).Text = cr
+        CType(member(je, "txtDescription"), TextBox).Text = "test line"
+        CType(member(je, "btnInsert"), Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' H3: Journal Entries > New: a balanced voucher (Dr cash 120 / Cr capital 120) is saved as two ledger lines under
+    ''' its number; an unbalanced one is refused and saves nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub journalEntryIsSavedWhenBalancedOnly()
+        Dim cash As String = newAccount("JT-100", "JT cash", "29")
+        Dim capital As String = newAccount("JT-300", "JT capital", "11")
+
+        Dim je As New frmJournalEntries
+        je.Show()
+        Try
+            insertLine(je, cash, "120", "")
+            insertLine(je, capital, "", "120")
+            CType(member(je, "txtLedgerRefNo"), TextBox).Text = "JT-JV1"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(je, "SaveAsNewJournalToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("New Journal Voucher Saved"))
+        Finally
+            je.Close()
+        End Try
+        Assert.Equal(2, CInt(scalar("select count(*) from generalledger where refno = @v", "JT-JV1")))
+        Assert.Equal(120.0, CDbl(scalar("select sum(dr) from generalledger where refno = @v", "JT-JV1")))
+        Assert.Equal(120.0, CDbl(scalar("select sum(cr) from generalledger where refno = @v", "JT-JV1")))
+        Assert.Equal(cash, CStr(scalar("select glaccuuid from generalledger where refno = @v and dr > 0", "JT-JV1")))
+
+        je = New frmJournalEntries
+        je.Show()
+        Try
+            insertLine(je, cash, "120", "")
+            insertLine(je, capital, "", "100")
+            CType(member(je, "txtLedgerRefNo"), TextBox).Text = "JT-JV2"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(je, "SaveAsNewJournalToolStripMenuItem"), ToolStripMenuItem).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("not balanced"))
+        Finally
+            je.Close()
+        End Try
+        Assert.Equal(0, CInt(scalar("select count(*) from generalledger where refno = @v", "JT-JV2")))
+    End Sub
+
+    ''' <summary>
+    ''' H12: Credit Note > Credit Note List searches (its query names cnno in the select list and the order) and New
+    ''' Credit Note opens with its lines laid out: the tax type and tax code columns have their editors.
+    ''' </summary>
+    <Fact>
+    Public Sub creditNoteListSearchesAndNewCreditNoteLaysOutItsLines()
+        Dim list As New frmCreditNoteList
+        list.Show()
+        Try
+            CType(member(list, "btnSearch"), Button).PerformClick()
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(list, "gvCNList"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.True(gv.Columns("cnno").Visible)
+            Assert.Equal("CN No", gv.Columns("cnno").Caption)
+        Finally
+            list.Close()
+        End Try
+
+        Dim cn As New frmAccNewCN
+        cn.Show()
+        Try
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(cn, "gvCNDtl"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.IsType(Of DevExpress.XtraEditors.Repository.RepositoryItemComboBox)(gv.Columns("tax_type").ColumnEdit)
+            Assert.NotNull(gv.Columns("tax_code").ColumnEdit)
+            Assert.True(gv.Columns("itemcode").Visible)
+        Finally
+            cn.Close()
+        End Try
+    End Sub
+
+    ''' <summary>H8: the invoice settings open on a new install, the delivery order title's font size at its default.</summary>
+    <Fact>
+    Public Sub invoiceSettingsOpenWithTheDeliveryOrderFontDefault()
+        Dim f As New frmAccInvoiceSetting
+        f.Show()
+        Try
+            Assert.Equal(12D, CType(member(f, "nuTitleForDeliveryOrderFontSize"), NumericUpDown).Value)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+End Class
