@@ -100,6 +100,11 @@ Public Class AccountingTests
         f.Show()
         Try
             Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvAccType"), DevExpress.XtraGrid.Views.Grid.GridView)
+            ' The list loads on a thread of its own; its timer binds it.
+            Dim waitUntil As Date = Now.AddSeconds(60)
+            While (CBool(member(f, "loadingAccTree")) OrElse gv.RowCount = 0) AndAlso Now < waitUntil
+                Application.DoEvents()
+            End While
             Dim draw As MethodInfo = GetType(frmAccCode).GetMethod("gvAccType_CustomDrawCell", BindingFlags.Instance Or BindingFlags.NonPublic)
             Dim colors As New Dictionary(Of Integer, Color)
             For h As Integer = 0 To gv.RowCount - 1
