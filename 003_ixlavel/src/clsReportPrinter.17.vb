@@ -70,7 +70,7 @@ Partial Public Class clsReportPrinter
                 "WHEN max(ext.tax_type) = 'Inclusive Percentage' or max(ext.tax_type) = 'Inclusive Percent' THEN Cast(Sum(( posdtl.itemqty * (posdtl.price - posdtl.discount) - ( posdtl.itemqty * (posdtl.price - posdtl.discount) / ( " &
                 "CASE  WHEN ttlitemsales = 0 THEN 1 ELSE ttlitemsales End ) * ppay.discount ) ) * (1 - (1 / (1 + ext.tax_amount / 100)))) AS DEC(12, 2)) " &
                 "WHEN max(ext.tax_type) = 'Percentage' THEN Cast(Sum(( posdtl.itemqty * (posdtl.price - posdtl.discount) - ( posdtl.itemqty * (posdtl.price - posdtl.discount) / ( " &
-                "CASE  WHEN ttlitemsales = 0 THEN 1 ELSE ttlitemsales End ) * ppay.discount ) ) * (1 + s_charge_amount / 100) * (ext.tax_amount / 100)) AS DEC(12, 2)) " &
+                "CASE  WHEN ttlitemsales = 0 THEN 1 ELSE ttlitemsales End ) * ppay.discount ) ) * (1 + ppay.s_charge_amount / 100) * (ext.tax_amount / 100)) AS DEC(12, 2)) " &
                 "ELSE 0 END AS taxed_amount ," &
                 "CASE  WHEN max(ext.tax_type) = 'Percentage' or (max(ext.tax_type)='' and max(ppay.s_charge_amount) >0) THEN Cast(Sum(( posdtl.itemqty * (posdtl.price - posdtl.discount) - ( posdtl.itemqty * (posdtl.price - posdtl.discount) / ( " &
                 "CASE  WHEN ttlitemsales = 0 THEN 1 ELSE ttlitemsales End ) * ppay.discount ) ) * (ppay.s_charge_amount / 100)) AS DEC(12, 2)) " &
