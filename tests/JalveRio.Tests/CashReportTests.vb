@@ -280,4 +280,35 @@ Public Class CashReportTests
         Assert.Contains("Receipt Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
         Assert.Contains("Total Item Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
     End Sub
+
+    ''' <summary>
+    ''' D3: Receipts > Reports > Payment Type > Payment Type with Sales, Report, Preview: the preview holds the day's
+    ''' sales by payment type, the cash sale just made among them.
+    ''' </summary>
+    <Fact>
+    Public Sub paymentTypeReportFromTheReportsListShowsTheCashSales()
+        sell("PT" & Now.ToString("HHmmss"), "8.90")
+        Dim text As String = ""
+        Dim script As New DialogScript
+        script.On("frmReports", Sub(f)
+                                    Dim tree As DevExpress.XtraTreeList.TreeList = CType(member(f, "tsReports"), DevExpress.XtraTreeList.TreeList)
+                                    tree.FocusedNode = tree.FindNodeByFieldValue("Reports", "Payment Type with Sales")
+                                    CType(member(f, "btnReport"), Button).PerformClick()
+                                End Sub) _
+              .On("frmReportOption", Sub(f)
+                                         Assert.Equal("Payment Types with Sales", CType(member(f, "lblReportTitle"), Label).Text)
+                                         CType(member(f, "btnPreview"), IButtonControl).PerformClick()
+                                     End Sub) _
+              .On("frmReportPreview", Sub(f)
+                                          text = CStr(member(f, "g_dataToPrint"))
+                                          f.Close()
+                                      End Sub) _
+              .On("frmReportOption", Sub(f) f.Close()) _
+              .On("frmReports", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "tsReports"), ToolStripMenuItem).PerformClick(), 90)
+        Dim dayStart As String = Today.ToString("yyyy-MM-dd 00:00:00")
+        Dim cash As Double = CDbl(scalar("select sum(h.paidamount) from pos_payment_hist h join pos p on p.posuuid = h.posuuid where p.transdate >= @v", dayStart))
+        Assert.True(cash >= 8.9)
+        Assert.Contains(cash.ToString("#,##0.00"), text)
+    End Sub
 End Class
