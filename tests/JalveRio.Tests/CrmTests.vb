@@ -247,3 +247,88 @@ Public Class QuotationTests
         closePreviews()
     End Sub
 End Class
+
+<Collection("program")>
+Public Class VehicleAndPetTests
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    ''' <summary>Fills and saves the new vehicle form, as the New Vehicle menu opens it; returns the messages shown.</summary>
+    Private Shared Function newVehicle(ByVal regNo As String, ByVal model As String) As Answers
+        Dim a As New Answers
+        Dim fv As frmVehicleNew = CType(TryStart.DefaultForm("frmVehicleNew"), frmVehicleNew)
+        fv.selectedVehicleuuid = ""
+        a.When(Function(f) TypeOf f Is frmVehicleNew, Sub(f)
+                                                         ctl(f, "txtRegNo").Text = regNo
+                                                         ctl(f, "cboModel").Text = model
+                                                         ctl(f, "txtMileage").Text = "12000"
+                                                         CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                     End Sub).Ok() _
+         .When(Function(f) TypeOf f Is frmVehicleNew, Sub(f) f.Close())
+        fv.ShowDialog()
+        a.Dispose()
+        Return a
+    End Function
+
+    <Fact>
+    Public Sub newVehiclesAreSavedAndListedAndARepeatedPlateIsRefused()
+        Dim first As Answers = newVehicle("WXY 1234", "Saga")
+        Assert.Empty(first.Errors)
+        Assert.Equal("Vehicle saved", first.Said(0).Trim())
+        Assert.Equal("Vehicle saved", newVehicle("ABC 77", "Myvi").Said(0).Trim())
+        Dim again As Answers = newVehicle("WXY 1234", "Wira")
+        Assert.Contains("Reg. no./Plate no. existed.", again.Said(0))
+        Assert.Equal(1, CInt(scalar("select count(*) from vehicle where regno = 'WXY 1234' and (offline <> '3' or offline is null)")))
+        Assert.Equal("Saga", CStr(scalar("select model from vehicle where regno = 'WXY 1234'")))
+
+        Dim list As Form = TryStart.DefaultForm("frmVehicleList")
+        Dim shown As New List(Of String)
+        Using a As New Answers
+            a.When(Function(f) f Is list, Sub(f)
+                                              Dim dv As DataView = CType(CType(member(f, "gcVehicleList"), Object).DataSource, DataView)
+                                              For Each r As DataRowView In dv
+                                                  shown.Add(r.Row.ItemArray.Select(Function(x) x.ToString).Aggregate(Function(x, y) x & "|" & y))
+                                              Next
+                                              f.Close()
+                                          End Sub)
+            list.ShowDialog()
+            Assert.Empty(a.Errors)
+        End Using
+        Assert.Contains(shown, Function(s) s.Contains("WXY 1234"))
+        Assert.Contains(shown, Function(s) s.Contains("ABC 77"))
+    End Sub
+
+    <Fact>
+    Public Sub newPetsAreSavedAndListed()
+        For Each p As String() In {New String() {"Milo", "Dog"}, New String() {"Luna", "Cat"}}
+            Dim name As String = p(0), kind As String = p(1)
+            Using a As New Answers
+                a.When(Function(f) TypeOf f Is frmPetNew, Sub(f)
+                                                             ctl(f, "txtName").Text = name
+                                                             ctl(f, "cboType").Text = kind
+                                                             CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                         End Sub).Ok() _
+                 .When(Function(f) TypeOf f Is frmPetNew AndAlso f.Visible, Sub(f) f.Close())
+                TryStart.DefaultForm("frmPetNew").ShowDialog()
+                Assert.Empty(a.Errors)
+                Assert.Equal("Pet saved", a.Said(0).Trim())
+            End Using
+        Next
+        Assert.Equal("Cat", CStr(scalar("select type from pet where name = 'Luna'")))
+
+        Dim list As Form = TryStart.DefaultForm("frmPetList")
+        Dim rows As Integer = 0
+        Using a As New Answers
+            a.When(Function(f) f Is list, Sub(f)
+                                              Dim dt As DataTable = CType(CType(member(f, "gcPet"), Object).DataSource, DataTable)
+                                              rows = dt.Select("name in ('Milo', 'Luna')").Length
+                                              f.Close()
+                                          End Sub)
+            list.ShowDialog()
+            Assert.Empty(a.Errors)
+        End Using
+        Assert.Equal(2, rows)
+    End Sub
+End Class
