@@ -311,4 +311,41 @@ Public Class CashReportTests
         Assert.True(cash >= 8.9)
         Assert.Contains(cash.ToString("#,##0.00"), text)
     End Sub
+
+    ''' <summary>
+    ''' D2: Receipts > Receipt, a sale chosen in the list, Printing > Mm Print: the sale's receipt (its number and item) goes
+    ''' to the receipt printer, the machine's printer, which writes a PDF here.
+    ''' </summary>
+    <Fact>
+    Public Sub receiptReprintedFromTheListReachesThePrinter()
+        Dim code As String = "RP" & Now.ToString("HHmmss")
+        Dim receiptNo As String = sell(code, "6.60")
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim pdfs As Func(Of String()) = Function() If(IO.Directory.Exists(pdfDir), IO.Directory.GetFiles(pdfDir, "*.pdf"), New String() {})
+        ' The sale's own receipt is printed first; the reprint comes after it.
+        Threading.Thread.Sleep(3000)
+        Dim before As New HashSet(Of String)(pdfs())
+        Dim printed As String = ""
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                      gv.ClearSelection()
+                                      For i As Integer = 0 To gv.RowCount - 1
+                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                      Next
+                                      CType(member(f, "MmPrintToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                      printed = CStr(member(TryStart.DefaultForm("frmReportPreview"), "g_dataToPrint"))
+                                      f.Close()
+                                  End Sub,
+                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0)
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        ' The receipt sent to the printer is this sale's; the printer writes its file a moment later.
+        Assert.Contains("Item " & code, printed)
+        Assert.Contains("Receipt No.: " & receiptNo, printed)
+        Dim waitUntil As Date = Now.AddSeconds(30)
+        While Not pdfs().Any(Function(f) Not before.Contains(f)) And Now < waitUntil
+            Threading.Thread.Sleep(500)
+        End While
+        Assert.True(pdfs().Any(Function(f) Not before.Contains(f)), "no printed file in " & pdfDir)
+    End Sub
 End Class
