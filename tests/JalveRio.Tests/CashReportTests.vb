@@ -272,10 +272,10 @@ Public Class CashReportTests
               .On("frmReportOption", Sub(f) f.Close()) _
               .On("frmPettyCash3x", Sub(f) f.Close())
         script.Run(Sub() CType(member(pos, "btnPTCash"), ToolStripMenuItem).PerformClick(), 90)
-        ' The day's receipts (this sale among them): their item sales and receipt sales are the sum of their lines.
+        ' The day's receipts not voided (this sale among them): their item sales and receipt sales are the sum of their lines.
         Dim dayStart As String = Today.ToString("yyyy-MM-dd 00:00:00")
-        Dim receipts As Integer = CInt(scalar("select count(*) from pos where transdate >= @v", dayStart))
-        Dim sales As Double = CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transdate >= @v", dayStart))
+        Dim receipts As Integer = CInt(scalar("select count(*) from pos where transdate >= @v and (void = 0 or void is null or void = '')", dayStart))
+        Dim sales As Double = CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transdate >= @v and (p.void = 0 or p.void is null or p.void = '')", dayStart))
         Assert.True(sales >= 27.3)
         Assert.Contains("Receipt Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
         Assert.Contains("Total Item Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
@@ -347,5 +347,38 @@ Public Class CashReportTests
             Threading.Thread.Sleep(500)
         End While
         Assert.True(pdfs().Any(Function(f) Not before.Contains(f)), "no printed file in " & pdfDir)
+    End Sub
+
+    ''' <summary>
+    ''' D1: Receipts > Receipt, a sale chosen in the list, Receipt > Void Receipt: confirmed, goods not returned, no
+    ''' refund, a void reason given; the receipt is void with its reason and leaves the day's receipt sales.
+    ''' </summary>
+    <Fact>
+    Public Sub receiptVoidedFromTheListIsVoidWithItsReason()
+        Dim receiptNo As String = sell("VD" & Now.ToString("HHmmss"), "5.50")
+        Dim topMsg As Func(Of Integer, Action(Of Form)) = Function(button As Integer) Sub(f) CType(member(f, "Button" & button), Button).PerformClick()
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                      gv.ClearSelection()
+                                      For i As Integer = 0 To gv.RowCount - 1
+                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                      Next
+                                      CType(member(f, "VoidReceiptToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                  End Sub,
+                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0) _
+              .On("frmTopMsgBox", topMsg(2)) _
+              .On("frmTopMsgBox", topMsg(1)) _
+              .On("frmTopMsgBox", topMsg(2)) _
+              .On("frmTopMsgBox", topMsg(1)) _
+              .On("Form", Sub(f)
+                              f.Controls.OfType(Of TextBox)().First().Text = "wrong order"
+                              f.AcceptButton.PerformClick()
+                          End Sub, Function(f) f.Controls.OfType(Of TextBox)().Any()) _
+              .On("frmReceipt3x", Sub(f) f.Close(), Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled)
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        Assert.Equal("1", CStr(scalar("select void from pos where transno = @v", receiptNo) & ""))
+        Assert.Equal("wrong order", CStr(scalar("select void_reason from pos where transno = @v", receiptNo) & ""))
+        Assert.Equal("Void", CStr(scalar("select status from pos where transno = @v", receiptNo) & ""))
     End Sub
 End Class
