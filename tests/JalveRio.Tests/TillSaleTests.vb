@@ -57,6 +57,11 @@ Public Class TillSaleTests
     End Function
 
     Private Shared Sub closeTill()
+        ' The till's dialogs go with it (left hidden, they would be finalized after the till is gone).
+        For Each name As String In {"frmTransInfo3x", "frmPayment3x", "frmExtraDiscCalc3x", "frmPassword3x"}
+            Dim f As Form = TryStart.DefaultForm(name)
+            If Not f.Visible Then f.Dispose()
+        Next
         For Each f As frmPOS25x In Application.OpenForms.OfType(Of frmPOS25x)().ToList()
             answering(Sub() f.Close())
         Next
@@ -86,26 +91,50 @@ Public Class TillSaleTests
     End Sub
 
     ''' <summary>
-    ''' Answers the modal dialogs that come up while the action runs: a message box by its button (OK or Yes), the
-    ''' payment info by the action given for it (then Continue). Returns the titles of the message boxes answered.
+    ''' Answers the modal dialogs that come up while the action runs: a message box by its button (OK or Yes), the program's
+    ''' own message box (frmTopMsgBox) by its Ok, the payment info by the action given for it and then Continue, and any
+    ''' other modal dialog by the action given for other forms. Returns the titles of the message boxes answered.
     ''' </summary>
-    Private Shared Function answering(ByVal action As Action, Optional ByVal onPaymentInfo As Action(Of frmTransInfo3x) = Nothing) As List(Of String)
+    Private Shared Function answering(ByVal action As Action, Optional ByVal onPaymentInfo As Action(Of frmTransInfo3x) = Nothing,
+                                      Optional ByVal onOther As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
+        ' A form being answered (its answer may open a nested dialog, which the timer answers meanwhile).
+        Dim busy As New HashSet(Of Form)
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If Not f.Visible Then Continue For
+                                   If Not f.Visible OrElse busy.Contains(f) OrElse Not f.IsHandleCreated Then Continue For
+                                   Dim answer As Action = Nothing
                                    If TypeOf f Is frmTransInfo3x Then
-                                       t.Stop()
-                                       If onPaymentInfo IsNot Nothing Then onPaymentInfo(CType(f, frmTransInfo3x))
-                                       CType(member(f, "btnContinue"), Button).PerformClick()
-                                       t.Start()
+                                       answer = Sub()
+                                                    If onPaymentInfo IsNot Nothing Then onPaymentInfo(CType(f, frmTransInfo3x))
+                                                    CType(member(f, "btnContinue"), Button).PerformClick()
+                                                End Sub
                                    ElseIf f.GetType.Name = "MessageBoxForm" Then
-                                       seen.Add(f.Text)
-                                       For Each b As Button In allControls(f).OfType(Of Button)()
-                                           If b.Text = "OK" Or b.Text = "&OK" Or b.Text = "Yes" Or b.Text = "&Yes" Then b.PerformClick() : Exit For
-                                       Next
+                                       answer = Sub()
+                                                    seen.Add(f.Text)
+                                                    For Each b As Button In allControls(f).OfType(Of Button)()
+                                                        If b.Text = "OK" Or b.Text = "&OK" Or b.Text = "Yes" Or b.Text = "&Yes" Then b.PerformClick() : Exit For
+                                                    Next
+                                                End Sub
+                                   ElseIf TypeOf f Is frmTopMsgBox AndAlso CType(member(f, "Button1"), Button).Visible Then
+                                       answer = Sub()
+                                                    seen.Add(CType(member(f, "Label1"), Label).Text)
+                                                    CType(member(f, "Button1"), Button).PerformClick()
+                                                End Sub
+                                   ElseIf onOther IsNot Nothing AndAlso f.Modal Then
+                                       answer = Sub() onOther(f)
                                    End If
+                                   If answer Is Nothing Then Continue For
+                                   ' The answer runs after this tick (it may open a nested dialog, which later ticks answer).
+                                   busy.Add(f)
+                                   f.BeginInvoke(New MethodInvoker(Sub()
+                                                                       Try
+                                                                           answer()
+                                                                       Finally
+                                                                           busy.Remove(f)
+                                                                       End Try
+                                                                   End Sub))
                                Next
                            End Sub
         t.Start()
@@ -210,6 +239,64 @@ Public Class TillSaleTests
         Assert.Contains("Milo Ais B7", text)
         Assert.Contains("TAX CODE", text)
         Assert.Matches("Change\s+4\.00", text)
+    End Sub
+
+    ''' <summary>
+    ''' B8: Other opens the payment types; Credit Card, a last-four-digits entry and OK (the swipe reminder answered) pay the
+    ''' sale by card: its payment history holds the card payment of the whole total.
+    ''' </summary>
+    <Fact>
+    Public Sub cardPaymentThroughOtherPaysTheSale()
+        Dim pos As frmPOS25x = openTill()
+        newItem("Nasi Lemak B8", "B8N01", "7.50")
+        Dim receiptNo As String = CType(member(pos, "txtReceiptNo"), Control).Text
+        scan(pos, "B8N01")
+        answering(Sub() CType(member(pos, "btnFront_Other"), Button).PerformClick(), Nothing,
+                  Sub(f)
+                      If TypeOf f Is frmPayment3x Then
+                          Dim tree As DevExpress.XtraTreeList.TreeList = CType(member(f, "treePaymentType"), DevExpress.XtraTreeList.TreeList)
+                          tree.FocusedNode = tree.FindNodeByFieldValue("PaymentType", "Credit Card")
+                          CType(member(f, "txtLastFourDigits"), Control).Text = "4242"
+                          CType(member(f, "btnOK"), Button).PerformClick()
+                      End If
+                  End Sub)
+        Assert.Equal(7.5, CDbl(scalar("select sum(h.paidamount) from pos_payment_hist h join pos p on p.posuuid = h.posuuid where p.transno = @no and h.payment_type_name = 'Credit Card'", receiptNo)))
+        Assert.Equal(0, pos.POStbl.Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' B5 with B4's supervisor password: an extra discount of 1.00 given in the payment info is over the cashier's
+    ''' maximum, so it asks for a password; a wrong one is refused (the discount stays off), the right one lets it
+    ''' through, and the sale paid exact is saved 1.00 off its total.
+    ''' </summary>
+    <Fact>
+    Public Sub extraDiscountOverTheMaximumNeedsThePassword()
+        Dim pos As frmPOS25x = openTill()
+        newItem("Roti B5", "B5R01", "3.00")
+        Dim receiptNo As String = CType(member(pos, "txtReceiptNo"), Control).Text
+        scan(pos, "B5R01")
+        scan(pos, "B5R01")
+        Dim passwords As New Queue(Of String)({"wrong", "secret"})
+        answering(
+            Sub() CType(member(pos, "btnFront_Cash"), Button).PerformClick(),
+            Sub(info)
+                CType(member(info, "btnNewExtraDisc"), Button).PerformClick()
+                CType(member(info, "btnExact"), Button).PerformClick()
+            End Sub,
+            Sub(f)
+                If TypeOf f Is frmExtraDiscCalc3x Then
+                    CType(member(f, "txtExtraDisc"), Control).Text = "1"
+                    CType(member(f, "btnCustomDisc"), Button).PerformClick()
+                ElseIf TypeOf f Is frmPassword3x AndAlso passwords.Count > 0 Then
+                    ' The wrong password is refused and the dialog asks again.
+                    CType(member(f, "txtusername"), Control).Text = "cashier"
+                    CType(member(f, "txtPassword"), Control).Text = passwords.Dequeue()
+                    CType(member(f, "btnSubmit"), Button).PerformClick()
+                End If
+            End Sub)
+        Assert.Empty(passwords)
+        Assert.Equal(5.0, CDbl(scalar("select sum(h.paidamount) from pos_payment_hist h join pos p on p.posuuid = h.posuuid where p.transno = @no", receiptNo)))
+        Assert.Equal(1.0, CDbl(scalar("select sum(y.discount) from pos_payment y join pos p on p.posuuid = y.posuuid where p.transno = @no", receiptNo)))
     End Sub
 
     ''' <summary>
