@@ -64,6 +64,7 @@ Partial Public Class frmLogin4x
                                                     sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config, WELSALIXAdmin3x.varTerminalNo)
             category_dll = New ixlavel.Category(db_conn, WELSALIX3x.currentAdminID, WELSALIX3x.companyid, WELSALIXAdmin3x.varAPIKey, WELSALIX3x.branchid, WELSALIXAdmin3x.varCurrency, sqlceloc, sqlServerloc, WELSALIX3x.currentBranchUUID, WELSALIX3x.branch_config)
             invItem_dll = New InventoryItem(db_conn, WELSALIX3x)
+            attendance3x_cls = New clsAttendance3x
             reportprinter_dll = New ixlavel.clsReportPrinter(db_conn, WELSALIX3x, WELSALIXAdmin3x, pettycash3x_dll, contact_dll, category_dll, db_connlz)
 
             If cboLogin.Text = "Attendance Clock" Then
