@@ -349,10 +349,12 @@ Public Class frmEmployeeType3x
             Exit Sub
         End If
 
-        ' Only the "Update" caption leads to a write, and clear() always sets that caption.
-        If btnNew.Text = "New" Then
-
-        ElseIf btnNew.Text = "Save" Then
+        ' "New" (an empty form, as clear() leaves it) saves the typed type as a new one; "Update" (a type picked
+        ' in the grid) writes the changes to it. An empty name saves nothing.
+        If btnNew.Text = "New" Or btnNew.Text = "Save" Then
+            If Trim(txtEmployeeType.Text) = "" Then Exit Sub
+            saveEmployeeType()
+            clear()
 
         ElseIf btnNew.Text = "Update" Then
             ' The update runs before clear(), because clear() resets selectedEmployeeTypeuuid,
@@ -369,7 +371,7 @@ Public Class frmEmployeeType3x
     End Sub
 
     ''' <summary>
-    ''' Resets the form to an empty edit state: the button shows "Update", the grid is reloaded, and
+    ''' Resets the form to an empty edit state: the button shows "New", the grid is reloaded, and
     ''' the selection uuid is cleared last.
     ''' </summary>
     Private Sub clear()
@@ -388,7 +390,7 @@ Public Class frmEmployeeType3x
         chkSaturday.Checked = False
         dgwLeavePermission.Rows.Clear()
         dgwLeavePermission.Columns.Clear()
-        btnNew.Text = "Update"
+        btnNew.Text = "New"
         populateEmployeeType()
         selectedEmployeeTypeuuid = ""
     End Sub

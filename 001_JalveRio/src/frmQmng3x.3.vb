@@ -110,10 +110,11 @@ Partial Public Class frmQmng3x
             If Not dicType.ContainsKey(dr("qnoid")) Then dicType.Add(dr("qnoid"), dr("counter_type"))
         Next
 
-        ' The saved selected_qnoid must be one of the returned types, or the lookup raises
-        ' KeyNotFoundException. An empty counter_type shows as "Counter", so counter 3 reads
-        ' "Counter No: 3".
-        lblCounterNo.Text = If(dicType(cboType.SelectedValue) = "", "Counter", dicType(cboType.SelectedValue)) & " No: " & counterno.ToString
+        ' A saved selected_qnoid that is not one of the returned types (a new copy has none) selects
+        ' no type. An empty counter_type shows as "Counter", so counter 3 reads "Counter No: 3".
+        Dim counterType As String = ""
+        If cboType.SelectedValue IsNot Nothing AndAlso dicType.ContainsKey(cboType.SelectedValue) Then counterType = dicType(cboType.SelectedValue)
+        lblCounterNo.Text = If(counterType = "", "Counter", counterType) & " No: " & counterno.ToString
 
 
         ' The first refresh runs at once instead of waiting one timer interval.

@@ -1,0 +1,264 @@
+Imports Xunit
+Imports System.Reflection
+Imports JalveRio
+
+''' <summary>
+''' The attendance clock's jobs through its own forms: a station and attendance types made as the HR window's
+''' Attendance menu makes them, a clock-in by user name and password on the check-in form the clock's Username button
+''' opens, read back from the attendance table and the attendance list; the employee type the employee form needs.
+''' </summary>
+<Collection("program")>
+Public Class HrAttendanceTests
+
+    Public Sub New(ByVal start As StartFixture)
+        If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
+            Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        End If
+    End Sub
+
+    ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
+    Friend Shared Function member(ByVal o As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
+        If pr IsNot Nothing Then Return pr.GetValue(o, Nothing)
+        Return o.GetType.GetField(name, flags).GetValue(o)
+    End Function
+
+    Friend Shared Function scalar(ByVal sql As String, ParamArray ByVal values() As Object) As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
+        For i As Integer = 0 To values.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, values(i))
+        Next
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Runs the action while a timer answers the dialogs it opens: a form the answer picks (by returning True) is
+    ''' left to the answer, any other new modal form (message boxes) is closed. Returns the message boxes' texts.
+    ''' </summary>
+    Friend Shared Function answering(ByVal action As Action, Optional ByVal answer As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim before As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If before.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
+                                   If answer IsNot Nothing AndAlso answer(f) Then Continue For
+                                   Dim texts As New List(Of String)
+                                   For Each c As Control In f.Controls
+                                       texts.Add(c.Text)
+                                   Next
+                                   seen.Add(f.Text & ": " & String.Join(" ", texts))
+                                   f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>A station of this branch made on the station form and set as the clock's station.</summary>
+    Private Shared Function makeStation(ByVal name As String) As String
+        Dim frm As New frmAttendanceStation3x
+        frm.Show()
+        Try
+            CType(member(frm, "txtLocName"), TextBox).Text = name
+            CType(member(frm, "btnAdd"), Button).PerformClick()
+            Dim grid As DataGridView = CType(member(frm, "dgwStationList"), DataGridView)
+            For Each r As DataGridViewRow In grid.Rows
+                If CStr(r.Cells("locname").Value) = name Then grid.CurrentCell = r.Cells("locname")
+            Next
+            CType(member(frm, "btnSetStation"), Button).PerformClick()
+            Assert.Equal(name, CType(member(frm, "lblStationValue"), Label).Text)
+        Finally
+            frm.Close()
+        End Try
+        Return CStr(scalar("select locuuid from attendance_location where locname = @p0", name))
+    End Function
+
+    ''' <summary>
+    ''' Attendance types on the attendance type form: Save with an empty name adds nothing and says nothing; with a
+    ''' name it adds the type and says so.
+    ''' </summary>
+    <Fact>
+    Public Sub attendanceTypeIsSavedByNameAndNotWithoutOne()
+        Dim frm As New frmAttendanceType
+        frm.Show()
+        Try
+            Dim types As Integer = CInt(scalar("select count(*) from attendance_type"))
+            Dim said As List(Of String) = answering(Sub() CType(member(frm, "btnSaveAttnType"), Button).PerformClick())
+            Assert.Equal(types, CInt(scalar("select count(*) from attendance_type")))
+            Assert.Empty(said)
+
+            CType(member(frm, "txtAttnType"), TextBox).Text = "Overtime In"
+            CType(member(frm, "txtTypeGroup"), TextBox).Text = "OT"
+            said = answering(Sub() CType(member(frm, "btnSaveAttnType"), Button).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("Attendance type inserted"))
+            Assert.Equal("OT", CStr(scalar("select attn_group from attendance_type where attn_type = @p0", "Overtime In")))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The clock's check-in by user name and password (no fingerprint reader): the user picks the attendance type on
+    ''' the type dialog and the punch is recorded at the clock's station with that type; the attendance list finds it.
+    ''' A wrong password is refused and records nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub passwordCheckInIsRecordedAtTheStationWithTheTypePicked()
+        Dim locuuid As String = makeStation("Staff Door")
+        Dim frmType As New frmAttendanceType
+        frmType.Show()
+        CType(member(frmType, "txtAttnType"), TextBox).Text = "Clock In"
+        answering(Sub() CType(member(frmType, "btnSaveAttnType"), Button).PerformClick())
+        frmType.Close()
+        Dim typeuuid As String = CStr(scalar("select attn_type_uuid from attendance_type where attn_type = @p0", "Clock In"))
+        Dim adminuuid As String = CStr(scalar("select adminuuid from admin where usercode = @p0", "cashier"))
+        Dim punches As Integer = CInt(scalar("select count(*) from attendance where adminuuid = @p0", adminuuid))
+
+        Dim frm As New frmAttendance3x
+        frm.Show()
+        Try
+            ' A wrong password: refused, nothing recorded.
+            CType(member(frm, "txtUserName"), TextBox).Text = "cashier"
+            CType(member(frm, "txtPassword"), TextBox).Text = "guess"
+            Dim said As List(Of String) = answering(Sub() CType(member(frm, "btnCheckIn"), Button).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("Invalid username and password"))
+            Assert.Equal(punches, CInt(scalar("select count(*) from attendance where adminuuid = @p0", adminuuid)))
+
+            ' The right one: the type dialog comes up and "Clock In" is picked on it.
+            CType(member(frm, "txtUserName"), TextBox).Text = "cashier"
+            CType(member(frm, "txtPassword"), TextBox).Text = "secret"
+            Dim picked As Boolean = False
+            answering(Sub() CType(member(frm, "btnCheckIn"), Button).PerformClick(),
+                      Function(f As Form)
+                          If Not TypeOf f Is frmAttendanceTypeSelect Then Return False
+                          For Each b As Control In CType(member(f, "p_attn_type"), Control).Controls
+                              If b.Text = "Clock In" Then picked = True : CType(b, Button).PerformClick() : Exit For
+                          Next
+                          Return True
+                      End Function)
+            Assert.True(picked)
+        Finally
+            frm.Close()
+        End Try
+        Assert.Equal(punches + 1, CInt(scalar("select count(*) from attendance where adminuuid = @p0", adminuuid)))
+        Assert.Equal(typeuuid, CStr(scalar("select max(attn_type_uuid) from attendance where adminuuid = @p0 and locuuid = @p1", adminuuid, locuuid)))
+
+        ' The attendance list shows the punch for today.
+        Dim list As New frmAttendanceList3x
+        list.Show()
+        Try
+            CType(member(list, "btnSearch"), Button).PerformClick()
+            Dim grid As DevExpress.XtraGrid.GridControl = CType(member(list, "gcAttnList"), DevExpress.XtraGrid.GridControl)
+            Dim dt As DataTable = CType(grid.DataSource, DataTable)
+            Assert.Contains(dt.Rows.Cast(Of DataRow)(), Function(r) r.ItemArray.Any(Function(v) CStr(v & "").Contains("cashier")))
+        Finally
+            list.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Employee types on the employee type form, which the employee form asks for: New with a name saves the type with
+    ''' its work days; New with no name saves nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub employeeTypeIsSavedWithItsWorkDays()
+        Dim frm As New frmEmployeeType3x
+        frm.Show()
+        Try
+            Dim btnNew As Button = CType(member(frm, "btnNew"), Button)
+            Dim types As Integer = CInt(scalar("select count(*) from employee_type"))
+            btnNew.PerformClick()
+            Assert.Equal(types, CInt(scalar("select count(*) from employee_type")))
+
+            CType(member(frm, "txtEmployeeType"), TextBox).Text = "Part Timer"
+            CType(member(frm, "chkMonday"), CheckBox).Checked = True
+            CType(member(frm, "chkFriday"), CheckBox).Checked = True
+            btnNew.PerformClick()
+            Assert.Equal("1,5", CStr(scalar("select workdays from employee_type where employee_type = @p0", "Part Timer")))
+            Assert.Equal("New", btnNew.Text)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+End Class
+
+''' <summary>
+''' The queue manager and the program's own TCP listener, which handhelds, order stations and the queue display talk to.
+''' </summary>
+<Collection("program")>
+Public Class QueueListenerTests
+
+    Public Sub New(ByVal start As StartFixture)
+        If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
+            Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        End If
+    End Sub
+
+    ''' <summary>A new copy has no queue types: the queue manager opens on its counter with none selected.</summary>
+    <Fact>
+    Public Sub queueManagerOpensWithNoQueueTypes()
+        Dim frm As New frmQmng3x
+        HrAttendanceTests.answering(Sub() frm.Show())
+        Try
+            Assert.EndsWith(" No: 1", CType(HrAttendanceTests.member(frm, "lblCounterNo"), Label).Text)
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    Private Shared Function ask(ByVal port As Integer, ByVal msg As String) As String
+        Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+            Dim s As Net.Sockets.NetworkStream = c.GetStream()
+            Dim data As Byte() = Text.Encoding.ASCII.GetBytes("selfservice(^P^)" & msg)
+            s.Write(data, 0, data.Length)
+            s.ReadTimeout = 20000
+            Dim buf(65535) As Byte
+            Dim n As Integer = s.Read(buf, 0, buf.Length)
+            Return Text.Encoding.ASCII.GetString(buf, 0, n)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The listener the kiosk controller starts for handhelds: a client on this machine logs in with a user's code and
+    ''' password, and an order it sends lands as a receipt with its lines.
+    ''' </summary>
+    <Fact>
+    Public Sub orderSentToTheListenerLandsAsAReceipt()
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "Kopi O" : it.mfgcode = "K2002" : it.price = "2.20" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+        Dim itemuuid As String = CStr(HrAttendanceTests.scalar("select itemuuid from inventoryitem where mfgcode = @p0", "K2002"))
+
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim listener As New AsynchronousSocketListener(port)
+
+        Assert.NotEqual("", ask(port, "@login(^|^)cashier~~secret<EOF>"))
+        Dim reply As String = ask(port, "makeNewOrder(^|^)~~(^h^)" & itemuuid & "~~2.20~~2~~Kopi O" & String.Concat(Enumerable.Repeat("~~", 34)) & "<EOF>")
+        Dim posuuid As String = reply.Split({"~~"}, StringSplitOptions.None)(0)
+        Assert.NotEqual("", posuuid)
+        Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
+    End Sub
+End Class
