@@ -246,6 +246,11 @@ Partial Public Class clsAdmin3x_local
         varCutItemCategoryNoMerge = False
         varAttendanceCapture = True
         varCheckInFromPOS = "Username Only"
+        ' The attendance type buttons' font size, height and width, at the attendance clock setting form's own defaults
+        ' (a font size of 0 cannot make the buttons, and the form takes no height or width under 1).
+        varAttendanceBtnFontSize = 10
+        varAttendanceBtnHeight = 80
+        varAttendanceBtnWidth = 103
         varItemFontSize = 10
         varDtlInvRemark = False
         var2ndScreenRes = 0

@@ -21,6 +21,9 @@ Partial Public Class clsAdmin3x_local
     ''' </summary>
     Public varLimitReceiptReprint As Boolean
     Public varLimitReceiptReprintCopy As Integer
+    Public varAttendanceBtnFontSize As Integer
+    Public varAttendanceBtnHeight As Integer
+    Public varAttendanceBtnWidth As Integer
     Public varReceiptCopy As Integer
     Public varReceiptCopyA4 As Integer
     Public varItemCopy As Integer

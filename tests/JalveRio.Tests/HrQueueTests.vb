@@ -50,7 +50,10 @@ Public Class HrAttendanceTests
                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                    If before.Contains(f) OrElse Not f.Visible OrElse Not f.Modal Then Continue For
                                    If answer IsNot Nothing AndAlso answer(f) Then Continue For
+                                   ' A message box draws its text itself: Mono's keeps it in a field of its own.
                                    Dim texts As New List(Of String)
+                                   Dim fi As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                   If fi IsNot Nothing Then texts.Add(CStr(fi.GetValue(f)))
                                    For Each c As Control In f.Controls
                                        texts.Add(c.Text)
                                    Next
@@ -148,6 +151,7 @@ Public Class HrAttendanceTests
                           For Each b As Control In CType(member(f, "p_attn_type"), Control).Controls
                               If b.Text = "Clock In" Then picked = True : CType(b, Button).PerformClick() : Exit For
                           Next
+                          If Not picked Then f.Close()
                           Return True
                       End Function)
             Assert.True(picked)
@@ -163,7 +167,7 @@ Public Class HrAttendanceTests
         Try
             CType(member(list, "btnSearch"), Button).PerformClick()
             Dim grid As DevExpress.XtraGrid.GridControl = CType(member(list, "gcAttnList"), DevExpress.XtraGrid.GridControl)
-            Dim dt As DataTable = CType(grid.DataSource, DataTable)
+            Dim dt As DataTable = CType(grid.DataSource, DataView).Table
             Assert.Contains(dt.Rows.Cast(Of DataRow)(), Function(r) r.ItemArray.Any(Function(v) CStr(v & "").Contains("cashier")))
         Finally
             list.Close()
@@ -194,6 +198,85 @@ Public Class HrAttendanceTests
             frm.Close()
         End Try
     End Sub
+
+    ''' <summary>The row of the employee list's grid whose user code is the one given, focused.</summary>
+    Private Shared Sub focusUser(ByVal list As frmEmployeeList3x, ByVal usercode As String)
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(list, "gvEmp"), DevExpress.XtraGrid.Views.Grid.GridView)
+        For i As Integer = 0 To gv.RowCount - 1
+            If CStr(gv.GetDataRow(i)("usercode")) = usercode Then gv.FocusedRowHandle = i : Exit Sub
+        Next
+        Assert.Fail("no row for " & usercode)
+    End Sub
+
+    ''' <summary>
+    ''' A new staff member as the employee list makes one: Add copies the focused user (after a Yes), Edit opens the
+    ''' employee form on the copy, where a mismatched password is refused, and the name, user code, password, user
+    ''' type and employee type are saved; after the sync brings the admin list, the new user logs in with that password.
+    ''' </summary>
+    <Fact>
+    Public Sub newStaffMemberIsAddedAndLogsIn()
+        Dim frmType As New frmEmployeeType3x
+        frmType.Show()
+        CType(member(frmType, "txtEmployeeType"), TextBox).Text = "Shift Staff"
+        CType(member(frmType, "btnNew"), Button).PerformClick()
+        frmType.Close()
+
+        ' The company's branches come with the first sync; the employee form's branch list offers them. The cashier's
+        ' branch, as the sync would bring it.
+        Dim branchuuid As String = CStr(scalar("select branch from admin where usercode = @p0", "cashier"))
+        If CInt(scalar("select count(*) from company_branch where branchuuid = @p0", branchuuid)) = 0 Then
+            scalar("insert into company_branch (branchuuid, branch_name, companyid) values (@p0, @p1, @p2)", branchuuid, "Main Branch", CStr(modGlobals.WELSALIX3x.companyid))
+        End If
+
+        Dim list As New frmEmployeeList3x
+        list.Show()
+        Try
+            focusUser(list, "cashier")
+            answering(Sub() CType(member(list, "tsBtnAdd"), ToolStripButton).PerformClick(),
+                      Function(f As Form)
+                          For Each c As Control In f.Controls
+                              If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = "Yes" Then CType(c, Button).PerformClick() : Return True
+                          Next
+                          Return False
+                      End Function)
+            Dim newuuid As String = CStr(scalar("select adminuuid from admin where usercode = @p0", "cashier_copy"))
+            Assert.NotNull(newuuid)
+            CType(member(list, "btnSearch"), Button).PerformClick()
+            focusUser(list, "cashier_copy")
+
+            Dim said As New List(Of String)
+            answering(Sub() CType(member(list, "tsbtnEdit"), ToolStripButton).PerformClick(),
+                      Function(f As Form)
+                          If Not TypeOf f Is frmAdmin3x Then Return False
+                          CType(member(f, "txtName"), TextBox).Text = "Nurul Huda"
+                          CType(member(f, "txtUsername"), TextBox).Text = "nurul"
+                          CType(member(f, "txtPassword"), TextBox).Text = "kopi123"
+                          CType(member(f, "txtConPassword"), TextBox).Text = "kopi12"
+                          CType(member(f, "cboUserType"), ComboBox).Text = "EMPLOYEE"
+                          Dim cboType As ComboBox = CType(member(f, "cboEmployeeType"), ComboBox)
+                          For i As Integer = 0 To cboType.Items.Count - 1
+                              If cboType.GetItemText(cboType.Items(i)) = "Shift Staff" Then cboType.SelectedIndex = i
+                          Next
+                          Dim save As ToolStripButton = CType(member(f, "tsBtnSave"), ToolStripButton)
+                          said.AddRange(answering(Sub() save.PerformClick()))
+                          CType(member(f, "txtConPassword"), TextBox).Text = "kopi123"
+                          said.AddRange(answering(Sub() save.PerformClick()))
+                          f.Close()
+                          Return True
+                      End Function)
+            Assert.Contains(said, Function(m) m.Contains("Password do not match"))
+            Assert.Contains(said, Function(m) m.Contains("Employee saved"))
+        Finally
+            list.Close()
+        End Try
+        Assert.Equal("EMPLOYEE", CStr(scalar("select usertype from admin where usercode = @p0", "nurul")))
+        ' The login checks the admin list the sync brings from the web service (as the sync's ImportAdmin fetches it).
+        modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
+        modGlobals.WELSALIX3x.clearUser()
+        Assert.True(TryStart.Login(New frmLogin4x, "nurul", "kopi123"))
+        Assert.Equal("nurul", modGlobals.WELSALIX3x.currentUsername)
+        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+    End Sub
 End Class
 
 ''' <summary>
@@ -208,13 +291,13 @@ Public Class QueueListenerTests
         End If
     End Sub
 
-    ''' <summary>A new copy has no queue types: the queue manager opens on its counter with none selected.</summary>
+    ''' <summary>A new copy has no queue types and no queue settings: the queue manager opens with no type selected.</summary>
     <Fact>
     Public Sub queueManagerOpensWithNoQueueTypes()
         Dim frm As New frmQmng3x
         HrAttendanceTests.answering(Sub() frm.Show())
         Try
-            Assert.EndsWith(" No: 1", CType(HrAttendanceTests.member(frm, "lblCounterNo"), Label).Text)
+            Assert.Equal("Counter No: 0", CType(HrAttendanceTests.member(frm, "lblCounterNo"), Label).Text)
         Finally
             frm.Close()
         End Try
@@ -257,8 +340,10 @@ Public Class QueueListenerTests
 
         Assert.NotEqual("", ask(port, "@login(^|^)cashier~~secret<EOF>"))
         Dim reply As String = ask(port, "makeNewOrder(^|^)~~(^h^)" & itemuuid & "~~2.20~~2~~Kopi O" & String.Concat(Enumerable.Repeat("~~", 34)) & "<EOF>")
-        Dim posuuid As String = reply.Split({"~~"}, StringSplitOptions.None)(0)
+        ' The reply names the command it answers: makeNewOrder(^|^)posuuid~~receipt no<EOF>.
+        Dim posuuid As String = reply.Substring(reply.IndexOf("(^|^)") + 5).Split({"~~"}, StringSplitOptions.None)(0)
         Assert.NotEqual("", posuuid)
+        Assert.True(1 = CInt(HrAttendanceTests.scalar("select count(*) from pos where posuuid = @p0", posuuid)), reply)
         Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
     End Sub
 End Class
