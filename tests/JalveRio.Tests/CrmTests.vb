@@ -332,3 +332,45 @@ Public Class VehicleAndPetTests
         Assert.Equal(2, rows)
     End Sub
 End Class
+
+<Collection("program")>
+Public Class AppointmentTests
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub appointmentsTypedIntoTheEventListAreSavedAndReadBack()
+        ' The contact list's Event List menu opens a new list with Show.
+        Dim fl As New frmEventList
+        fl.Show()
+        Try
+            ' Rows typed into the list's new-item row land in its table as these do.
+            Dim dt As DataTable = CType(CType(member(fl, "gcAppointment"), Object).DataSource, DataTable)
+            Dim startAt As Date = Date.Today.AddDays(3).AddHours(10)
+            For Each t As String In {"Fitting for Mrs Tan", "Delivery to Jalan Ipoh"}
+                Dim r As DataRow = dt.NewRow()
+                r("events_heading") = t
+                r("events_body") = "booked by phone"
+                r("events_time") = startAt
+                r("events_time_to") = startAt.AddHours(1)
+                dt.Rows.Add(r)
+                startAt = startAt.AddDays(1)
+            Next
+            Using a As New Answers
+                a.Ok()
+                click(fl, "BtnSaveEvents")
+                Assert.Equal("Data saved", a.Said(0).Trim())
+            End Using
+            Assert.Equal(1, CInt(scalar("select count(*) from events where events_heading = 'Fitting for Mrs Tan'")))
+            Assert.Equal(1, CInt(scalar("select count(*) from events where events_heading = 'Delivery to Jalan Ipoh'")))
+            Assert.NotEqual("", CStr(scalar("select events_uuid from events where events_heading = 'Delivery to Jalan Ipoh'") & ""))
+            ' Saved rows come back in the list (Refresh after Save), latest first.
+            dt = CType(CType(member(fl, "gcAppointment"), Object).DataSource, DataTable)
+            Assert.Equal("Delivery to Jalan Ipoh", CStr(dt.Rows(0)("events_heading")))
+        Finally
+            fl.Close()
+        End Try
+    End Sub
+End Class
