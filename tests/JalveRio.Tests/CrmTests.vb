@@ -74,7 +74,9 @@ Public Module CrmDrive
             If TypeOf f Is frmTopMsgBox Then
                 CType(f, frmTopMsgBox).Button1.PerformClick()
             ElseIf buttons.Count > 0 Then
-                buttons(0).PerformClick()
+                Dim yes As Button = buttons.FirstOrDefault(Function(b) {"ok", "yes"}.Contains(b.Text.Replace("&", "").ToLower()))
+                If yes Is Nothing Then yes = buttons(0)
+                yes.PerformClick()
             Else
                 f.Close()
             End If
@@ -162,6 +164,21 @@ Public Module CrmDrive
             p.WaitForExit()
             Return s
         End Using
+    End Function
+
+    ''' <summary>The rows a grid shows, each as its values joined by "|".</summary>
+    Public Function rowsOf(ByVal grid As Object) As List(Of String)
+        Dim src As Object = CType(grid, DevExpress.XtraGrid.GridControl).DataSource
+        Dim rows As New List(Of String)
+        Dim dt As DataTable = TryCast(src, DataTable)
+        If dt Is Nothing AndAlso TypeOf src Is DataView Then dt = CType(src, DataView).ToTable()
+        If dt Is Nothing AndAlso TypeOf src Is DataSet Then dt = CType(src, DataSet).Tables(0)
+        If dt IsNot Nothing Then
+            For Each r As DataRow In dt.Rows
+                If r.RowState <> DataRowState.Deleted Then rows.Add(String.Join("|", r.ItemArray.Select(Function(x) x.ToString)))
+            Next
+        End If
+        Return rows
     End Function
 
     Public Sub closePreviews()
@@ -372,5 +389,54 @@ Public Class AppointmentTests
         Finally
             fl.Close()
         End Try
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class CrmTaskTests
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub newTaskNeedsASubjectIsSavedAndListed()
+        Dim fn As frmServiceHistTaskNew = CType(TryStart.DefaultForm("frmServiceHistTaskNew"), frmServiceHistTaskNew)
+        For Each subj As String In {"Aircond service at Block C", "Follow up overdue invoice"}
+            Dim subject As String = subj
+            fn.selectedContactHistoryTaskuuid = ""
+            Using a As New Answers
+                ' CRM > New Task: Save with no subject first (confirmed), then with one.
+                a.When(Function(f) TypeOf f Is frmServiceHistTaskNew, Sub(f)
+                                                                         ctl(f, "txtSubject").Text = ""
+                                                                         CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                                     End Sub).Ok().Ok() _
+                 .When(Function(f) TypeOf f Is frmServiceHistTaskNew, Sub(f)
+                                                                        ctl(f, "txtSubject").Text = subject
+                                                                        CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                                    End Sub).Ok().Ok()
+                fn.ShowDialog()
+                Assert.Empty(a.Errors)
+                Assert.Equal(0, a.Left)
+                Assert.Equal("Please enter task subject", a.Said(1).Trim())
+                Assert.Equal("Contact history task saved", a.Said(3).Trim())
+            End Using
+        Next
+        Assert.Equal(1, CInt(scalar("select count(*) from contacthistory_task where subject = 'Aircond service at Block C'")))
+
+        ' CRM > Task List shows both.
+        Dim list As Form = TryStart.DefaultForm("frmServiceHistTask")
+        Dim shown As New List(Of String)
+        Using a As New Answers
+            a.When(Function(f) f Is list, Sub(f)
+                                              click(f, "btnSearch")
+                                              shown.AddRange(rowsOf(member(f, "gcServiceHistoryTask")))
+                                              f.Close()
+                                          End Sub)
+            list.ShowDialog()
+            Assert.Empty(a.Errors)
+        End Using
+        Assert.Contains(shown, Function(s) s.Contains("Aircond service at Block C"))
+        Assert.Contains(shown, Function(s) s.Contains("Follow up overdue invoice"))
     End Sub
 End Class
