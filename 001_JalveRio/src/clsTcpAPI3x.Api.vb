@@ -91,11 +91,11 @@ Partial Public Class clsTcpAPI3x
         Dim custuuid As String = Split(msgArr(0), "~~")(0)
         Dim itemArr() As String = splitToItemArr(msgArr(1))
         Dim itemTags(itemArr.Count - 1) As item_tag
-        ' The item tags read the recurring-price and group-option caches, which only the till's start gives the item
-        ' helper: an order may come in with no till open, so they are given here, as the runner's orders give them.
-        pos_cls.dic_itemuuid_priceuuid_payment_type = inventory3x_cls.cache_itemuuid_priceuuid_payment_type
+        ' The item tags and the receipt read the till's caches, which only the till's start loads: an order may come in
+        ' with no till open, so they are loaded here as the queue manager loads them, and handed to the item helper the
+        ' login made.
+        If pos_cls.dic_cateuuid_uuid_all Is Nothing Then pos_cls.load_cache()
         invItem_dll.set_dic_itemuuid_priceuuid_payment_type(pos_cls.dic_itemuuid_priceuuid_payment_type)
-        pos_cls.dic_itemuuid_group_option = inventory3x_cls.cache_itemuuid_group_option
         invItem_dll.set_dic_itemuuid_group_option(pos_cls.dic_itemuuid_group_option)
         For idx As Integer = 0 To itemArr.Count - 1
             itemTags(idx) = invItem_dll.getItemTag(Split(itemArr(idx), "~~")(0), False, "", False, "")

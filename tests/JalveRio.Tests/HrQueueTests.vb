@@ -316,8 +316,8 @@ Public Class QueueListenerTests
     End Function
 
     ''' <summary>
-    ''' The listener the kiosk controller starts for handhelds: a client on this machine logs in with a user's code and
-    ''' password, and an order it sends lands as a receipt with its lines.
+    ''' The listener the kiosk controller starts for handhelds, beside the till: a client on this machine logs in with a
+    ''' user's code and password, and an order it sends lands as a receipt with its lines.
     ''' </summary>
     <Fact>
     Public Sub orderSentToTheListenerLandsAsAReceipt()
@@ -332,6 +332,15 @@ Public Class QueueListenerTests
         modGlobals.inventory3x_cls.newItem(it)
         Dim itemuuid As String = CStr(HrAttendanceTests.scalar("select itemuuid from inventoryitem where mfgcode = @p0", "K2002"))
 
+        ' The listener serves the till: a login opens it (a new one, whose start builds the order tables and caches).
+        GetType(JalveRio.My.MyProject).GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing).frmPOS25x = Nothing
+        modGlobals.WELSALIX3x.clearUser()
+        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
         Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
@@ -345,5 +354,73 @@ Public Class QueueListenerTests
         Assert.NotEqual("", posuuid)
         Assert.True(1 = CInt(HrAttendanceTests.scalar("select count(*) from pos where posuuid = @p0", posuuid)), reply)
         Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
+    End Sub
+End Class
+
+''' <summary>
+''' The supervisor check every guarded button of the clock and the till opens (frmPassword3x) and its log: a user
+''' without the permission is refused and an admin passes, each attempt written to the permission log the log form lists.
+''' </summary>
+<Collection("program")>
+Public Class PermissionTests
+
+    Public Sub New(ByVal start As StartFixture)
+        If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
+            Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        End If
+    End Sub
+
+    Private Shared Function verify(ByVal usercode As String, ByVal password As String, ByRef said As List(Of String)) As Boolean
+        Dim frm As New frmPassword3x
+        frm.permission_to_verify = ""
+        frm.permission_to_verify2 = "open attendance list"
+        frm.Show()
+        Try
+            CType(HrAttendanceTests.member(frm, "txtusername"), TextBox).Text = usercode
+            CType(HrAttendanceTests.member(frm, "txtPassword"), TextBox).Text = password
+            said = HrAttendanceTests.answering(Sub() CType(HrAttendanceTests.member(frm, "btnSubmit"), Button).PerformClick())
+            Return frm.permission_authenticated
+        Finally
+            frm.Close()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The attendance list's guard: a staff member with no permission is refused, a wrong admin password is refused, the
+    ''' admin passes; the log lists the three attempts with their user and outcome.
+    ''' </summary>
+    <Fact>
+    Public Sub userWithoutThePermissionIsRefusedAndAnAdminPasses()
+        ' A staff member of the cashier's branch who is no admin and in no permission group, as the sync brings users.
+        If CInt(HrAttendanceTests.scalar("select count(*) from admin where usercode = @p0", "clerk")) = 0 Then
+            HrAttendanceTests.scalar("insert into admin (admin_id, company_id, usercode, username, password, usertype, branch, active, adminuuid, grouppermissionid) " &
+                                     "select (select max(admin_id) + 1 from admin), company_id, @p0, @p0, @p1, 'EMPLOYEE', branch, 'ACTIVE', @p2, 0 from admin where usercode = 'cashier'",
+                                     "clerk", "clerk9", Guid.NewGuid.ToString)
+        End If
+        modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
+        Dim record As Boolean = modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth
+        modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth = True
+        Try
+            Dim said As List(Of String) = Nothing
+            Assert.False(verify("clerk", "clerk9", said))
+            Assert.Contains(said, Function(m) m.Contains("Authentication failed"))
+            Assert.False(verify("cashier", "wrong", said))
+            Assert.True(verify("cashier", "secret", said))
+            Assert.Empty(said)
+        Finally
+            modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth = record
+        End Try
+
+        Dim log As New frmPermAuthLog
+        log.Show()
+        Try
+            Dim dt As DataTable = CType(CType(HrAttendanceTests.member(log, "gcPermAuthLog"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Dim texts As List(Of String) = dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v & "")))).ToList()
+            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Failed: Admin Do Not Have Permission(open attendance list)"))
+            Assert.Contains(texts, Function(t) t.Contains("Failed: Invalid Username Or Password (cashier)"))
+            Assert.Contains(texts, Function(t) t.Contains("cashier") AndAlso t.Contains("Successful(open attendance list)"))
+        Finally
+            log.Close()
+        End Try
     End Sub
 End Class
