@@ -91,12 +91,6 @@ Partial Public Class clsTcpAPI3x
         Dim custuuid As String = Split(msgArr(0), "~~")(0)
         Dim itemArr() As String = splitToItemArr(msgArr(1))
         Dim itemTags(itemArr.Count - 1) As item_tag
-        ' The item tags and the receipt read the till's caches, which only the till's start loads: an order may come in
-        ' with no till open, so they are loaded here as the queue manager loads them, and handed to the item helper the
-        ' login made.
-        If pos_cls.dic_cateuuid_uuid_all Is Nothing Then pos_cls.load_cache()
-        invItem_dll.set_dic_itemuuid_priceuuid_payment_type(pos_cls.dic_itemuuid_priceuuid_payment_type)
-        invItem_dll.set_dic_itemuuid_group_option(pos_cls.dic_itemuuid_group_option)
         For idx As Integer = 0 To itemArr.Count - 1
             itemTags(idx) = invItem_dll.getItemTag(Split(itemArr(idx), "~~")(0), False, "", False, "")
         Next
@@ -106,6 +100,8 @@ Partial Public Class clsTcpAPI3x
         payment.payment_type_name = "Cash"
         Dim receiptno As String = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
         Dim posuuid As String = runningReceipt3x.saveReceipt(receiptno, itemDS, itemTags, 0, "", "", "", custuuid, payment, 0, 0, 0, "", Nothing, Nothing, Nothing, "", 0, WELSALIXAdmin3x.varAutoPosStatusOrder)
+        ' The order takes the running number as the till's receipts do, and the counter moves on past it.
+        runningReceipt3x.updateTransNo(posuuid, receiptno, False)
         Return posuuid & "~~" & receiptno
     End Function
 

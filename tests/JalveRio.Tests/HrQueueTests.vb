@@ -317,7 +317,8 @@ Public Class QueueListenerTests
 
     ''' <summary>
     ''' The listener the kiosk controller starts for handhelds, beside the till: a client on this machine logs in with a
-    ''' user's code and password, and an order it sends lands as a receipt with its lines.
+    ''' user's code and password, and an order it sends lands as a receipt with its lines, under the running receipt
+    ''' number, which moves on.
     ''' </summary>
     <Fact>
     Public Sub orderSentToTheListenerLandsAsAReceipt()
@@ -332,10 +333,7 @@ Public Class QueueListenerTests
         modGlobals.inventory3x_cls.newItem(it)
         Dim itemuuid As String = CStr(HrAttendanceTests.scalar("select itemuuid from inventoryitem where mfgcode = @p0", "K2002"))
 
-        ' The listener serves the till: a login opens it (a new one, whose start builds the order tables and caches).
-        GetType(JalveRio.My.MyProject).GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing, Nothing).frmPOS25x = Nothing
-        modGlobals.WELSALIX3x.clearUser()
-        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        ' The listener serves the till, which the login opened: its start builds the order tables and caches.
         Dim waitUntil As Date = Now.AddSeconds(90)
         While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
             Application.DoEvents()
@@ -354,6 +352,11 @@ Public Class QueueListenerTests
         Assert.NotEqual("", posuuid)
         Assert.True(1 = CInt(HrAttendanceTests.scalar("select count(*) from pos where posuuid = @p0", posuuid)), reply)
         Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
+        ' The order took the running receipt number: the till, cleared, offers the next one.
+        Dim receiptNo As String = reply.Split({"~~"}, StringSplitOptions.None)(1).Replace("<EOF>", "")
+        Assert.Equal(receiptNo, CStr(HrAttendanceTests.scalar("select transno from pos where posuuid = @p0", posuuid)))
+        modGlobals.pos_cls.pos_btnClearClick()
+        Assert.NotEqual(receiptNo, CType(HrAttendanceTests.member(TryStart.DefaultForm("frmPOS25x"), "txtReceiptNo"), Control).Text)
     End Sub
 End Class
 
