@@ -35,6 +35,13 @@ build 001_JalveRio/src/JalveRio.vbproj "$EXE" 001_JalveRio 002_bmocontacts 003_i
 build stubs/SqlServer/SqlServer.vbproj "$SQL" stubs/SqlServer
 build stubs/WebService/WebService.vbproj "$WEB" stubs/WebService
 build tests/TryLauncher/TryLauncher.vbproj "$TRY" tests/TryLauncher 001_JalveRio 002_bmocontacts 003_ixlavel 004_xwKeyBoard stubs Directory.Build.props
+# libgdiplus opens the files of Image.Save and Image.FromFile with fopen as it is given them: preloaded, this fopen maps a
+# Windows path as MONO_IOMAP does (stubs/GdiplusPaths), so a picture saved to c:\bmo\img\... lands in /bmo/img/.
+PATHS_SO="$ROOT/stubs/GdiplusPaths/bin/libgdiplus-paths.so"
+if [ ! -f "$PATHS_SO" ] || [ stubs/GdiplusPaths/gdiplus-paths.c -nt "$PATHS_SO" ]; then
+  mkdir -p stubs/GdiplusPaths/bin && gcc -shared -fPIC -O2 -o "$PATHS_SO" stubs/GdiplusPaths/gdiplus-paths.c -ldl
+fi
+export LD_PRELOAD="$PATHS_SO"
 
 free_port() {
   local p
