@@ -355,10 +355,12 @@ Public Class Contacts
             "Address: " & getAddress(customeruuid).Replace(vbCrLf, " ")
     End Function
 
+    ''' <summary>The contact's picture file name (under the image folder's customer folder), in the photo column that the
+    ''' contact form and the contact upload read.</summary>
     Public Sub updateCustomerImgPath(ByVal customeruuid As String, ByVal picname As String)
         Dim cmd As SqlCommand = getCmd()
         cmd.Connection.Open()
-        cmd.CommandText = "update customer set picname = @picname, offline = 1, dateupdate = @dateupdate where customeruuid = @customeruuid"
+        cmd.CommandText = "update customer set photo = @picname, offline = 1, dateupdate = @dateupdate where customeruuid = @customeruuid"
         cmd.Parameters.AddWithValue("@picname", If(picname, ""))
         cmd.Parameters.AddWithValue("@dateupdate", Now.ToString("yyyy-MM-dd HH:mm:ss"))
         cmd.Parameters.AddWithValue("@customeruuid", If(customeruuid, ""))
