@@ -381,4 +381,36 @@ Public Class CashReportTests
         Assert.Equal("wrong order", CStr(scalar("select void_reason from pos where transno = @v", receiptNo) & ""))
         Assert.Equal("Void", CStr(scalar("select status from pos where transno = @v", receiptNo) & ""))
     End Sub
+
+    ''' <summary>
+    ''' C3: the petty cash settings (Enable Close Shift Button, Save) enable Petty Cash > Close Shift when the till checks
+    ''' its buttons; Close Shift (no receipt left unpaid) writes the close-shift notice and opens the close shift summary's
+    ''' report options.
+    ''' </summary>
+    <Fact>
+    Public Sub closeShiftEnabledInTheSettingsWritesItsNotice()
+        Dim setting As New DialogScript
+        setting.On("frmPosSettingPettyCash", Sub(f)
+                                                 CType(member(f, "chkEnableBtnCloseShift"), CheckBox).Checked = True
+                                                 CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                 If f.Visible Then f.Close()
+                                             End Sub)
+        setting.Run(Sub() TryStart.DefaultForm("frmPosSettingPettyCash").ShowDialog())
+        Assert.True(modGlobals.WELSALIXAdmin3x.varEnableBtnCloseShift)
+        ' The till checks its buttons against the settings when it starts; it stays open here, so its check is run.
+        pos.checkBtn()
+        Dim closeShift As ToolStripMenuItem = CType(member(pos, "CloseShiftToolStripMenuItem"), ToolStripMenuItem)
+        Assert.True(closeShift.Enabled)
+
+        Dim notices As Integer = CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier"))
+        Dim title As String = ""
+        Dim script As New DialogScript
+        script.On("frmReportOption", Sub(f)
+                                         title = CType(member(f, "lblReportTitle"), Label).Text
+                                         f.Close()
+                                     End Sub)
+        script.Run(Sub() closeShift.PerformClick())
+        Assert.Equal("Close Shift Summary Report", title)
+        Assert.Equal(notices + 1, CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier")))
+    End Sub
 End Class
