@@ -246,4 +246,60 @@ Public Class AccountingTests
             f.Close()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' H8: Receivables > Invoice > New Invoice: an item picked in the item lookup makes one line; its quantity changed
+    ''' in the grid (2 x 150) keeps one line and recomputes it; Save as New Invoice saves the invoice for the customer
+    ''' with its line and total.
+    ''' </summary>
+    <Fact>
+    Public Sub invoiceLineEditedInTheGridIsSavedAsOneLine()
+        Dim sales As String = newAccount("JT-500", "JT sales", "21")
+        Dim custGL As String = newAccount("JT-301", "JT Customer", "3")
+        Dim custuuid As String = Guid.NewGuid.ToString()
+        scalar("insert into customer (customeruuid, comname, glaccuuid, companyid, status) values (@v, 'JT Customer', '" & custGL & "', " & CStr(modGlobals.WELSALIX3x.companyid) & ", 'ACTIVE')", custuuid)
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "JT Widget" : it.mfgcode = "JT1001" : it.price = "150" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0" : it.salesgl = sales
+        it.unitName = "PCS" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("PCS")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        Dim inv As New frmAccNewInvoice
+        inv.Show()
+        Try
+            Dim glue As DevExpress.XtraEditors.GridLookUpEdit = CType(member(inv, "glueItemName_suggest"), DevExpress.XtraEditors.GridLookUpEdit)
+            glue.EditValue = CType(glue.Properties.DataSource, DataTable).Select("itemcode = 'JT Widget'")(0)("priceuuid")
+            Application.DoEvents() : Application.DoEvents()
+            Dim dt As DataTable = CType(CType(member(inv, "gcinvDtl"), DevExpress.XtraGrid.GridControl).DataSource, DataSet).Tables("invoice")
+            Assert.Equal(1, dt.Rows.Count)
+
+            ' The quantity typed into the line's cell, as a user edits it.
+            Dim dgv As DataGridView = CType(member(member(inv, "gvinvDtl"), "m_dgv"), DataGridView)
+            Dim qcol As Integer = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "quantity").Index
+            Assert.Equal(2, dgv.Rows.Count)
+            dgv.CurrentCell = dgv.Rows(0).Cells(qcol)
+            dgv.BeginEdit(True)
+            dgv.EditingControl.Text = "2"
+            dgv.EndEdit()
+            Application.DoEvents() : Application.DoEvents()
+            Assert.Equal(1, dt.Rows.Count)
+            Assert.Equal(2.0, CDbl(dt.Rows(0)("quantity")))
+            Assert.Equal(300.0, CDbl(dt.Rows(0)("subtotal")))
+
+            CType(member(inv, "txtCustomer"), Control).Tag = custuuid
+            CType(member(inv, "txtCustomer"), Control).Text = "JT Customer"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(inv, "tsSaveasNewInvoice"), ToolStripItem).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("New invoice saved"))
+        Finally
+            If Not inv.IsDisposed Then inv.Close()
+        End Try
+        Dim invoiceuuid As String = CStr(scalar("select invoiceuuid from invoice where customeruuid = @v", custuuid))
+        Console.WriteLine("JT invoice no " & CStr(scalar("select invoiceno from invoice where customeruuid = @v", custuuid)) & " total " & CStr(scalar("select totalamount from invoice where customeruuid = @v", custuuid)))
+        Assert.Equal(1, CInt(scalar("select count(*) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
+        Assert.Equal(300.0, CDbl(scalar("select sum(quantity * price) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
+    End Sub
 End Class

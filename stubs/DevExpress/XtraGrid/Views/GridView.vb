@@ -157,9 +157,40 @@ Namespace DevExpress.XtraGrid.Views.Grid
             CheckFocusChanged()
         End Sub
 
+        ''' <summary>
+        ''' A row the code adds to an empty source moves the source's position before WinForms' grid has shown the row,
+        ''' and the grid then takes its new row for the current one and starts a row there (AddNew) that nobody typed into:
+        ''' the added row is not shown and each edit of it adds empty rows. That row is dropped and the rows shown again,
+        ''' as the grid adds a row only for what is typed into its new-item row.
+        ''' </summary>
+        Private Sub SourceRowAdded(ByVal e As ListChangedEventArgs)
+            If e.ListChangedType <> ListChangedType.ItemAdded OrElse m_dv Is Nothing OrElse m_syncing OrElse m_dgv Is Nothing Then Return
+            If e.NewIndex < 0 OrElse e.NewIndex >= m_dv.Count OrElse Not m_dv(e.NewIndex).IsNew Then Return
+            If m_dgv.IsCurrentCellInEditMode OrElse m_dgv.IsCurrentRowDirty Then Return
+            ' A row the user starts has every other row of the source shown above it.
+            If m_dgv.Rows.Count - If(m_dgv.AllowUserToAddRows, 1, 0) >= m_dv.Count - 1 Then Return
+            If m_dgv.IsHandleCreated Then m_dgv.BeginInvoke(New MethodInvoker(AddressOf DropUntypedNewRow)) Else DropUntypedNewRow()
+        End Sub
+
+        Private Sub DropUntypedNewRow()
+            If m_dv Is Nothing OrElse m_dgv.IsCurrentCellInEditMode OrElse m_dgv.IsCurrentRowDirty Then Return
+            For i As Integer = m_dv.Count - 1 To 0 Step -1
+                If m_dv(i).IsNew Then m_dv(i).CancelEdit()
+            Next
+            m_syncing = True
+            Try
+                m_dgv.DataSource = Nothing
+                m_dgv.BindingContext = New BindingContext()
+                m_dgv.DataSource = m_list
+            Finally
+                m_syncing = False
+            End Try
+        End Sub
+
         Private m_summaryList As IBindingList
 
         Private Sub SummaryList_ListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            SourceRowAdded(e)
             If m_footer IsNot Nothing AndAlso m_footer.Visible Then m_footer.Invalidate()
         End Sub
 
@@ -1431,6 +1462,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
             RaiseEvent EndSorting(Me, EventArgs.Empty)
         End Sub
+
 
         Private Sub m_dgv_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.CurrentCellChanged
             If m_dgv.CurrentCell IsNot Nothing Then m_onFilterRow = False
