@@ -6,10 +6,10 @@ Imports JalveRio
 ''' What the contact tests share: the contact list opened as the till's Contact menu opens it, its menu items clicked, and the
 ''' dialogs the program shows answered while a click runs (a timer, as a user would answer them).
 ''' </summary>
-Friend Module ContactDriver
+Friend NotInheritable Class ContactDriver
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
-    Public Function member(ByVal o As Object, ByVal name As String) As Object
+    Public Shared Function member(ByVal o As Object, ByVal name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim t As Type = o.GetType
         While t IsNot Nothing
@@ -22,7 +22,7 @@ Friend Module ContactDriver
         Throw New MissingMemberException(o.GetType.Name, name)
     End Function
 
-    Public Function scalar(ByVal sql As String, Optional ByVal p As String = "") As Object
+    Public Shared Function scalar(ByVal sql As String, Optional ByVal p As String = "") As Object
         Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
         cmd.Parameters.AddWithValue("@p", p)
         cmd.Connection.Open()
@@ -35,7 +35,7 @@ Friend Module ContactDriver
     End Function
 
     ''' <summary>The contact list, shown and loaded, logged in as the cashier.</summary>
-    Public Function ContactList() As frmContactList
+    Public Shared Function ContactList() As frmContactList
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentAdminUUID & "") = "" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
@@ -46,7 +46,7 @@ Friend Module ContactDriver
     End Function
 
     ''' <summary>Waits while the contact list fills its grid on its worker thread (its wait form is up meanwhile).</summary>
-    Public Sub listIdle()
+    Public Shared Sub listIdle()
         Dim waitUntil As Date = Now.AddSeconds(60)
         Do
             Application.DoEvents()
@@ -56,7 +56,7 @@ Friend Module ContactDriver
     End Sub
 
     ''' <summary>The text of a message box (Mono's message box form keeps it in a field of its own).</summary>
-    Private Function messageText(ByVal f As Form) As String
+    Private Shared Function messageText(ByVal f As Form) As String
         Dim fi As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         If fi Is Nothing Then Return f.Text
         Return CStr(fi.GetValue(f))
@@ -67,7 +67,7 @@ Friend Module ContactDriver
     ''' cancelWhen matches its text) and its text kept in the list returned; any other form that comes up is handed once to
     ''' onForm, which drives it and closes it as a user would.
     ''' </summary>
-    Public Function WithDialogs(ByVal act As Action, Optional ByVal onForm As Action(Of Form) = Nothing,
+    Public Shared Function WithDialogs(ByVal act As Action, Optional ByVal onForm As Action(Of Form) = Nothing,
                                 Optional ByVal cancelWhen As String = Nothing) As List(Of String)
         Dim messages As New List(Of String)
         Dim failure As Exception = Nothing
@@ -118,13 +118,13 @@ Friend Module ContactDriver
     End Function
 
     ''' <summary>Clicks a menu item or button of a form by its name.</summary>
-    Public Sub click(ByVal frm As Object, ByVal name As String)
+    Public Shared Sub click(ByVal frm As Object, ByVal name As String)
         Dim o As Object = member(frm, name)
         If TypeOf o Is ToolStripItem Then CType(o, ToolStripItem).PerformClick() Else CType(o, Button).PerformClick()
     End Sub
 
     ''' <summary>Types a value into a row of a vertical grid (caption as shown) and presses Return, as a user does.</summary>
-    Public Sub typeInto(ByVal vgrid As Control, ByVal caption As String, ByVal value As String)
+    Public Shared Sub typeInto(ByVal vgrid As Control, ByVal caption As String, ByVal value As String)
         Dim dgv As DataGridView = vgrid.Controls.OfType(Of DataGridView)().First()
         ' The grid shows its rows once the form's pending layout has run.
         Dim waitUntil As Date = Now.AddSeconds(10)
@@ -142,7 +142,7 @@ Friend Module ContactDriver
         Application.DoEvents()
     End Sub
     ''' <summary>Contacts > New: the name and mobile typed with Return, one click on Save as new contact, OK: the contact is saved.</summary>
-    Public Function newContact(ByVal name As String, ByVal mobile As String) As List(Of String)
+    Public Shared Function newContact(ByVal name As String, ByVal mobile As String) As List(Of String)
         Dim list As frmContactList = ContactList()
         Dim msgs As New List(Of String)
         WithDialogs(Sub() click(list, "NewToolStripMenuItem"),
@@ -158,7 +158,7 @@ Friend Module ContactDriver
         listIdle()
         Return msgs
     End Function
-End Module
+End Class
 
 ''' <summary>G2: a new contact through Contacts > New (frmContactEdit4x), its name typed into the contact grid.</summary>
 <Collection("program")>
@@ -170,24 +170,24 @@ Public Class ContactEditTests
 
     <Fact>
     Public Sub newContactTypedWithReturnIsSavedWithOneClick()
-        Dim before As Integer = CInt(scalar("select count(*) from customer"))
-        newContact("Edit Test Alice", "0123456780")
-        Assert.Equal(before + 1, CInt(scalar("select count(*) from customer")))
-        Assert.Equal("0123456780", CStr(scalar("select office_no from customer where comname = @p", "Edit Test Alice")))
+        Dim before As Integer = CInt(ContactDriver.scalar("select count(*) from customer"))
+        ContactDriver.newContact("Edit Test Alice", "0123456780")
+        Assert.Equal(before + 1, CInt(ContactDriver.scalar("select count(*) from customer")))
+        Assert.Equal("0123456780", CStr(ContactDriver.scalar("select office_no from customer where comname = @p", "Edit Test Alice")))
         ' The list shows the new contact after the form closes.
-        Dim list As frmContactList = ContactList()
-        Assert.Contains(CType(member(list, "contactDT"), DataTable).Rows.Cast(Of DataRow)(), Function(r) CStr(r("comname")) = "Edit Test Alice")
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Assert.Contains(CType(ContactDriver.member(list, "contactDT"), DataTable).Rows.Cast(Of DataRow)(), Function(r) CStr(r("comname")) = "Edit Test Alice")
     End Sub
 
     <Fact>
     Public Sub aNewContactNeedsANameOfItsOwnAndAFullMobileNumber()
-        newContact("Edit Test Bob", "")
-        Dim before As Integer = CInt(scalar("select count(*) from customer"))
+        ContactDriver.newContact("Edit Test Bob", "")
+        Dim before As Integer = CInt(ContactDriver.scalar("select count(*) from customer"))
         ' No name, the same name again, a mobile number too short: each refused, nothing saved.
-        Assert.Equal({"Please enter a correct name"}, newContact("", ""))
-        Assert.Contains("Please insert a unique contact name, insert failed", newContact("Edit Test Bob", ""))
-        Assert.Contains(newContact("Edit Test Carol", "0123"), Function(m) m.StartsWith("Invalid mobile number"))
-        Assert.Equal(before, CInt(scalar("select count(*) from customer")))
+        Assert.Equal({"Please enter a correct name"}, ContactDriver.newContact("", ""))
+        Assert.Contains("Please insert a unique contact name, insert failed", ContactDriver.newContact("Edit Test Bob", ""))
+        Assert.Contains(ContactDriver.newContact("Edit Test Carol", "0123"), Function(m) m.StartsWith("Invalid mobile number"))
+        Assert.Equal(before, CInt(ContactDriver.scalar("select count(*) from customer")))
     End Sub
 End Class
 
@@ -201,26 +201,26 @@ Public Class ContactSetupTests
     ''' <summary>Setup > Debtor Terms: a term with its days is saved and listed; with no term typed New saves nothing.</summary>
     <Fact>
     Public Sub debtorTermIsSavedAndListedButNotWithoutItsName()
-        Dim list As frmContactList = ContactList()
-        Dim before As Integer = CInt(scalar("select count(*) from customerterms"))
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Dim before As Integer = CInt(ContactDriver.scalar("select count(*) from customerterms"))
         Dim listed As New List(Of String)
         Dim msgs As New List(Of String)
-        WithDialogs(Sub() click(list, "DebtorTermsToolStripMenuItem"),
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "DebtorTermsToolStripMenuItem"),
                     Sub(f)
                         If Not TypeOf f Is frmDebtorTerms Then Return
-                        msgs.AddRange(WithDialogs(Sub() click(f, "btnNew")))
-                        CType(member(f, "txtTerm"), Control).Text = "Setup Test Net 45"
-                        CType(member(f, "nuDays"), NumericUpDown).Value = 45
-                        msgs.AddRange(WithDialogs(Sub() click(f, "btnNew")))
-                        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvDebtorTerms"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnNew")))
+                        CType(ContactDriver.member(f, "txtTerm"), Control).Text = "Setup Test Net 45"
+                        CType(ContactDriver.member(f, "nuDays"), NumericUpDown).Value = 45
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnNew")))
+                        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(f, "gvDebtorTerms"), DevExpress.XtraGrid.Views.Grid.GridView)
                         For i As Integer = 0 To gv.RowCount - 1
                             If gv.GetDataRow(i) IsNot Nothing Then listed.Add(gv.GetDataRow(i)("verbal").ToString & "/" & gv.GetDataRow(i)("netdueday").ToString)
                         Next
                         f.Close()
                     End Sub)
         Assert.Equal({"Debtor term saved"}, msgs)
-        Assert.Equal(before + 1, CInt(scalar("select count(*) from customerterms")))
-        Assert.Equal(45, CInt(scalar("select netdueday from customerterms where verbal = @p", "Setup Test Net 45")))
+        Assert.Equal(before + 1, CInt(ContactDriver.scalar("select count(*) from customerterms")))
+        Assert.Equal(45, CInt(ContactDriver.scalar("select netdueday from customerterms where verbal = @p", "Setup Test Net 45")))
         Assert.Contains("Setup Test Net 45/45", listed)
     End Sub
 End Class
@@ -235,34 +235,34 @@ Public Class CommissionTests
     ''' <summary>Withdraw Commission for a contact: Add 30 then Deduct 12 leave 18, and the list shows both rows.</summary>
     <Fact>
     Public Sub pointsAddedAndDeductedAreListedAndLeaveTheBalance()
-        Dim list As frmContactList = ContactList()
-        newContact("Comm Test Dora", "")
-        Dim cust As String = CStr(scalar("select customeruuid from customer where comname = @p", "Comm Test Dora"))
+        Dim list As frmContactList = ContactDriver.ContactList()
+        ContactDriver.newContact("Comm Test Dora", "")
+        Dim cust As String = CStr(ContactDriver.scalar("select customeruuid from customer where comname = @p", "Comm Test Dora"))
         Dim msgs As New List(Of String)
         Dim balance As String = ""
-        WithDialogs(Sub() click(list, "WithdrawCommissionToolStripMenuItem"),
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "WithdrawCommissionToolStripMenuItem"),
                     Sub(f)
                         If Not TypeOf f Is frmCommAdjust3x Then Return
-                        CType(member(f, "cboContacts"), ComboBox).Text = "Comm Test Dora"
-                        CType(member(f, "txtAmount"), Control).Text = "30"
-                        msgs.AddRange(WithDialogs(Sub() click(f, "btnAdd")))
-                        CType(member(f, "txtAmount"), Control).Text = "12"
-                        msgs.AddRange(WithDialogs(Sub() click(f, "btnDeduct")))
+                        CType(ContactDriver.member(f, "cboContacts"), ComboBox).Text = "Comm Test Dora"
+                        CType(ContactDriver.member(f, "txtAmount"), Control).Text = "30"
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnAdd")))
+                        CType(ContactDriver.member(f, "txtAmount"), Control).Text = "12"
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnDeduct")))
                         ' No amount: Add does nothing.
-                        CType(member(f, "txtAmount"), Control).Text = ""
-                        msgs.AddRange(WithDialogs(Sub() click(f, "btnAdd")))
-                        balance = CType(member(f, "txtBalance"), Control).Text
+                        CType(ContactDriver.member(f, "txtAmount"), Control).Text = ""
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnAdd")))
+                        balance = CType(ContactDriver.member(f, "txtBalance"), Control).Text
                         f.Close()
                     End Sub)
         Assert.Equal({"30 added to customer Comm Test Dora", "12 deducted from customer Comm Test Dora"}, msgs)
-        Assert.Equal(18.0, CDbl(scalar("select sum(amount_given) from affiliate_commission_history where receiver_uuid = @p", cust)))
+        Assert.Equal(18.0, CDbl(ContactDriver.scalar("select sum(amount_given) from affiliate_commission_history where receiver_uuid = @p", cust)))
         Assert.Equal(18.0, CDbl(balance))
 
         Dim rows As New List(Of String)
-        WithDialogs(Sub() click(list, "CommissionListToolStripMenuItem"),
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "CommissionListToolStripMenuItem"),
                     Sub(f)
                         If Not TypeOf f Is frmCommList3x Then Return
-                        For Each r As DataGridViewRow In CType(member(f, "dgwCommList"), DataGridView).Rows
+                        For Each r As DataGridViewRow In CType(ContactDriver.member(f, "dgwCommList"), DataGridView).Rows
                             If Not r.IsNewRow AndAlso CStr(r.Cells(0).Value) = "Comm Test Dora" Then rows.Add(CStr(r.Cells(3).Value))
                         Next
                         f.Close()
