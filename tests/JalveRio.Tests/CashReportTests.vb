@@ -86,6 +86,11 @@ Public Class CashReportTests
             t.Start()
             Try
                 menu()
+                ' A form the menu shows without waiting for it is answered while the steps last.
+                While nextStep < steps.Count And Now < deadline
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                End While
             Finally
                 t.Stop()
             End Try
@@ -412,5 +417,40 @@ Public Class CashReportTests
         script.Run(Sub() closeShift.PerformClick())
         Assert.Equal("Close Shift Summary Report", title)
         Assert.Equal(notices + 1, CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier")))
+    End Sub
+
+    ''' <summary>
+    ''' D5: Receipts > Report Designer > List lists the report layouts (.repx) of the install; Open Report on the chart of
+    ''' account layout, Preview: the report is filled from the program's database (its account types) and written as PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub reportLayoutFromTheListIsPreviewedWithItsData()
+        Dim previews As String = IO.Path.Combine(IO.Path.GetTempPath(), "xreports-preview")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(previews), IO.Directory.GetFiles(previews), New String() {}))
+        Dim script As New DialogScript
+        script.On("frmReportDevList", Sub(f)
+                                          Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                          gv.ClearSelection()
+                                          For i As Integer = 0 To gv.RowCount - 1
+                                              If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("xreports")).EndsWith("chart of account.repx") Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                          Next
+                                          CType(member(f, "btnOpenReport"), Button).PerformClick()
+                                      End Sub, Function(f) CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0) _
+              .On("frmReportOption", Sub(f)
+                                         CType(member(f, "btnPreview"), IButtonControl).PerformClick()
+                                         f.Close()
+                                     End Sub) _
+              .On("frmReportDevList", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "ListToolStripMenuItem1"), ToolStripMenuItem).PerformClick())
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType.Name = "PrintPreviewFormEx" Then f.Close()
+        Next
+        Dim pdf As String = IO.Directory.GetFiles(previews, "*.pdf").FirstOrDefault(Function(x) Not before.Contains(x))
+        Assert.NotNull(pdf)
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Dim accountType As String = CStr(scalar("select min(acctypename) from acctype"))
+        Assert.Contains(accountType, text)
     End Sub
 End Class
