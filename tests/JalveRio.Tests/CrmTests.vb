@@ -440,3 +440,42 @@ Public Class CrmTaskTests
         Assert.Contains(shown, Function(s) s.Contains("Follow up overdue invoice"))
     End Sub
 End Class
+
+<Collection("program")>
+Public Class DocScanTests
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub scannedPicturesInTheFolderAreReadByOcr()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "docscan_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        For Each t As String() In {New String() {"bill1.png", "INVOICE 4711"}, New String() {"bill2.png", "RECEIPT 0815"}}
+            Using bmp As New Bitmap(900, 200)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    g.Clear(Color.White)
+                    g.DrawString(t(1), New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold), Brushes.Black, 20, 50)
+                End Using
+                bmp.Save(IO.Path.Combine(dir, t(0)), Imaging.ImageFormat.Png)
+            End Using
+        Next
+        ' The contact list's Scan Document menu shows the form's default instance.
+        Dim ds As Form = TryStart.DefaultForm("frmDocScan")
+        ds.Show()
+        Try
+            ctl(ds, "txtScannedFolder").Text = dir
+            click(ds, "btnRefresh")
+            click(ds, "btnGetInfo")
+            Dim excerpt As String = ctl(ds, "txtExcerpt").Text
+            Assert.Contains("INVOICE 4711", excerpt)
+            Assert.Contains("RECEIPT 0815", excerpt)
+            Dim found As List(Of String) = rowsOf(member(ds, "gcResult"))
+            Assert.Equal(2, found.Count)
+            Assert.Contains(found, Function(s) s.StartsWith(IO.Path.Combine(dir, "bill1.png")) AndAlso s.Contains("INVOICE 4711"))
+        Finally
+            ds.Close()
+        End Try
+    End Sub
+End Class
