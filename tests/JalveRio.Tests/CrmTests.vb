@@ -181,6 +181,18 @@ Public Module CrmDrive
         Return rows
     End Function
 
+    Public Function rowsOfSql(ByVal sql As String, ParamArray values() As Object) As List(Of String)
+        Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
+        For i As Integer = 0 To values.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, values(i))
+        Next
+        cmd.CommandText = sql
+        Dim dt As New DataTable
+        Dim da As New SqlClient.SqlDataAdapter(cmd)
+        da.Fill(dt)
+        Return dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(x) x.ToString))).ToList()
+    End Function
+
     Public Sub closePreviews()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.GetType.Name.StartsWith("PrintPreview") Then f.Close()
@@ -477,5 +489,46 @@ Public Class DocScanTests
         Finally
             ds.Close()
         End Try
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class SmsTests
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub bulkSmsIsRefusedEmptyAndItsCampaignKeptWhenTheGatewayIsOut()
+        Dim sms As Form = TryStart.DefaultForm("frmiSMS3x")
+        Dim campaigns As Integer = CInt(scalar("select count(*) from sms_campaign"))
+        Using a As New Answers
+            a.Ok() _
+             .When(Function(f) f Is sms, Sub(f)
+                                             ctl(f, "txtMsg").Text = ""
+                                             ctl(f, "txtPhoneNo").Text = "60123456789"
+                                             click(f, "txtSend")
+                                         End Sub).Ok() _
+             .When(Function(f) f Is sms, Sub(f)
+                                             ctl(f, "txtCampaign").Text = "Year end"
+                                             ctl(f, "txtPhoneNo").Text = "60123456789,60198765432"
+                                             ctl(f, "txtMsg").Text = "Year end sale 10 percent off"
+                                             click(f, "txtSend")
+                                         End Sub).Ok().Ok() _
+             .When(Function(f) f Is sms AndAlso Not ctl(f, "txtSend").Enabled, Sub(f)
+                                                                                   Threading.Thread.Sleep(3000)
+                                                                                   f.Close()
+                                                                               End Sub)
+            sms.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Message is empty", a.Said(1).Trim())
+        End Using
+        Assert.Equal(campaigns + 1, CInt(scalar("select count(*) from sms_campaign")))
+        Dim campaign As String = CStr(scalar("select sms_campaign_uuid from sms_campaign where sms_campaign_title = 'Year end'"))
+        Assert.Equal("Year end sale 10 percent off", CStr(scalar("select messages from sms_campaign where sms_campaign_uuid = @p0", campaign)))
+        ' Each number gets its message built; the gateway is an outside host, so none is marked sent.
+        Dim dtl As List(Of String) = rowsOfSql("select phone_no, msg, sent_status from sms_campaign_dtl where sms_campaign_uuid = @p0 order by phone_no", campaign)
+        Assert.Equal({"60123456789|Year end sale 10 percent off|0", "60198765432|Year end sale 10 percent off|0"}, dtl.ToArray())
     End Sub
 End Class
