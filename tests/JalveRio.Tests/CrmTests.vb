@@ -4,23 +4,23 @@ Imports JalveRio
 
 ' Quotations, appointments, CRM, messages, pets, vehicles, job sheets and calls (issue 24): each job's form opened as
 ' its menu opens it, driven through its controls, the result read back from the database or the printed document.
-Public Module CrmDrive
-    Public Function member(ByVal o As Object, ByVal name As String) As Object
+Public MustInherit Class CrmDrive
+    Public Shared Function member(ByVal o As Object, ByVal name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
         If pr IsNot Nothing Then Return pr.GetValue(o, Nothing)
         Return o.GetType.GetField(name, flags).GetValue(o)
     End Function
 
-    Public Function ctl(ByVal o As Object, ByVal name As String) As Control
+    Public Shared Function ctl(ByVal o As Object, ByVal name As String) As Control
         Return CType(member(o, name), Control)
     End Function
 
-    Public Sub click(ByVal o As Object, ByVal name As String)
+    Public Shared Sub click(ByVal o As Object, ByVal name As String)
         CType(member(o, name), Button).PerformClick()
     End Sub
 
-    Public Function scalar(ByVal sql As String, ParamArray values() As Object) As Object
+    Public Shared Function scalar(ByVal sql As String, ParamArray values() As Object) As Object
         Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
         For i As Integer = 0 To values.Length - 1
             cmd.Parameters.AddWithValue("@p" & i, values(i))
@@ -35,7 +35,7 @@ Public Module CrmDrive
     End Function
 
     ''' <summary>Raises a grid view's Click (or another of its Raise... events) as a click on its focused row does.</summary>
-    Public Sub raiseView(ByVal view As Object, ByVal what As String)
+    Public Shared Sub raiseView(ByVal view As Object, ByVal what As String)
         Dim m As MethodInfo = view.GetType.GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
         m.Invoke(view, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
     End Sub
@@ -136,7 +136,7 @@ Public Module CrmDrive
         End Sub
     End Class
 
-    Public Sub newItem(ByVal name As String, ByVal code As String, ByVal price As String)
+    Public Shared Sub newItem(ByVal name As String, ByVal code As String, ByVal price As String)
         Dim it As New clsInventory3x.item
         For Each fi As FieldInfo In it.GetType.GetFields()
             If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
@@ -149,13 +149,13 @@ Public Module CrmDrive
     End Sub
 
     ''' <summary>The newest preview PDF whose name starts so (the report stand-in writes them under $TMPDIR/xreports-preview).</summary>
-    Public Function newestPreview(ByVal start As String) As String
+    Public Shared Function newestPreview(ByVal start As String) As String
         Dim dir As New IO.DirectoryInfo(IO.Path.Combine(IO.Path.GetTempPath(), "xreports-preview"))
         Dim f As IO.FileInfo = dir.GetFiles(start & "*.pdf").OrderByDescending(Function(x) x.LastWriteTimeUtc).First()
         Return f.FullName
     End Function
 
-    Public Function pdfText(ByVal path As String) As String
+    Public Shared Function pdfText(ByVal path As String) As String
         Dim psi As New ProcessStartInfo("pdftotext", "-layout """ & path & """ -")
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
@@ -167,7 +167,7 @@ Public Module CrmDrive
     End Function
 
     ''' <summary>The rows a grid shows, each as its values joined by "|".</summary>
-    Public Function rowsOf(ByVal grid As Object) As List(Of String)
+    Public Shared Function rowsOf(ByVal grid As Object) As List(Of String)
         Dim src As Object = CType(grid, DevExpress.XtraGrid.GridControl).DataSource
         Dim rows As New List(Of String)
         Dim dt As DataTable = TryCast(src, DataTable)
@@ -181,7 +181,7 @@ Public Module CrmDrive
         Return rows
     End Function
 
-    Public Function rowsOfSql(ByVal sql As String, ParamArray values() As Object) As List(Of String)
+    Public Shared Function rowsOfSql(ByVal sql As String, ParamArray values() As Object) As List(Of String)
         Dim cmd As SqlClient.SqlCommand = modGlobals.getCmd()
         For i As Integer = 0 To values.Length - 1
             cmd.Parameters.AddWithValue("@p" & i, values(i))
@@ -193,23 +193,24 @@ Public Module CrmDrive
         Return dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Select(Function(x) x.ToString))).ToList()
     End Function
 
-    Public Sub closePreviews()
+    Public Shared Sub closePreviews()
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If f.GetType.Name.StartsWith("PrintPreview") Then f.Close()
         Next
     End Sub
 
-    Public Sub loginCashier()
+    Public Shared Sub loginCashier()
         If modGlobals.WELSALIX3x IsNot Nothing Then modGlobals.WELSALIX3x.clearUser()
         Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If TypeOf f Is frmPOS25x Then f.Hide()
         Next
     End Sub
-End Module
+End Class
 
 <Collection("program")>
 Public Class QuotationTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
@@ -279,6 +280,7 @@ End Class
 
 <Collection("program")>
 Public Class VehicleAndPetTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
@@ -329,22 +331,60 @@ Public Class VehicleAndPetTests
         Assert.Contains(shown, Function(s) s.Contains("ABC 77"))
     End Sub
 
+    ''' <summary>Fills and saves the new pet form, as the till's New Pet menu opens it.</summary>
+    Private Shared Sub newPet(ByVal name As String, ByVal kind As String)
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmPetNew, Sub(f)
+                                                         ctl(f, "txtName").Text = name
+                                                         ctl(f, "cboType").Text = kind
+                                                         CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                     End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmPetNew AndAlso f.Visible, Sub(f) f.Close())
+            TryStart.DefaultForm("frmPetNew").ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Pet saved", a.Said(0).Trim())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub petJobSheetNeedsAPetIsSavedAndPrinted()
+        newPet("Rex", "Dog")
+        Dim js As frmPetJobSheet = CType(TryStart.DefaultForm("frmPetJobSheet"), frmPetJobSheet)
+        js.selectedpetjobuuid = ""
+        Using a As New Answers
+            ' The job sheet list's New: Save As with no pet, then the pet picked from the pet list.
+            a.When(Function(f) f Is js, Sub(f) CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is js, Sub(f) click(f, "btnLoadPet")) _
+             .When(Function(f) TypeOf f Is frmPetList, Sub(f)
+                                                          Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvPet"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                          For i As Integer = 0 To gv.RowCount - 1
+                                                              If CStr(gv.GetRowCellValue(i, "name") & "") = "Rex" Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                                          Next
+                                                          CType(member(f, "ToolStripButton2"), ToolStripItem).PerformClick()
+                                                      End Sub) _
+             .When(Function(f) f Is js, Sub(f)
+                                           ctl(f, "txtRemark").Text = "Ear cleaning, nails"
+                                           CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is js, Sub(f) CType(member(f, "tsBtnPrint"), ToolStripItem).PerformClick()) _
+             .When(Function(f) f.GetType.Name.StartsWith("PrintPreview"), Sub(f) f.Hide()) _
+             .When(Function(f) f Is js, Sub(f) f.Close())
+            js.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Contains("Please select a pet.", a.Said(0))
+            Assert.Contains("Pet job sheet saved.", a.Said(1))
+        End Using
+        Dim petuuid As String = CStr(scalar("select petuuid from pet where name = 'Rex'"))
+        Assert.Equal(1, CInt(scalar("select count(*) from pet_jobsheet where petuuid = @p0", petuuid)))
+        Assert.Contains("Rex", pdfText(newestPreview("petJobSheet")))
+        closePreviews()
+    End Sub
+
     <Fact>
     Public Sub newPetsAreSavedAndListed()
-        For Each p As String() In {New String() {"Milo", "Dog"}, New String() {"Luna", "Cat"}}
-            Dim name As String = p(0), kind As String = p(1)
-            Using a As New Answers
-                a.When(Function(f) TypeOf f Is frmPetNew, Sub(f)
-                                                             ctl(f, "txtName").Text = name
-                                                             ctl(f, "cboType").Text = kind
-                                                             CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
-                                                         End Sub).Ok() _
-                 .When(Function(f) TypeOf f Is frmPetNew AndAlso f.Visible, Sub(f) f.Close())
-                TryStart.DefaultForm("frmPetNew").ShowDialog()
-                Assert.Empty(a.Errors)
-                Assert.Equal("Pet saved", a.Said(0).Trim())
-            End Using
-        Next
+        newPet("Milo", "Dog")
+        newPet("Luna", "Cat")
         Assert.Equal("Cat", CStr(scalar("select type from pet where name = 'Luna'")))
 
         Dim list As Form = TryStart.DefaultForm("frmPetList")
@@ -364,6 +404,7 @@ End Class
 
 <Collection("program")>
 Public Class AppointmentTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
@@ -406,6 +447,7 @@ End Class
 
 <Collection("program")>
 Public Class CrmTaskTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
@@ -455,6 +497,7 @@ End Class
 
 <Collection("program")>
 Public Class DocScanTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
@@ -494,6 +537,7 @@ End Class
 
 <Collection("program")>
 Public Class SmsTests
+    Inherits CrmDrive
 
     Public Sub New(ByVal start As StartFixture)
         loginCashier()
