@@ -86,6 +86,11 @@ Public Class CashReportTests
             t.Start()
             Try
                 menu()
+                ' A form the menu shows without waiting for it is answered while the steps last.
+                While nextStep < steps.Count And Now < deadline
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                End While
             Finally
                 t.Stop()
             End Try
@@ -380,5 +385,72 @@ Public Class CashReportTests
         Assert.Equal("1", CStr(scalar("select void from pos where transno = @v", receiptNo) & ""))
         Assert.Equal("wrong order", CStr(scalar("select void_reason from pos where transno = @v", receiptNo) & ""))
         Assert.Equal("Void", CStr(scalar("select status from pos where transno = @v", receiptNo) & ""))
+    End Sub
+
+    ''' <summary>
+    ''' C3: the petty cash settings (Enable Close Shift Button, Save) enable Petty Cash > Close Shift when the till checks
+    ''' its buttons; Close Shift (no receipt left unpaid) writes the close-shift notice and opens the close shift summary's
+    ''' report options.
+    ''' </summary>
+    <Fact>
+    Public Sub closeShiftEnabledInTheSettingsWritesItsNotice()
+        Dim setting As New DialogScript
+        setting.On("frmPosSettingPettyCash", Sub(f)
+                                                 CType(member(f, "chkEnableBtnCloseShift"), CheckBox).Checked = True
+                                                 CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                 If f.Visible Then f.Close()
+                                             End Sub)
+        setting.Run(Sub() TryStart.DefaultForm("frmPosSettingPettyCash").ShowDialog())
+        Assert.True(modGlobals.WELSALIXAdmin3x.varEnableBtnCloseShift)
+        ' The till checks its buttons against the settings when it starts; it stays open here, so its check is run.
+        pos.checkBtn()
+        Dim closeShift As ToolStripMenuItem = CType(member(pos, "CloseShiftToolStripMenuItem"), ToolStripMenuItem)
+        Assert.True(closeShift.Enabled)
+
+        Dim notices As Integer = CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier"))
+        Dim title As String = ""
+        Dim script As New DialogScript
+        script.On("frmReportOption", Sub(f)
+                                         title = CType(member(f, "lblReportTitle"), Label).Text
+                                         f.Close()
+                                     End Sub)
+        script.Run(Sub() closeShift.PerformClick())
+        Assert.Equal("Close Shift Summary Report", title)
+        Assert.Equal(notices + 1, CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier")))
+    End Sub
+
+    ''' <summary>
+    ''' D5: Receipts > Report Designer > List lists the report layouts (.repx) of the install; Open Report on the chart of
+    ''' account layout, Preview: the report is filled from the program's database (its account types) and written as PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub reportLayoutFromTheListIsPreviewedWithItsData()
+        Dim previews As String = IO.Path.Combine(IO.Path.GetTempPath(), "xreports-preview")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(previews), IO.Directory.GetFiles(previews), New String() {}))
+        Dim script As New DialogScript
+        script.On("frmReportDevList", Sub(f)
+                                          Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                          gv.ClearSelection()
+                                          For i As Integer = 0 To gv.RowCount - 1
+                                              If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("xreports")).EndsWith("chart of account.repx") Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                          Next
+                                          CType(member(f, "btnOpenReport"), Button).PerformClick()
+                                      End Sub, Function(f) CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0) _
+              .On("frmReportOption", Sub(f)
+                                         CType(member(f, "btnPreview"), IButtonControl).PerformClick()
+                                         f.Close()
+                                     End Sub) _
+              .On("frmReportDevList", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "ListToolStripMenuItem1"), ToolStripMenuItem).PerformClick())
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType.Name = "PrintPreviewFormEx" Then f.Close()
+        Next
+        Dim pdf As String = IO.Directory.GetFiles(previews, "*.pdf").FirstOrDefault(Function(x) Not before.Contains(x))
+        Assert.NotNull(pdf)
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Dim accountType As String = CStr(scalar("select min(acctypename) from acctype"))
+        Assert.Contains(accountType, text)
     End Sub
 End Class
