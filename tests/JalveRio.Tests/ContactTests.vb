@@ -272,3 +272,55 @@ Public Class CommissionTests
         Assert.Contains("Adjust", rows)
     End Sub
 End Class
+
+''' <summary>G10: a customer's items stored in a locker (frmContact_locker3x, opened past its module check as the try launcher opens it).</summary>
+<Collection("program")>
+Public Class LockerTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>An item of the inventory, made through the program's inventory class (the inventory forms are another area's).</summary>
+    Private Shared Function newItem(ByVal name As String, ByVal code As String) As String
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = name : it.mfgcode = code : it.price = "5" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "pcs" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("pcs")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+        Return CStr(ContactDriver.scalar("select itemuuid from inventoryitem where mfgcode = @p", code))
+    End Function
+
+    ''' <summary>Insert with no item chosen is refused; two of an item stored for the contact are saved and counted on its row.</summary>
+    <Fact>
+    Public Sub itemsStoredForAContactAreSavedAndCounted()
+        ContactDriver.ContactList()
+        ContactDriver.newContact("Locker Test Eve", "")
+        Dim cust As String = CStr(ContactDriver.scalar("select customeruuid from customer where comname = @p", "Locker Test Eve"))
+        Dim item As String = newItem("Locker Umbrella", "LK-UMB-1")
+        Dim locker As Form = TryStart.DefaultForm("frmContact_locker3x")
+        Dim msgs As New List(Of String)
+        Dim count As String = ""
+        ContactDriver.WithDialogs(Sub() locker.ShowDialog(),
+                    Sub(f)
+                        If f IsNot locker Then Return
+                        Application.DoEvents()
+                        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(f, "gvContact"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        For i As Integer = 0 To gv.RowCount - 1
+                            If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("comname")) = "Locker Test Eve" Then gv.FocusedRowHandle = i
+                        Next
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnInsert")))
+                        CType(ContactDriver.member(f, "cboItemIn"), ComboBox).SelectedValue = item
+                        CType(ContactDriver.member(f, "nuInQty"), DevExpress.XtraEditors.SpinEdit).Value = 2
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "btnInsert")))
+                        count = gv.GetDataRow(gv.FocusedRowHandle)("itemcount").ToString
+                        f.Close()
+                    End Sub)
+        Assert.Equal("Please select an item", msgs(0))
+        Assert.Equal(2.0, CDbl(ContactDriver.scalar("select sum(qty) from customer_locker where customeruuid = @p", cust)))
+        Assert.Equal(2.0, CDbl(count))
+    End Sub
+End Class
