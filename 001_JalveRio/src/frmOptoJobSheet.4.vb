@@ -153,6 +153,9 @@ Partial Public Class frmOptoJobSheet
         ' customeruuid is read after the modal search dialog closes. An empty value leaves the
         ' history list unchanged.
         If customeruuid <> "" Then
+            ' The customer picked becomes the sheet's customer, as Load takes it from the job list.
+            txtCustomerName.Text = customerName
+            txtCustomerName.Tag = customeruuid
             populatePHList(customeruuid)
         End If
     End Sub

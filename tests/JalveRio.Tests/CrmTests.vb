@@ -576,3 +576,47 @@ Public Class SmsTests
         Assert.Equal({"60123456789|Year end sale 10 percent off|0", "60198765432|Year end sale 10 percent off|0"}, dtl.ToArray())
     End Sub
 End Class
+
+<Collection("program")>
+Public Class OptoJobSheetTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub optoJobSheetNeedsACustomerIsSavedWithItsPrescriptionAndPrinted()
+        ContactDriver.newContact("Siti Optic", "60123334444")
+        Dim js As frmOptoJobSheet = CType(TryStart.DefaultForm("frmOptoJobSheet"), frmOptoJobSheet)
+        Using a As New Answers
+            ' The job sheet list's New: Save As with no customer, then the customer loaded through the contact search.
+            a.When(Function(f) f Is js, Sub(f) CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is js, Sub(f) click(f, "btnLoadCustomer")) _
+             .When(Function(f) TypeOf f Is frmSearchCustomer3x, Sub(f)
+                                                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvCustomer"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                                   For i As Integer = 0 To gv.RowCount - 1
+                                                                       If CStr(gv.GetRowCellValue(i, "comname") & "") = "Siti Optic" Then gv.FocusedRowHandle = i
+                                                                   Next
+                                                                   click(f, "btnSelect")
+                                                               End Sub) _
+             .When(Function(f) f Is js, Sub(f)
+                                           ctl(f, "txtFrame").Text = "Titan 52"
+                                           ctl(f, "txtRSPH").Text = "-1.25"
+                                           ctl(f, "txtLSPH").Text = "-1.50"
+                                           CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is js, Sub(f) CType(member(f, "PrintToolStripMenuItem"), ToolStripItem).PerformClick()) _
+             .When(Function(f) f.GetType.Name.StartsWith("PrintPreview"), Sub(f) f.Hide()) _
+             .When(Function(f) f Is js, Sub(f) f.Close())
+            js.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("Please select a customer", a.Said(0).Trim())
+            Assert.Equal("Job sheet saved", a.Said(1).Trim())
+        End Using
+        Assert.Equal("Titan 52", CStr(scalar("select j.frame from jobsheet_opto j join customer c on c.customeruuid = j.customeruuid where c.comname = 'Siti Optic'")))
+        Assert.Contains("Titan 52", pdfText(newestPreview("OptoJobSheetSingle")))
+        closePreviews()
+    End Sub
+End Class
