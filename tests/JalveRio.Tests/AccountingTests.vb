@@ -249,8 +249,8 @@ Public Class AccountingTests
 
     ''' <summary>
     ''' H8: Receivables > Invoice > New Invoice: an item picked in the item lookup makes one line; its quantity changed
-    ''' in the grid (2 x 150) keeps one line and recomputes it; Save as New Invoice saves the invoice for the customer
-    ''' with its line and total.
+    ''' in the grid (2 x 150) keeps one line and recomputes it, and passing through the new-item row adds none; Save as
+    ''' New Invoice saves the invoice for the customer with its line.
     ''' </summary>
     <Fact>
     Public Sub invoiceLineEditedInTheGridIsSavedAsOneLine()
@@ -289,6 +289,12 @@ Public Class AccountingTests
             Assert.Equal(1, dt.Rows.Count)
             Assert.Equal(2.0, CDbl(dt.Rows(0)("quantity")))
             Assert.Equal(300.0, CDbl(dt.Rows(0)("subtotal")))
+            ' Passing through the new-item row without typing adds no line.
+            dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(qcol)
+            Application.DoEvents()
+            dgv.CurrentCell = dgv.Rows(0).Cells(qcol)
+            Application.DoEvents()
+            Assert.Equal(1, dt.Rows.Count)
 
             CType(member(inv, "txtCustomer"), Control).Tag = custuuid
             CType(member(inv, "txtCustomer"), Control).Text = "JT Customer"

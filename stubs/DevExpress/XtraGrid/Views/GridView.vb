@@ -32,6 +32,23 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             Return MyBase.ProcessDialogKey(keyData)
         End Function
+
+        Private m_addingRow As Boolean
+
+        ''' <summary>
+        ''' Entering the new row starts one row. WinForms' grid here starts it (AddNew), the source's position moves to it,
+        ''' and the grid enters its new row again and starts a second, committing the first one empty (a blank row above
+        ''' the one typed into): the nested start is skipped.
+        ''' </summary>
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            If m_addingRow Then Return
+            m_addingRow = True
+            Try
+                MyBase.OnUserAddedRow(e)
+            Finally
+                m_addingRow = False
+            End Try
+        End Sub
     End Class
 
     Public Class GridView
