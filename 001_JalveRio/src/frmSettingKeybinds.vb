@@ -42,6 +42,8 @@ Public Class frmSettingKeybinds
         ' set". Entries beyond the last function are ignored.
         Dim aryKeyBinds As String() = Split(WELSALIXAdmin3x.varKeyBindings, ",")
 
+        ' Mono's grid raises CellValueChanged while a row is added; the handler waits for the rows.
+        populatingStocks = True
         For i As Integer = 0 To str.Length - 1
             Dim row As String()
             Dim keyBind As String = ""
@@ -53,6 +55,7 @@ Public Class frmSettingKeybinds
             row = New String() {str(i), keyBind}
             dgwKeyBindings.Rows.Add(row)
         Next
+        populatingStocks = False
 
     End Sub
 
@@ -228,6 +231,7 @@ Public Class frmSettingKeybinds
     ''' keeps the reserved keys out.
     ''' </summary>
     Private Sub dgwKeyBindings_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgwKeyBindings.CellValueChanged
+        If populatingStocks Then Exit Sub
         If dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = "" And dgwKeyBindings.CurrentCellAddress.X = 1 Then
             dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = "Not set"
         ElseIf dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value <> "Not set" Then
