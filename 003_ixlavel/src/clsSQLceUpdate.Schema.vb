@@ -914,7 +914,7 @@ Partial Public Class clsSQLceUpdate
             "comm_sales_range_days int|companyid int|created_by int|created_on datetime|delta_commission float|enable_member_discount int|" &
             "entitle_comm int|include_owner int|level_up_min_direct_member int|level_up_sales_range nvarchar(15)|level_up_sales_range_days int|" &
             "limit_prepaid_each_trans float|limit_prepaid_each_trans_type nvarchar(50)|limit_prepaid_limit_day float|max_commission float|" &
-            "max_commission_range nvarchar(20)|max_commission_range_days int|max_withdrawable float|member_discount_amount float|" &
+            "max_commission_range nvarchar(20)|max_commission_range_days int|max_withdrawable float|mem_login int|member_discount_amount float|" &
             "member_discount_type nvarchar(40)|member_minimun_purchase float|member_sales_sum_range nvarchar(50)|member_today_sales_sum int|" &
             "membership_category_id int|membership_category_uuid|min_comm_avail float|min_group_members int|min_group_sales float|" &
             "min_personal_sales float|min_personal_sales_level float|min_personal_sales_range nvarchar(20)|min_personal_sales_range_days int|" &
