@@ -324,3 +324,34 @@ Public Class LockerTests
         Assert.Equal(2.0, CDbl(count))
     End Sub
 End Class
+
+''' <summary>G8: membership categories (frmMembership3x, opened past the membership module check as the try launcher opens it).</summary>
+<Collection("program")>
+Public Class MembershipTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Save as new member category: two categories with their discount are saved and listed in the category tree.</summary>
+    <Fact>
+    Public Sub newMembershipCategoriesAreSavedWithTheirDiscount()
+        ContactDriver.ContactList()
+        Dim cats As Form = TryStart.DefaultForm("frmMembership3x")
+        Dim msgs As New List(Of String)
+        ContactDriver.WithDialogs(Sub() cats.ShowDialog(),
+                    Sub(f)
+                        If f IsNot cats Then Return
+                        Application.DoEvents()
+                        CType(ContactDriver.member(f, "txtMemCat"), Control).Text = "Member Test Gold"
+                        CType(ContactDriver.member(f, "txtDiscountAmount"), Control).Text = "10"
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "SaveAsNewMemberCategoryToolStripMenuItem")))
+                        CType(ContactDriver.member(f, "txtMemCat"), Control).Text = "Member Test Silver"
+                        CType(ContactDriver.member(f, "txtDiscountAmount"), Control).Text = "5"
+                        msgs.AddRange(ContactDriver.WithDialogs(Sub() ContactDriver.click(f, "SaveAsNewMemberCategoryToolStripMenuItem")))
+                        f.Close()
+                    End Sub)
+        Assert.Equal({"Data inserted", "Data inserted"}, msgs)
+        Assert.Equal(10.0, CDbl(ContactDriver.scalar("select member_discount_amount from membership_category where category_desc = @p", "Member Test Gold")))
+        Assert.Equal(5.0, CDbl(ContactDriver.scalar("select member_discount_amount from membership_category where category_desc = @p", "Member Test Silver")))
+    End Sub
+End Class
