@@ -292,6 +292,11 @@ Public Module TryStart
 
     ''' <summary>Logs in through frmLogin4x's own login (its location list and login button), past the licence gate.</summary>
     Public Function Login(ByVal loginForm As JalveRio.frmLogin4x, ByVal usercode As String, ByVal password As String) As Boolean
+        ' A till an earlier login left open is closed first, as its logout does, so that this login's till loads its
+        ' start-up caches for the session the login makes.
+        For Each f As JalveRio.frmPOS25x In Application.OpenForms.OfType(Of JalveRio.frmPOS25x)().ToList()
+            f.Close()
+        Next
         loginForm.loadLogin()
         loginForm.txtUserName.Text = usercode
         loginForm.txtPassword.Text = password
