@@ -277,6 +277,65 @@ Public Class HrAttendanceTests
         Assert.Equal("nurul", modGlobals.WELSALIX3x.currentUsername)
         Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
     End Sub
+
+    ''' <summary>
+    ''' The attendance clock's settings on a new copy: the form opens at the program's defaults (type buttons 103 x 80,
+    ''' font 10); attendance capture without its types is refused, and a change saved there is the setting the type
+    ''' dialog then uses.
+    ''' </summary>
+    <Fact>
+    Public Sub clockSettingsOpenAtTheDefaultsAndSave()
+        Dim width As Integer = modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth
+        Dim frm As New frmAttendanceClockSetting
+        frm.Show()
+        Try
+            Dim nuWidth As NumericUpDown = CType(member(frm, "nuAttendanceBtnWidth"), NumericUpDown)
+            Assert.Equal(CDec(width), nuWidth.Value)
+            Assert.Equal(10D, CType(member(frm, "nuAttendanceBtnFontSize"), NumericUpDown).Value)
+            nuWidth.Value = 150
+            CType(member(frm, "cboCheckInPOS"), ComboBox).Text = "Username Only"
+            ' Attendance capture (on by default) wants its check-in and check-out types: refused while none is picked.
+            Dim save As ToolStripButton = CType(member(frm, "tsBtnSave"), ToolStripButton)
+            CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = True
+            Dim said As List(Of String) = answering(Sub() save.PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("checkin type or check out type cannot be empty"))
+            CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = False
+            said = answering(Sub() save.PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("Setting saved"))
+            Assert.Equal(150, modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth)
+        Finally
+            frm.Close()
+            modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth = width
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fingerprint enrolment from the employee list with no reader attached: the dialog opens on the focused user, and
+    ''' Save with no print captured stores nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub fingerprintEnrolWithNoReaderSavesNothing()
+        Dim adminuuid As String = CStr(scalar("select adminuuid from admin where usercode = @p0", "cashier"))
+        Dim prints As Integer = CInt(scalar("select count(*) from fingerprint where adminuuid = @p0", adminuuid))
+        Dim list As New frmEmployeeList3x
+        list.Show()
+        Dim name As String = Nothing
+        Try
+            focusUser(list, "cashier")
+            answering(Sub() CType(member(list, "tsBtnFPEnroll"), ToolStripButton).PerformClick(),
+                      Function(f As Form)
+                          If Not TypeOf f Is frmFPenroll Then Return False
+                          name = CType(member(f, "txtEmployeeName"), TextBox).Text
+                          CType(member(f, "btnSave"), Button).PerformClick()
+                          f.Close()
+                          Return True
+                      End Function)
+        Finally
+            list.Close()
+        End Try
+        Assert.Equal("cashier", name)
+        Assert.Equal(prints, CInt(scalar("select count(*) from fingerprint where adminuuid = @p0", adminuuid)))
+    End Sub
 End Class
 
 ''' <summary>
