@@ -21,7 +21,9 @@ Public Class frmSSH
                 ssh.Close()
             Catch e2 As Exception
                 MsgBox("Failed to connect to server with the information provided")
+                ' The form closes here: the extension download below would fail on the same host.
                 Me.Close()
+                Exit Sub
             End Try
 
             ' Show the last local copy first, so the grid has rows even if the download below

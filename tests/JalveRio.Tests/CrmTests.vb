@@ -620,3 +620,48 @@ Public Class OptoJobSheetTests
         closePreviews()
     End Sub
 End Class
+
+<Collection("program")>
+Public Class CallTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub pbxOverSshAsksForItsLoginThenReportsAnUnreachableHost()
+        Dim adm As ixlavel.clsAdmin3x = modGlobals.WELSALIXAdmin3x
+        Dim ip As String = adm.varCTImysqlIP, sshIp As String = adm.varCTISSHIP, port As String = adm.varCTISSHPort
+        Try
+            adm.varCTImysqlIP = ""
+            Using a As New Answers
+                a.Ok().When(Function(f) TypeOf f Is frmSSH, Sub(f) f.Close())
+                Dim ssh As New frmSSH
+                ssh.ShowDialog()
+                Assert.Empty(a.Errors)
+                Assert.Equal("Please setup your YeaStar SSH login in settings", a.Said(0).Trim())
+            End Using
+            ' A PBX that does not answer (a closed port here).
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim closed As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            adm.varCTImysqlIP = "127.0.0.1" : adm.varCTISSHIP = "127.0.0.1" : adm.varCTISSHPort = closed.ToString
+            Using a As New Answers
+                a.Ok()
+                Dim ssh As New frmSSH
+                Try
+                    ssh.ShowDialog()
+                Catch ex As Exception
+                    a.Errors.Add("ShowDialog: " & ex.ToString())
+                End Try
+                Assert.Empty(a.Errors)
+                Assert.False(ssh.Visible)
+                Assert.Equal("Failed to connect to server with the information provided", a.Said(0).Trim())
+            End Using
+        Finally
+            adm.varCTImysqlIP = ip : adm.varCTISSHIP = sshIp : adm.varCTISSHPort = port
+        End Try
+    End Sub
+End Class
