@@ -914,7 +914,7 @@ Partial Public Class clsSQLceUpdate
             "comm_sales_range_days int|companyid int|created_by int|created_on datetime|delta_commission float|enable_member_discount int|" &
             "entitle_comm int|include_owner int|level_up_min_direct_member int|level_up_sales_range nvarchar(15)|level_up_sales_range_days int|" &
             "limit_prepaid_each_trans float|limit_prepaid_each_trans_type nvarchar(50)|limit_prepaid_limit_day float|max_commission float|" &
-            "max_commission_range nvarchar(20)|max_commission_range_days int|max_withdrawable float|member_discount_amount float|" &
+            "max_commission_range nvarchar(20)|max_commission_range_days int|max_withdrawable float|mem_login int|member_discount_amount float|" &
             "member_discount_type nvarchar(40)|member_minimun_purchase float|member_sales_sum_range nvarchar(50)|member_today_sales_sum int|" &
             "membership_category_id int|membership_category_uuid|min_comm_avail float|min_group_members int|min_group_sales float|" &
             "min_personal_sales float|min_personal_sales_level float|min_personal_sales_range nvarchar(20)|min_personal_sales_range_days int|" &
@@ -1148,7 +1148,7 @@ Partial Public Class clsSQLceUpdate
         "remark_template|companyid int|offline int|remark_template_desc nvarchar(4000)|remark_template_id bigint|" &
             "remark_template_name nvarchar(100)|remark_template_uuid nvarchar(40)",
         "report_config|companyid int|offline int|report_config_columns|report_config_custom|report_config_name|report_config_settings|" &
-            "report_config_twidth|report_config_uuid nvarchar(40)|report_config_width float",
+            "report_config_twidth|report_config_uuid nvarchar(40)|report_config_width",
         "section|companyid int|companyuuid nvarchar(40)|department_id int|departmentuuid nvarchar(40)|offline int|" &
             "section_desc nvarchar(40)|section_id int|sectionuuid nvarchar(40)|status nvarchar(50)",
         "schedule_pay_date|a_uuid nvarchar(40)|added_by int|alert_date|b_uuid nvarchar(40)|companyid int|dateadded datetime|day int|" &
