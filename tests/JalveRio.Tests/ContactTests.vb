@@ -355,3 +355,52 @@ Public Class MembershipTests
         Assert.Equal(5.0, CDbl(ContactDriver.scalar("select member_discount_amount from membership_category where category_desc = @p", "Member Test Silver")))
     End Sub
 End Class
+
+''' <summary>G17: the extra personal information questionnaire of the till (Contact > Extra Personal Information), saved with the sale.</summary>
+<Collection("program")>
+Public Class PersonalInformationTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Female and Chinese chosen and saved, then a cash sale: the receipt's answers are stored with it, and the next sale starts blank.</summary>
+    <Fact>
+    Public Sub answersChosenBeforeASaleAreSavedWithItsReceipt()
+        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "PIM Test Kopi" : it.mfgcode = "PIM-K1" : it.price = "4.00" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "ExtraPersonalInformationToolStripMenuItem"),
+                    Sub(f)
+                        If Not TypeOf f Is frmdocPIM3x Then Return
+                        CType(ContactDriver.member(f, "rdoSexFemale"), RadioButton).Checked = True
+                        CType(ContactDriver.member(f, "rdoRaceChinese"), RadioButton).Checked = True
+                        ContactDriver.click(f, "btnSave")
+                    End Sub)
+
+        Dim receiptNo As String = CType(ContactDriver.member(pos, "txtReceiptNo"), Control).Text
+        pos.txtMfgCode2.Text = "PIM-K1"
+        ContactDriver.click(pos, "btnMfgEnter2")
+        CType(ContactDriver.member(pos, "txtFront_Tendered"), Control).Text = "5"
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "btnFront_Cash"),
+                    Sub(f)
+                        If TypeOf f Is frmTransInfo3x Then ContactDriver.click(f, "btnContinue")
+                    End Sub)
+        Dim posuuid As String = CStr(ContactDriver.scalar("select posuuid from pos where transno = @p", receiptNo))
+        Assert.Equal("Female", CStr(ContactDriver.scalar("select sex from doc_pim where doc_uuid = @p", posuuid)))
+        Assert.Equal("Chinese", CStr(ContactDriver.scalar("select race from doc_pim where doc_uuid = @p", posuuid)))
+        Assert.Equal("", pos.pimSex & "")
+    End Sub
+End Class
