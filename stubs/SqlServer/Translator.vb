@@ -19,7 +19,7 @@ Public Class Translator
     Private ReadOnly mStarts As New Dictionary(Of Integer, List(Of TSqlFragment))
     Private ReadOnly mActive As New HashSet(Of TSqlFragment)
     Private ReadOnly mStore As New Dictionary(Of ScalarExpression, String)
-    Private ReadOnly mOrderBy As New Dictionary(Of TSqlFragment, ScalarExpression)   ' ORDER BY name -> the select column it names
+    Private ReadOnly mOrderBy As New Dictionary(Of TSqlFragment, ScalarExpression)   ' ORDER BY name -> the select column it names; UNION members in parentheses
     Private ReadOnly mNodes As List(Of TSqlFragment)
     Public ReadOnly Script As TSqlScript
     ''' <summary>sys.* / INFORMATION_SCHEMA.* views the last statement reads (the session fills them first).</summary>
@@ -46,6 +46,16 @@ Public Class Translator
                 If Not mStarts.ContainsKey(n.FirstTokenIndex) Then mStarts(n.FirstTokenIndex) = New List(Of TSqlFragment)
                 mStarts(n.FirstTokenIndex).Add(n)
             End If
+        Next
+        ' "(SELECT ...) UNION (SELECT ...)": SQLite takes the members of a UNION without their parentheses.
+        For Each b In c.Nodes.OfType(Of BinaryQueryExpression)()
+            For Each q In {b.FirstQueryExpression, b.SecondQueryExpression}
+                Dim p = TryCast(q, QueryParenthesisExpression)
+                If p Is Nothing Then Continue For
+                mOrderBy(p) = Nothing
+                If Not mStarts.ContainsKey(p.FirstTokenIndex) Then mStarts(p.FirstTokenIndex) = New List(Of TSqlFragment)
+                mStarts(p.FirstTokenIndex).Add(p)
+            Next
         Next
         ' SQL Server reads an ORDER BY name as the select list's column of that name ("ORDER BY cnno" after "a.cnno"),
         ' where SQLite takes only an AS alias and so finds the name ambiguous between the joined tables.
@@ -248,6 +258,7 @@ Public Class Translator
     End Function
 
     Private Function RewriteNode(ByVal n As TSqlFragment) As String
+        If TypeOf n Is QueryParenthesisExpression AndAlso mOrderBy.ContainsKey(n) Then Return Emit(DirectCast(n, QueryParenthesisExpression).QueryExpression)
         If mOrderBy.ContainsKey(n) Then Return Emit(mOrderBy(n))
         If TypeOf n Is SchemaObjectName Then Return ObjectName(DirectCast(n, SchemaObjectName))
         If TypeOf n Is BinaryExpression Then
