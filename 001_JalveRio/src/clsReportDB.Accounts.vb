@@ -227,9 +227,13 @@ Partial Public Class clsReportDB
     End Function
 
     Private Function getCashSalesDetailList_SQL(ByVal whereQ As String) As String
-        Return "Select d.csdtluuid, d.csuuid, c.csno, c.csdate, d.itemuuid, coalesce(it.itemcode, '') as itemcode, d.itemdesc, d.quantity, d.price, d.discount, " &
-            "d.subtotal, d.total, d.tax_code, d.tax_value, d.glacc as GLacc, coalesce(u.unitname, '') as unitname " &
-            "From cashsalesdetail d Left Join cashsales c On c.csuuid = d.csuuid Left Join inventoryitem it On it.itemuuid = d.itemuuid " &
+        ' The cash book filters the lines on their cash sale as cs ("and cs.csuuid = ...") and lays out and saves the
+        ' line columns it reads (discount type, tax type, unit, price ...).
+        Return "Select d.csdtluuid, d.csuuid, cs.csno, cs.csdate, d.itemuuid, coalesce(it.itemcode, '') as itemcode, d.itemdesc, d.quantity, d.price, d.discount, " &
+            "d.subtotal, d.total, d.tax_code, d.tax_value, d.glacc as GLacc, coalesce(u.unitname, '') as unitname, " &
+            "d.discount1, d.discount2, d.discounttype, d.up_net, d.tax_amount, d.tax_type, d.tax_adjust, d.tax_gluuid, d.remark, d.unituuid, " &
+            "d.priceuuid, d.locuuid, d.itemcost, d.cost, d.balanceuuid, d.headerid, d.serial_id, d.recurref, d.csdetail_parentid, d.orderno, d.status " &
+            "From cashsalesdetail d Left Join cashsales cs On cs.csuuid = d.csuuid Left Join inventoryitem it On it.itemuuid = d.itemuuid " &
             "Left Join unit u On u.unituuid = d.unituuid " &
             "Where (d.offline is null or d.offline != '3') " & whereQ & " Order By d.orderno"
     End Function
@@ -252,10 +256,11 @@ Partial Public Class clsReportDB
     End Function
 
     Private Function getBankReconList_SQL(ByVal whereQ As String) As String
-        Return "Select r.reconuuid, r.statement_date, r.fromdate, r.todate, r.glaccuuid, coalesce(g.GLacc, '') as GLacc, coalesce(g.accdesc, '') as accdesc, " &
-            "r.account_amount, r.actual_amount, r.system_amount " &
-            "From bank_reconciliation r Left Join glacc g On g.glaccuuid = r.glaccuuid " &
-            "Where (r.offline is null or r.offline != '3') " & whereQ & " Order By r.statement_date Desc"
+        ' The list's caller hands the whole filter, "where (b.offline ...)", on the reconciliation as b.
+        Return "Select b.reconuuid, b.statement_date, b.fromdate, b.todate, b.glaccuuid, coalesce(g.GLacc, '') as GLacc, coalesce(g.accdesc, '') as accdesc, " &
+            "b.account_amount, b.actual_amount, b.system_amount " &
+            "From bank_reconciliation b Left Join glacc g On g.glaccuuid = b.glaccuuid " &
+            whereQ & " Order By b.statement_date Desc"
     End Function
 
     Private Function getUtilitiesBillList_DS(ByVal whereQ As String) As DataTable

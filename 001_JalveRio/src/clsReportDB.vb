@@ -116,7 +116,10 @@ Partial Public Class clsReportDB
                 Return getCashSalesDataSet_Single_DS(whereQ)
 
             Case "Cash Sales Detail List"
-                Return getCashSalesDetailList_DB(whereQ)
+                ' The cash book binds the lines as the data set's member "cashsalesdetail".
+                Dim dsCsDtl As New DataSet
+                dsCsDtl.Tables.Add(getCashSalesDetailList_DB(whereQ))
+                Return dsCsDtl
 
             Case "Cash Sales List"
                 Return getCashSalesList_DB(whereQ)
@@ -306,7 +309,10 @@ Partial Public Class clsReportDB
                 Return getUtilitiesBill_Single_DS(whereQ)
 
             Case "Utilities Bill List"
-                Return getUtilitiesBillList_DS(whereQ)
+                ' The list binds the bills as the data set's member "utilities_entry".
+                Dim dsUt As New DataSet
+                dsUt.Tables.Add(getUtilitiesBillList_DS(whereQ))
+                Return dsUt
 
             Case "Vendor Aging Report"
                 Return getVendorAgingReport_DS(whereQ)
