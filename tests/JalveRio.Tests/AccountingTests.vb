@@ -308,4 +308,25 @@ Public Class AccountingTests
         Assert.Equal(1, CInt(scalar("select count(*) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
         Assert.Equal(300.0, CDbl(scalar("select sum(quantity * price) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
     End Sub
+
+    ''' <summary>
+    ''' H4, H7, H14, H18: Bank Reconciliation List, the purchase ledger set-up (its input tax list, a UNION of tax codes),
+    ''' Cash Book (its lines laid out: discount type and tax type editors) and Utilities Bill List open and read their rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ledgerListsAndCashBookOpen()
+        For Each f As Form In New Form() {New frmBankReconList, New frmAccPurchaseLedgerSetup, New frmUtilitiesList}
+            f.Show()
+            f.Close()
+        Next
+        Dim cb As New frmCashBook
+        cb.Show()
+        Try
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(cb, "gvRVDtl"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.NotNull(gv.Columns("discounttype").ColumnEdit)
+            Assert.NotNull(gv.Columns("tax_type").ColumnEdit)
+        Finally
+            cb.Close()
+        End Try
+    End Sub
 End Class
