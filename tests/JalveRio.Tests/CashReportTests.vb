@@ -8,14 +8,19 @@ Imports JalveRio
 ''' </summary>
 <Collection("program")>
 Public Class CashReportTests
+    Implements IClassFixture(Of CashReportShift)
 
     Private ReadOnly pos As frmPOS25x
 
     Private Shared loggedIn As Boolean = False
 
-    ''' <summary>One login for the class: the till it opens stays open for every test.</summary>
-    Public Sub New(ByVal start As StartFixture)
+    ''' <summary>
+    ''' One login for the class, as a user starts a shift: the login opens the till anew (a till another class left open
+    ''' is closed first, as logging out does), and the till stays open for every test of the class.
+    ''' </summary>
+    Public Sub New(ByVal start As StartFixture, ByVal shift As CashReportShift)
         If Not loggedIn Then
+            logOut()
             If modGlobals.WELSALIX3x IsNot Nothing Then modGlobals.WELSALIX3x.clearUser()
             Assert.True(TryStart.Login(New frmLogin4x(), "cashier", "secret"))
             loggedIn = True
@@ -25,6 +30,13 @@ Public Class CashReportTests
         While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
             Application.DoEvents()
         End While
+    End Sub
+
+    ''' <summary>As System > Exit (log out) does once confirmed: the till closes, so the next login opens it anew.</summary>
+    Friend Shared Sub logOut()
+        For Each till As Form In Application.OpenForms.OfType(Of frmPOS25x)().ToList()
+            till.Close()
+        Next
     End Sub
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
@@ -94,7 +106,8 @@ Public Class CashReportTests
             Finally
                 t.Stop()
             End Try
-            Assert.True(nextStep = steps.Count, "the dialogs stopped before step " & (nextStep + 1) & " of " & steps.Count & ": " & String.Join(" / ", Messages))
+            Assert.True(nextStep = steps.Count, "the dialogs stopped before step " & (nextStep + 1) & " of " & steps.Count & ": " & String.Join(" / ", Messages) &
+                        " (open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) f.GetType.Name)) & ")")
         End Sub
     End Class
 
@@ -105,6 +118,16 @@ Public Class CashReportTests
     Private Shared Sub activate(ByVal f As Form)
         GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {EventArgs.Empty})
     End Sub
+
+    ''' <summary>The receipt list has shown its search and its totals, and holds the receipt.</summary>
+    Private Shared Function lists(ByVal receiptList As Form, ByVal receiptNo As String) As Boolean
+        If CType(member(receiptList, "tPopulateReceipt"), Timer).Enabled Or CType(member(receiptList, "tCalcuTotal"), Timer).Enabled Then Return False
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(receiptList, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+        For i As Integer = 0 To gv.RowCount - 1
+            If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then Return True
+        Next
+        Return False
+    End Function
 
     ''' <summary>A cash sale of one new item in the till (scanned by its code, tendered exactly, Continue).</summary>
     Private Function sell(ByVal code As String, ByVal price As String) As String
@@ -248,7 +271,7 @@ Public Class CashReportTests
                                       Next
                                       f.Close()
                                   End Sub,
-                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0)
+                                  Function(f) lists(f, receiptNo))
         script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
         Assert.NotNull(amount)
         Assert.Equal(12.4, CDbl(amount), 2)
@@ -342,7 +365,7 @@ Public Class CashReportTests
                                       printed = CStr(member(TryStart.DefaultForm("frmReportPreview"), "g_dataToPrint"))
                                       f.Close()
                                   End Sub,
-                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0)
+                                  Function(f) lists(f, receiptNo))
         script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
         ' The receipt sent to the printer is this sale's; the printer writes its file a moment later.
         Assert.Contains("Item " & code, printed)
@@ -362,17 +385,25 @@ Public Class CashReportTests
     Public Sub receiptVoidedFromTheListIsVoidWithItsReason()
         Dim receiptNo As String = sell("VD" & Now.ToString("HHmmss"), "5.50")
         Dim topMsg As Func(Of Integer, Action(Of Form)) = Function(button As Integer) Sub(f) CType(member(f, "Button" & button), Button).PerformClick()
+        Dim receiptList As Form = Nothing
+        Dim choose As Action = Sub()
+                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(receiptList, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                   gv.ClearSelection()
+                                   For i As Integer = 0 To gv.RowCount - 1
+                                       If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                   Next
+                               End Sub
         Dim script As New DialogScript
         script.On("frmReceipt3x", Sub(f)
-                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
-                                      gv.ClearSelection()
-                                      For i As Integer = 0 To gv.RowCount - 1
-                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
-                                      Next
+                                      receiptList = f
+                                      choose()
                                       CType(member(f, "VoidReceiptToolStripMenuItem"), ToolStripMenuItem).PerformClick()
                                   End Sub,
-                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0) _
-              .On("frmTopMsgBox", topMsg(2)) _
+                                  Function(f) lists(f, receiptNo)) _
+              .On("frmTopMsgBox", Sub(f)
+                                      choose()
+                                      topMsg(2)(f)
+                                  End Sub) _
               .On("frmTopMsgBox", topMsg(1)) _
               .On("frmTopMsgBox", topMsg(2)) _
               .On("frmTopMsgBox", topMsg(1)) _
@@ -452,5 +483,15 @@ Public Class CashReportTests
         p.WaitForExit()
         Dim accountType As String = CStr(scalar("select min(acctypename) from acctype"))
         Assert.Contains(accountType, text)
+    End Sub
+End Class
+
+''' <summary>The shift of the class's tests ends with them: the till is closed, as logging out does, so that the next
+''' class's login opens it anew.</summary>
+Public Class CashReportShift
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CashReportTests.logOut()
     End Sub
 End Class
