@@ -34,6 +34,18 @@ Public MustInherit Class CrmDrive
         End Try
     End Function
 
+    ''' <summary>A value from the local catalog (the one the program reaches through DB.getlzcmd).</summary>
+    Public Shared Function localScalar(ByVal sql As String) As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.DB.getlzcmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
     ''' <summary>Raises a grid view's Click (or another of its Raise... events) as a click on its focused row does.</summary>
     Public Shared Sub raiseView(ByVal view As Object, ByVal what As String)
         Dim m As MethodInfo = view.GetType.GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
@@ -509,9 +521,9 @@ Public Class DocScanTests
         IO.Directory.CreateDirectory(dir)
         For Each t As String() In {New String() {"bill1.png", "INVOICE 4711"}, New String() {"bill2.png", "RECEIPT 0815"}}
             Using bmp As New Bitmap(900, 200)
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(bmp), fnt As New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold)
                     g.Clear(Color.White)
-                    g.DrawString(t(1), New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold), Brushes.Black, 20, 50)
+                    g.DrawString(t(1), fnt, Brushes.Black, 20, 50)
                 End Using
                 bmp.Save(IO.Path.Combine(dir, t(0)), Imaging.ImageFormat.Png)
             End Using
@@ -531,6 +543,9 @@ Public Class DocScanTests
             Assert.Contains(found, Function(s) s.StartsWith(IO.Path.Combine(dir, "bill1.png")) AndAlso s.Contains("INVOICE 4711"))
         Finally
             ds.Close()
+            ' The pictures the form read are let go now, while drawing still runs (not at the runner's exit).
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
     End Sub
 End Class
@@ -663,5 +678,69 @@ Public Class CallTests
         Finally
             adm.varCTImysqlIP = ip : adm.varCTISSHIP = sshIp : adm.varCTISSHPort = port
         End Try
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class WorkshopJobSheetTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub jobSheetDesignIsSavedAndAJobSheetFilledOnIt()
+        Dim name As String = "Service" & Now.ToString("HHmmss")
+        Dim design As Form = TryStart.DefaultForm("frmJobSheetDesign")
+        Using a As New Answers
+            ' The vehicle list's JS Design: the job number placed twice (refused), the customer name, then Save under a name.
+            a.When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnJsNo")
+                                               click(f, "btnJsNo")
+                                           End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnCustomerName")
+                                               click(f, "btnSave")
+                                           End Sub) _
+             .When(Function(f) f.Text = "Save Job Sheet", Sub(f)
+                                                             ' The InputBox asking for the design's name.
+                                                             Dim all As New List(Of Control)
+                                                             Dim stack As New Stack(Of Control)(New Control() {f})
+                                                             While stack.Count > 0
+                                                                 For Each c As Control In stack.Pop().Controls
+                                                                     all.Add(c) : stack.Push(c)
+                                                                 Next
+                                                             End While
+                                                             all.OfType(Of TextBox)().First().Text = name
+                                                             all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "").ToUpper() = "OK").PerformClick()
+                                                         End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f) f.Close())
+            design.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("JobSheet number exists.", a.Said(0).Trim())
+            Assert.Equal("Design saved", a.Said(1).Trim())
+        End Using
+        Dim xml As String = IO.File.ReadAllText(IO.Path.Combine(modGlobals.SettingLoc, "jobsheet", name & ".xml"))
+        Assert.Contains("js_no", xml)
+        Assert.Contains("js_cust", xml)
+
+        ' The vehicle list's JS: the design picked from the list and the sheet saved.
+        Dim sheets As Integer = CInt(localScalar("select count(*) from jobsheet"))
+        Dim form As Form = TryStart.DefaultForm("frmJobSheetForm")
+        Using a As New Answers
+            a.When(Function(f) f Is form, Sub(f)
+                                             Dim lst As ListBox = CType(member(f, "lstWorkSheet"), ListBox)
+                                             lst.SelectedItem = name
+                                             CType(member(f, "tsbtnSave"), ToolStripItem).PerformClick()
+                                         End Sub).Ok() _
+             .When(Function(f) f Is form, Sub(f) f.Close())
+            form.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("Data saved as new jobsheet.", a.Said(0).Trim())
+        End Using
+        Assert.Equal(sheets + 1, CInt(localScalar("select count(*) from jobsheet")))
     End Sub
 End Class
