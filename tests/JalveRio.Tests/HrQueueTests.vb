@@ -420,8 +420,8 @@ Public Class QueueListenerTests
 End Class
 
 ''' <summary>
-''' The supervisor check every guarded button of the clock and the till opens (frmPassword3x) and its log: a user
-''' without the permission is refused and an admin passes, each attempt written to the permission log the log form lists.
+''' The supervisor check every guarded button of the clock and the till opens (frmPassword3x), the group permission
+''' form that gives and takes a group's permissions, and the permission log.
 ''' </summary>
 <Collection("program")>
 Public Class PermissionTests
@@ -432,10 +432,11 @@ Public Class PermissionTests
         End If
     End Sub
 
+    ''' <summary>The supervisor check as the clock's Sync guard opens it, answered with a user code and password.</summary>
     Private Shared Function verify(ByVal usercode As String, ByVal password As String, ByRef said As List(Of String)) As Boolean
         Dim frm As New frmPassword3x
-        frm.permission_to_verify = ""
-        frm.permission_to_verify2 = "open attendance list"
+        frm.permission_to_verify = modGlobals.WELSALIX3x.perm_Sync_Button
+        frm.permission_to_verify2 = "sync"
         frm.Show()
         Try
             CType(HrAttendanceTests.member(frm, "txtusername"), TextBox).Text = usercode
@@ -447,25 +448,45 @@ Public Class PermissionTests
         End Try
     End Function
 
+    ''' <summary>The group permission form on the first group, its Sync box set as given, saved with Edit.</summary>
+    Private Shared Sub setSyncPermission(ByVal allow As Boolean, ByVal adminuuid As String)
+        Dim frm As New frmViewPermission3x
+        frm.Show()
+        Try
+            CType(HrAttendanceTests.member(frm, "gvGroupPerm"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 0
+            frm.populatePermFuncPOS(adminuuid)
+            CType(HrAttendanceTests.member(frm, "chkSync"), CheckBox).Checked = allow
+            Dim said As List(Of String) = HrAttendanceTests.answering(Sub() CType(HrAttendanceTests.member(frm, "btnEdit"), Button).PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("Group permission updated"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
     ''' <summary>
-    ''' The attendance list's guard: a staff member with no permission is refused, a wrong admin password is refused, the
-    ''' admin passes; the log lists the three attempts with their user and outcome.
+    ''' A staff member of the admins' group (no admin himself) is refused the sync once the group permission form takes
+    ''' Sync from the group, and passes once it gives it back; a wrong admin password is refused and the admin passes;
+    ''' the permission log lists the attempts with their user and outcome.
     ''' </summary>
     <Fact>
-    Public Sub userWithoutThePermissionIsRefusedAndAnAdminPasses()
-        ' A staff member of the cashier's branch who is no admin and in no permission group, as the sync brings users.
+    Public Sub permissionTakenIsRefusedAndGivenIsAllowed()
         If CInt(HrAttendanceTests.scalar("select count(*) from admin where usercode = @p0", "clerk")) = 0 Then
             HrAttendanceTests.scalar("insert into admin (admin_id, company_id, usercode, username, password, usertype, branch, active, adminuuid, grouppermissionid) " &
-                                     "select (select max(admin_id) + 1 from admin), company_id, @p0, @p0, @p1, 'EMPLOYEE', branch, 'ACTIVE', @p2, 0 from admin where usercode = 'cashier'",
+                                     "select (select max(admin_id) + 1 from admin), company_id, @p0, @p0, @p1, 'EMPLOYEE', branch, 'ACTIVE', @p2, 1 from admin where usercode = 'cashier'",
                                      "clerk", "clerk9", Guid.NewGuid.ToString)
         End If
+        ' The login and the checks read the admin list the sync brings.
         modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
+        Dim clerkuuid As String = CStr(HrAttendanceTests.scalar("select adminuuid from admin where usercode = @p0", "clerk"))
         Dim record As Boolean = modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth
         modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth = True
         Try
             Dim said As List(Of String) = Nothing
+            setSyncPermission(False, clerkuuid)
             Assert.False(verify("clerk", "clerk9", said))
             Assert.Contains(said, Function(m) m.Contains("Authentication failed"))
+            setSyncPermission(True, clerkuuid)
+            Assert.True(verify("clerk", "clerk9", said))
             Assert.False(verify("cashier", "wrong", said))
             Assert.True(verify("cashier", "secret", said))
             Assert.Empty(said)
@@ -478,9 +499,9 @@ Public Class PermissionTests
         Try
             Dim dt As DataTable = CType(CType(HrAttendanceTests.member(log, "gcPermAuthLog"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
             Dim texts As List(Of String) = dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v & "")))).ToList()
-            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Failed: Admin Do Not Have Permission(open attendance list)"))
+            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Failed: Admin Do Not Have Permission(sync)"))
+            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Successful(sync)"))
             Assert.Contains(texts, Function(t) t.Contains("Failed: Invalid Username Or Password (cashier)"))
-            Assert.Contains(texts, Function(t) t.Contains("cashier") AndAlso t.Contains("Successful(open attendance list)"))
         Finally
             log.Close()
         End Try
