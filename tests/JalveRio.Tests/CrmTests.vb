@@ -34,6 +34,18 @@ Public MustInherit Class CrmDrive
         End Try
     End Function
 
+    ''' <summary>A value from the local catalog (the one the program reaches through DB.getlzcmd).</summary>
+    Public Shared Function localScalar(ByVal sql As String) As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.DB.getlzcmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
     ''' <summary>Raises a grid view's Click (or another of its Raise... events) as a click on its focused row does.</summary>
     Public Shared Sub raiseView(ByVal view As Object, ByVal what As String)
         Dim m As MethodInfo = view.GetType.GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
@@ -509,9 +521,9 @@ Public Class DocScanTests
         IO.Directory.CreateDirectory(dir)
         For Each t As String() In {New String() {"bill1.png", "INVOICE 4711"}, New String() {"bill2.png", "RECEIPT 0815"}}
             Using bmp As New Bitmap(900, 200)
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(bmp), fnt As New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold)
                     g.Clear(Color.White)
-                    g.DrawString(t(1), New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold), Brushes.Black, 20, 50)
+                    g.DrawString(t(1), fnt, Brushes.Black, 20, 50)
                 End Using
                 bmp.Save(IO.Path.Combine(dir, t(0)), Imaging.ImageFormat.Png)
             End Using
@@ -531,6 +543,9 @@ Public Class DocScanTests
             Assert.Contains(found, Function(s) s.StartsWith(IO.Path.Combine(dir, "bill1.png")) AndAlso s.Contains("INVOICE 4711"))
         Finally
             ds.Close()
+            ' The pictures the form read are let go now, while drawing still runs (not at the runner's exit).
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
     End Sub
 End Class
@@ -574,5 +589,158 @@ Public Class SmsTests
         ' Each number gets its message built; the gateway is an outside host, so none is marked sent.
         Dim dtl As List(Of String) = rowsOfSql("select phone_no, msg, sent_status from sms_campaign_dtl where sms_campaign_uuid = @p0 order by phone_no", campaign)
         Assert.Equal({"60123456789|Year end sale 10 percent off|0", "60198765432|Year end sale 10 percent off|0"}, dtl.ToArray())
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class OptoJobSheetTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub optoJobSheetNeedsACustomerIsSavedWithItsPrescriptionAndPrinted()
+        ContactDriver.newContact("Siti Optic", "60123334444")
+        Dim js As frmOptoJobSheet = CType(TryStart.DefaultForm("frmOptoJobSheet"), frmOptoJobSheet)
+        Using a As New Answers
+            ' The job sheet list's New: Save As with no customer, then the customer loaded through the contact search.
+            a.When(Function(f) f Is js, Sub(f) CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is js, Sub(f) click(f, "btnLoadCustomer")) _
+             .When(Function(f) TypeOf f Is frmSearchCustomer3x, Sub(f)
+                                                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvCustomer"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                                   For i As Integer = 0 To gv.RowCount - 1
+                                                                       If CStr(gv.GetRowCellValue(i, "comname") & "") = "Siti Optic" Then gv.FocusedRowHandle = i
+                                                                   Next
+                                                                   click(f, "btnSelect")
+                                                               End Sub) _
+             .When(Function(f) f Is js, Sub(f)
+                                           ctl(f, "txtFrame").Text = "Titan 52"
+                                           ctl(f, "txtRSPH").Text = "-1.25"
+                                           ctl(f, "txtLSPH").Text = "-1.50"
+                                           CType(member(f, "tsBtnSaveAs"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is js, Sub(f) CType(member(f, "PrintToolStripMenuItem"), ToolStripItem).PerformClick()) _
+             .When(Function(f) f.GetType.Name.StartsWith("PrintPreview"), Sub(f) f.Hide()) _
+             .When(Function(f) f Is js, Sub(f) f.Close())
+            js.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("Please select a customer", a.Said(0).Trim())
+            Assert.Equal("Job sheet saved", a.Said(1).Trim())
+        End Using
+        Assert.Equal("Titan 52", CStr(scalar("select j.frame from jobsheet_opto j join customer c on c.customeruuid = j.customeruuid where c.comname = 'Siti Optic'")))
+        Assert.Contains("Titan 52", pdfText(newestPreview("OptoJobSheetSingle")))
+        closePreviews()
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class CallTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub pbxOverSshAsksForItsLoginThenReportsAnUnreachableHost()
+        Dim adm As ixlavel.clsAdmin3x = modGlobals.WELSALIXAdmin3x
+        Dim ip As String = adm.varCTImysqlIP, sshIp As String = adm.varCTISSHIP, port As String = adm.varCTISSHPort
+        Try
+            adm.varCTImysqlIP = ""
+            Using a As New Answers
+                a.Ok().When(Function(f) TypeOf f Is frmSSH, Sub(f) f.Close())
+                Dim ssh As New frmSSH
+                ssh.ShowDialog()
+                Assert.Empty(a.Errors)
+                Assert.Equal("Please setup your YeaStar SSH login in settings", a.Said(0).Trim())
+            End Using
+            ' A PBX that does not answer (a closed port here).
+            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            l.Start()
+            Dim closed As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            l.Stop()
+            adm.varCTImysqlIP = "127.0.0.1" : adm.varCTISSHIP = "127.0.0.1" : adm.varCTISSHPort = closed.ToString
+            Using a As New Answers
+                a.Ok()
+                Dim ssh As New frmSSH
+                Try
+                    ssh.ShowDialog()
+                Catch ex As Exception
+                    a.Errors.Add("ShowDialog: " & ex.ToString())
+                End Try
+                Assert.Empty(a.Errors)
+                Assert.False(ssh.Visible)
+                Assert.Equal("Failed to connect to server with the information provided", a.Said(0).Trim())
+            End Using
+        Finally
+            adm.varCTImysqlIP = ip : adm.varCTISSHIP = sshIp : adm.varCTISSHPort = port
+        End Try
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class WorkshopJobSheetTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub jobSheetDesignIsSavedAndAJobSheetFilledOnIt()
+        Dim name As String = "Service" & Now.ToString("HHmmss")
+        Dim design As Form = TryStart.DefaultForm("frmJobSheetDesign")
+        Using a As New Answers
+            ' The vehicle list's JS Design: the job number placed twice (refused), the customer name, then Save under a name.
+            a.When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnJsNo")
+                                               click(f, "btnJsNo")
+                                           End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnCustomerName")
+                                               click(f, "btnSave")
+                                           End Sub) _
+             .When(Function(f) f.Text = "Save Job Sheet", Sub(f)
+                                                             ' The InputBox asking for the design's name.
+                                                             Dim all As New List(Of Control)
+                                                             Dim stack As New Stack(Of Control)(New Control() {f})
+                                                             While stack.Count > 0
+                                                                 For Each c As Control In stack.Pop().Controls
+                                                                     all.Add(c) : stack.Push(c)
+                                                                 Next
+                                                             End While
+                                                             all.OfType(Of TextBox)().First().Text = name
+                                                             all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "").ToUpper() = "OK").PerformClick()
+                                                         End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f) f.Close())
+            design.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("JobSheet number exists.", a.Said(0).Trim())
+            Assert.Equal("Design saved", a.Said(1).Trim())
+        End Using
+        Dim xml As String = IO.File.ReadAllText(IO.Path.Combine(modGlobals.SettingLoc, "jobsheet", name & ".xml"))
+        Assert.Contains("js_no", xml)
+        Assert.Contains("js_cust", xml)
+
+        ' The vehicle list's JS: the design picked from the list and the sheet saved.
+        Dim sheets As Integer = CInt(localScalar("select count(*) from jobsheet"))
+        Dim form As Form = TryStart.DefaultForm("frmJobSheetForm")
+        Using a As New Answers
+            a.When(Function(f) f Is form, Sub(f)
+                                             Dim lst As ListBox = CType(member(f, "lstWorkSheet"), ListBox)
+                                             lst.SelectedItem = name
+                                             CType(member(f, "tsbtnSave"), ToolStripItem).PerformClick()
+                                         End Sub).Ok() _
+             .When(Function(f) f Is form, Sub(f) f.Close())
+            form.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("Data saved as new jobsheet.", a.Said(0).Trim())
+        End Using
+        Assert.Equal(sheets + 1, CInt(localScalar("select count(*) from jobsheet")))
     End Sub
 End Class
