@@ -645,6 +645,39 @@ Public Class CallTests
     End Sub
 
     <Fact>
+    Public Sub softphoneCallIsRecordedAndItsFailureHandled()
+        Dim calls As Integer = CInt(scalar("select count(*) from crm_call_hist"))
+        Dim phone As Form = TryStart.DefaultForm("PhoneForm")
+        Dim said As New List(Of String)
+        ' The call list's and the contact's Call show the softphone; no SIP line registers here.
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            phone.Show()
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+        End Using
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            ctl(phone, "txtPhoneToCall").Text = "0312345678"
+            click(phone, "btnCall")
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+            Assert.Empty(a.Errors)
+        End Using
+        phone.Close()
+        Assert.Contains(said, Function(m) m.StartsWith("No setting found, please register a Alienvoip account"))
+        Assert.Contains(said, Function(m) m.Trim() = "Phone line state is not valid!")
+        Assert.Equal(calls + 1, CInt(scalar("select count(*) from crm_call_hist")))
+        Assert.Equal("OUTGOING", CStr(scalar("select call_type from crm_call_hist where dest_no = '0312345678'")))
+    End Sub
+
+    <Fact>
     Public Sub pbxOverSshAsksForItsLoginThenReportsAnUnreachableHost()
         Dim adm As ixlavel.clsAdmin3x = modGlobals.WELSALIXAdmin3x
         Dim ip As String = adm.varCTImysqlIP, sshIp As String = adm.varCTISSHIP, port As String = adm.varCTISSHPort
