@@ -64,8 +64,9 @@ Public Class StartFixture
 End Class
 
 ''' <summary>
-''' The one start that every test class of the program shares (xunit runs the classes of one collection one after another,
-''' as the program's forms and globals are one per process): each class is marked Collection("program").
+''' The start of the program that the test classes of a run share (xunit runs the classes of one collection one after
+''' another, as the program's forms and globals are one per process): each class is marked Collection("program"), and
+''' .ci/run runs each class in a process of its own, so that each starts from a new install.
 ''' </summary>
 <CollectionDefinition("program")>
 Public Class ProgramCollection

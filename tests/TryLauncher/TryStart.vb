@@ -297,13 +297,28 @@ Public Module TryStart
         For Each f As JalveRio.frmPOS25x In Application.OpenForms.OfType(Of JalveRio.frmPOS25x)().ToList()
             f.Close()
         Next
+        ' The till's load asks to move the next receipt number past receipts saved since by other ways (an order from a
+        ' handheld, say): the user answers Ok.
+        Dim answer As New Timer With {.Interval = 300}
+        AddHandler answer.Tick, Sub()
+                                    Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+                                    For Each box As JalveRio.frmTopMsgBox In Application.OpenForms.OfType(Of JalveRio.frmTopMsgBox)().ToList()
+                                        Dim text As String = CType(GetType(JalveRio.frmTopMsgBox).GetProperty("Label1", flags).GetValue(box, Nothing), Label).Text
+                                        If box.Visible AndAlso text.StartsWith("Your next receipt no. is incorrect") Then CType(GetType(JalveRio.frmTopMsgBox).GetProperty("Button2", flags).GetValue(box, Nothing), Button).PerformClick()
+                                    Next
+                                End Sub
+        answer.Start()
         loginForm.loadLogin()
         loginForm.txtUserName.Text = usercode
         loginForm.txtPassword.Text = password
         For i As Integer = 0 To loginForm.lstLoc.Items.Count - 1
             If CStr(loginForm.lstLoc.Items(i)) = "Counter " & usercode Then loginForm.lstLoc.SelectedIndex = i
         Next
-        GetType(JalveRio.frmLogin4x).GetMethod("btnLogin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loginForm, New Object() {loginForm.btnLogin, EventArgs.Empty})
+        Try
+            GetType(JalveRio.frmLogin4x).GetMethod("btnLogin_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(loginForm, New Object() {loginForm.btnLogin, EventArgs.Empty})
+        Finally
+            answer.Stop()
+        End Try
         Return JalveRio.modGlobals.WELSALIX3x IsNot Nothing AndAlso CStr(JalveRio.modGlobals.WELSALIX3x.currentAdminID & "") <> ""
     End Function
 
