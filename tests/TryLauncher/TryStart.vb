@@ -189,9 +189,9 @@ Public Module TryStart
                 cmd.Parameters.AddWithValue("@companyid", CStr(adm.getCompanyID & ""))
                 cmd.ExecuteNonQuery()
             End If
-            ' The vendor ledger's account prefix, next code and type (Account Payable) come with the first sync too; a
+            ' The vendor ledger's account prefix and next code come with the first sync too (its type: above); a
             ' new vendor's account takes them (clsVendor.saveGlAcc) and moves the next code on.
-            For Each t As String In {"PL_PRE|400-", "PL_CODE|0001", "PL_TYPE|1"}
+            For Each t As String In {"PL_PRE|400-", "PL_CODE|0001"}
                 cmd.Parameters.Clear()
                 cmd.CommandText = "select count(*) from configuration where configuration_key = @key and companyid = @companyid"
                 cmd.Parameters.AddWithValue("@key", t.Split("|"c)(0))
