@@ -240,6 +240,51 @@ Public Class QuotationTests
     End Sub
 
     <Fact>
+    Public Sub quotationSettingNumbersTheNextQuotationAndAHeaderIsOffered()
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationSetting, Sub(f)
+                                                                   ctl(f, "txtQuotationPrefix").Text = "QT-"
+                                                                   ctl(f, "txtQuotationSuffix").Text = "0041"
+                                                                   CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                               End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationSetting AndAlso f.Visible, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationSetting").ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Setting saved", a.Said(0).Trim())
+        End Using
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f)
+                                                                  ctl(f, "txtQuotationHeader").Text = "Renovation works"
+                                                                  click(f, "btnSave")
+                                                              End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationHeader").ShowDialog()
+            Assert.Equal("Quotation header inserted", a.Said(0).Trim())
+        End Using
+        ' A new quotation shows the number it will take and offers the header.
+        Dim q As frmQuotationNew = CType(TryStart.DefaultForm("frmQuotationNew"), frmQuotationNew)
+        q.selectedQuotationuuid = ""
+        Dim nextNo As String = "", headers As New List(Of String)
+        Using a As New Answers
+            a.When(Function(f) f Is q, Sub(f)
+                                          nextNo = ctl(f, "lblNextPossibleQuote").Text
+                                          Dim cbo As ComboBox = CType(member(f, "cboHeaderTitle"), ComboBox)
+                                          For Each it As Object In cbo.Items
+                                              headers.Add(cbo.GetItemText(it))
+                                          Next
+                                          f.Close()
+                                      End Sub)
+            q.ShowDialog()
+        End Using
+        Assert.Equal("QT-0041", nextNo)
+        Assert.Contains("Renovation works", headers)
+        ' Taking the number moves the counter on, keeping its width.
+        Dim cls As New ixlavel.clsQuotation(modGlobals.WELSALIX3x, modGlobals.db_conn)
+        Assert.Equal("QT-0041", cls.getNewQuotationNo(True))
+        Assert.Equal("QT-0042", cls.getNewQuotationNo(False))
+    End Sub
+
+    <Fact>
     Public Sub newQuotationWithTwoItemsIsSavedListedAndPrinted()
         newItem("Quote Lamp", "QL01", "40.00")
         newItem("Quote Cable", "QC02", "2.50")
