@@ -359,7 +359,7 @@ Partial Public Class frmPostInvoice
     ''' dgwFull has been populated.
     ''' </summary>
     Private Sub layoutFullMain()
-        dgwFull.Columns("DocKey").Visible = False
+        dgwFull.Columns("DOCKEY").Visible = False
         dgwFull.Columns("DocNo").Visible = False
         dgwFull.Columns("Address1").Visible = False
         dgwFull.Columns("Address2").Visible = False
@@ -371,11 +371,11 @@ Partial Public Class frmPostInvoice
         dgwFull.Columns("AREA").Visible = False
         dgwFull.Columns("AGENT").Visible = False
         dgwFull.Columns("PROJECT").Visible = False
-        dgwFull.Columns("Terms").Visible = False
+        dgwFull.Columns("TERMS").Visible = False
         dgwFull.Columns("CurrencyCode").Visible = True
 
         dgwFull.Columns("CurrencyCode").Visible = True
-        dgwFull.Columns("D_Amount").Visible = False
+        dgwFull.Columns("D_AMOUNT").Visible = False
         dgwFull.Columns("VALIDITY").Visible = False
         dgwFull.Columns("DELIVERYTERM").Visible = False
         dgwFull.Columns("CC").Visible = False
