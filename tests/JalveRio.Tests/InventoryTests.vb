@@ -168,7 +168,7 @@ Public Class VendorTests
 End Class
 
 ''' <summary>
-''' E2 and E8: the item form's category list closed with nothing chosen, and a quick receive of an item by its code,
+''' E2, E6 and E8: the item form's category list closed with nothing chosen; a stock adjustment; a quick receive of an item by its code,
 ''' with the vendor, that raises its on-hand.
 ''' </summary>
 <Collection("program")>
@@ -219,6 +219,25 @@ Public Class ItemStockTests
         End Try
         Assert.Equal(7.0, CDbl(scalar("select sum(onhand) from inventoryitem_onhand_cache where itemuuid = @p0", itemuuid)))
         Assert.Equal(5.0, CDbl(scalar("select sum(itemqty) from inventoryitem_transaction where itemuuid = @p0 and description = @p1", itemuuid, "Carton in")))
+    End Sub
+    <Fact>
+    Public Sub stockAdjustmentTakesOffTheOnHand()
+        Dim itemuuid As String = newItem("Susu Pekat", "ADJ-SUSU", 4)
+        ' As the inventory list's Adjust opens it: the item and its unit, then the dialog.
+        Dim f As frmAdjustment3x = CType(TryStart.DefaultForm("frmAdjustment3x"), frmAdjustment3x)
+        f.itemuuid = itemuuid
+        f.item_unituuid = itemuuid
+        f.Show()
+        Try
+            f.NuAdj.Value = -3
+            f.txtDesc.Text = "Dented"
+            Assert.Equal({"Adjustment successful"}, answeringMessages(Sub() f.btnAdjustment.PerformClick()))
+            Assert.Equal(1.0, CDbl(scalar("select sum(onhand) from inventoryitem_onhand_cache where itemuuid = @p0", itemuuid)))
+            Assert.Equal(-3.0, CDbl(scalar("select sum(itemqty) from inventoryitem_transaction where itemuuid = @p0 and description = @p1", itemuuid, "Dented")))
+
+        Finally
+            f.Hide()
+        End Try
     End Sub
 End Class
 
