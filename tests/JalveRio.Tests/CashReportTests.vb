@@ -8,19 +8,17 @@ Imports JalveRio
 ''' </summary>
 <Collection("program")>
 Public Class CashReportTests
-    Implements IClassFixture(Of CashReportShift)
 
     Private ReadOnly pos As frmPOS25x
 
     Private Shared loggedIn As Boolean = False
 
     ''' <summary>
-    ''' One login for the class, as a user starts a shift: the login opens the till anew (a till another class left open
-    ''' is closed first, as logging out does), and the till stays open for every test of the class.
+    ''' One login for the class, as a user starts a shift: the login opens the till anew, and the till stays open for
+    ''' every test of the class.
     ''' </summary>
-    Public Sub New(ByVal start As StartFixture, ByVal shift As CashReportShift)
+    Public Sub New(ByVal start As StartFixture)
         If Not loggedIn Then
-            logOut()
             If modGlobals.WELSALIX3x IsNot Nothing Then modGlobals.WELSALIX3x.clearUser()
             Assert.True(TryStart.Login(New frmLogin4x(), "cashier", "secret"))
             loggedIn = True
@@ -30,13 +28,6 @@ Public Class CashReportTests
         While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
             Application.DoEvents()
         End While
-    End Sub
-
-    ''' <summary>As System > Exit (log out) does once confirmed: the till closes, so the next login opens it anew.</summary>
-    Friend Shared Sub logOut()
-        For Each till As Form In Application.OpenForms.OfType(Of frmPOS25x)().ToList()
-            till.Close()
-        Next
     End Sub
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
@@ -484,14 +475,38 @@ Public Class CashReportTests
         Dim accountType As String = CStr(scalar("select min(acctypename) from acctype"))
         Assert.Contains(accountType, text)
     End Sub
-End Class
 
-''' <summary>The shift of the class's tests ends with them: the till is closed, as logging out does, so that the next
-''' class's login opens it anew.</summary>
-Public Class CashReportShift
-    Implements IDisposable
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CashReportTests.logOut()
+    ''' <summary>
+    ''' D1: Receipts > Receipt, a sale chosen in the list, Receipt > Payment History: the receipt's cash payment is listed
+    ''' with its amount, and the totals show it paid.
+    ''' </summary>
+    <Fact>
+    Public Sub paymentHistoryFromTheListShowsTheReceiptsPayment()
+        Dim receiptNo As String = sell("PH" & Now.ToString("HHmmss"), "7.70")
+        Dim paid As Object = Nothing
+        Dim paidTotal As String = ""
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                      gv.ClearSelection()
+                                      For i As Integer = 0 To gv.RowCount - 1
+                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                      Next
+                                      CType(member(f, "PaymentHistoryToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                  End Sub,
+                                  Function(f) lists(f, receiptNo)) _
+              .On("frmPaymentHistory", Sub(f)
+                                           Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvPayHist"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                           For i As Integer = 0 To gv.RowCount - 1
+                                               If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then paid = gv.GetDataRow(i)("paidamount")
+                                           Next
+                                           paidTotal = CType(member(f, "txtPaid"), TextBox).Text
+                                           f.Close()
+                                       End Sub) _
+              .On("frmReceipt3x", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        Assert.NotNull(paid)
+        Assert.Equal(7.7, CDbl(paid), 2)
+        Assert.Equal(7.7, CDbl(paidTotal), 2)
     End Sub
 End Class
