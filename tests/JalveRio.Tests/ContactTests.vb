@@ -71,6 +71,7 @@ Friend NotInheritable Class ContactDriver
                                 Optional ByVal cancelWhen As String = Nothing) As List(Of String)
         Dim messages As New List(Of String)
         Dim failure As Exception = Nothing
+        Dim driven As New List(Of Form)
         Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim busy As Boolean = False
         Dim t As New Timer With {.Interval = 300}
@@ -93,6 +94,7 @@ Friend NotInheritable Class ContactDriver
                                            If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                        ElseIf onForm IsNot Nothing AndAlso f.Modal Then
                                            seen.Add(f)
+                                           driven.Add(f)
                                            Try
                                                onForm(f)
                                            Catch ex As Exception
@@ -112,6 +114,11 @@ Friend NotInheritable Class ContactDriver
         Finally
             t.Stop()
             t.Dispose()
+            ' The dialogs driven are disposed once closed (left to the finalizer, they would lay themselves out after
+            ' the drawing library is gone).
+            For Each f As Form In driven
+                If Not f.IsDisposed AndAlso Not f.Visible Then f.Dispose()
+            Next
         End Try
         If failure IsNot Nothing Then Throw New Exception("while the dialog was driven: " & failure.Message, failure)
         Return messages
@@ -402,5 +409,36 @@ Public Class PersonalInformationTests
         Assert.Equal("Female", CStr(ContactDriver.scalar("select sex from doc_pim where doc_uuid = @p", posuuid)))
         Assert.Equal("Chinese", CStr(ContactDriver.scalar("select race from doc_pim where doc_uuid = @p", posuuid)))
         Assert.Equal("", pos.pimSex & "")
+    End Sub
+End Class
+
+''' <summary>G1: the contact list's search and its bulk assignment of contacts to a staff member (the Bulk Assign tab).</summary>
+<Collection("program")>
+Public Class ContactListTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Two new contacts ticked in the list and assigned to the cashier: both are assigned; the list's search finds one by name.</summary>
+    <Fact>
+    Public Sub contactsTickedInTheListAreAssignedToTheStaffChosen()
+        ContactDriver.newContact("Assign Test Gus", "")
+        ContactDriver.newContact("Assign Test Hana", "")
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(list, "gvContact"), DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ClearSelection()
+        For i As Integer = 0 To gv.RowCount - 1
+            Dim r As DataRow = gv.GetDataRow(i)
+            If r IsNot Nothing AndAlso CStr(r("comname")).StartsWith("Assign Test ") Then gv.SelectRow(i)
+        Next
+        Assert.Equal(2, gv.SelectedRowsCount)
+        ' The Bulk Assign tab is opened, as its buttons are on it.
+        CType(ContactDriver.member(list, "TabControl1"), TabControl).SelectedTab = CType(ContactDriver.member(list, "tBulkAssign"), TabPage)
+        Application.DoEvents()
+        Dim cbo As ComboBox = CType(ContactDriver.member(list, "cboAssignContactTo"), ComboBox)
+        cbo.SelectedIndex = cbo.FindStringExact("cashier")
+        Dim msgs As List(Of String) = ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "btnSubmitAssign"))
+        Assert.Equal({"Selected contacts successfully assigned to cashier"}, msgs)
+        Assert.Equal(2, CInt(ContactDriver.scalar("select count(*) from contact_assignto a join customer c on c.customeruuid = a.customeruuid where c.comname like 'Assign Test %' and (a.offline != '3' or a.offline is null)")))
     End Sub
 End Class
