@@ -822,3 +822,56 @@ Public Class WorkshopJobSheetTests
         Assert.Equal(sheets + 1, CInt(localScalar("select count(*) from jobsheet")))
     End Sub
 End Class
+
+<Collection("program")>
+Public Class ServiceHistoryTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub serviceRecordNeedsACustomerAndIsSavedWithItsStatus()
+        ContactDriver.newContact("Ahmad Aircond", "60127776666")
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmServiceStatus, Sub(f)
+                                                                ctl(f, "txtStatusName").Text = "Visited"
+                                                                click(f, "btnSave")
+                                                            End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmServiceStatus, Sub(f) f.Close())
+            TryStart.DefaultForm("frmServiceStatus").ShowDialog()
+            Assert.Equal("Service status inserted", a.Said(0).Trim())
+        End Using
+
+        ' CRM > New Service History: Save with no customer, then with the customer searched and the status chosen.
+        Dim sh As frmServiceHistNew = CType(TryStart.DefaultForm("frmServiceHistNew"), frmServiceHistNew)
+        sh.selectedContactHistoryuuid = ""
+        Using a As New Answers
+            a.When(Function(f) f Is sh, Sub(f) CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is sh, Sub(f) click(f, "btnSearchCustomer")) _
+             .When(Function(f) TypeOf f Is frmSearchCustomer3x, Sub(f)
+                                                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvCustomer"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                                   For i As Integer = 0 To gv.RowCount - 1
+                                                                       If CStr(gv.GetRowCellValue(i, "comname") & "") = "Ahmad Aircond" Then gv.FocusedRowHandle = i
+                                                                   Next
+                                                                   click(f, "btnSelect")
+                                                               End Sub) _
+             .When(Function(f) f Is sh, Sub(f)
+                                           Dim cbo As ComboBox = CType(member(f, "cboStatus"), ComboBox)
+                                           For i As Integer = 0 To cbo.Items.Count - 1
+                                               If cbo.GetItemText(cbo.Items(i)) = "Visited" Then cbo.SelectedIndex = i
+                                           Next
+                                           ctl(f, "txtDesc").Text = "Gas top up, filter cleaned"
+                                           CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is sh AndAlso f.Visible, Sub(f) f.Close())
+            sh.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Please select a customer", a.Said(0).Trim())
+            Assert.Equal("Contact history saved", a.Said(1).Trim())
+        End Using
+        Assert.Equal("Gas top up, filter cleaned", CStr(scalar("select h.description from contacthistory h join customer c on c.customeruuid = h.customeruuid where c.comname = 'Ahmad Aircond'")))
+        Assert.Equal("Visited", CStr(scalar("select s.status_name from contacthistory h join contacthistory_status s on s.statusuuid = h.statusuuid where h.description = 'Gas top up, filter cleaned'")))
+    End Sub
+End Class
