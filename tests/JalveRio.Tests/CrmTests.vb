@@ -240,6 +240,51 @@ Public Class QuotationTests
     End Sub
 
     <Fact>
+    Public Sub quotationSettingNumbersTheNextQuotationAndAHeaderIsOffered()
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationSetting, Sub(f)
+                                                                   ctl(f, "txtQuotationPrefix").Text = "QT-"
+                                                                   ctl(f, "txtQuotationSuffix").Text = "0041"
+                                                                   CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                               End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationSetting AndAlso f.Visible, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationSetting").ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Setting saved", a.Said(0).Trim())
+        End Using
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f)
+                                                                  ctl(f, "txtQuotationHeader").Text = "Renovation works"
+                                                                  click(f, "btnSave")
+                                                              End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationHeader").ShowDialog()
+            Assert.Equal("Quotation header inserted", a.Said(0).Trim())
+        End Using
+        ' A new quotation shows the number it will take and offers the header.
+        Dim q As frmQuotationNew = CType(TryStart.DefaultForm("frmQuotationNew"), frmQuotationNew)
+        q.selectedQuotationuuid = ""
+        Dim nextNo As String = "", headers As New List(Of String)
+        Using a As New Answers
+            a.When(Function(f) f Is q, Sub(f)
+                                          nextNo = ctl(f, "lblNextPossibleQuote").Text
+                                          Dim cbo As ComboBox = CType(member(f, "cboHeaderTitle"), ComboBox)
+                                          For Each it As Object In cbo.Items
+                                              headers.Add(cbo.GetItemText(it))
+                                          Next
+                                          f.Close()
+                                      End Sub)
+            q.ShowDialog()
+        End Using
+        Assert.Equal("QT-0041", nextNo)
+        Assert.Contains("Renovation works", headers)
+        ' Taking the number moves the counter on, keeping its width.
+        Dim cls As New ixlavel.clsQuotation(modGlobals.WELSALIX3x, modGlobals.db_conn)
+        Assert.Equal("QT-0041", cls.getNewQuotationNo(True))
+        Assert.Equal("QT-0042", cls.getNewQuotationNo(False))
+    End Sub
+
+    <Fact>
     Public Sub newQuotationWithTwoItemsIsSavedListedAndPrinted()
         newItem("Quote Lamp", "QL01", "40.00")
         newItem("Quote Cable", "QC02", "2.50")
@@ -645,6 +690,39 @@ Public Class CallTests
     End Sub
 
     <Fact>
+    Public Sub softphoneCallIsRecordedAndItsFailureHandled()
+        Dim calls As Integer = CInt(scalar("select count(*) from crm_call_hist"))
+        Dim phone As Form = TryStart.DefaultForm("PhoneForm")
+        Dim said As New List(Of String)
+        ' The call list's and the contact's Call show the softphone; no SIP line registers here.
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            phone.Show()
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+        End Using
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            ctl(phone, "txtPhoneToCall").Text = "0312345678"
+            click(phone, "btnCall")
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+            Assert.Empty(a.Errors)
+        End Using
+        phone.Close()
+        Assert.Contains(said, Function(m) m.StartsWith("No setting found, please register a Alienvoip account"))
+        Assert.Contains(said, Function(m) m.Trim() = "Phone line state is not valid!")
+        Assert.Equal(calls + 1, CInt(scalar("select count(*) from crm_call_hist")))
+        Assert.Equal("OUTGOING", CStr(scalar("select call_type from crm_call_hist where dest_no = '0312345678'")))
+    End Sub
+
+    <Fact>
     Public Sub pbxOverSshAsksForItsLoginThenReportsAnUnreachableHost()
         Dim adm As ixlavel.clsAdmin3x = modGlobals.WELSALIXAdmin3x
         Dim ip As String = adm.varCTImysqlIP, sshIp As String = adm.varCTISSHIP, port As String = adm.varCTISSHPort
@@ -742,5 +820,58 @@ Public Class WorkshopJobSheetTests
             Assert.Equal("Data saved as new jobsheet.", a.Said(0).Trim())
         End Using
         Assert.Equal(sheets + 1, CInt(localScalar("select count(*) from jobsheet")))
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class ServiceHistoryTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub serviceRecordNeedsACustomerAndIsSavedWithItsStatus()
+        ContactDriver.newContact("Ahmad Aircond", "60127776666")
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmServiceStatus, Sub(f)
+                                                                ctl(f, "txtStatusName").Text = "Visited"
+                                                                click(f, "btnSave")
+                                                            End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmServiceStatus, Sub(f) f.Close())
+            TryStart.DefaultForm("frmServiceStatus").ShowDialog()
+            Assert.Equal("Service status inserted", a.Said(0).Trim())
+        End Using
+
+        ' CRM > New Service History: Save with no customer, then with the customer searched and the status chosen.
+        Dim sh As frmServiceHistNew = CType(TryStart.DefaultForm("frmServiceHistNew"), frmServiceHistNew)
+        sh.selectedContactHistoryuuid = ""
+        Using a As New Answers
+            a.When(Function(f) f Is sh, Sub(f) CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is sh, Sub(f) click(f, "btnSearchCustomer")) _
+             .When(Function(f) TypeOf f Is frmSearchCustomer3x, Sub(f)
+                                                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvCustomer"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                                   For i As Integer = 0 To gv.RowCount - 1
+                                                                       If CStr(gv.GetRowCellValue(i, "comname") & "") = "Ahmad Aircond" Then gv.FocusedRowHandle = i
+                                                                   Next
+                                                                   click(f, "btnSelect")
+                                                               End Sub) _
+             .When(Function(f) f Is sh, Sub(f)
+                                           Dim cbo As ComboBox = CType(member(f, "cboStatus"), ComboBox)
+                                           For i As Integer = 0 To cbo.Items.Count - 1
+                                               If cbo.GetItemText(cbo.Items(i)) = "Visited" Then cbo.SelectedIndex = i
+                                           Next
+                                           ctl(f, "txtDesc").Text = "Gas top up, filter cleaned"
+                                           CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is sh AndAlso f.Visible, Sub(f) f.Close())
+            sh.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Please select a customer", a.Said(0).Trim())
+            Assert.Equal("Contact history saved", a.Said(1).Trim())
+        End Using
+        Assert.Equal("Gas top up, filter cleaned", CStr(scalar("select h.description from contacthistory h join customer c on c.customeruuid = h.customeruuid where c.comname = 'Ahmad Aircond'")))
+        Assert.Equal("Visited", CStr(scalar("select s.status_name from contacthistory h join contacthistory_status s on s.statusuuid = h.statusuuid where h.description = 'Gas top up, filter cleaned'")))
     End Sub
 End Class
