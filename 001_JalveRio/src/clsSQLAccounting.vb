@@ -18,7 +18,7 @@ Public Class clsSQLAccounting
             " COALESCE(g.GLacc, '') AS CODE, COALESCE(c.comname, p.custname, 'Cash') AS COMPANYNAME, COALESCE(c.add1, '') AS Address1, COALESCE(c.add2, '') AS Address2," &
             " COALESCE(c.add3, '') AS Address3, COALESCE(c.add4, '') AS Address4, COALESCE(c.office_no, '') AS PHONE1, COALESCE(c.fax_no, '') AS FAX1, COALESCE(c.contact_person, '') AS ATTENTION," &
             " '' AS AREA, '' AS AGENT, '' AS PROJECT, 'C.O.D.' AS TERMS, 'Sales' AS DESCRIPTION, COALESCE(p.currency, '') AS CurrencyCode," &
-            " (SELECT SUM(d.subtotal) FROM posdetail d WHERE d.posuuid = p.posuuid) AS DOCAMT, 0 AS D_AMOUNT," &
+            " (SELECT SUM(d.itemqty * d.price - COALESCE(d.discount, 0)) FROM posdetail d WHERE d.posuuid = p.posuuid) AS DOCAMT, 0 AS D_AMOUNT," &
             " '' AS VALIDITY, '' AS DELIVERYTERM, '' AS CC, p.transno AS DOCREF1, '' AS DOCREF2, '' AS DOCREF3, '' AS DOCREF4, '' AS BRANCHNAME," &
             " COALESCE(c.add1, '') AS DADDRESS1, COALESCE(c.add2, '') AS DADDRESS2, COALESCE(c.add3, '') AS DADDRESS3, COALESCE(c.add4, '') AS DADDRESS4," &
             " COALESCE(c.contact_person, '') AS DATTENTION, COALESCE(c.office_no, '') AS DPHONE1, COALESCE(c.fax_no, '') AS DFAX1, '' AS SHIPPER, '' AS NOTE," &
@@ -52,7 +52,7 @@ Public Class clsSQLAccounting
         Try
             For Each rw As DataRow In dt.Rows
                 Dim dtl As New DataTable
-                Dim adp As SqlClient.SqlDataAdapter = getAdp("SELECT d.itemcode, COALESCE(i.itemdesc, '') AS itemdesc, d.itemqty, d.price, d.discount, d.subtotal FROM posdetail d" &
+                Dim adp As SqlClient.SqlDataAdapter = getAdp("SELECT d.itemcode, COALESCE(i.itemdesc, '') AS itemdesc, d.itemqty, d.price, d.discount, d.itemqty * d.price - COALESCE(d.discount, 0) AS subtotal FROM posdetail d" &
                                                              " LEFT JOIN inventoryitem i ON i.itemuuid = d.itemuuid WHERE d.posuuid = @posuuid ORDER BY d.sequence")
                 adp.SelectCommand.Parameters.AddWithValue("@posuuid", rw("posuuid").ToString)
                 adp.Fill(dtl)

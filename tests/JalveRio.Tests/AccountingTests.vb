@@ -329,4 +329,59 @@ Public Class AccountingTests
             cb.Close()
         End Try
     End Sub
+    ''' <summary>
+    ''' H21: a cash sale in the till, then Post to SQL Accounting: Get Data lists the receipt (its key, terms and
+    ''' amount columns hidden), and Post, with no SQL Accounting program on the computer, shows the refused login
+    ''' and posts nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub postToSqlAccountingListsTheSaleAndShowsTheRefusedLogin()
+        Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "PV Kopi" : it.mfgcode = "PV1001" : it.price = "4.20" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+        Dim receiptNo As String = CType(member(pos, "txtReceiptNo"), Control).Text
+        pos.txtMfgCode2.Text = "PV1001"
+        CType(member(pos, "btnMfgEnter2"), Button).PerformClick()
+        CType(member(pos, "txtFront_Tendered"), Control).Text = "5"
+        Dim t As New Timer With {.Interval = 500}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If TypeOf f Is frmTransInfo3x AndAlso f.Visible Then t.Stop() : CType(member(f, "btnContinue"), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        CType(member(pos, "btnFront_Cash"), Button).PerformClick()
+        t.Stop()
+
+        Dim post As New frmPostInvoice
+        post.Show()
+        Try
+            CType(member(post, "dtpDateFr"), DateTimePicker).Value = Today
+            CType(member(post, "dtpDateTo"), DateTimePicker).Value = Today.AddDays(1)
+            CType(member(post, "btnGetData"), Button).PerformClick()
+            Dim grid As DataGridView = CType(member(post, "dgwFull"), DataGridView)
+            Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("DOCNOEX").Value) = receiptNo)
+            Assert.Equal(4.2, CDbl(row.Cells("DOCAMT").Value), 2)
+            Assert.False(grid.Columns("DOCKEY").Visible)
+            Assert.False(grid.Columns("TERMS").Visible)
+            Assert.False(grid.Columns("D_AMOUNT").Visible)
+
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(post, "btnPost"), Button).PerformClick())
+            Console.WriteLine("PV post said: " & String.Join(" | ", said))
+            Assert.Contains(said, Function(s) s.Contains("not installed"))
+        Finally
+            post.Close()
+        End Try
+    End Sub
 End Class
