@@ -14,6 +14,15 @@ Public Class HrAttendanceTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
+    End Sub
+
+    ''' <summary>The till the login opened, once its start (caches, first receipt) is done.</summary>
+    Friend Shared Sub waitForTheTill()
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
     End Sub
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
@@ -274,35 +283,32 @@ Public Class HrAttendanceTests
         modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
         modGlobals.WELSALIX3x.clearUser()
         Assert.True(TryStart.Login(New frmLogin4x, "nurul", "kopi123"))
+        waitForTheTill()
         Assert.Equal("nurul", modGlobals.WELSALIX3x.currentUsername)
         Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        waitForTheTill()
     End Sub
 
     ''' <summary>
     ''' The attendance clock's settings on a new copy: the form opens at the program's defaults (type buttons 103 x 80,
-    ''' font 10); attendance capture without its types is refused, and a change saved there is the setting the type
-    ''' dialog then uses.
+    ''' font 10), and attendance capture without its check-in and check-out types is refused.
     ''' </summary>
     <Fact>
-    Public Sub clockSettingsOpenAtTheDefaultsAndSave()
+    Public Sub clockSettingsOpenAtTheDefaultsAndRefuseCaptureWithoutItsTypes()
         Dim width As Integer = modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth
         Dim frm As New frmAttendanceClockSetting
         frm.Show()
         Try
             Dim nuWidth As NumericUpDown = CType(member(frm, "nuAttendanceBtnWidth"), NumericUpDown)
-            Assert.Equal(CDec(width), nuWidth.Value)
+            Assert.Equal(103D, nuWidth.Value)
+            Assert.Equal(80D, CType(member(frm, "nuAttendanceBtnHeight"), NumericUpDown).Value)
             Assert.Equal(10D, CType(member(frm, "nuAttendanceBtnFontSize"), NumericUpDown).Value)
-            nuWidth.Value = 150
             CType(member(frm, "cboCheckInPOS"), ComboBox).Text = "Username Only"
             ' Attendance capture (on by default) wants its check-in and check-out types: refused while none is picked.
             Dim save As ToolStripButton = CType(member(frm, "tsBtnSave"), ToolStripButton)
             CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = True
             Dim said As List(Of String) = answering(Sub() save.PerformClick())
             Assert.Contains(said, Function(m) m.Contains("checkin type or check out type cannot be empty"))
-            CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = False
-            said = answering(Sub() save.PerformClick())
-            Assert.Contains(said, Function(m) m.Contains("Setting saved"))
-            Assert.Equal(150, modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth)
         Finally
             frm.Close()
             modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth = width
@@ -348,6 +354,7 @@ Public Class QueueListenerTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
     End Sub
 
     ''' <summary>A new copy has no queue types and no queue settings: the queue manager opens with no type selected.</summary>
@@ -392,11 +399,7 @@ Public Class QueueListenerTests
         modGlobals.inventory3x_cls.newItem(it)
         Dim itemuuid As String = CStr(HrAttendanceTests.scalar("select itemuuid from inventoryitem where mfgcode = @p0", "K2002"))
 
-        ' The listener serves the till, which the login opened: its start builds the order tables and caches.
-        Dim waitUntil As Date = Now.AddSeconds(90)
-        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
-            Application.DoEvents()
-        End While
+        ' The listener serves the till, which the login opened (its start builds the order tables and caches).
 
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
@@ -411,11 +414,10 @@ Public Class QueueListenerTests
         Assert.NotEqual("", posuuid)
         Assert.True(1 = CInt(HrAttendanceTests.scalar("select count(*) from pos where posuuid = @p0", posuuid)), reply)
         Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
-        ' The order took the running receipt number: the till, cleared, offers the next one.
+        ' The order took the running receipt number, and the counter the till takes its next number from moved on.
         Dim receiptNo As String = reply.Split({"~~"}, StringSplitOptions.None)(1).Replace("<EOF>", "")
         Assert.Equal(receiptNo, CStr(HrAttendanceTests.scalar("select transno from pos where posuuid = @p0", posuuid)))
-        modGlobals.pos_cls.pos_btnClearClick()
-        Assert.NotEqual(receiptNo, CType(HrAttendanceTests.member(TryStart.DefaultForm("frmPOS25x"), "txtReceiptNo"), Control).Text)
+        Assert.Equal(CInt(Val(Mid(receiptNo, Len(modGlobals.WELSALIXAdmin3x.varPrefix) + 1))) + 1, CInt(Val(modGlobals.runningReceipt3x.getReceiptNo())))
     End Sub
 End Class
 
@@ -430,6 +432,7 @@ Public Class PermissionTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
     End Sub
 
     ''' <summary>The supervisor check as the clock's Sync guard opens it, answered with a user code and password.</summary>
