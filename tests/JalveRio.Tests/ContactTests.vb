@@ -442,3 +442,42 @@ Public Class ContactListTests
         Assert.Equal(2, CInt(ContactDriver.scalar("select count(*) from contact_assignto a join customer c on c.customeruuid = a.customeruuid where c.comname like 'Assign Test %' and (a.offline != '3' or a.offline is null)")))
     End Sub
 End Class
+
+''' <summary>G6: prepaid credit reset for the contacts ticked in the list (Contacts > Bulk Edit Prepaid Reset).</summary>
+<Collection("program")>
+Public Class PrepaidResetTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Frequency set to Monthly and reset value 30 for the contact ticked, Update: both are saved on the contact.</summary>
+    <Fact>
+    Public Sub resetFrequencyAndValueChangedInBulkAreSaved()
+        ContactDriver.newContact("Reset Test Ivy", "")
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(list, "gvContact"), DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ClearSelection()
+        For i As Integer = 0 To gv.RowCount - 1
+            Dim r As DataRow = gv.GetDataRow(i)
+            If r IsNot Nothing AndAlso CStr(r("comname")) = "Reset Test Ivy" Then gv.SelectRow(i)
+        Next
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "BulkEditPrepaidResetToolStripMenuItem"),
+                    Sub(f)
+                        If Not TypeOf f Is frmContactPrepaidReset Then Return
+                        Application.DoEvents()
+                        Dim rv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(f, "gvCreditBalance"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        rv.SelectRows(0, rv.RowCount - 1)
+                        Dim col As DevExpress.XtraEditors.ComboBoxEdit = CType(ContactDriver.member(f, "cboColumn"), DevExpress.XtraEditors.ComboBoxEdit)
+                        col.SelectedItem = "Frequency"
+                        CType(ContactDriver.member(f, "cboValue"), DevExpress.XtraEditors.ComboBoxEdit).SelectedItem = "Monthly"
+                        ContactDriver.click(f, "btnChange")
+                        col.SelectedItem = "Prepaid Reset"
+                        CType(ContactDriver.member(f, "txtValue"), Control).Text = "30"
+                        ContactDriver.click(f, "btnChange")
+                        ContactDriver.click(f, "tsBtnUpdate")
+                        f.Close()
+                    End Sub)
+        Assert.Equal("Monthly", CStr(ContactDriver.scalar("select credit_balance_reset_frequency from customer where comname = @p", "Reset Test Ivy")))
+        Assert.Equal(30.0, CDbl(ContactDriver.scalar("select credit_balance_reset_value from customer where comname = @p", "Reset Test Ivy")))
+    End Sub
+End Class
