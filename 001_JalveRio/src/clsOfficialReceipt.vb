@@ -34,7 +34,7 @@ Public Class clsOfficialReceipt
             orHeader.description = r("description").ToString
             orHeader.receiveperson = r("receiveperson").ToString
             orHeader.discountamount = r("discountamount").ToString
-            orHeader.discountdate = r("discountdate").ToString
+            If Not IsDBNull(r("discountdate")) Then orHeader.discountdate = r("discountdate").ToString
             orHeader.payment_type = r("payment_type").ToString
             orHeader.paymenttype = r("paymenttype").ToString
             orHeader.card_type = r("card_type").ToString
@@ -50,7 +50,7 @@ Public Class clsOfficialReceipt
             orHeader.currencyuuid = r("currencyuuid").ToString
             orHeader.currency_rate = r("currency_rate").ToString
             orHeader.status = r("status").ToString
-            orHeader.RCHQdate = r("RCHQdate").ToString
+            If Not IsDBNull(r("RCHQdate")) Then orHeader.RCHQdate = r("RCHQdate").ToString
             orHeader.datedelete = r("datedelete").ToString
             orHeader.datecreation = r("datecreation").ToString
             orHeader.dateupdate = r("dateupdate").ToString

@@ -159,8 +159,17 @@ Partial Public Class clsReportDB
         Return dt
     End Function
 
+    ' The official receipt's invoices to knock off: whereQ filters the invoice (a) and its customer
+    ' (cust); after a ';' it names the open receipt (r), whose own lines show as paid_this_receipt.
     Private Function getUnpaidInvoiceList_SQL(ByVal whereQ As String) As String
-        Return getInvoiceList_SQL(" and i.totalamount - coalesce(i.paidamount, 0) > 0 " & whereQ)
+        Dim parts() As String = whereQ.Split(";"c)
+        Dim orFilt As String = If(parts.Length > 1, " And " & parts(1), " And 1 = 0")
+        Return "Select a.invoiceuuid, a.invoiceno, a.invoicedate as refdate, a.remark, coalesce(g.GLacc, '') as code, a.totalamount, 0.0 as cnamount, " &
+            "coalesce(a.paidamount, 0) as paidamount, coalesce(r.amount, 0) as paid_this_receipt, 0.0 as pay, a.totalamount - coalesce(a.paidamount, 0) as balance, " &
+            "cast(0 as bit) as chk, r.ordtluuid, r.oruuid, cust.glaccuuid " &
+            "From invoice a Left Join customer cust On cust.customeruuid = a.customeruuid Left Join glacc g On g.glaccuuid = cust.glaccuuid " &
+            "Left Join officialreceiptdetail r On r.invoiceuuid = a.invoiceuuid And (r.offline is null or r.offline != '3')" & orFilt & " " &
+            "Where (a.offline is null or a.offline != '3') And (a.totalamount - coalesce(a.paidamount, 0) > 0 Or r.ordtluuid is not null) " & parts(0) & " Order By a.invoicedate"
     End Function
 
     Private Function getInvoiceDetailList_DB(ByVal whereQ As String, ByVal extraWhereParam As String, ByVal dateFromTo As DataTable) As DataSet

@@ -411,7 +411,7 @@ Public Class frmAccOfficialReceipt
         h.receiveperson = WELSALIX3x.getAdminIDviaUUID(cboSalesPerson.SelectedValue)
         h.bank_name = cboBankName.SelectedValue
         h.card_type = cboCardType.SelectedValue
-        h.bank_charge = txtBankChrgPerc.Text
+        h.bank_charge = Val(txtBankChrgPerc.Text)
         h.glchargeuuid = txtBankChrgLdg.Tag
         h.chequedate = dtpChequeDate.Value
         h.chequeno = txtChequeNo.Text

@@ -49,6 +49,9 @@ Public Class AccountingTests
                                        Next
                                        seen.Add(text)
                                        f.Close()
+                                   ElseIf TypeOf f Is frmTopMsgBox AndAlso f.Visible Then
+                                       seen.Add(CType(member(f, "RichTextBox1"), Control).Text & " " & CType(member(f, "Label1"), Control).Text)
+                                       f.Close()
                                    End If
                                Next
                            End Sub
@@ -378,10 +381,83 @@ Public Class AccountingTests
             Assert.False(grid.Columns("D_AMOUNT").Visible)
 
             Dim said As List(Of String) = answeringMessages(Sub() CType(member(post, "btnPost"), Button).PerformClick())
-            Console.WriteLine("PV post said: " & String.Join(" | ", said))
             Assert.Contains(said, Function(s) s.Contains("not installed"))
         Finally
             post.Close()
+        End Try
+    End Sub
+    ''' <summary>
+    ''' H9: an A/R invoice of 300 (2 x 150) for a customer, then Receivables > New Official Receipt for that customer: 60
+    ''' received against the invoice is saved, and the invoice's balance in the unpaid list falls to 240.
+    ''' </summary>
+    <Fact>
+    Public Sub officialReceiptAgainstAnInvoiceLowersItsBalance()
+        ' The login opens the till, whose start caches the item prices the invoice lines read.
+        TryStart.DefaultForm("frmPOS25x")
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim sales As String = newAccount("OR-500", "OR sales", "21")
+        Dim custGL As String = newAccount("OR-301", "OR Customer", "3")
+        Dim bank As String = newAccount("OR-100", "OR Bank", "21")
+        Dim custuuid As String = Guid.NewGuid.ToString()
+        scalar("insert into customer (customeruuid, comname, glaccuuid, companyid, status) values (@v, 'OR Customer', '" & custGL & "', " & CStr(modGlobals.WELSALIX3x.companyid) & ", 'ACTIVE')", custuuid)
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "OR Widget" : it.mfgcode = "OR1001" : it.price = "150" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0" : it.salesgl = sales
+        it.unitName = "PCS" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("PCS")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        Dim inv As New frmAccNewInvoice
+        inv.Show()
+        Try
+            Dim glue As DevExpress.XtraEditors.GridLookUpEdit = CType(member(inv, "glueItemName_suggest"), DevExpress.XtraEditors.GridLookUpEdit)
+            glue.EditValue = CType(glue.Properties.DataSource, DataTable).Select("itemcode = 'OR Widget'")(0)("priceuuid")
+            Application.DoEvents() : Application.DoEvents()
+            ' Its tax type picked (an amount tax of 0), then two of it typed into the line's quantity cell: 300.
+            CType(CType(member(inv, "gcinvDtl"), DevExpress.XtraGrid.GridControl).DataSource, DataSet).Tables("invoice").Rows(0)("tax_type") = "Amount"
+            Dim dgv As DataGridView = CType(member(member(inv, "gvinvDtl"), "m_dgv"), DataGridView)
+            Dim qcol As Integer = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "quantity").Index
+            dgv.CurrentCell = dgv.Rows(0).Cells(qcol)
+            dgv.BeginEdit(True)
+            dgv.EditingControl.Text = "2"
+            dgv.EndEdit()
+            Application.DoEvents() : Application.DoEvents()
+            CType(member(inv, "txtCustomer"), Control).Tag = custuuid
+            CType(member(inv, "txtCustomer"), Control).Text = "OR Customer"
+            answeringMessages(Sub() CType(member(inv, "tsSaveasNewInvoice"), ToolStripItem).PerformClick())
+        Finally
+            If Not inv.IsDisposed Then inv.Close()
+        End Try
+        Dim invoiceno As String = CStr(scalar("select invoiceno from invoice where customeruuid = @v", custuuid))
+
+        Dim f As New frmAccOfficialReceipt
+        f.Show()
+        Try
+            ' The customer as the customer search gives it back.
+            CType(member(f, "txtCustomer"), Control).Text = "OR Customer"
+            CType(member(f, "txtCustomer"), Control).Tag = custuuid
+            GetType(frmAccOfficialReceipt).GetMethod("getUnpaidInvoiceList", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, Nothing)
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvKOInv"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Dim dt As DataTable = CType(CType(member(f, "gcKOInv"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Dim row As DataRow = dt.Select("invoiceno = '" & invoiceno & "'")(0)
+            Assert.Equal(300.0, CDbl(row("balance")))
+            row("pay") = 60
+            CType(member(f, "txtTotalPayAmt"), Control).Text = "60"
+            CType(member(f, "leAccCode"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = bank
+            Dim pt As ComboBox = CType(member(f, "cboPaymentType"), ComboBox)
+            If pt.Items.Count > 0 Then pt.SelectedIndex = 0
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(f, "btnSave"), Button).PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("Official receipt saved"))
+            dt = CType(CType(member(f, "gcKOInv"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            Assert.Equal(240.0, CDbl(dt.Select("invoiceno = '" & invoiceno & "'")(0)("balance")))
+        Finally
+            f.Close()
         End Try
     End Sub
 End Class
