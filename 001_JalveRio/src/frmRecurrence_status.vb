@@ -196,8 +196,10 @@ Public Class frmRecurrence_status
         ' A negative row index means the header row, which has no record behind it.
         If e.RowIndex < 0 Then Exit Sub
 
-        txtStatus.Text = dgwRecurrenceStatus.Item("recurr_status_name", dgwRecurrenceStatus.CurrentRow.Index).Value.ToString
-        txtStatus.Tag = dgwRecurrenceStatus.Item("recurr_status_uuid", dgwRecurrenceStatus.CurrentRow.Index).Value.ToString
+        ' The row entered is e.RowIndex: a row being added is entered before it is the current row and before its
+        ' values are in (an empty value reads "").
+        txtStatus.Text = dgwRecurrenceStatus.Item("recurr_status_name", e.RowIndex).Value & ""
+        txtStatus.Tag = dgwRecurrenceStatus.Item("recurr_status_uuid", e.RowIndex).Value & ""
 
         txtStatus.ReadOnly = False
         btnUpdate.Enabled = True
