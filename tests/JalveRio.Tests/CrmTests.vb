@@ -5,6 +5,16 @@ Imports JalveRio
 ' Quotations, appointments, CRM, messages, pets, vehicles, job sheets and calls (issue 24): each job's form opened as
 ' its menu opens it, driven through its controls, the result read back from the database or the printed document.
 Public MustInherit Class CrmDrive
+    Implements IDisposable
+
+    ''' <summary>
+    ''' After each test the pictures and fonts its forms let go are finalized while drawing still runs: left to the
+    ''' runner's exit, their finalizers fail in GDI+ and the run's summary is lost.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+    End Sub
     Public Shared Function member(ByVal o As Object, ByVal name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
         Dim pr As PropertyInfo = o.GetType.GetProperty(name, flags)
@@ -587,10 +597,10 @@ Public Class DocScanTests
             Assert.Equal(2, found.Count)
             Assert.Contains(found, Function(s) s.StartsWith(IO.Path.Combine(dir, "bill1.png")) AndAlso s.Contains("INVOICE 4711"))
         Finally
+            ' The last picture read stays with the form's OCR component: it is let go here, not at the runner's exit.
+            Dim ocr As Object = member(ds, "ocr")
+            If ocr.Picture IsNot Nothing Then CType(ocr.Picture, Image).Dispose()
             ds.Close()
-            ' The pictures the form read are let go now, while drawing still runs (not at the runner's exit).
-            GC.Collect()
-            GC.WaitForPendingFinalizers()
         End Try
     End Sub
 End Class
