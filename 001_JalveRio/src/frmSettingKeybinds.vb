@@ -239,7 +239,8 @@ Public Class frmSettingKeybinds
                 Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
 
                 Case Else
-                    dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1)
+                    ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                    If CStr(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1) Then dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1)
 
             End Select
         End If
@@ -261,7 +262,8 @@ Public Class frmSettingKeybinds
                 Select Case CStr(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value)
                     Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
                     Case Else
-                        dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value = StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
+                        ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                        If CStr(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1) Then dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value = StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
                 End Select
             End If
         End If
@@ -284,7 +286,8 @@ Public Class frmSettingKeybinds
                 Select Case CStr(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value)
                     Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
                     Case Else
-                        dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value = StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
+                        ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                        If CStr(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1) Then dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value = StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
                 End Select
             End If
         End If
