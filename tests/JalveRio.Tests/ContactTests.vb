@@ -71,6 +71,7 @@ Friend NotInheritable Class ContactDriver
                                 Optional ByVal cancelWhen As String = Nothing) As List(Of String)
         Dim messages As New List(Of String)
         Dim failure As Exception = Nothing
+        Dim driven As New List(Of Form)
         Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim busy As Boolean = False
         Dim t As New Timer With {.Interval = 300}
@@ -93,6 +94,7 @@ Friend NotInheritable Class ContactDriver
                                            If b IsNot Nothing Then b.PerformClick() Else f.Close()
                                        ElseIf onForm IsNot Nothing AndAlso f.Modal Then
                                            seen.Add(f)
+                                           driven.Add(f)
                                            Try
                                                onForm(f)
                                            Catch ex As Exception
@@ -112,6 +114,11 @@ Friend NotInheritable Class ContactDriver
         Finally
             t.Stop()
             t.Dispose()
+            ' The dialogs driven are disposed once closed (left to the finalizer, they would lay themselves out after
+            ' the drawing library is gone).
+            For Each f As Form In driven
+                If Not f.IsDisposed AndAlso Not f.Visible Then f.Dispose()
+            Next
         End Try
         If failure IsNot Nothing Then Throw New Exception("while the dialog was driven: " & failure.Message, failure)
         Return messages
@@ -353,5 +360,124 @@ Public Class MembershipTests
         Assert.Equal({"Data inserted", "Data inserted"}, msgs)
         Assert.Equal(10.0, CDbl(ContactDriver.scalar("select member_discount_amount from membership_category where category_desc = @p", "Member Test Gold")))
         Assert.Equal(5.0, CDbl(ContactDriver.scalar("select member_discount_amount from membership_category where category_desc = @p", "Member Test Silver")))
+    End Sub
+End Class
+
+''' <summary>G17: the extra personal information questionnaire of the till (Contact > Extra Personal Information), saved with the sale.</summary>
+<Collection("program")>
+Public Class PersonalInformationTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Female and Chinese chosen and saved, then a cash sale: the receipt's answers are stored with it, and the next sale starts blank.</summary>
+    <Fact>
+    Public Sub answersChosenBeforeASaleAreSavedWithItsReceipt()
+        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "PIM Test Kopi" : it.mfgcode = "PIM-K1" : it.price = "4.00" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "ExtraPersonalInformationToolStripMenuItem"),
+                    Sub(f)
+                        If Not TypeOf f Is frmdocPIM3x Then Return
+                        CType(ContactDriver.member(f, "rdoSexFemale"), RadioButton).Checked = True
+                        CType(ContactDriver.member(f, "rdoRaceChinese"), RadioButton).Checked = True
+                        ContactDriver.click(f, "btnSave")
+                    End Sub)
+
+        Dim receiptNo As String = CType(ContactDriver.member(pos, "txtReceiptNo"), Control).Text
+        pos.txtMfgCode2.Text = "PIM-K1"
+        ContactDriver.click(pos, "btnMfgEnter2")
+        CType(ContactDriver.member(pos, "txtFront_Tendered"), Control).Text = "5"
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "btnFront_Cash"),
+                    Sub(f)
+                        If TypeOf f Is frmTransInfo3x Then ContactDriver.click(f, "btnContinue")
+                    End Sub)
+        Dim posuuid As String = CStr(ContactDriver.scalar("select posuuid from pos where transno = @p", receiptNo))
+        Assert.Equal("Female", CStr(ContactDriver.scalar("select sex from doc_pim where doc_uuid = @p", posuuid)))
+        Assert.Equal("Chinese", CStr(ContactDriver.scalar("select race from doc_pim where doc_uuid = @p", posuuid)))
+        Assert.Equal("", pos.pimSex & "")
+    End Sub
+End Class
+
+''' <summary>G1: the contact list's search and its bulk assignment of contacts to a staff member (the Bulk Assign tab).</summary>
+<Collection("program")>
+Public Class ContactListTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Two new contacts ticked in the list and assigned to the cashier: both are assigned; the list's search finds one by name.</summary>
+    <Fact>
+    Public Sub contactsTickedInTheListAreAssignedToTheStaffChosen()
+        ContactDriver.newContact("Assign Test Gus", "")
+        ContactDriver.newContact("Assign Test Hana", "")
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(list, "gvContact"), DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ClearSelection()
+        For i As Integer = 0 To gv.RowCount - 1
+            Dim r As DataRow = gv.GetDataRow(i)
+            If r IsNot Nothing AndAlso CStr(r("comname")).StartsWith("Assign Test ") Then gv.SelectRow(i)
+        Next
+        Assert.Equal(2, gv.SelectedRowsCount)
+        ' The Bulk Assign tab is opened, as its buttons are on it.
+        CType(ContactDriver.member(list, "TabControl1"), TabControl).SelectedTab = CType(ContactDriver.member(list, "tBulkAssign"), TabPage)
+        Application.DoEvents()
+        Dim cbo As ComboBox = CType(ContactDriver.member(list, "cboAssignContactTo"), ComboBox)
+        cbo.SelectedIndex = cbo.FindStringExact("cashier")
+        Dim msgs As List(Of String) = ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "btnSubmitAssign"))
+        Assert.Equal({"Selected contacts successfully assigned to cashier"}, msgs)
+        Assert.Equal(2, CInt(ContactDriver.scalar("select count(*) from contact_assignto a join customer c on c.customeruuid = a.customeruuid where c.comname like 'Assign Test %' and (a.offline != '3' or a.offline is null)")))
+    End Sub
+End Class
+
+''' <summary>G6: prepaid credit reset for the contacts ticked in the list (Contacts > Bulk Edit Prepaid Reset).</summary>
+<Collection("program")>
+Public Class PrepaidResetTests
+
+    Public Sub New(ByVal start As StartFixture)
+    End Sub
+
+    ''' <summary>Frequency set to Monthly and reset value 30 for the contact ticked, Update: both are saved on the contact.</summary>
+    <Fact>
+    Public Sub resetFrequencyAndValueChangedInBulkAreSaved()
+        ContactDriver.newContact("Reset Test Ivy", "")
+        Dim list As frmContactList = ContactDriver.ContactList()
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(list, "gvContact"), DevExpress.XtraGrid.Views.Grid.GridView)
+        gv.ClearSelection()
+        For i As Integer = 0 To gv.RowCount - 1
+            Dim r As DataRow = gv.GetDataRow(i)
+            If r IsNot Nothing AndAlso CStr(r("comname")) = "Reset Test Ivy" Then gv.SelectRow(i)
+        Next
+        ContactDriver.WithDialogs(Sub() ContactDriver.click(list, "BulkEditPrepaidResetToolStripMenuItem"),
+                    Sub(f)
+                        If Not TypeOf f Is frmContactPrepaidReset Then Return
+                        Application.DoEvents()
+                        Dim rv As DevExpress.XtraGrid.Views.Grid.GridView = CType(ContactDriver.member(f, "gvCreditBalance"), DevExpress.XtraGrid.Views.Grid.GridView)
+                        rv.SelectRows(0, rv.RowCount - 1)
+                        Dim col As DevExpress.XtraEditors.ComboBoxEdit = CType(ContactDriver.member(f, "cboColumn"), DevExpress.XtraEditors.ComboBoxEdit)
+                        col.SelectedItem = "Frequency"
+                        CType(ContactDriver.member(f, "cboValue"), DevExpress.XtraEditors.ComboBoxEdit).SelectedItem = "Monthly"
+                        ContactDriver.click(f, "btnChange")
+                        col.SelectedItem = "Prepaid Reset"
+                        CType(ContactDriver.member(f, "txtValue"), Control).Text = "30"
+                        ContactDriver.click(f, "btnChange")
+                        ContactDriver.click(f, "tsBtnUpdate")
+                        f.Close()
+                    End Sub)
+        Assert.Equal("Monthly", CStr(ContactDriver.scalar("select credit_balance_reset_frequency from customer where comname = @p", "Reset Test Ivy")))
+        Assert.Equal(30.0, CDbl(ContactDriver.scalar("select credit_balance_reset_value from customer where comname = @p", "Reset Test Ivy")))
     End Sub
 End Class

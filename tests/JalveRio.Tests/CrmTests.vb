@@ -34,6 +34,18 @@ Public MustInherit Class CrmDrive
         End Try
     End Function
 
+    ''' <summary>A value from the local catalog (the one the program reaches through DB.getlzcmd).</summary>
+    Public Shared Function localScalar(ByVal sql As String) As Object
+        Dim cmd As SqlClient.SqlCommand = modGlobals.DB.getlzcmd()
+        cmd.Connection.Open()
+        Try
+            cmd.CommandText = sql
+            Return cmd.ExecuteScalar()
+        Finally
+            cmd.Connection.Close()
+        End Try
+    End Function
+
     ''' <summary>Raises a grid view's Click (or another of its Raise... events) as a click on its focused row does.</summary>
     Public Shared Sub raiseView(ByVal view As Object, ByVal what As String)
         Dim m As MethodInfo = view.GetType.GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
@@ -225,6 +237,51 @@ Public Class QuotationTests
         gv.FocusedRowHandle = 0
         gv.SelectRow(0)
         raiseView(gv, "RaiseClick")
+    End Sub
+
+    <Fact>
+    Public Sub quotationSettingNumbersTheNextQuotationAndAHeaderIsOffered()
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationSetting, Sub(f)
+                                                                   ctl(f, "txtQuotationPrefix").Text = "QT-"
+                                                                   ctl(f, "txtQuotationSuffix").Text = "0041"
+                                                                   CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                               End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationSetting AndAlso f.Visible, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationSetting").ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Setting saved", a.Said(0).Trim())
+        End Using
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f)
+                                                                  ctl(f, "txtQuotationHeader").Text = "Renovation works"
+                                                                  click(f, "btnSave")
+                                                              End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmQuotationHeader, Sub(f) f.Close())
+            TryStart.DefaultForm("frmQuotationHeader").ShowDialog()
+            Assert.Equal("Quotation header inserted", a.Said(0).Trim())
+        End Using
+        ' A new quotation shows the number it will take and offers the header.
+        Dim q As frmQuotationNew = CType(TryStart.DefaultForm("frmQuotationNew"), frmQuotationNew)
+        q.selectedQuotationuuid = ""
+        Dim nextNo As String = "", headers As New List(Of String)
+        Using a As New Answers
+            a.When(Function(f) f Is q, Sub(f)
+                                          nextNo = ctl(f, "lblNextPossibleQuote").Text
+                                          Dim cbo As ComboBox = CType(member(f, "cboHeaderTitle"), ComboBox)
+                                          For Each it As Object In cbo.Items
+                                              headers.Add(cbo.GetItemText(it))
+                                          Next
+                                          f.Close()
+                                      End Sub)
+            q.ShowDialog()
+        End Using
+        Assert.Equal("QT-0041", nextNo)
+        Assert.Contains("Renovation works", headers)
+        ' Taking the number moves the counter on, keeping its width.
+        Dim cls As New ixlavel.clsQuotation(modGlobals.WELSALIX3x, modGlobals.db_conn)
+        Assert.Equal("QT-0041", cls.getNewQuotationNo(True))
+        Assert.Equal("QT-0042", cls.getNewQuotationNo(False))
     End Sub
 
     <Fact>
@@ -509,9 +566,9 @@ Public Class DocScanTests
         IO.Directory.CreateDirectory(dir)
         For Each t As String() In {New String() {"bill1.png", "INVOICE 4711"}, New String() {"bill2.png", "RECEIPT 0815"}}
             Using bmp As New Bitmap(900, 200)
-                Using g As Graphics = Graphics.FromImage(bmp)
+                Using g As Graphics = Graphics.FromImage(bmp), fnt As New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold)
                     g.Clear(Color.White)
-                    g.DrawString(t(1), New Font(FontFamily.GenericSansSerif, 48, FontStyle.Bold), Brushes.Black, 20, 50)
+                    g.DrawString(t(1), fnt, Brushes.Black, 20, 50)
                 End Using
                 bmp.Save(IO.Path.Combine(dir, t(0)), Imaging.ImageFormat.Png)
             End Using
@@ -531,6 +588,9 @@ Public Class DocScanTests
             Assert.Contains(found, Function(s) s.StartsWith(IO.Path.Combine(dir, "bill1.png")) AndAlso s.Contains("INVOICE 4711"))
         Finally
             ds.Close()
+            ' The pictures the form read are let go now, while drawing still runs (not at the runner's exit).
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
     End Sub
 End Class
@@ -630,6 +690,39 @@ Public Class CallTests
     End Sub
 
     <Fact>
+    Public Sub softphoneCallIsRecordedAndItsFailureHandled()
+        Dim calls As Integer = CInt(scalar("select count(*) from crm_call_hist"))
+        Dim phone As Form = TryStart.DefaultForm("PhoneForm")
+        Dim said As New List(Of String)
+        ' The call list's and the contact's Call show the softphone; no SIP line registers here.
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            phone.Show()
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+        End Using
+        Using a As New Answers
+            a.Ok().Ok().Ok()
+            ctl(phone, "txtPhoneToCall").Text = "0312345678"
+            click(phone, "btnCall")
+            Dim waitUntil As Date = Now.AddSeconds(5)
+            While Now < waitUntil
+                Application.DoEvents()
+            End While
+            said.AddRange(a.Said)
+            Assert.Empty(a.Errors)
+        End Using
+        phone.Close()
+        Assert.Contains(said, Function(m) m.StartsWith("No setting found, please register a Alienvoip account"))
+        Assert.Contains(said, Function(m) m.Trim() = "Phone line state is not valid!")
+        Assert.Equal(calls + 1, CInt(scalar("select count(*) from crm_call_hist")))
+        Assert.Equal("OUTGOING", CStr(scalar("select call_type from crm_call_hist where dest_no = '0312345678'")))
+    End Sub
+
+    <Fact>
     Public Sub pbxOverSshAsksForItsLoginThenReportsAnUnreachableHost()
         Dim adm As ixlavel.clsAdmin3x = modGlobals.WELSALIXAdmin3x
         Dim ip As String = adm.varCTImysqlIP, sshIp As String = adm.varCTISSHIP, port As String = adm.varCTISSHPort
@@ -663,5 +756,122 @@ Public Class CallTests
         Finally
             adm.varCTImysqlIP = ip : adm.varCTISSHIP = sshIp : adm.varCTISSHPort = port
         End Try
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class WorkshopJobSheetTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub jobSheetDesignIsSavedAndAJobSheetFilledOnIt()
+        Dim name As String = "Service" & Now.ToString("HHmmss")
+        Dim design As Form = TryStart.DefaultForm("frmJobSheetDesign")
+        Using a As New Answers
+            ' The vehicle list's JS Design: the job number placed twice (refused), the customer name, then Save under a name.
+            a.When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnJsNo")
+                                               click(f, "btnJsNo")
+                                           End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f)
+                                               click(f, "btnCustomerName")
+                                               click(f, "btnSave")
+                                           End Sub) _
+             .When(Function(f) f.Text = "Save Job Sheet", Sub(f)
+                                                             ' The InputBox asking for the design's name.
+                                                             Dim all As New List(Of Control)
+                                                             Dim stack As New Stack(Of Control)(New Control() {f})
+                                                             While stack.Count > 0
+                                                                 For Each c As Control In stack.Pop().Controls
+                                                                     all.Add(c) : stack.Push(c)
+                                                                 Next
+                                                             End While
+                                                             all.OfType(Of TextBox)().First().Text = name
+                                                             all.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "").ToUpper() = "OK").PerformClick()
+                                                         End Sub).Ok() _
+             .When(Function(f) f Is design, Sub(f) f.Close())
+            design.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("JobSheet number exists.", a.Said(0).Trim())
+            Assert.Equal("Design saved", a.Said(1).Trim())
+        End Using
+        Dim xml As String = IO.File.ReadAllText(IO.Path.Combine(modGlobals.SettingLoc, "jobsheet", name & ".xml"))
+        Assert.Contains("js_no", xml)
+        Assert.Contains("js_cust", xml)
+
+        ' The vehicle list's JS: the design picked from the list and the sheet saved.
+        Dim sheets As Integer = CInt(localScalar("select count(*) from jobsheet"))
+        Dim form As Form = TryStart.DefaultForm("frmJobSheetForm")
+        Using a As New Answers
+            a.When(Function(f) f Is form, Sub(f)
+                                             Dim lst As ListBox = CType(member(f, "lstWorkSheet"), ListBox)
+                                             lst.SelectedItem = name
+                                             CType(member(f, "tsbtnSave"), ToolStripItem).PerformClick()
+                                         End Sub).Ok() _
+             .When(Function(f) f Is form, Sub(f) f.Close())
+            form.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal(0, a.Left)
+            Assert.Equal("Data saved as new jobsheet.", a.Said(0).Trim())
+        End Using
+        Assert.Equal(sheets + 1, CInt(localScalar("select count(*) from jobsheet")))
+    End Sub
+End Class
+
+<Collection("program")>
+Public Class ServiceHistoryTests
+    Inherits CrmDrive
+
+    Public Sub New(ByVal start As StartFixture)
+        loginCashier()
+    End Sub
+
+    <Fact>
+    Public Sub serviceRecordNeedsACustomerAndIsSavedWithItsStatus()
+        ContactDriver.newContact("Ahmad Aircond", "60127776666")
+        Using a As New Answers
+            a.When(Function(f) TypeOf f Is frmServiceStatus, Sub(f)
+                                                                ctl(f, "txtStatusName").Text = "Visited"
+                                                                click(f, "btnSave")
+                                                            End Sub).Ok() _
+             .When(Function(f) TypeOf f Is frmServiceStatus, Sub(f) f.Close())
+            TryStart.DefaultForm("frmServiceStatus").ShowDialog()
+            Assert.Equal("Service status inserted", a.Said(0).Trim())
+        End Using
+
+        ' CRM > New Service History: Save with no customer, then with the customer searched and the status chosen.
+        Dim sh As frmServiceHistNew = CType(TryStart.DefaultForm("frmServiceHistNew"), frmServiceHistNew)
+        sh.selectedContactHistoryuuid = ""
+        Using a As New Answers
+            a.When(Function(f) f Is sh, Sub(f) CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()).Ok() _
+             .When(Function(f) f Is sh, Sub(f) click(f, "btnSearchCustomer")) _
+             .When(Function(f) TypeOf f Is frmSearchCustomer3x, Sub(f)
+                                                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvCustomer"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                                                   For i As Integer = 0 To gv.RowCount - 1
+                                                                       If CStr(gv.GetRowCellValue(i, "comname") & "") = "Ahmad Aircond" Then gv.FocusedRowHandle = i
+                                                                   Next
+                                                                   click(f, "btnSelect")
+                                                               End Sub) _
+             .When(Function(f) f Is sh, Sub(f)
+                                           Dim cbo As ComboBox = CType(member(f, "cboStatus"), ComboBox)
+                                           For i As Integer = 0 To cbo.Items.Count - 1
+                                               If cbo.GetItemText(cbo.Items(i)) = "Visited" Then cbo.SelectedIndex = i
+                                           Next
+                                           ctl(f, "txtDesc").Text = "Gas top up, filter cleaned"
+                                           CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                       End Sub).Ok() _
+             .When(Function(f) f Is sh AndAlso f.Visible, Sub(f) f.Close())
+            sh.ShowDialog()
+            Assert.Empty(a.Errors)
+            Assert.Equal("Please select a customer", a.Said(0).Trim())
+            Assert.Equal("Contact history saved", a.Said(1).Trim())
+        End Using
+        Assert.Equal("Gas top up, filter cleaned", CStr(scalar("select h.description from contacthistory h join customer c on c.customeruuid = h.customeruuid where c.comname = 'Ahmad Aircond'")))
+        Assert.Equal("Visited", CStr(scalar("select s.status_name from contacthistory h join contacthistory_status s on s.statusuuid = h.statusuuid where h.description = 'Gas top up, filter cleaned'")))
     End Sub
 End Class

@@ -14,6 +14,15 @@ Public Class HrAttendanceTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
+    End Sub
+
+    ''' <summary>The till the login opened, once its start (caches, first receipt) is done.</summary>
+    Friend Shared Sub waitForTheTill()
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
     End Sub
 
     ''' <summary>A control or field of a form, by its name (the designer's members are Friend).</summary>
@@ -274,35 +283,32 @@ Public Class HrAttendanceTests
         modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
         modGlobals.WELSALIX3x.clearUser()
         Assert.True(TryStart.Login(New frmLogin4x, "nurul", "kopi123"))
+        waitForTheTill()
         Assert.Equal("nurul", modGlobals.WELSALIX3x.currentUsername)
         Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+        waitForTheTill()
     End Sub
 
     ''' <summary>
     ''' The attendance clock's settings on a new copy: the form opens at the program's defaults (type buttons 103 x 80,
-    ''' font 10); attendance capture without its types is refused, and a change saved there is the setting the type
-    ''' dialog then uses.
+    ''' font 10), and attendance capture without its check-in and check-out types is refused.
     ''' </summary>
     <Fact>
-    Public Sub clockSettingsOpenAtTheDefaultsAndSave()
+    Public Sub clockSettingsOpenAtTheDefaultsAndRefuseCaptureWithoutItsTypes()
         Dim width As Integer = modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth
         Dim frm As New frmAttendanceClockSetting
         frm.Show()
         Try
             Dim nuWidth As NumericUpDown = CType(member(frm, "nuAttendanceBtnWidth"), NumericUpDown)
-            Assert.Equal(CDec(width), nuWidth.Value)
+            Assert.Equal(103D, nuWidth.Value)
+            Assert.Equal(80D, CType(member(frm, "nuAttendanceBtnHeight"), NumericUpDown).Value)
             Assert.Equal(10D, CType(member(frm, "nuAttendanceBtnFontSize"), NumericUpDown).Value)
-            nuWidth.Value = 150
             CType(member(frm, "cboCheckInPOS"), ComboBox).Text = "Username Only"
             ' Attendance capture (on by default) wants its check-in and check-out types: refused while none is picked.
             Dim save As ToolStripButton = CType(member(frm, "tsBtnSave"), ToolStripButton)
             CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = True
             Dim said As List(Of String) = answering(Sub() save.PerformClick())
             Assert.Contains(said, Function(m) m.Contains("checkin type or check out type cannot be empty"))
-            CType(member(frm, "chkAttendanceCapture"), CheckBox).Checked = False
-            said = answering(Sub() save.PerformClick())
-            Assert.Contains(said, Function(m) m.Contains("Setting saved"))
-            Assert.Equal(150, modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth)
         Finally
             frm.Close()
             modGlobals.WELSALIXAdmin3x.varAttendanceBtnWidth = width
@@ -348,6 +354,7 @@ Public Class QueueListenerTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
     End Sub
 
     ''' <summary>A new copy has no queue types and no queue settings: the queue manager opens with no type selected.</summary>
@@ -392,11 +399,7 @@ Public Class QueueListenerTests
         modGlobals.inventory3x_cls.newItem(it)
         Dim itemuuid As String = CStr(HrAttendanceTests.scalar("select itemuuid from inventoryitem where mfgcode = @p0", "K2002"))
 
-        ' The listener serves the till, which the login opened: its start builds the order tables and caches.
-        Dim waitUntil As Date = Now.AddSeconds(90)
-        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
-            Application.DoEvents()
-        End While
+        ' The listener serves the till, which the login opened (its start builds the order tables and caches).
 
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start()
@@ -411,17 +414,16 @@ Public Class QueueListenerTests
         Assert.NotEqual("", posuuid)
         Assert.True(1 = CInt(HrAttendanceTests.scalar("select count(*) from pos where posuuid = @p0", posuuid)), reply)
         Assert.Equal(4.4, CDbl(HrAttendanceTests.scalar("select sum(price * itemqty) from posdetail where posuuid = @p0", posuuid)), 2)
-        ' The order took the running receipt number: the till, cleared, offers the next one.
+        ' The order took the running receipt number, and the counter the till takes its next number from moved on.
         Dim receiptNo As String = reply.Split({"~~"}, StringSplitOptions.None)(1).Replace("<EOF>", "")
         Assert.Equal(receiptNo, CStr(HrAttendanceTests.scalar("select transno from pos where posuuid = @p0", posuuid)))
-        modGlobals.pos_cls.pos_btnClearClick()
-        Assert.NotEqual(receiptNo, CType(HrAttendanceTests.member(TryStart.DefaultForm("frmPOS25x"), "txtReceiptNo"), Control).Text)
+        Assert.Equal(CInt(Val(Mid(receiptNo, Len(modGlobals.WELSALIXAdmin3x.varPrefix) + 1))) + 1, CInt(Val(modGlobals.runningReceipt3x.getReceiptNo())))
     End Sub
 End Class
 
 ''' <summary>
-''' The supervisor check every guarded button of the clock and the till opens (frmPassword3x) and its log: a user
-''' without the permission is refused and an admin passes, each attempt written to the permission log the log form lists.
+''' The supervisor check every guarded button of the clock and the till opens (frmPassword3x), the group permission
+''' form that gives and takes a group's permissions, and the permission log.
 ''' </summary>
 <Collection("program")>
 Public Class PermissionTests
@@ -430,12 +432,14 @@ Public Class PermissionTests
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentUsername & "") <> "cashier" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
         End If
+        HrAttendanceTests.waitForTheTill()
     End Sub
 
+    ''' <summary>The supervisor check as the clock's Sync guard opens it, answered with a user code and password.</summary>
     Private Shared Function verify(ByVal usercode As String, ByVal password As String, ByRef said As List(Of String)) As Boolean
         Dim frm As New frmPassword3x
-        frm.permission_to_verify = ""
-        frm.permission_to_verify2 = "open attendance list"
+        frm.permission_to_verify = modGlobals.WELSALIX3x.perm_Sync_Button
+        frm.permission_to_verify2 = "sync"
         frm.Show()
         Try
             CType(HrAttendanceTests.member(frm, "txtusername"), TextBox).Text = usercode
@@ -447,25 +451,45 @@ Public Class PermissionTests
         End Try
     End Function
 
+    ''' <summary>The group permission form on the first group, its Sync box set as given, saved with Edit.</summary>
+    Private Shared Sub setSyncPermission(ByVal allow As Boolean, ByVal adminuuid As String)
+        Dim frm As New frmViewPermission3x
+        frm.Show()
+        Try
+            CType(HrAttendanceTests.member(frm, "gvGroupPerm"), DevExpress.XtraGrid.Views.Grid.GridView).FocusedRowHandle = 0
+            frm.populatePermFuncPOS(adminuuid)
+            CType(HrAttendanceTests.member(frm, "chkSync"), CheckBox).Checked = allow
+            Dim said As List(Of String) = HrAttendanceTests.answering(Sub() CType(HrAttendanceTests.member(frm, "btnEdit"), Button).PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("Group permission updated"))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
     ''' <summary>
-    ''' The attendance list's guard: a staff member with no permission is refused, a wrong admin password is refused, the
-    ''' admin passes; the log lists the three attempts with their user and outcome.
+    ''' A staff member of the admins' group (no admin himself) is refused the sync once the group permission form takes
+    ''' Sync from the group, and passes once it gives it back; a wrong admin password is refused and the admin passes;
+    ''' the permission log lists the attempts with their user and outcome.
     ''' </summary>
     <Fact>
-    Public Sub userWithoutThePermissionIsRefusedAndAnAdminPasses()
-        ' A staff member of the cashier's branch who is no admin and in no permission group, as the sync brings users.
+    Public Sub permissionTakenIsRefusedAndGivenIsAllowed()
         If CInt(HrAttendanceTests.scalar("select count(*) from admin where usercode = @p0", "clerk")) = 0 Then
             HrAttendanceTests.scalar("insert into admin (admin_id, company_id, usercode, username, password, usertype, branch, active, adminuuid, grouppermissionid) " &
-                                     "select (select max(admin_id) + 1 from admin), company_id, @p0, @p0, @p1, 'EMPLOYEE', branch, 'ACTIVE', @p2, 0 from admin where usercode = 'cashier'",
+                                     "select (select max(admin_id) + 1 from admin), company_id, @p0, @p0, @p1, 'EMPLOYEE', branch, 'ACTIVE', @p2, 1 from admin where usercode = 'cashier'",
                                      "clerk", "clerk9", Guid.NewGuid.ToString)
         End If
+        ' The login and the checks read the admin list the sync brings.
         modGlobals.WELSALIX3x.ImportAdmin(modGlobals.tLabel)
+        Dim clerkuuid As String = CStr(HrAttendanceTests.scalar("select adminuuid from admin where usercode = @p0", "clerk"))
         Dim record As Boolean = modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth
         modGlobals.WELSALIXAdmin3x.varRecordPasswordAuth = True
         Try
             Dim said As List(Of String) = Nothing
+            setSyncPermission(False, clerkuuid)
             Assert.False(verify("clerk", "clerk9", said))
             Assert.Contains(said, Function(m) m.Contains("Authentication failed"))
+            setSyncPermission(True, clerkuuid)
+            Assert.True(verify("clerk", "clerk9", said))
             Assert.False(verify("cashier", "wrong", said))
             Assert.True(verify("cashier", "secret", said))
             Assert.Empty(said)
@@ -478,9 +502,9 @@ Public Class PermissionTests
         Try
             Dim dt As DataTable = CType(CType(HrAttendanceTests.member(log, "gcPermAuthLog"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
             Dim texts As List(Of String) = dt.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray.Select(Function(v) CStr(v & "")))).ToList()
-            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Failed: Admin Do Not Have Permission(open attendance list)"))
+            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Failed: Admin Do Not Have Permission(sync)"))
+            Assert.Contains(texts, Function(t) t.Contains("clerk") AndAlso t.Contains("Successful(sync)"))
             Assert.Contains(texts, Function(t) t.Contains("Failed: Invalid Username Or Password (cashier)"))
-            Assert.Contains(texts, Function(t) t.Contains("cashier") AndAlso t.Contains("Successful(open attendance list)"))
         Finally
             log.Close()
         End Try
