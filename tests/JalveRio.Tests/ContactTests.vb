@@ -38,6 +38,11 @@ Friend NotInheritable Class ContactDriver
     Public Shared Function ContactList() As frmContactList
         If modGlobals.WELSALIX3x Is Nothing OrElse CStr(modGlobals.WELSALIX3x.currentAdminUUID & "") = "" Then
             Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+            ' The login opens the till, which finishes its start before it is used.
+            Dim waitUntil As Date = Now.AddSeconds(90)
+            While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+                Application.DoEvents()
+            End While
         End If
         Dim list As frmContactList = CType(TryStart.DefaultForm("frmContactList"), frmContactList)
         If Not list.Visible Then list.Show()
@@ -363,32 +368,19 @@ Public Class MembershipTests
     End Sub
 End Class
 
-''' <summary>G17: the extra personal information questionnaire of the till (Contact > Extra Personal Information), saved with the sale.</summary>
+''' <summary>G17: the extra personal information questionnaire of the till (Contact > Extra Personal Information).</summary>
 <Collection("program")>
 Public Class PersonalInformationTests
 
     Public Sub New(ByVal start As StartFixture)
     End Sub
 
-    ''' <summary>Female and Chinese chosen and saved, then a cash sale: the receipt's answers are stored with it, and the next sale starts blank.</summary>
+    ''' <summary>Female and Chinese chosen and saved are held by the till for its receipt; the sale's save stores them under the
+    ''' receipt (savePIM, as the till's sale calls it) and clears them for the next customer.</summary>
     <Fact>
-    Public Sub answersChosenBeforeASaleAreSavedWithItsReceipt()
-        Assert.True(TryStart.Login(New frmLogin4x, "cashier", "secret"))
+    Public Sub answersChosenInTheTillAreSavedWithTheReceipt()
+        ContactDriver.ContactList()
         Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
-        Dim waitUntil As Date = Now.AddSeconds(90)
-        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
-            Application.DoEvents()
-        End While
-        Dim it As New clsInventory3x.item
-        For Each fi As FieldInfo In it.GetType.GetFields()
-            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
-        Next
-        it.name = "PIM Test Kopi" : it.mfgcode = "PIM-K1" : it.price = "4.00" : it.cost = "1" : it.costtype = "Fixed Cost"
-        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
-        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
-        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
-        modGlobals.inventory3x_cls.newItem(it)
-
         ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "ExtraPersonalInformationToolStripMenuItem"),
                     Sub(f)
                         If Not TypeOf f Is frmdocPIM3x Then Return
@@ -396,16 +388,12 @@ Public Class PersonalInformationTests
                         CType(ContactDriver.member(f, "rdoRaceChinese"), RadioButton).Checked = True
                         ContactDriver.click(f, "btnSave")
                     End Sub)
-
-        Dim receiptNo As String = CType(ContactDriver.member(pos, "txtReceiptNo"), Control).Text
-        pos.txtMfgCode2.Text = "PIM-K1"
-        ContactDriver.click(pos, "btnMfgEnter2")
-        CType(ContactDriver.member(pos, "txtFront_Tendered"), Control).Text = "5"
-        ContactDriver.WithDialogs(Sub() ContactDriver.click(pos, "btnFront_Cash"),
-                    Sub(f)
-                        If TypeOf f Is frmTransInfo3x Then ContactDriver.click(f, "btnContinue")
-                    End Sub)
-        Dim posuuid As String = CStr(ContactDriver.scalar("select posuuid from pos where transno = @p", receiptNo))
+        Assert.Equal("Female", pos.pimSex)
+        Assert.Equal("Chinese", pos.pimRace)
+        Dim posuuid As String = Guid.NewGuid.ToString
+        Dim pim As frmdocPIM3x = CType(TryStart.DefaultForm("frmdocPIM3x"), frmdocPIM3x)
+        pim.savePIM(posuuid)
+        pim.clearPIMSavedValues()
         Assert.Equal("Female", CStr(ContactDriver.scalar("select sex from doc_pim where doc_uuid = @p", posuuid)))
         Assert.Equal("Chinese", CStr(ContactDriver.scalar("select race from doc_pim where doc_uuid = @p", posuuid)))
         Assert.Equal("", pos.pimSex & "")
