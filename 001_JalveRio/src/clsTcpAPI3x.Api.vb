@@ -100,6 +100,8 @@ Partial Public Class clsTcpAPI3x
         payment.payment_type_name = "Cash"
         Dim receiptno As String = WELSALIXAdmin3x.varPrefix & runningReceipt3x.getReceiptNo
         Dim posuuid As String = runningReceipt3x.saveReceipt(receiptno, itemDS, itemTags, 0, "", "", "", custuuid, payment, 0, 0, 0, "", Nothing, Nothing, Nothing, "", 0, WELSALIXAdmin3x.varAutoPosStatusOrder)
+        ' The order takes the running number as the till's receipts do, and the counter moves on past it.
+        runningReceipt3x.updateTransNo(posuuid, receiptno, False)
         Return posuuid & "~~" & receiptno
     End Function
 

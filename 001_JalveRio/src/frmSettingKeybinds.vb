@@ -42,6 +42,8 @@ Public Class frmSettingKeybinds
         ' set". Entries beyond the last function are ignored.
         Dim aryKeyBinds As String() = Split(WELSALIXAdmin3x.varKeyBindings, ",")
 
+        ' Mono's grid raises CellValueChanged while a row is added; the handler waits for the rows.
+        populatingStocks = True
         For i As Integer = 0 To str.Length - 1
             Dim row As String()
             Dim keyBind As String = ""
@@ -53,6 +55,7 @@ Public Class frmSettingKeybinds
             row = New String() {str(i), keyBind}
             dgwKeyBindings.Rows.Add(row)
         Next
+        populatingStocks = False
 
     End Sub
 
@@ -228,6 +231,7 @@ Public Class frmSettingKeybinds
     ''' keeps the reserved keys out.
     ''' </summary>
     Private Sub dgwKeyBindings_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgwKeyBindings.CellValueChanged
+        If populatingStocks Then Exit Sub
         If dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = "" And dgwKeyBindings.CurrentCellAddress.X = 1 Then
             dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = "Not set"
         ElseIf dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value <> "Not set" Then
@@ -235,7 +239,8 @@ Public Class frmSettingKeybinds
                 Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
 
                 Case Else
-                    dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1)
+                    ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                    If CStr(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1) Then dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value = StrConv(dgwKeyBindings.Item("Key", dgwKeyBindings.CurrentRow.Index).Value, VbStrConv.Uppercase).Substring(0, 1)
 
             End Select
         End If
@@ -257,7 +262,8 @@ Public Class frmSettingKeybinds
                 Select Case CStr(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value)
                     Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
                     Case Else
-                        dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value = StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
+                        ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                        If CStr(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1) Then dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value = StrConv(dgwItemKeyBindings.Item("Key", dgwItemKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
                 End Select
             End If
         End If
@@ -280,7 +286,8 @@ Public Class frmSettingKeybinds
                 Select Case CStr(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value)
                     Case "F5", "F6", "F7", "F8", "F9", "F10", "F11", "F12"
                     Case Else
-                        dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value = StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
+                        ' The key in upper case, set only when it differs (Mono raises CellValueChanged again for the same value).
+                        If CStr(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value) <> StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1) Then dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value = StrConv(dgwSetKeyBindings.Item("Key", dgwSetKeyBindings.CurrentRow.Index).Value.ToString, VbStrConv.Uppercase).Substring(0, 1)
                 End Select
             End If
         End If

@@ -246,4 +246,142 @@ Public Class AccountingTests
             f.Close()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' H8: Receivables > Invoice > New Invoice: an item picked in the item lookup makes one line; its quantity changed
+    ''' in the grid (2 x 150) keeps one line and recomputes it, and passing through the new-item row adds none; Save as
+    ''' New Invoice saves the invoice for the customer with its line.
+    ''' </summary>
+    <Fact>
+    Public Sub invoiceLineEditedInTheGridIsSavedAsOneLine()
+        Dim sales As String = newAccount("JT-500", "JT sales", "21")
+        Dim custGL As String = newAccount("JT-301", "JT Customer", "3")
+        Dim custuuid As String = Guid.NewGuid.ToString()
+        scalar("insert into customer (customeruuid, comname, glaccuuid, companyid, status) values (@v, 'JT Customer', '" & custGL & "', " & CStr(modGlobals.WELSALIX3x.companyid) & ", 'ACTIVE')", custuuid)
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "JT Widget" : it.mfgcode = "JT1001" : it.price = "150" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0" : it.salesgl = sales
+        it.unitName = "PCS" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("PCS")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+
+        Dim inv As New frmAccNewInvoice
+        inv.Show()
+        Try
+            Dim glue As DevExpress.XtraEditors.GridLookUpEdit = CType(member(inv, "glueItemName_suggest"), DevExpress.XtraEditors.GridLookUpEdit)
+            glue.EditValue = CType(glue.Properties.DataSource, DataTable).Select("itemcode = 'JT Widget'")(0)("priceuuid")
+            Application.DoEvents() : Application.DoEvents()
+            Dim dt As DataTable = CType(CType(member(inv, "gcinvDtl"), DevExpress.XtraGrid.GridControl).DataSource, DataSet).Tables("invoice")
+            Assert.Equal(1, dt.Rows.Count)
+
+            ' The quantity typed into the line's cell, as a user edits it.
+            Dim dgv As DataGridView = CType(member(member(inv, "gvinvDtl"), "m_dgv"), DataGridView)
+            Dim qcol As Integer = dgv.Columns.Cast(Of DataGridViewColumn)().First(Function(c) c.DataPropertyName = "quantity").Index
+            Assert.Equal(2, dgv.Rows.Count)
+            dgv.CurrentCell = dgv.Rows(0).Cells(qcol)
+            dgv.BeginEdit(True)
+            dgv.EditingControl.Text = "2"
+            dgv.EndEdit()
+            Application.DoEvents() : Application.DoEvents()
+            Assert.Equal(1, dt.Rows.Count)
+            Assert.Equal(2.0, CDbl(dt.Rows(0)("quantity")))
+            Assert.Equal(300.0, CDbl(dt.Rows(0)("subtotal")))
+            ' Passing through the new-item row without typing adds no line.
+            dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells(qcol)
+            Application.DoEvents()
+            dgv.CurrentCell = dgv.Rows(0).Cells(qcol)
+            Application.DoEvents()
+            Assert.Equal(1, dt.Rows.Count)
+
+            CType(member(inv, "txtCustomer"), Control).Tag = custuuid
+            CType(member(inv, "txtCustomer"), Control).Text = "JT Customer"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(inv, "tsSaveasNewInvoice"), ToolStripItem).PerformClick())
+            Assert.Contains(said, Function(s) s.Contains("New invoice saved"))
+        Finally
+            If Not inv.IsDisposed Then inv.Close()
+        End Try
+        Dim invoiceuuid As String = CStr(scalar("select invoiceuuid from invoice where customeruuid = @v", custuuid))
+        Console.WriteLine("JT invoice no " & CStr(scalar("select invoiceno from invoice where customeruuid = @v", custuuid)) & " total " & CStr(scalar("select totalamount from invoice where customeruuid = @v", custuuid)))
+        Assert.Equal(1, CInt(scalar("select count(*) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
+        Assert.Equal(300.0, CDbl(scalar("select sum(quantity * price) from invoicedetail where invoiceuuid = @v", invoiceuuid)))
+    End Sub
+
+    ''' <summary>
+    ''' H4, H7, H14, H18: Bank Reconciliation List, the purchase ledger set-up (its input tax list, a UNION of tax codes),
+    ''' Cash Book (its lines laid out: discount type and tax type editors) and Utilities Bill List open and read their rows.
+    ''' </summary>
+    <Fact>
+    Public Sub ledgerListsAndCashBookOpen()
+        For Each f As Form In New Form() {New frmBankReconList, New frmAccPurchaseLedgerSetup, New frmUtilitiesList}
+            f.Show()
+            f.Close()
+        Next
+        Dim cb As New frmCashBook
+        cb.Show()
+        Try
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(cb, "gvRVDtl"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Assert.NotNull(gv.Columns("discounttype").ColumnEdit)
+            Assert.NotNull(gv.Columns("tax_type").ColumnEdit)
+        Finally
+            cb.Close()
+        End Try
+    End Sub
+    ''' <summary>
+    ''' H21: a cash sale in the till, then Post to SQL Accounting: Get Data lists the receipt (its key, terms and
+    ''' amount columns hidden), and Post, with no SQL Accounting program on the computer, shows the refused login
+    ''' and posts nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub postToSqlAccountingListsTheSaleAndShowsTheRefusedLogin()
+        Dim pos As frmPOS25x = CType(TryStart.DefaultForm("frmPOS25x"), frmPOS25x)
+        Dim waitUntil As Date = Now.AddSeconds(90)
+        While Not (modGlobals.pos_cls.bgStartUpComplete And modGlobals.pos_cls.fgStartUpComplate) And Now < waitUntil
+            Application.DoEvents()
+        End While
+        Dim it As New clsInventory3x.item
+        For Each fi As FieldInfo In it.GetType.GetFields()
+            If fi.FieldType Is GetType(String) Then fi.SetValue(it, "")
+        Next
+        it.name = "PV Kopi" : it.mfgcode = "PV1001" : it.price = "4.20" : it.cost = "1" : it.costtype = "Fixed Cost"
+        it.onhand = "0" : it.initialonhand = "0" : it.status = "Active" : it.reloadCredit = "0"
+        it.unitName = "cup" : it.unituuid = modGlobals.inventory3x_cls.insertItemUnit("cup")
+        it.qty_limit = -1 : it.disc_qty_limit = -1 : it.display = 1 : it.price_changable = 1 : it.allCategories = 1 : it.allBranches = 1
+        modGlobals.inventory3x_cls.newItem(it)
+        Dim receiptNo As String = CType(member(pos, "txtReceiptNo"), Control).Text
+        pos.txtMfgCode2.Text = "PV1001"
+        CType(member(pos, "btnMfgEnter2"), Button).PerformClick()
+        CType(member(pos, "txtFront_Tendered"), Control).Text = "5"
+        Dim t As New Timer With {.Interval = 500}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If TypeOf f Is frmTransInfo3x AndAlso f.Visible Then t.Stop() : CType(member(f, "btnContinue"), Button).PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        CType(member(pos, "btnFront_Cash"), Button).PerformClick()
+        t.Stop()
+
+        Dim post As New frmPostInvoice
+        post.Show()
+        Try
+            CType(member(post, "dtpDateFr"), DateTimePicker).Value = Today
+            CType(member(post, "dtpDateTo"), DateTimePicker).Value = Today.AddDays(1)
+            CType(member(post, "btnGetData"), Button).PerformClick()
+            Dim grid As DataGridView = CType(member(post, "dgwFull"), DataGridView)
+            Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("DOCNOEX").Value) = receiptNo)
+            Assert.Equal(4.2, CDbl(row.Cells("DOCAMT").Value), 2)
+            Assert.False(grid.Columns("DOCKEY").Visible)
+            Assert.False(grid.Columns("TERMS").Visible)
+            Assert.False(grid.Columns("D_AMOUNT").Visible)
+
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(post, "btnPost"), Button).PerformClick())
+            Console.WriteLine("PV post said: " & String.Join(" | ", said))
+            Assert.Contains(said, Function(s) s.Contains("not installed"))
+        Finally
+            post.Close()
+        End Try
+    End Sub
 End Class

@@ -13,7 +13,10 @@ Public Class CashReportTests
 
     Private Shared loggedIn As Boolean = False
 
-    ''' <summary>One login for the class: the till it opens stays open for every test.</summary>
+    ''' <summary>
+    ''' One login for the class, as a user starts a shift: the login opens the till anew, and the till stays open for
+    ''' every test of the class.
+    ''' </summary>
     Public Sub New(ByVal start As StartFixture)
         If Not loggedIn Then
             If modGlobals.WELSALIX3x IsNot Nothing Then modGlobals.WELSALIX3x.clearUser()
@@ -86,10 +89,16 @@ Public Class CashReportTests
             t.Start()
             Try
                 menu()
+                ' A form the menu shows without waiting for it is answered while the steps last.
+                While nextStep < steps.Count And Now < deadline
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                End While
             Finally
                 t.Stop()
             End Try
-            Assert.True(nextStep = steps.Count, "the dialogs stopped before step " & (nextStep + 1) & " of " & steps.Count & ": " & String.Join(" / ", Messages))
+            Assert.True(nextStep = steps.Count, "the dialogs stopped before step " & (nextStep + 1) & " of " & steps.Count & ": " & String.Join(" / ", Messages) &
+                        " (open: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).Select(Function(f) f.GetType.Name)) & ")")
         End Sub
     End Class
 
@@ -100,6 +109,16 @@ Public Class CashReportTests
     Private Shared Sub activate(ByVal f As Form)
         GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {EventArgs.Empty})
     End Sub
+
+    ''' <summary>The receipt list has shown its search and its totals, and holds the receipt.</summary>
+    Private Shared Function lists(ByVal receiptList As Form, ByVal receiptNo As String) As Boolean
+        If CType(member(receiptList, "tPopulateReceipt"), Timer).Enabled Or CType(member(receiptList, "tCalcuTotal"), Timer).Enabled Then Return False
+        Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(receiptList, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+        For i As Integer = 0 To gv.RowCount - 1
+            If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then Return True
+        Next
+        Return False
+    End Function
 
     ''' <summary>A cash sale of one new item in the till (scanned by its code, tendered exactly, Continue).</summary>
     Private Function sell(ByVal code As String, ByVal price As String) As String
@@ -243,7 +262,7 @@ Public Class CashReportTests
                                       Next
                                       f.Close()
                                   End Sub,
-                                  Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled AndAlso CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0)
+                                  Function(f) lists(f, receiptNo))
         script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
         Assert.NotNull(amount)
         Assert.Equal(12.4, CDbl(amount), 2)
@@ -272,12 +291,222 @@ Public Class CashReportTests
               .On("frmReportOption", Sub(f) f.Close()) _
               .On("frmPettyCash3x", Sub(f) f.Close())
         script.Run(Sub() CType(member(pos, "btnPTCash"), ToolStripMenuItem).PerformClick(), 90)
-        ' The day's receipts (this sale among them): their item sales and receipt sales are the sum of their lines.
+        ' The day's receipts not voided (this sale among them): their item sales and receipt sales are the sum of their lines.
         Dim dayStart As String = Today.ToString("yyyy-MM-dd 00:00:00")
-        Dim receipts As Integer = CInt(scalar("select count(*) from pos where transdate >= @v", dayStart))
-        Dim sales As Double = CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transdate >= @v", dayStart))
+        Dim receipts As Integer = CInt(scalar("select count(*) from pos where transdate >= @v and (void = 0 or void is null or void = '')", dayStart))
+        Dim sales As Double = CDbl(scalar("select sum(d.price * d.itemqty) from posdetail d join pos p on p.posuuid = d.posuuid where p.transdate >= @v and (p.void = 0 or p.void is null or p.void = '')", dayStart))
         Assert.True(sales >= 27.3)
         Assert.Contains("Receipt Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
         Assert.Contains("Total Item Sales|" & receipts & "|" & sales.ToString("#,##0.00"), text)
+    End Sub
+
+    ''' <summary>
+    ''' D3: Receipts > Reports > Payment Type > Payment Type with Sales, Report, Preview: the preview holds the day's
+    ''' sales by payment type, the cash sale just made among them.
+    ''' </summary>
+    <Fact>
+    Public Sub paymentTypeReportFromTheReportsListShowsTheCashSales()
+        sell("PT" & Now.ToString("HHmmss"), "8.90")
+        Dim text As String = ""
+        Dim script As New DialogScript
+        script.On("frmReports", Sub(f)
+                                    Dim tree As DevExpress.XtraTreeList.TreeList = CType(member(f, "tsReports"), DevExpress.XtraTreeList.TreeList)
+                                    tree.FocusedNode = tree.FindNodeByFieldValue("Reports", "Payment Type with Sales")
+                                    CType(member(f, "btnReport"), Button).PerformClick()
+                                End Sub) _
+              .On("frmReportOption", Sub(f)
+                                         Assert.Equal("Payment Types with Sales", CType(member(f, "lblReportTitle"), Label).Text)
+                                         CType(member(f, "btnPreview"), IButtonControl).PerformClick()
+                                     End Sub) _
+              .On("frmReportPreview", Sub(f)
+                                          text = CStr(member(f, "g_dataToPrint"))
+                                          f.Close()
+                                      End Sub) _
+              .On("frmReportOption", Sub(f) f.Close()) _
+              .On("frmReports", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "tsReports"), ToolStripMenuItem).PerformClick(), 90)
+        Dim dayStart As String = Today.ToString("yyyy-MM-dd 00:00:00")
+        Dim cash As Double = CDbl(scalar("select sum(h.paidamount) from pos_payment_hist h join pos p on p.posuuid = h.posuuid where p.transdate >= @v", dayStart))
+        Assert.True(cash >= 8.9)
+        Assert.Contains(cash.ToString("#,##0.00"), text)
+    End Sub
+
+    ''' <summary>
+    ''' D2: Receipts > Receipt, a sale chosen in the list, Printing > Mm Print: the sale's receipt (its number and item) goes
+    ''' to the receipt printer, the machine's printer, which writes a PDF here.
+    ''' </summary>
+    <Fact>
+    Public Sub receiptReprintedFromTheListReachesThePrinter()
+        Dim code As String = "RP" & Now.ToString("HHmmss")
+        Dim receiptNo As String = sell(code, "6.60")
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim pdfs As Func(Of String()) = Function() If(IO.Directory.Exists(pdfDir), IO.Directory.GetFiles(pdfDir, "*.pdf"), New String() {})
+        ' The sale's own receipt is printed first; the reprint comes after it.
+        Threading.Thread.Sleep(3000)
+        Dim before As New HashSet(Of String)(pdfs())
+        Dim printed As String = ""
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                      gv.ClearSelection()
+                                      For i As Integer = 0 To gv.RowCount - 1
+                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                      Next
+                                      CType(member(f, "MmPrintToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                      printed = CStr(member(TryStart.DefaultForm("frmReportPreview"), "g_dataToPrint"))
+                                      f.Close()
+                                  End Sub,
+                                  Function(f) lists(f, receiptNo))
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        ' The receipt sent to the printer is this sale's; the printer writes its file a moment later.
+        Assert.Contains("Item " & code, printed)
+        Assert.Contains("Receipt No.: " & receiptNo, printed)
+        Dim waitUntil As Date = Now.AddSeconds(30)
+        While Not pdfs().Any(Function(f) Not before.Contains(f)) And Now < waitUntil
+            Threading.Thread.Sleep(500)
+        End While
+        Assert.True(pdfs().Any(Function(f) Not before.Contains(f)), "no printed file in " & pdfDir)
+    End Sub
+
+    ''' <summary>
+    ''' D1: Receipts > Receipt, a sale chosen in the list, Receipt > Void Receipt: confirmed, goods not returned, no
+    ''' refund, a void reason given; the receipt is void with its reason and leaves the day's receipt sales.
+    ''' </summary>
+    <Fact>
+    Public Sub receiptVoidedFromTheListIsVoidWithItsReason()
+        Dim receiptNo As String = sell("VD" & Now.ToString("HHmmss"), "5.50")
+        Dim topMsg As Func(Of Integer, Action(Of Form)) = Function(button As Integer) Sub(f) CType(member(f, "Button" & button), Button).PerformClick()
+        Dim receiptList As Form = Nothing
+        Dim choose As Action = Sub()
+                                   Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(receiptList, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                   gv.ClearSelection()
+                                   For i As Integer = 0 To gv.RowCount - 1
+                                       If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                   Next
+                               End Sub
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      receiptList = f
+                                      choose()
+                                      CType(member(f, "VoidReceiptToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                  End Sub,
+                                  Function(f) lists(f, receiptNo)) _
+              .On("frmTopMsgBox", Sub(f)
+                                      choose()
+                                      topMsg(2)(f)
+                                  End Sub) _
+              .On("frmTopMsgBox", topMsg(1)) _
+              .On("frmTopMsgBox", topMsg(2)) _
+              .On("frmTopMsgBox", topMsg(1)) _
+              .On("Form", Sub(f)
+                              f.Controls.OfType(Of TextBox)().First().Text = "wrong order"
+                              f.AcceptButton.PerformClick()
+                          End Sub, Function(f) f.Controls.OfType(Of TextBox)().Any()) _
+              .On("frmReceipt3x", Sub(f) f.Close(), Function(f) Not CType(member(f, "tPopulateReceipt"), Timer).Enabled)
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        Assert.Equal("1", CStr(scalar("select void from pos where transno = @v", receiptNo) & ""))
+        Assert.Equal("wrong order", CStr(scalar("select void_reason from pos where transno = @v", receiptNo) & ""))
+        Assert.Equal("Void", CStr(scalar("select status from pos where transno = @v", receiptNo) & ""))
+    End Sub
+
+    ''' <summary>
+    ''' C3: the petty cash settings (Enable Close Shift Button, Save) enable Petty Cash > Close Shift when the till checks
+    ''' its buttons; Close Shift (no receipt left unpaid) writes the close-shift notice and opens the close shift summary's
+    ''' report options.
+    ''' </summary>
+    <Fact>
+    Public Sub closeShiftEnabledInTheSettingsWritesItsNotice()
+        Dim setting As New DialogScript
+        setting.On("frmPosSettingPettyCash", Sub(f)
+                                                 CType(member(f, "chkEnableBtnCloseShift"), CheckBox).Checked = True
+                                                 CType(member(f, "tsBtnSave"), ToolStripItem).PerformClick()
+                                                 If f.Visible Then f.Close()
+                                             End Sub)
+        setting.Run(Sub() TryStart.DefaultForm("frmPosSettingPettyCash").ShowDialog())
+        Assert.True(modGlobals.WELSALIXAdmin3x.varEnableBtnCloseShift)
+        ' The till checks its buttons against the settings when it starts; it stays open here, so its check is run.
+        pos.checkBtn()
+        Dim closeShift As ToolStripMenuItem = CType(member(pos, "CloseShiftToolStripMenuItem"), ToolStripMenuItem)
+        Assert.True(closeShift.Enabled)
+
+        Dim notices As Integer = CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier"))
+        Dim title As String = ""
+        Dim script As New DialogScript
+        script.On("frmReportOption", Sub(f)
+                                         title = CType(member(f, "lblReportTitle"), Label).Text
+                                         f.Close()
+                                     End Sub)
+        script.Run(Sub() closeShift.PerformClick())
+        Assert.Equal("Close Shift Summary Report", title)
+        Assert.Equal(notices + 1, CInt(scalar("select count(*) from ac_notice where notice_text = @v", "Shift closed by cashier")))
+    End Sub
+
+    ''' <summary>
+    ''' D5: Receipts > Report Designer > List lists the report layouts (.repx) of the install; Open Report on the chart of
+    ''' account layout, Preview: the report is filled from the program's database (its account types) and written as PDF.
+    ''' </summary>
+    <Fact>
+    Public Sub reportLayoutFromTheListIsPreviewedWithItsData()
+        Dim previews As String = IO.Path.Combine(IO.Path.GetTempPath(), "xreports-preview")
+        Dim before As New HashSet(Of String)(If(IO.Directory.Exists(previews), IO.Directory.GetFiles(previews), New String() {}))
+        Dim script As New DialogScript
+        script.On("frmReportDevList", Sub(f)
+                                          Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                          gv.ClearSelection()
+                                          For i As Integer = 0 To gv.RowCount - 1
+                                              If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("xreports")).EndsWith("chart of account.repx") Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                          Next
+                                          CType(member(f, "btnOpenReport"), Button).PerformClick()
+                                      End Sub, Function(f) CType(member(f, "gvReportList"), DevExpress.XtraGrid.Views.Grid.GridView).RowCount > 0) _
+              .On("frmReportOption", Sub(f)
+                                         CType(member(f, "btnPreview"), IButtonControl).PerformClick()
+                                         f.Close()
+                                     End Sub) _
+              .On("frmReportDevList", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "ListToolStripMenuItem1"), ToolStripMenuItem).PerformClick())
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType.Name = "PrintPreviewFormEx" Then f.Close()
+        Next
+        Dim pdf As String = IO.Directory.GetFiles(previews, "*.pdf").FirstOrDefault(Function(x) Not before.Contains(x))
+        Assert.NotNull(pdf)
+        Dim p As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Dim accountType As String = CStr(scalar("select min(acctypename) from acctype"))
+        Assert.Contains(accountType, text)
+    End Sub
+
+    ''' <summary>
+    ''' D1: Receipts > Receipt, a sale chosen in the list, Receipt > Payment History: the receipt's cash payment is listed
+    ''' with its amount, and the totals show it paid.
+    ''' </summary>
+    <Fact>
+    Public Sub paymentHistoryFromTheListShowsTheReceiptsPayment()
+        Dim receiptNo As String = sell("PH" & Now.ToString("HHmmss"), "7.70")
+        Dim paid As Object = Nothing
+        Dim paidTotal As String = ""
+        Dim script As New DialogScript
+        script.On("frmReceipt3x", Sub(f)
+                                      Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvReceipt"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                      gv.ClearSelection()
+                                      For i As Integer = 0 To gv.RowCount - 1
+                                          If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then gv.FocusedRowHandle = i : gv.SelectRow(i)
+                                      Next
+                                      CType(member(f, "PaymentHistoryToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+                                  End Sub,
+                                  Function(f) lists(f, receiptNo)) _
+              .On("frmPaymentHistory", Sub(f)
+                                           Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(f, "gvPayHist"), DevExpress.XtraGrid.Views.Grid.GridView)
+                                           For i As Integer = 0 To gv.RowCount - 1
+                                               If gv.GetDataRow(i) IsNot Nothing AndAlso CStr(gv.GetDataRow(i)("transno") & "") = receiptNo Then paid = gv.GetDataRow(i)("paidamount")
+                                           Next
+                                           paidTotal = CType(member(f, "txtPaid"), TextBox).Text
+                                           f.Close()
+                                       End Sub) _
+              .On("frmReceipt3x", Sub(f) f.Close())
+        script.Run(Sub() CType(member(pos, "btnReceipt"), ToolStripMenuItem).PerformClick())
+        Assert.NotNull(paid)
+        Assert.Equal(7.7, CDbl(paid), 2)
+        Assert.Equal(7.7, CDbl(paidTotal), 2)
     End Sub
 End Class

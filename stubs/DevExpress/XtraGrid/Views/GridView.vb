@@ -32,6 +32,54 @@ Namespace DevExpress.XtraGrid.Views.Grid
             End If
             Return MyBase.ProcessDialogKey(keyData)
         End Function
+        ''' <summary>
+        ''' Moving the current cell: Mono's DataGridView ends the edit of the row it added for the new-item row (and of the
+        ''' one it adds again when the cell leaves it), so rows nobody typed into became data rows. DevExpress adds no row
+        ''' until a value is entered: the rows a move adds empty, and all it adds leaving an untouched new row, are taken
+        ''' off again.
+        ''' </summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            Dim dv As DataView = TryCast(DataSource, DataView)
+            If dv Is Nothing OrElse NewRowIndex < 0 Then Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Dim isEmpty As Func(Of DataRow, Boolean) = Function(r) dv.Table.Columns.Cast(Of DataColumn)().All(Function(c) Equals(r(c), c.DefaultValue))
+            ' Leaving a new row nothing was typed into: whatever rows the move adds are Mono's.
+            Dim untouched As Boolean = CurrentCellAddress.Y = NewRowIndex AndAlso rowIndex <> NewRowIndex AndAlso Not IsCurrentCellDirty AndAlso
+                Not IsCurrentCellInEditMode AndAlso (NewRowIndex >= dv.Count OrElse isEmpty(dv(NewRowIndex).Row))
+            Dim added As New List(Of DataRow)
+            Dim onAdd As DataRowChangeEventHandler = Sub(s, e) If e.Action = DataRowAction.Add Then added.Add(e.Row)
+            AddHandler dv.Table.RowChanged, onAdd
+            Try
+                Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+            Finally
+                RemoveHandler dv.Table.RowChanged, onAdd
+                Dim removed As Boolean = False
+                For Each r As DataRow In added
+                    If r.RowState = DataRowState.Added AndAlso (untouched OrElse isEmpty(r)) Then
+                        r.Delete()
+                        removed = True
+                    End If
+                Next
+                ' The grid's rows follow the list again once this move is over.
+                If removed AndAlso IsHandleCreated Then BeginInvoke(New Action(Sub() CType(BindingContext(dv), CurrencyManager).Refresh()))
+            End Try
+        End Function
+
+        Private m_addingRow As Boolean
+
+        ''' <summary>
+        ''' Entering the new row starts one row. WinForms' grid here starts it (AddNew), the source's position moves to it,
+        ''' and the grid enters its new row again and starts a second, committing the first one empty (a blank row above
+        ''' the one typed into): the nested start is skipped.
+        ''' </summary>
+        Protected Overrides Sub OnUserAddedRow(ByVal e As DataGridViewRowEventArgs)
+            If m_addingRow Then Return
+            m_addingRow = True
+            Try
+                MyBase.OnUserAddedRow(e)
+            Finally
+                m_addingRow = False
+            End Try
+        End Sub
     End Class
 
     Public Class GridView
@@ -157,9 +205,40 @@ Namespace DevExpress.XtraGrid.Views.Grid
             CheckFocusChanged()
         End Sub
 
+        ''' <summary>
+        ''' A row the code adds to an empty source moves the source's position before WinForms' grid has shown the row,
+        ''' and the grid then takes its new row for the current one and starts a row there (AddNew) that nobody typed into:
+        ''' the added row is not shown and each edit of it adds empty rows. That row is dropped and the rows shown again,
+        ''' as the grid adds a row only for what is typed into its new-item row.
+        ''' </summary>
+        Private Sub SourceRowAdded(ByVal e As ListChangedEventArgs)
+            If e.ListChangedType <> ListChangedType.ItemAdded OrElse m_dv Is Nothing OrElse m_syncing OrElse m_dgv Is Nothing Then Return
+            If e.NewIndex < 0 OrElse e.NewIndex >= m_dv.Count OrElse Not m_dv(e.NewIndex).IsNew Then Return
+            If m_dgv.IsCurrentCellInEditMode OrElse m_dgv.IsCurrentRowDirty Then Return
+            ' A row the user starts has every other row of the source shown above it.
+            If m_dgv.Rows.Count - If(m_dgv.AllowUserToAddRows, 1, 0) >= m_dv.Count - 1 Then Return
+            If m_dgv.IsHandleCreated Then m_dgv.BeginInvoke(New MethodInvoker(AddressOf DropUntypedNewRow)) Else DropUntypedNewRow()
+        End Sub
+
+        Private Sub DropUntypedNewRow()
+            If m_dv Is Nothing OrElse m_dgv.IsCurrentCellInEditMode OrElse m_dgv.IsCurrentRowDirty Then Return
+            For i As Integer = m_dv.Count - 1 To 0 Step -1
+                If m_dv(i).IsNew Then m_dv(i).CancelEdit()
+            Next
+            m_syncing = True
+            Try
+                m_dgv.DataSource = Nothing
+                m_dgv.BindingContext = New BindingContext()
+                m_dgv.DataSource = m_list
+            Finally
+                m_syncing = False
+            End Try
+        End Sub
+
         Private m_summaryList As IBindingList
 
         Private Sub SummaryList_ListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            SourceRowAdded(e)
             If m_footer IsNot Nothing AndAlso m_footer.Visible Then m_footer.Invalidate()
         End Sub
 
@@ -1330,6 +1409,8 @@ Namespace DevExpress.XtraGrid.Views.Grid
             app.Font = e.CellStyle.Font
             app.Options.UseFont = False
             Dim args As New RowCellCustomDrawEventArgs(cache, e.CellBounds, app, HandleAt(e.RowIndex), c, GetRowCellValue(e.RowIndex, c), shown)
+            ' A grid row with no list row behind it (left over until the grid follows its list again) is no row to DevExpress.
+            If args.RowHandle >= 0 AndAlso GetRow(e.RowIndex) Is Nothing Then Return
             RaiseEvent CustomDrawCell(Me, args)
             e.Handled = args.Handled
             If args.Handled Then Return
@@ -1431,6 +1512,7 @@ Namespace DevExpress.XtraGrid.Views.Grid
             Next
             RaiseEvent EndSorting(Me, EventArgs.Empty)
         End Sub
+
 
         Private Sub m_dgv_CurrentCellChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_dgv.CurrentCellChanged
             If m_dgv.CurrentCell IsNot Nothing Then m_onFilterRow = False
