@@ -323,7 +323,7 @@ Public Class frmPaymentVoucherwoInvoice
         Dim pv As New ixlavel.clsPaymentVoucher.vendorbillvoucher
 
         pv.voucherno = txtVoucherNo.Text
-        pv.voucherdate = dtpDate.Text
+        pv.voucherdate = dtpDate.Value.Date
 
 
         pv.chequeno = txtChequeNo.Text
@@ -391,7 +391,7 @@ Public Class frmPaymentVoucherwoInvoice
         pv2 = pv_cls.getPV(selected_pvuuid)
 
         pv.voucherno = txtVoucherNo.Text
-        pv.voucherdate = dtpDate.Text
+        pv.voucherdate = dtpDate.Value.Date
 
 
         pv.chequeno = txtChequeNo.Text

@@ -460,4 +460,29 @@ Public Class AccountingTests
             f.Close()
         End Try
     End Sub
+    ''' <summary>
+    ''' H16: Payables > Payment Voucher without invoice: an expense account's line of 45 paid from a bank account is
+    ''' saved as a voucher to the payee, its ledger line carrying the 45.
+    ''' </summary>
+    <Fact>
+    Public Sub paymentVoucherWithoutInvoiceSavesItsLedgerLine()
+        Dim expense As String = newAccount("PV-600", "PV Expense", "21")
+        Dim bank As String = newAccount("PV-100", "PV Bank", "21")
+        Dim f As New frmPaymentVoucherwoInvoice
+        f.Show()
+        Try
+            CType(member(f, "leAccCode"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = expense
+            CType(member(f, "btnInsert"), Button).PerformClick()
+            Dim dt As DataTable = CType(CType(member(f, "gcPVDtl"), DevExpress.XtraGrid.GridControl).DataSource, DataTable)
+            dt.Rows(dt.Rows.Count - 1)("dr") = 45
+            CType(member(f, "lePaymentBy"), DevExpress.XtraEditors.GridLookUpEdit).EditValue = bank
+            CType(member(f, "txtPayto"), Control).Text = "PV Payee"
+            Dim said As List(Of String) = answeringMessages(Sub() CType(member(f, "BtnSave"), Button).PerformClick())
+            Assert.Contains(said, Function(m) m.Contains("New Payment Voucher saved"))
+        Finally
+            f.Close()
+        End Try
+        Dim voucheruuid As String = CStr(scalar("select voucheruuid from vendorbillvoucher where description = @v", "PV Payee"))
+        Assert.Equal(45.0, CDbl(scalar("select sum(dr) from generalledger where refuuid = @v", voucheruuid)))
+    End Sub
 End Class
