@@ -66,30 +66,6 @@ Partial Public Class clsAdmin3x_local
         End Function
     End Class
 
-    ''' <summary>
-    ''' Mono's PrinterSettings cannot be written by the BinaryFormatter (its resolution and paper lists are not
-    ''' serializable), so there the chosen printer is kept by its name and made again from it when read.
-    ''' </summary>
-    Friend Class PrinterSettingsSurrogate
-        Implements Runtime.Serialization.ISerializationSurrogate
-
-        Public Shared Function selector() As Runtime.Serialization.SurrogateSelector
-            Dim s As New Runtime.Serialization.SurrogateSelector
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then
-                s.AddSurrogate(GetType(Printing.PrinterSettings), New Runtime.Serialization.StreamingContext(Runtime.Serialization.StreamingContextStates.All), New PrinterSettingsSurrogate)
-            End If
-            Return s
-        End Function
-
-        Public Sub GetObjectData(ByVal obj As Object, ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext) Implements Runtime.Serialization.ISerializationSurrogate.GetObjectData
-            info.AddValue("printerName", CType(obj, Printing.PrinterSettings).PrinterName)
-        End Sub
-
-        Public Function SetObjectData(ByVal obj As Object, ByVal info As Runtime.Serialization.SerializationInfo, ByVal context As Runtime.Serialization.StreamingContext, ByVal selector As Runtime.Serialization.ISurrogateSelector) As Object Implements Runtime.Serialization.ISerializationSurrogate.SetObjectData
-            Return New Printing.PrinterSettings With {.PrinterName = info.GetString("printerName")}
-        End Function
-    End Class
-
     Public Sub resetLogoutTimer(ByVal logTimer As logout)
         If logTimer = logout.everytrans Then
             WELSALIXAdmin3x.logoutTimer = -1
@@ -236,7 +212,6 @@ Partial Public Class clsAdmin3x_local
             Dim fs As New FileStream(SettingLoc & "\prt4.vxd", FileMode.Open)
             Dim formatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
             formatter.Binder = New PrinterSettingsBinder()
-            formatter.SurrogateSelector = PrinterSettingsSurrogate.selector()
             getBarCodePrinter = CType(formatter.Deserialize(fs), Printing.PrinterSettings)
             fs.Close()
         Catch ex As Exception

@@ -36,7 +36,7 @@ Public Class frmBarcodePrinterSetting
         Dim myStream As Stream
         myStream = New FileStream(SettingLoc & "\prt4.vxd", FileMode.OpenOrCreate)
         Dim b As New BinaryFormatter
-        b.SurrogateSelector = clsAdmin3x_local.PrinterSettingsSurrogate.selector()
+        b.SurrogateSelector = ixlavel.clsAdmin3x.PrinterSettingsSurrogate.selector()
         b.Serialize(myStream, PrinterDlg.PrinterSettings.Clone())
         myStream.Close()
         txtBarcodePrinter.Text = PrinterDlg.PrinterSettings.PrinterName.ToString

@@ -301,12 +301,37 @@ Partial Public Class clsAdmin3x
         Return itemprinter
     End Function
 
+    ''' <summary>
+    ''' Mono's PrinterSettings cannot be written by the BinaryFormatter (its resolution and paper lists are not
+    ''' serializable), so there the chosen printer is kept by its name and made again from it when read.
+    ''' </summary>
+    Public Class PrinterSettingsSurrogate
+        Implements System.Runtime.Serialization.ISerializationSurrogate
+
+        Public Shared Function selector() As System.Runtime.Serialization.SurrogateSelector
+            Dim s As New System.Runtime.Serialization.SurrogateSelector
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                s.AddSurrogate(GetType(System.Drawing.Printing.PrinterSettings), New System.Runtime.Serialization.StreamingContext(System.Runtime.Serialization.StreamingContextStates.All), New PrinterSettingsSurrogate)
+            End If
+            Return s
+        End Function
+
+        Public Sub GetObjectData(ByVal obj As Object, ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializationSurrogate.GetObjectData
+            info.AddValue("printerName", CType(obj, System.Drawing.Printing.PrinterSettings).PrinterName)
+        End Sub
+
+        Public Function SetObjectData(ByVal obj As Object, ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext, ByVal selector As System.Runtime.Serialization.ISurrogateSelector) As Object Implements System.Runtime.Serialization.ISerializationSurrogate.SetObjectData
+            Return New System.Drawing.Printing.PrinterSettings With {.PrinterName = info.GetString("printerName")}
+        End Function
+    End Class
+
     Public Function getBarCodePrinter() As System.Drawing.Printing.PrinterSettings
         Dim barcodeprinter As PrinterSettings = Nothing
         Try
             Dim fss As New FileStream(Me.SettingLoc & "\prt4.vxd", FileMode.Open)
             Dim lfmt As BinaryFormatter
             lfmt = New BinaryFormatter
+            lfmt.SurrogateSelector = PrinterSettingsSurrogate.selector()
             barcodeprinter = lfmt.Deserialize(fss)
             fss.Close()
         Catch ex As Exception

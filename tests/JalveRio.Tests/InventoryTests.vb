@@ -353,3 +353,97 @@ Public Class PurchaseOrderTests
         Assert.Equal("Completed", CStr(scalar("select status from po where pouuid = @p0", pouuid)))
     End Sub
 End Class
+
+''' <summary>
+''' E11: the barcode printer chosen in the barcode printer setting (the machine's printer, answered in its print dialog),
+''' two items ticked in the inventory list and Barcode > Print Barcode: the first label's code and name reach the printed file.
+''' </summary>
+<Collection("program")>
+Public Class BarcodePrintTests
+
+    Public Sub New(ByVal start As StartFixture)
+        signIn()
+    End Sub
+
+    <Fact>
+    Public Sub barcodesOfTwoItemsFromTheInventoryListArePrinted()
+        newItem("Kopi Tarik", "BC-KOPI", 2)
+        newItem("Teh Halia", "BC-TEH", 3)
+
+        ' The setting's Barcode Printer button: its print dialog answered with the machine's default printer.
+        Dim setting As New frmBarcodePrinterSetting
+        setting.Show()
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.Visible AndAlso f IsNot setting AndAlso f.Modal Then f.DialogResult = DialogResult.OK
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            CType(member(setting, "btnBarcodePrinter"), Button).PerformClick()
+        Finally
+            t.Stop()
+            setting.Close()
+        End Try
+        Assert.NotEqual("", WELSALIXAdmin3x.getBarCodePrinter.PrinterName)
+
+        Dim pdfDir As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim pdfs As Func(Of String()) = Function() If(IO.Directory.Exists(pdfDir), IO.Directory.GetFiles(pdfDir, "*.pdf"), New String() {})
+        Dim before As New HashSet(Of String)(pdfs())
+
+        Dim list As New frmInventory4x
+        list.Show()
+        Dim printer As New Timer With {.Interval = 500}
+        AddHandler printer.Tick, Sub()
+                                     Dim f As frmBarcodePrinter3x = Application.OpenForms.OfType(Of frmBarcodePrinter3x)().FirstOrDefault(Function(x) x.Visible)
+                                     If f Is Nothing Then Return
+                                     printer.Stop()
+                                     ' A new install's label shows nothing: the item code and the code's text ticked, with sizes.
+                                     CType(member(f, "chkItemCode"), CheckBox).Checked = True
+                                     CType(member(f, "chkSerialText"), CheckBox).Checked = True
+                                     For Each n As String In {"nuItemCode", "nuMFGCode", "nufont", "nuColumn", "nuRow", "nuHeight", "nuBarWidth"}
+                                         Dim nu As NumericUpDown = CType(member(f, n), NumericUpDown)
+                                         If nu.Value < 1 Then nu.Value = Math.Min(nu.Maximum, If(n = "nuColumn", 1D, If(n = "nuRow", 4D, 10D)))
+                                     Next
+                                     CType(member(f, "btnPrint"), Button).PerformClick()
+                                     f.Close()
+                                 End Sub
+        Try
+            ' Refresh, as its button does.
+            list.populateStocksStr("", "", "", "", "")
+            Dim gv As DevExpress.XtraGrid.Views.Grid.GridView = CType(member(list, "GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+            ' The list fills on a thread of its own and binds when its timer sees it done.
+            Dim filled As Date = Now.AddSeconds(30)
+            While (gv.RowCount = 0 Or CBool(member(list, "populatingStocks"))) And Now < filled
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            gv.ClearSelection()
+            For h As Integer = 0 To gv.RowCount - 1
+                Dim code As String = CStr(gv.GetRowCellValue(h, "mfgcode") & "")
+                If code = "BC-KOPI" Or code = "BC-TEH" Then gv.SelectRow(h)
+            Next
+            Assert.Equal(2, gv.SelectedRowsCount)
+            printer.Start()
+            CType(member(list, "PrintBarcodeToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+        Finally
+            printer.Stop()
+            list.Close()
+        End Try
+
+        Dim waitUntil As Date = Now.AddSeconds(40)
+        While Not pdfs().Any(Function(f) Not before.Contains(f)) And Now < waitUntil
+            Threading.Thread.Sleep(500)
+        End While
+        Dim printed As String = pdfs().Where(Function(f) Not before.Contains(f)).OrderBy(Function(f) IO.File.GetLastWriteTime(f)).LastOrDefault()
+        Assert.NotNull(printed)
+        Threading.Thread.Sleep(2000)
+        Dim p As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & printed & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
+        p.Start()
+        Dim text As String = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Assert.Contains("BC-KOPI", text)
+        Assert.Contains("Kopi Tarik", text)
+    End Sub
+End Class
